@@ -1,0 +1,99 @@
+Imports SpreadsheetGear
+Imports System.Math
+Imports DevExpress
+Imports DevExpress.XtraEditors
+Imports DevExpress.XtraEditors.Controls
+Imports System.Threading
+Imports System.Threading.Thread
+
+Partial Public Class frmMain
+    Inherits DevExpress.XtraBars.Ribbon.RibbonForm
+
+    Private Sub cmNewWorksheet_EmptyCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmNewWorksheet_EmptyCopy.Click
+        Dim wsCopy As SpreadsheetGear.IWorksheet
+        WorkbookView1.GetLock()
+        wsCopy = WorkbookView1.ActiveWorkbook.ActiveWorksheet.CopyAfter(WorkbookView1.ActiveWorkbook.ActiveWorksheet)    'tuscia kopija
+        With wsCopy
+            Dim rowLastPi As Long
+            ' The purchases marker is the first cell, searched row by row, whose whole value is
+            ' "4000-01". It stays; only the rows above it are removed.
+            rowLastPi = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
+            ' Deletes from just under the cPavadinimas header through the row before the marker.
+            ' For example, header at row 10 and marker at row 50 remove rows 11 to 49.
+            .Range(.Cells("cPavadinimas").Offset(1, 0).Row, 1, rowLastPi - 1, 1).EntireRow.Delete(DeleteShiftDirection.Up)
+        End With
+        WorkbookView1.ReleaseLock()
+    End Sub
+
+    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
+        Try
+            Dim l_sData As String
+            l_sData = ""
+            WorkbookView1.GetLock()
+            With WorkbookView1.ActiveWorksheet
+                Dim rngActive As SpreadsheetGear.IRange
+                rngActive = .WindowInfo.RangeSelection
+                Dim pRow As Long = rngActive.Row
+                ' Only rows below the header whose cPozymis cell is empty qualify.
+                If pRow > .Cells("cPozymis").Row Then
+                    Dim sPoz As String = .Cells(pRow, .Cells("cPozymis").Column).Text
+                    If sPoz = "" Then
+                        l_sData = .Cells("Valiuta_Kodas").Text & "|" & .Cells("Valiuta_Kursas").Value
+                        Dim sCode As String = .Cells(pRow, .Cells("cKodas").Column).Text
+                        ' Split breaks on spaces, so only the first word of the item code is sent.
+                        sCode = "|" & Split(sCode)(0)
+                        If .Cells(pRow, .Cells("cKainosKodas").Column).Text <> "" Then
+                            sCode = sCode & "|" & .Cells(pRow, .Cells("cKainosKodas").Column).Text
+                        End If
+                        l_sData = l_sData & sCode
+                    End If
+                End If
+            End With
+            If l_sData = "" Then
+                WorkbookView1.ReleaseLock()
+                Exit Sub
+            End If
+
+            Dim pid As Process
+            Dim psi As New ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
+            psi.WindowStyle = ProcessWindowStyle.Normal
+            ' The currency code and rate appear twice, before "/AUTOP" and at the start of
+            ' l_sData: code|rate/AUTOPcode|rate|item[|price code].
+            psi.Arguments = WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kodas").Text & "|" & WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kursas").Value & "/AUTOP" & l_sData
+            psi.UseShellExecute = False
+            psi.RedirectStandardOutput = True
+            psi.RedirectStandardInput = True
+
+            pid = Process.Start(psi)
+            pid.EnableRaisingEvents = True
+            AddHandler pid.OutputDataReceived, AddressOf DataReceivedFromInsert
+            pid.BeginOutputReadLine()
+            ' Waits with the lock held until the tool exits, while output lines reach
+            ' DataReceivedFromInsert on another thread.
+            Do Until pid.HasExited
+                System.Threading.Thread.Sleep(1000)
+            Loop
+        Catch ex As Exception
+        Finally
+            WorkbookView1.ReleaseLock()
+        End Try
+    End Sub
+
+    Private Sub BarButtonItem30_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)
+        Dim pid As Process
+        Dim m_sPath As String
+        m_sPath = WorkbookView1.ActiveWorkbook.FullName
+        Dim psi As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        psi.WindowStyle = ProcessWindowStyle.Normal
+        psi.Arguments = "ES|" & m_sPath
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardInput = True
+        pid = Process.Start(psi)
+        pid.EnableRaisingEvents = True
+        AddHandler pid.OutputDataReceived, AddressOf DataReceivedFromExtracts
+        ' Returns at once without waiting for the tool to exit.
+        pid.BeginOutputReadLine()
+    End Sub
+
+End Class

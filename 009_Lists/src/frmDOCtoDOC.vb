@@ -1,0 +1,6 @@
+''' <summary>
+''' Two spreadsheet views, wbFrom and wbTo, set up entirely by the designer.
+''' </summary>
+Public Class frmDOCtoDOC
+
+End Class

@@ -1,0 +1,6 @@
+Imports DevExpress.XtraBars
+
+Partial Public Class frmMain
+    Inherits DevExpress.XtraBars.Ribbon.RibbonForm
+
+End Class

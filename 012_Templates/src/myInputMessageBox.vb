@@ -1,0 +1,101 @@
+''' <summary>
+''' Each public method shows the form modally and then disposes it, so one instance serves one call
+''' only.
+''' </summary>
+Public Class myInputMessageBox
+  <System.Runtime.InteropServices.DllImportAttribute("dwmapi.dll")> _
+      Public Shared Function DwmExtendFrameIntoClientArea(ByVal hWnd As IntPtr, ByRef pMarinset As MARGINS) As Integer
+
+  End Function
+
+  Public Structure MARGINS 'New Structure for the interop call
+    Public LeftWidth As Integer
+    Public RightWidth As Integer
+    Public TopHeight As Integer
+    Public Buttomheight As Integer
+  End Structure
+
+  Private Sub myInputMessageBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    If e.KeyChar = Convert.ToChar(Windows.Forms.Keys.Enter) Then
+      SimpleButton1.PerformClick()
+    End If
+  End Sub
+
+  Private Sub myInputMessageBox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Try
+      Dim frameMargins As New MARGINS 'It needs to be set as a structure
+      frameMargins.LeftWidth = 2 'border of two pixels; It could greater
+      frameMargins.RightWidth = 2 'border of two pixels; It could greater
+      frameMargins.TopHeight = 2 'border of two pixels; It could greater
+      frameMargins.Buttomheight = 2 'border of two pixels; It could greater
+      ' Only an exception, such as dwmapi.dll being absent, reaches the handler; a nonzero result
+      ' is not checked.
+      Dim resClientArea As Integer = DwmExtendFrameIntoClientArea(Me.Handle, frameMargins)
+      'If everything is ok it will return 0
+    Catch ex As Exception
+        MsgBox("Sistema nepalaiko Aero stiliaus!", MsgBoxStyle.Critical, "Kritinė klaida")
+      ' This ends the whole application, not just this dialog.
+      Application.Exit()
+    End Try
+  End Sub
+
+  ''' <summary>
+  ''' Cancel and an empty entry both give "", so callers cannot tell them apart.
+  ''' </summary>
+  Public Function MyInputBox(ByVal Title As String, ByVal Prompt As String, Optional ByVal Comment As String = "", Optional ByVal DefaultValue As String = "", Optional ByVal CheckBox As String = "") As String
+    Label1.Text = Prompt
+    Me.Text = Title
+    Label2.Text = Comment
+    ' Without a checkbox caption, the note moves up into the checkbox's place and grows by its
+    ' height plus 2, so no gap is left.
+    If CheckBox = "" Then
+      CheckEdit1.Visible = False
+      Label2.Top = CheckEdit1.Top
+      Label2.Height = Label2.Height + CheckEdit1.Height + 2
+    Else
+      CheckEdit1.Text = CheckBox
+    End If
+    ButtonEdit1.Text = DefaultValue
+    If Me.ShowDialog() = Windows.Forms.DialogResult.OK Then
+      MyInputBox = ButtonEdit1.Text
+    Else
+      MyInputBox = ""
+    End If
+    Me.Dispose()
+  End Function
+
+  Public Sub MyMessageBox(ByVal Title As String, ByVal Message As String, Optional ByVal Comment As String = "")
+    Label1.Text = Message
+    Label1.AutoSize = False
+    Label1.Height = 70
+    Label1.Width = Label2.Width
+    Me.Text = Title
+    Label2.Visible = False
+    ButtonEdit1.Visible = False
+    ' The OK button moves right by the cancel width, from 365 to 444, so it stands alone near the
+    ' cancel button's place.
+    SimpleButton1.Left += SimpleButton2.Width
+    SimpleButton2.Visible = False
+    CheckEdit1.Visible = False
+    Label2.Top = CheckEdit1.Top
+    Label2.Height = Label2.Height + CheckEdit1.Height + 2
+    Me.ShowDialog()
+    Me.Dispose()
+  End Sub
+
+  Private Sub SimpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton1.Click
+    Me.Hide()
+  End Sub
+
+  Private Sub ButtonEdit1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonEdit1.Enter
+    If ButtonEdit1.Text <> "" Then
+      SimpleButton1.PerformClick()
+    End If
+  End Sub
+
+  Private Sub ButtonEdit1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ButtonEdit1.KeyPress
+    If e.KeyChar = Convert.ToChar(Windows.Forms.Keys.Enter) Then
+      SimpleButton1.PerformClick()
+    End If
+  End Sub
+End Class

@@ -74,7 +74,7 @@ Module GatherData
 RunPrints:
         ' The last path segment, for example "12 Name -=1ae", gives "12" and "Name". With no
         ' space, InStr returns 0 and Mid keeps the whole segment.
-        tSubPavadinimas = Split(tPath, "\")(UBound(Split(tPath, "\")))
+        tSubPavadinimas = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)))
         stringKompleksoNr = Split(tSubPavadinimas, " ")(0)
         stringSubkompleksoNr = Mid(tSubPavadinimas, InStr(tSubPavadinimas, " ") + 1, 999)
         stringSubkompleksoNr = Split(stringSubkompleksoNr, " -=")(0)
@@ -89,7 +89,7 @@ RunPrints:
             .ActiveWorkbookSet.Workbooks.Close()
             ' The template is chosen by price level from the Templates folder beside the parent of
             ' the startup folder. It defaults to "Standartinė".
-            .ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\Kompleksine." & tKainuLygis & ".xls")
+            .ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\kompleksine." & tKainuLygis & ".xls")
 
             If vMiestoKodas <> "" Then
                 .ActiveWorkbook.Names("SAMATA!Sudarytojas").RefersTo = vMiestoKodas
@@ -184,7 +184,7 @@ RunPrints:
                     tPozymisIrenginiai = 0 : tPozymisMedziagos = 0
                     tPozymisIrenginiaiSum = 0 : tPozymisMedziagosSum = 0 : tPozymisSumaSum = 0 : tPozymisSumaSum2 = 0
 
-                    tSubPavadinimas = Split(tSubFolder, "\")(UBound(Split(tSubFolder, "\")))
+                    tSubPavadinimas = Split(tSubFolder, IO.Path.DirectorySeparatorChar)(UBound(Split(tSubFolder, IO.Path.DirectorySeparatorChar)))
 
                     ' Skips the summary folder created at the end of this function, so a rerun
                     ' does not add the previous summary to itself.
@@ -385,7 +385,7 @@ RunPrints:
         ' becomes "C:\K".
         hFolder = Command()
         If InStr(hFolder, "|") > 0 Then hFolder = Split(hFolder, "|")(0)
-        Dim KatalogoPavadinimas As String = Split(hFolder, "\")(UBound(Split(hFolder, "\")))
+        Dim KatalogoPavadinimas As String = Split(hFolder, IO.Path.DirectorySeparatorChar)(UBound(Split(hFolder, IO.Path.DirectorySeparatorChar)))
 
         If InStr(UCase(hFolder), "SUVESTINE.XLS") > 0 Then
             hFolder = FileIO.FileSystem.GetParentPath(FileIO.FileSystem.GetParentPath(hFolder))
@@ -421,7 +421,7 @@ RunPrints:
                     tPozymisIrenginiai = 0 : tPozymisMedziagos = 0
                     tPozymisIrenginiaiSum = 0 : tPozymisMedziagosSum = 0
 
-                    stringSubkompleksoNr = Split(tSubFolder, "\")(UBound(Split(tSubFolder, "\")))
+                    stringSubkompleksoNr = Split(tSubFolder, IO.Path.DirectorySeparatorChar)(UBound(Split(tSubFolder, IO.Path.DirectorySeparatorChar)))
 
                     If InStr(UCase(stringSubkompleksoNr), stringSuvestine) <= 0 Then
                         tLetteris = Mid(stringSubkompleksoNr, InStr(stringSubkompleksoNr, " -=") + 3, 1)

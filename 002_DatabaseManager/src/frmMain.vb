@@ -39,7 +39,7 @@ Public Class frmMain
 
     Function GetPassForDB(ByVal dbPath As String) As String
         If UCase(Strings.Right(dbPath, 5)) = ".DB3P" Then
-            Dim FileN As String = Split(dbPath, "\")(UBound(Split(dbPath, "\")))
+            Dim FileN As String = Split(dbPath, IO.Path.DirectorySeparatorChar)(UBound(Split(dbPath, IO.Path.DirectorySeparatorChar)))
             FileN = UCase(Split(FileN, ".")(0))
 
             Dim cod As New Simple3DES(FileN)
@@ -451,6 +451,7 @@ Public Class frmMain
                         .Cells(iRow, 6).Font.Color = System.Drawing.Color.Red
                         .Cells(iRow, iEnd).FormulaR1C1 = "*"
                     End If
+                    rdr.Close()
                     sqlcommand.Dispose()
                 End If
             Next
@@ -494,6 +495,7 @@ Public Class frmMain
                         .Cells(iRow, 1).Font.Color = System.Drawing.Color.Red
                         .Cells(iRow, iEnd).FormulaR1C1 = "*"
                     End If
+                    rdr.Close()
                     sqlcommand.Dispose()
                 End If
             Next
@@ -532,6 +534,7 @@ Public Class frmMain
                             .Cells(iRow, 1).Font.Color = System.Drawing.Color.Red
                             .Cells(iRow, iEnd).FormulaR1C1 = "*"
                         End If
+                        rdr.Close()
                         sqlcommand.Dispose()
                     Next
             End Select

@@ -13,6 +13,7 @@ Partial Module PrintForms
     ''' document back beside the executable.
     ''' </summary>
     Public g As XmlDocument
+    Public pfXMLFile As XmlDocument
     Private t_cEilNr As Excel.IRange = Nothing
     Private t_cPavadinimas As Excel.IRange = Nothing
     Private t_cKodas As Excel.IRange = Nothing

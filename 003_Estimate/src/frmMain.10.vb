@@ -107,7 +107,7 @@ Partial Public Class frmMain
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_DarboJega_Rodomas").InnerText) >= 0 Then
                 ' Rodomas is the shown digit count. 3 gives "0,000" and 0 gives "0,". Right never
                 ' returns more than the 24 zeros it has, so larger values cap there.
-                ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_DarboJega_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_DarboJega_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 70 Or Val(mRows(4)) >= 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Tikrasis").InnerText) >= 0 Then
@@ -117,7 +117,7 @@ Partial Public Class frmMain
             End If
 
             If Val(mMetNode.SelectSingleNode("//Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Tikrasis").InnerText) >= 0 Then
@@ -127,7 +127,7 @@ Partial Public Class frmMain
             End If
 
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Rodomas").InnerText))
             End If
         End If
         '******************************************************sanaudos***********************************************************************
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cSuma").Column).FormulaR1C1 = "=RC" & ws.Cells("cKaina").Column + 1 & "*RC" & ws.Cells("cKiekis").Column + 1 & mFilter
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 70 Or Val(mRows(4)) >= 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Tikrasis").InnerText) >= 0 Then
@@ -177,7 +177,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cSuma").Column).FormulaR1C1 = "=RC" & ws.Cells("cKaina").Column + 1 & "*RC" & ws.Cells("cKiekis").Column + 1 & mFilter
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Tikrasis").InnerText) >= 0 Then
@@ -186,7 +186,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cSuma").Column).FormulaR1C1 = "=RC" & ws.Cells("cKaina").Column + 1 & "*RC" & ws.Cells("cKiekis").Column + 1 & mFilter
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText))
             End If
         End If
         '******************************************************suma********************************************************
@@ -208,7 +208,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cNorma").Column).FormulaR1C1 = "=RC" & ws.Cells("cBazineNorma").Column + 1 & mFilter
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_DarboJega_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cNorma").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_DarboJega_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cNorma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_DarboJega_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 70 Or Val(mRows(4)) >= 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Tikrasis").InnerText) >= 0 Then
@@ -217,7 +217,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cNorma").Column).FormulaR1C1 = "=RC" & ws.Cells("cBazineNorma").Column + 1 & mFilter
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cNorma").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cNorma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Tikrasis").InnerText) >= 0 Then
@@ -226,7 +226,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cNorma").Column).FormulaR1C1 = "=RC" & ws.Cells("cBazineNorma").Column + 1 & mFilter
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cNorma").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cNorma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Rodomas").InnerText))
             End If
         End If
         '******************************************************norma********************************************************
@@ -252,7 +252,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cKaina").Column).FormulaR1C1 = "=RC" & ws.Cells("cBazineKaina").Column + 1 & mFilter & "/Valiuta_Kursas"
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_DarboJega_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_DarboJega_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_DarboJega_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 70 Or Val(mRows(4)) >= 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Tikrasis").InnerText) >= 0 Then
@@ -261,7 +261,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cKaina").Column).FormulaR1C1 = "=RC" & ws.Cells("cBazineKaina").Column + 1 & mFilter & "/Valiuta_Kursas"
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 90 Then
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Tikrasis").InnerText) >= 0 Then
@@ -270,7 +270,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cKaina").Column).FormulaR1C1 = "=RC" & ws.Cells("cBazineKaina").Column + 1 & mFilter & "/Valiuta_Kursas"
             End If
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Rodomas").InnerText))
             End If
         End If
         ' Copies this row's sum into one cost column by relative offset. For example, cSuma at
@@ -279,22 +279,22 @@ Partial Public Class frmMain
         If Val(mRows(4)) < 20 Then
             ws.Cells(ll - 1, ws.Cells("cDarbas").Column).FormulaR1C1 = "=RC[" & ws.Cells("cSuma").Column - ws.Cells("cDarbas").Column & "]"
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cDarbas").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cDarbas").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 70 Then
             ws.Cells(ll - 1, ws.Cells("cMedziagos").Column).FormulaR1C1 = "=RC[" & ws.Cells("cSuma").Column - ws.Cells("cMedziagos").Column & "]"
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cMedziagos").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cMedziagos").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 90 Then
             ws.Cells(ll - 1, ws.Cells("cMechanizmai").Column).FormulaR1C1 = "=RC[" & ws.Cells("cSuma").Column - ws.Cells("cMechanizmai").Column & "]"
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cMechanizmai").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cMechanizmai").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 100 Then
             ws.Cells(ll - 1, ws.Cells("cMedziagos").Column).FormulaR1C1 = "=RC[" & ws.Cells("cSuma").Column - ws.Cells("cMedziagos").Column & "]"
             If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText) >= 0 Then
-                ws.Cells(ll - 1, ws.Cells("cMedziagos").Column).NumberFormat = "0," & Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText))
+                ws.Cells(ll - 1, ws.Cells("cMedziagos").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText))
             End If
         End If
         '******************************************************kaina********************************************************

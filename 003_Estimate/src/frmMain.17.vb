@@ -51,7 +51,7 @@ Partial Public Class frmMain
 
         If InStr(UCase(sPath), "\AKTAS.XLS") > 0 Then
             sPath = FileIO.FileSystem.GetParentPath(sPath)
-            sStr = Split(sPath, "\")(UBound(Split(sPath, "\")))
+            sStr = Split(sPath, IO.Path.DirectorySeparatorChar)(UBound(Split(sPath, IO.Path.DirectorySeparatorChar)))
             sAktoKodas = Split(sStr, " ")(0)
             sStr = Split(sStr, " ")(1)
             sStr = Split(sStr, " -=")(0)
@@ -71,7 +71,7 @@ Partial Public Class frmMain
         sPath = FileIO.FileSystem.GetParentPath(sPath)
 
 
-        sStr = Split(sPath, "\")(UBound(Split(sPath, "\")))
+        sStr = Split(sPath, IO.Path.DirectorySeparatorChar)(UBound(Split(sPath, IO.Path.DirectorySeparatorChar)))
 
         ''Samata
         sSamatosKodas = Split(sStr, " ")(0)
@@ -92,7 +92,7 @@ Partial Public Class frmMain
         End If
 
         sPath = FileIO.FileSystem.GetParentPath(sPath)
-        sStr = Split(sPath, "\")(UBound(Split(sPath, "\")))
+        sStr = Split(sPath, IO.Path.DirectorySeparatorChar)(UBound(Split(sPath, IO.Path.DirectorySeparatorChar)))
 
         ''Objektas
         sObjektoKodas = Split(sStr, " ")(0)
@@ -116,7 +116,7 @@ Partial Public Class frmMain
 
         sPath = FileIO.FileSystem.GetParentPath(sPath)
 
-        sStr = Split(sPath, "\")(UBound(Split(sPath, "\")))
+        sStr = Split(sPath, IO.Path.DirectorySeparatorChar)(UBound(Split(sPath, IO.Path.DirectorySeparatorChar)))
 
         ''Kompleksas
         sKompleksoKodas = Split(sStr, " ")(0)
@@ -347,7 +347,7 @@ Partial Public Class frmMain
 
     Public Function GetPassForDB(ByVal dbPath As String) As String
         If UCase(Strings.Right(dbPath, 5)) = ".DB3P" Then
-            Dim sKey As String = UCase(Split(Split(dbPath, "\")(UBound(Split(dbPath, "\"))), ".")(0))
+            Dim sKey As String = UCase(Split(Split(dbPath, IO.Path.DirectorySeparatorChar)(UBound(Split(dbPath, IO.Path.DirectorySeparatorChar))), ".")(0))
             Dim enc As New Estimate.Simple3DES(sKey)
             Dim sEncPass As String = enc.EncryptData(CStr(My.Computer.FileSystem.GetFileInfo(dbPath).Length))
             Return sEncPass

@@ -135,7 +135,7 @@ Partial Public Class frmMain
         If UBound(ipName) > 0 Then
             ipName(0).StandardInput.WriteLine("Hoho") ' atkišu IŠRANKAI
         Else
-            Dim PI As New ProcessStartInfo(Application.StartupPath & "\extracts.exe")
+            Dim PI As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe")
             PI.WindowStyle = ProcessWindowStyle.Normal
             PI.Arguments = strFilePath & strFileName & "|MED"
             ' Redirecting standard input and output requires UseShellExecute to be False.
@@ -180,7 +180,7 @@ Partial Public Class frmMain
         If UBound(ipName) > 0 Then
             ipName(0).StandardInput.WriteLine("Hoho") ' atkišu IŠRANKAI
         Else
-            Dim PI As New ProcessStartInfo(Application.StartupPath & "\extracts.exe")
+            Dim PI As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe")
             PI.WindowStyle = ProcessWindowStyle.Normal
             PI.Arguments = strFilePath & strFileName & "|MECH"
             PI.UseShellExecute = False
@@ -225,7 +225,7 @@ Partial Public Class frmMain
         If UBound(ipName) > 0 Then
             ipName(0).StandardInput.WriteLine("Hoho") ' atkišu IŠRANKAI
         Else
-            Dim PI As New ProcessStartInfo(Application.StartupPath & "\extracts.exe")
+            Dim PI As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe")
             PI.WindowStyle = ProcessWindowStyle.Normal
             PI.Arguments = strFilePath & strFileName & "|DARB"
             PI.UseShellExecute = False
@@ -269,7 +269,7 @@ Partial Public Class frmMain
         If UBound(ipName) > 0 Then
             ipName(0).StandardInput.WriteLine("Hoho") ' atkišu IŠRANKAI
         Else
-            Dim PI As New ProcessStartInfo(Application.StartupPath & "\extracts.exe")
+            Dim PI As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe")
             PI.WindowStyle = ProcessWindowStyle.Normal
             PI.Arguments = strFilePath & strFileName & "|IRENG"
             PI.UseShellExecute = False
@@ -433,7 +433,7 @@ Partial Public Class frmMain
                 RepositoryItemComboBox6.Items.Clear()
 
                 For Each s As String In af
-                    sTemp = Split(s, "\")(UBound(Split(s, "\")))
+                    sTemp = Split(s, IO.Path.DirectorySeparatorChar)(UBound(Split(s, IO.Path.DirectorySeparatorChar)))
                     sTemp = Mid(sTemp, Len("Samata") + 2, 999)
                     sTemp = Strings.Left(sTemp, Len(sTemp) - 4)
                     RepositoryItemComboBox6.Items.Add(sTemp)

@@ -62,7 +62,7 @@ Partial Public Class frmMain
         ' Each pair of backslashes in a UNC path is doubled before the path goes into the SQLite
         ' connection string, so \\srv\share becomes \\\\srv\share. A path that already starts with
         ' four backslashes is left as is.
-        If Not (Left(path, 4) = "\\\\") And Left(path, 2) = "\\" Then
+        If Not (Strings.Left(path, 4) = "\\\\") And Strings.Left(path, 2) = "\\" Then
             path = Replace(path, "\\", "\\\\")
         End If
         conn.ConnectionString = "Data Source=" & path & "\DATABASES\dblist.db3;Read Only=True"
@@ -96,7 +96,7 @@ Partial Public Class frmMain
                 costLevel = RepositoryItemComboBox4.Items(i)
                 ' Only the chosen item sets the name. Left keeps the text up to and including the
                 ' space before " [", so "Base level [L1, 02]" gives "Base level ".
-                If LygioPavadinimas = "" Then LygioPavadinimas = Left(costLevel, InStr(costLevel, " ["))
+                If LygioPavadinimas = "" Then LygioPavadinimas = Strings.Left(costLevel, InStr(costLevel, " ["))
                 ' Items are read as "name [class, database code]", so "Base level [L1, 02]" gives
                 ' class "L1" and code "02".
                 costLevelDBcode = Trim(Replace(Mid(costLevel, InStr(costLevel, "[") + 1, 999), "]", ""))
@@ -125,7 +125,7 @@ Partial Public Class frmMain
         Next
 
         'atlaisvinam lentelę nuo parametrų
-        If Len(ResourceCount) > 1 Then ResourceCount = Left(ResourceCount, 1)
+        If Len(ResourceCount) > 1 Then ResourceCount = Strings.Left(ResourceCount, 1)
         WorkbookView1.GetLock()
         WorkbookView1.ActiveWorksheet.Range("AE:AE").ClearContents()
         WorkbookView1.ReleaseLock()
@@ -349,8 +349,8 @@ Partial Public Class frmMain
     ''' </summary>
     Public Function GetCostClass(ByVal fCode As String) As String
         Dim cCostClass As String
-        Dim costInputType As String = UCase(Left(fCode, 1))
-        Dim expenseType As String = UCase(Left(fCode, 2))
+        Dim costInputType As String = UCase(Strings.Left(fCode, 1))
+        Dim expenseType As String = UCase(Strings.Left(fCode, 2))
         cCostClass = ""
         If costInputType = "K" Or costInputType = "P" Or expenseType = "T7" Or expenseType = "TP" Then
             cCostClass = "KLN"
@@ -468,7 +468,7 @@ Partial Public Class frmMain
             Dim myProcessStartInfo As System.Diagnostics.ProcessStartInfo
             Dim DemoStr As String = ""
             If DemoMode Then DemoStr = "|DEMO"
-            myProcessStartInfo = New System.Diagnostics.ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
+            myProcessStartInfo = New System.Diagnostics.ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe")
             myProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
             ' Arguments are joined with pipes, such as "EUR|1|ResI", with "|DEMO" appended in demo
             ' mode.
@@ -513,7 +513,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub bTemplatesA_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bTemplatesA.ItemClick
-        Shell(Application.StartupPath & "\Templates.exe", AppWinStyle.NormalFocus)
+        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Templates.exe", AppWinStyle.NormalFocus)
     End Sub
 
     Private Sub bF29_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bF29.ItemClick

@@ -87,7 +87,7 @@ Partial Public Class frmMain
                             ' "0,00", 0 yields "0," and anything above 24 is capped at 24 zeros.
                             ' The ',' works as the decimal mark only under a culture that uses it
                             ' that way.
-                            .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Ikainiai/Apvalinimas_Suma_Rodomas").InnerText)))
+                            .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Ikainiai/Apvalinimas_Suma_Rodomas").InnerText)))
                         End If
                         If Val(xmlnode.SelectSingleNode("Ikainiai/Apvalinimas_Kaina_Tikrasis").InnerText) >= 0 Then
                             ' The item price is the SUMPRODUCT of the resources' cKaina and the
@@ -97,7 +97,7 @@ Partial Public Class frmMain
                             .Cells(r, .Cells("cKaina").Column).FormulaR1C1 = "=SUMPRODUCT(R[1]C:R[" & SkipR - r & "]C;R[1]C[-1]:R[" & SkipR - r & "]C[-1])"
                         End If
                         If Val(xmlnode.SelectSingleNode("Ikainiai/Apvalinimas_Kaina_Rodomas").InnerText) >= 0 Then
-                            .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Ikainiai/Apvalinimas_Kaina_Rodomas").InnerText)))
+                            .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Ikainiai/Apvalinimas_Kaina_Rodomas").InnerText)))
                         End If
                         ' There are seven extra columns. _NR is used as the worksheet column index
                         ' as it stands, and _Reiksme goes through FixPapStFormulas for row r. An
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                             End If
 
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_DarboJega_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cKiekis").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_DarboJega_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_DarboJega_Rodomas").InnerText)))
                             End If
 
                         ElseIf Val(_IV) < 70 Or Val(_IV) >= 90 Then
@@ -178,7 +178,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cKiekis").Column).FormulaR1C1 = "=RC" & .Cells("cNorma").Column + 1 & "*R[" & _rIV - r & "]C" & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cKiekis").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 90 Then
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Tikrasis").InnerText) >= 0) Then
@@ -187,7 +187,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cKiekis").Column).FormulaR1C1 = "=RC" & .Cells("cNorma").Column + 1 & "*R[" & _rIV - r & "]C" & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cKiekis").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Mechanizmai_Rodomas").InnerText)))
                             End If
                         End If
 
@@ -221,7 +221,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cSuma").Column).FormulaR1C1 = "=RC" & .Cells("cKaina").Column + 1 & "*RC" & .Cells("cKiekis").Column + 1 & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText)))
                             End If
 
                         ElseIf Val(_IV) < 70 Or Val(_IV) >= 90 Then
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cSuma").Column).FormulaR1C1 = "=RC" & .Cells("cKaina").Column + 1 & "*RC" & .Cells("cKiekis").Column + 1 & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 90 Then
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Tikrasis").InnerText) >= 0) Then
@@ -240,7 +240,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cSuma").Column).FormulaR1C1 = "=RC" & .Cells("cKaina").Column + 1 & "*RC" & .Cells("cKiekis").Column + 1 & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cSuma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText)))
                             End If
                         End If
                         fQS1 = ""
@@ -261,7 +261,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cNorma").Column).FormulaR1C1 = "=RC" & .Cells("cBazineNorma").Column + 1 & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_DarboJega_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cNorma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_DarboJega_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cNorma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_DarboJega_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 70 Or Val(_IV) >= 90 Then
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Tikrasis").InnerText) >= 0) Then
@@ -270,7 +270,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cNorma").Column).FormulaR1C1 = "=RC" & .Cells("cBazineNorma").Column + 1 & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cNorma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cNorma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Medziagos_Rodomas").InnerText)))
                             End If
 
                         ElseIf Val(_IV) < 90 Then
@@ -280,7 +280,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cNorma").Column).FormulaR1C1 = "=RC" & .Cells("cBazineNorma").Column + 1 & fQS1
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cNorma").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cNorma").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Norma_Mechanizmai_Rodomas").InnerText)))
                             End If
                         End If
 
@@ -307,7 +307,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cKaina").Column).FormulaR1C1 = "=RC" & .Cells("cBazineKaina").Column + 1 & fQS1 & "/Valiuta_Kursas"
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_DarboJega_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_DarboJega_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_DarboJega_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 70 Or Val(_IV) >= 90 Then
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Tikrasis").InnerText) >= 0) Then
@@ -316,7 +316,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cKaina").Column).FormulaR1C1 = "=RC" & .Cells("cBazineKaina").Column + 1 & fQS1 & "/Valiuta_Kursas"
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Medziagos_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 90 Then
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Tikrasis").InnerText) >= 0) Then
@@ -325,7 +325,7 @@ Partial Public Class frmMain
                                 .Cells(r, .Cells("cKaina").Column).FormulaR1C1 = "=RC" & .Cells("cBazineKaina").Column + 1 & fQS1 & "/Valiuta_Kursas"
                             End If
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cKaina").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Kaina_Mechanizmai_Rodomas").InnerText)))
                             End If
                         End If
 
@@ -335,23 +335,23 @@ Partial Public Class frmMain
                         If Val(_IV) < 20 Then
                             .Cells(r, .Cells("cDarbas").Column).FormulaR1C1 = "=RC[" & .Cells("cSuma").Column - .Cells("cDarbas").Column & "]"
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cDarbas").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cDarbas").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_DarboJega_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 70 Then
                             .Cells(r, .Cells("cMedziagos").Column).FormulaR1C1 = "=RC[" & .Cells("cSuma").Column - .Cells("cMedziagos").Column & "]"
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cMedziagos").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cMedziagos").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText)))
                             End If
 
                         ElseIf Val(_IV) < 90 Then
                             .Cells(r, .Cells("cMechanizmai").Column).FormulaR1C1 = "=RC[" & .Cells("cSuma").Column - .Cells("cMechanizmai").Column & "]"
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cMechanizmai").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cMechanizmai").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Mechanizmai_Rodomas").InnerText)))
                             End If
                         ElseIf Val(_IV) < 100 Then
                             .Cells(r, .Cells("cMedziagos").Column).FormulaR1C1 = "=RC[" & .Cells("cSuma").Column - .Cells("cMedziagos").Column & "]"
                             If (Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText) >= 0) Then
-                                .Cells(r, .Cells("cMedziagos").Column).NumberFormat = "0," & Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText)))
+                                .Cells(r, .Cells("cMedziagos").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", CInt(Val(xmlnode.SelectSingleNode("Resursai/Apvalinimas_Suma_Medziagos_Rodomas").InnerText)))
                             End If
 
                         End If

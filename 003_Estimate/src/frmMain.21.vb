@@ -95,7 +95,7 @@ Partial Public Class frmMain
         Dim s1 As String()
         Dim i As Integer
         Dim j As Long
-        s1 = Microsoft.VisualBasic.Split(OriPath, "\")
+        s1 = Microsoft.VisualBasic.Split(OriPath, IO.Path.DirectorySeparatorChar)
 
         dir = s1(0)
         dirb_i = 0

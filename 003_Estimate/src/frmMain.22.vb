@@ -152,7 +152,7 @@ Partial Public Class frmMain
                 Loop
                 ' The whole message travels on the command line, so the Windows limit of about
                 ' 32,767 characters caps how many resources one item can send.
-                Dim pStart As New ProcessStartInfo(Application.StartupPath & "\DBManager.exe", m)
+                Dim pStart As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "DBManager.exe", m)
                 pStart.WindowStyle = ProcessWindowStyle.Normal
                 pStart.Arguments = m
                 pStart.UseShellExecute = False
@@ -186,7 +186,7 @@ Partial Public Class frmMain
                         "}" & .Cells(currentrow, .Cells("cKainosKodas").Column).Text & _
                         "}" & .Cells(currentrow, .Cells("cKainosKoef").Column).Text
 
-                Dim pStart As New ProcessStartInfo(Application.StartupPath & "\DBManager.exe", m)
+                Dim pStart As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "DBManager.exe", m)
                 pStart.WindowStyle = ProcessWindowStyle.Normal
                 pStart.Arguments = m
                 pStart.UseShellExecute = False
@@ -299,7 +299,7 @@ Partial Public Class frmMain
                 pamaina = "|DEMO"
             End If
 
-            Dim pStart As New ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
+            Dim pStart As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe")
             pStart.WindowStyle = ProcessWindowStyle.Normal
             ' The argument is "code|rate/SEARCH", then the search text as typed, then "|DEMO" in
             ' demo mode.
@@ -515,7 +515,7 @@ Partial Public Class frmMain
 
         Dim mCode As String = ""
         Dim mType As String = "samata_"
-        If InStr(tPath, "\aktas.xls") > 0 Then
+        If InStr(tPath, IO.Path.DirectorySeparatorChar & "aktas.xls") > 0 Then
             mType = "aktas_"
             nOffset = 1
         End If
@@ -524,7 +524,7 @@ Partial Public Class frmMain
         ' y\B3\C4\samata.xls", UBound is 6, i runs 5 to 2, and the result is
         ' "samata_P1_S2_B3_C4_". An aktas file takes one folder more. A path with fewer than four
         ' "\" (five for aktas) indexes below zero and throws.
-        Dim PathArray() As String = Split(tPath, "\")
+        Dim PathArray() As String = Split(tPath, IO.Path.DirectorySeparatorChar)
         Dim i As Integer
         For i = UBound(PathArray) - 1 To UBound(PathArray) - 4 - nOffset Step -1
             mCode = Split(PathArray(i), " ")(0) & "_" & mCode

@@ -385,7 +385,7 @@ skipPozButton:
             ' The file is closed before the helper starts so that all written lines are on disk
             ' when it reads them.
             sw.Close()
-            myProcessStartInfo = New ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
+            myProcessStartInfo = New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe")
             myProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
             myProcessStartInfo.Arguments = WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kodas").Text & "|" & WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kursas").Value & "/AUTOG" & path & "\datatoautogeneral.txt"
             myProcessStartInfo.UseShellExecute = False

@@ -55,7 +55,7 @@ Partial Public Class frmMain
             End If
 
             Dim pid As Process
-            Dim psi As New ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
+            Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe")
             psi.WindowStyle = ProcessWindowStyle.Normal
             ' The currency code and rate appear twice, before "/AUTOP" and at the start of
             ' l_sData: code|rate/AUTOPcode|rate|item[|price code].
@@ -83,7 +83,7 @@ Partial Public Class frmMain
         Dim pid As Process
         Dim m_sPath As String
         m_sPath = WorkbookView1.ActiveWorkbook.FullName
-        Dim psi As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         psi.WindowStyle = ProcessWindowStyle.Normal
         psi.Arguments = "ES|" & m_sPath
         psi.UseShellExecute = False

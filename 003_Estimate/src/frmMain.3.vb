@@ -32,7 +32,7 @@ Partial Public Class frmMain
         ' Only the day is padded to two digits; month, hour, minute and second are not. So month
         ' 3, day 5, 9:07:03 give "3" & "05" & "973". This name is used only to build the log file
         ' path.
-        sFileNameXLS = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\" & "samata" & Year(Now) & Month(Now) & Strings.Right("00" & Day(Now), 2) & Hour(Now) & Minute(Now) & Second(Now) & ".xls"
+        sFileNameXLS = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\" & "samata" & Year(Now) & Month(Now) & Strings.Right("00" & DateAndTime.Day(Now), 2) & Hour(Now) & Minute(Now) & Second(Now) & ".xls"
         Dim bModified As Boolean
         ' Errors here are swallowed so that a failed backup never blocks closing.
         Try

@@ -93,7 +93,7 @@ Partial Public Class frmMain
                     If InStr(strCommand, "O") > 0 Then expandForm = True
                     If InStr(strCommand, "N") > 0 Then isOutput = True
                 Else
-                    If Left(Split(FileName, "|")(1), 1) = "A" Then TAD = Mid(Split(FileName, "|")(1), 2, 9999)
+                    If Strings.Left(Split(FileName, "|")(1), 1) = "A" Then TAD = Mid(Split(FileName, "|")(1), 2, 9999)
                 End If
                 FileName = Split(FileName, "|")(0)
             End If
@@ -116,7 +116,7 @@ Partial Public Class frmMain
                     ' samata.7.xls give intLast = 7. A non-numeric middle part counts as 0, so
                     ' only backups numbered 1 or more offer a restore.
                     For Each foundFile As String In FileIO.FileSystem.GetFiles(tDir, FileIO.SearchOption.SearchTopLevelOnly, "samata.*.xls")
-                        Dim tFN As String = Split(foundFile, "\")(UBound(Split(foundFile, "\"), 1))
+                        Dim tFN As String = Split(foundFile, IO.Path.DirectorySeparatorChar)(UBound(Split(foundFile, IO.Path.DirectorySeparatorChar), 1))
                         If Val(Split(tFN, ".")(1)) > intLast Then intLast = CLng(Val(Split(tFN, ".")(1)))
                     Next
 
@@ -284,7 +284,7 @@ Partial Public Class frmMain
                 ' after the recheck so the question is not asked again.
                 Dim ePozymis As String = Me.WorkbookView1.ActiveWorkbook.ActiveWorksheet.Cells(1, Me.WorkbookView1.ActiveWorkbook.ActiveWorksheet.Cells.Item("cPozymis").Column).Text
                 If ePozymis <> "" Then
-                    If Left(ePozymis, 3) = "ANS" Then
+                    If Strings.Left(ePozymis, 3) = "ANS" Then
                         If MsgBox("Aktas sudarytas nuo sąmatos. Sutikrinti likučius?", vbQuestion + vbOKCancel, "Dėmesio!") = vbOK Then
                             frmDOC.ReloadLikuciai(CInt(Val(Mid(ePozymis, 4, 1))))
                             Me.WorkbookView1.ActiveWorkbook.ActiveWorksheet.Cells(1, Me.WorkbookView1.ActiveWorkbook.ActiveWorksheet.Cells.Item("cPozymis").Column).FormulaR1C1 = ""
@@ -310,7 +310,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub CheckForChangedNames(ByVal tCommand As String)
 
-        Dim tstrFN() As String = Split(tCommand, "\")
+        Dim tstrFN() As String = Split(tCommand, IO.Path.DirectorySeparatorChar)
         Dim tCount As Integer = 0
 
         Dim kompl_name As String = ""
@@ -326,12 +326,12 @@ Partial Public Class frmMain
 
         tempCommand = FileIO.FileSystem.GetParentPath(tempCommand)
         If Me.WorkbookView1.ActiveWorksheet.Cells("Samata").Locked = False Then
-            strExtr = Split(tempCommand, "\")(UBound(Split(tempCommand, "\"), 1))
+            strExtr = Split(tempCommand, IO.Path.DirectorySeparatorChar)(UBound(Split(tempCommand, IO.Path.DirectorySeparatorChar), 1))
             ' Folder "12 Namas -=2" gives "Namas": the text after the first space, cut at " -="
             ' and trimmed. With no space the whole folder name is used.
             strExtr = Mid(strExtr, InStr(strExtr, " ") + 1, 999)
             strExtr = Trim(Split(strExtr, " -=")(0))
-            If Right(strExtr, 3) = "..." Then
+            If Strings.Right(strExtr, 3) = "..." Then
                 Dim TFile As System.IO.StreamReader = FileIO.FileSystem.OpenTextFileReader(tempCommand & "\properties.dat")
                 tName = TFile.ReadLine
                 tName = TFile.ReadLine : tName = ""
@@ -346,11 +346,11 @@ Partial Public Class frmMain
         ' objektas
         tempCommand = FileIO.FileSystem.GetParentPath(tempCommand)
         If Me.WorkbookView1.ActiveWorksheet.Cells("Objektas").Locked = False Then
-            strExtr = Split(tempCommand, "\")(UBound(Split(tempCommand, "\"), 1))
+            strExtr = Split(tempCommand, IO.Path.DirectorySeparatorChar)(UBound(Split(tempCommand, IO.Path.DirectorySeparatorChar), 1))
             strExtr = Mid(strExtr, InStr(strExtr, " ") + 1, 999)
             strExtr = Trim(Split(strExtr, " -=")(0))
             tName = ""
-            If Right(strExtr, 3) = "..." Then
+            If Strings.Right(strExtr, 3) = "..." Then
                 Dim TFile As System.IO.StreamReader = FileIO.FileSystem.OpenTextFileReader(tempCommand & "\properties.dat")
                 tName = TFile.ReadLine
                 tName = TFile.ReadLine
@@ -368,11 +368,11 @@ Partial Public Class frmMain
         ' kompleksas
         tempCommand = FileIO.FileSystem.GetParentPath(tempCommand)
         If Me.WorkbookView1.ActiveWorksheet.Cells("Kompleksas").Locked = False Then
-            strExtr = Split(tempCommand, "\")(UBound(Split(tempCommand, "\"), 1))
+            strExtr = Split(tempCommand, IO.Path.DirectorySeparatorChar)(UBound(Split(tempCommand, IO.Path.DirectorySeparatorChar), 1))
             strExtr = Mid(strExtr, InStr(strExtr, " ") + 1, 999)
             strExtr = Trim(Split(strExtr, " -=")(0))
             tName = ""
-            If Right(strExtr, 3) = "..." Then
+            If Strings.Right(strExtr, 3) = "..." Then
                 Dim TFile As System.IO.StreamReader = FileIO.FileSystem.OpenTextFileReader(tempCommand & "\properties.dat")
                 tName = TFile.ReadLine
                 tName = TFile.ReadLine

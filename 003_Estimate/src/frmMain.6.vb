@@ -326,7 +326,7 @@ Partial Public Class frmMain
             .ActiveWorkbook.FullName = ofln_orig
             .ReleaseLock()
         End With
-        Dim pProcessStartInfo As ProcessStartInfo = New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim pProcessStartInfo As ProcessStartInfo = New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         pProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
         ' The tool receives the mode "E", then the temporary copy and the original path separated
         ' by "{{{". Its output lines reach DataReceivedFromExtracts as they arrive.
@@ -387,7 +387,7 @@ Partial Public Class frmMain
             If pIterpti IsNot Nothing AndAlso Not pIterpti.HasExited Then
                 pIterpti.Start()
             Else
-                Dim pProcessStartInfo As ProcessStartInfo = New ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
+                Dim pProcessStartInfo As ProcessStartInfo = New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe")
                 pProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
                 pProcessStartInfo.Arguments = cs & pIP
                 pProcessStartInfo.UseShellExecute = False

@@ -386,7 +386,7 @@ Partial Public Class frmMetodikos
                 ' Renaming the current file first keeps it as the backup, and Save then writes a
                 ' fresh file under the old name. Each date part is zero-padded to two digits, e.g.
                 ' Right("00" & "7", 2) = "07", giving metodikos_yyyyMMddHHmmss.xml.
-                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & Strings.Right("00" & CStr(Second(Now)), 2) & ".xml")
+                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & Strings.Right("00" & CStr(Second(Now)), 2) & ".xml")
 
                 frmMain.Metodikos.Save(apppath & "metodikos.xml")
 
@@ -429,7 +429,7 @@ Partial Public Class frmMetodikos
                 ' This backup name stops at minutes. A second save within the same minute targets
                 ' a name that already exists, so RenameFile throws, the Catch shows the message
                 ' and nothing is saved.
-                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
+                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
 
                 frmMain.Metodikos.Save(apppath & "metodikos.xml")
 
@@ -467,7 +467,7 @@ Partial Public Class frmMetodikos
 
                 ' There is no Try here, so a failed rename or save propagates to the caller after
                 ' the name has already changed in memory.
-                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
+                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
 
                 frmMain.Metodikos.Save(apppath & "metodikos.xml")
 
@@ -492,7 +492,7 @@ Partial Public Class frmMetodikos
 
             ' A rename or save failure here propagates and skips the ListBox1 removal below,
             ' leaving the name listed although the node is gone from memory.
-            My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
+            My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
 
             frmMain.Metodikos.Save(apppath & "metodikos.xml")
 

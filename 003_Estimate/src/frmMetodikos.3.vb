@@ -61,10 +61,12 @@ Partial Public Class frmMetodikos
         Dim Apvalinimas_Suma_Tikrasis As XName = NS.GetName("Apvalinimas_Suma_Tikrasis")
         Dim Apvalinimas_Suma_Rodomas As XName = NS.GetName("Apvalinimas_Suma_Rodomas")
         Dim Suma_metodas As XName = NS.GetName("Suma_metodas")
+        Dim Skyriai As XName = NS.GetName("Skyriai")
+        Dim SumaS_metodas As XName = NS.GetName("SumaS_metodas")
 
 
         'Papildomi_Excel_Stulpeliai
-        Dim PapildomiStulepliai As XName = NS.GetName("PapildomiStulepliai")
+        Dim PapildomiStulepliai As XName = NS.GetName("PapildomiStulpeliai")
         ' The variables are named Stulpelis_NR_n, but the elements are "StulpelisN_NR" and
         ' "StulpelisN_Reiksme". Only the strings go into the file.
         Dim Stulpelis_NR_1 As XName = NS.GetName("Stulpelis1_NR")
@@ -213,6 +215,7 @@ Partial Public Class frmMetodikos
         z.Add("1")
         y.Add(z)
         v.Add(y)
+        v.Add(New XElement(Skyriai, New XElement(Suma_metodas, "0"), New XElement(SumaS_metodas, "0"), New XElement(Apvalinimas_Suma_Tikrasis, "-1"), New XElement(Apvalinimas_Suma_Rodomas, "-1")))
 
 
         ' There are seven extra columns, each stored as an NR/Reiksme pair. The NR values run from
@@ -396,6 +399,7 @@ Partial Public Class frmMetodikos
         z2.Add("1")
         y2.Add(z2)
         v2.Add(y2)
+        v2.Add(New XElement(Skyriai, New XElement(Suma_metodas, "0"), New XElement(SumaS_metodas, "0"), New XElement(Apvalinimas_Suma_Tikrasis, "-1"), New XElement(Apvalinimas_Suma_Rodomas, "-1")))
 
         z2 = New XElement(PapildomiStulepliai)
         ' New elements are created for this method's columns. Here z holds the children and z2
@@ -469,6 +473,24 @@ Partial Public Class frmMetodikos
 
     End Sub
 
+
+    ''' <summary>
+    ''' Loads metodikos.xml from the program folder into frmMain.Metodikos, writing the defaults first
+    ''' when the file is missing, and lists the methodologies in ListBox1.
+    ''' </summary>
+    Public Sub LoadMetodikos()
+        Try
+            If Not IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\metodikos.xml") Then _MetodikosFirstSave()
+            frmMain.Metodikos = New Xml.XmlDocument
+            frmMain.Metodikos.Load(System.Windows.Forms.Application.StartupPath & "\metodikos.xml")
+            ListBox1.Items.Clear()
+            For Each XN As Xml.XmlNode In frmMain.Metodikos.GetElementsByTagName("Metodika")
+                ListBox1.Items.Add(XN.Attributes("Name").Value)
+            Next
+        Catch ex As Exception
+            MsgBox("Klaida užkraunant metodikas: " + ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+        End Try
+    End Sub
 
     Private Sub SimpleButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton2.Click
         SaveMetodikos()

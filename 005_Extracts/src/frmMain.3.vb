@@ -23,7 +23,7 @@ Partial Public Class frmMain
             End If
             ' A path ending in samata.xls or aktas.xls always goes here, whatever type letter
             ' follows "|". The S, O and K branches treat the path as a folder.
-            If Right(EstimateToLoad, 10) = "samata.xls" Or Right(EstimateToLoad, 9) = "aktas.xls" Then
+            If Strings.Right(EstimateToLoad, 10) = "samata.xls" Or Strings.Right(EstimateToLoad, 9) = "aktas.xls" Then
                 'Esto llama a estimaciones MED MECH y DARB
                 'Es sin Loop, porque son archivos simples.
                 MultipleEstimates = False
@@ -409,7 +409,7 @@ Partial Public Class frmMain
             .GetLock()
             ' A VB True converts to -1, and Abs turns it into 1, so the underline value is 1 when
             ' down and 0 when up.
-            .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.Font.Underline = Math.Abs(bFontUnderline.Down)
+            .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.Font.Underline = Math.Abs(CInt(bFontUnderline.Down))
             .ReleaseLock()
         End With
     End Sub

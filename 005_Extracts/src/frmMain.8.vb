@@ -4,7 +4,7 @@ Imports System.Collections.ObjectModel
 Partial Public Class frmMain
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm
 
-    Public EstimateToLoad$, ExtractWhat$
+    Public EstimateToLoad$
 
     Sub SumEquals()
         ' suskliauda 2 eilutes kurios yra panasios: pavadinimas, kodas ir mato vnt.

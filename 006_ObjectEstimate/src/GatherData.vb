@@ -59,12 +59,12 @@ Module GatherData
 
         ' A last segment "12 Namas" gives code "12" and name "Namas"; with no space, both get the
         ' whole segment.
-        sSuBuDirektoriju = Split(tPath, "\")(UBound(Split(tPath, "\")))
+        sSuBuDirektoriju = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)))
         tKodas2 = Split(sSuBuDirektoriju, " ")(0) 'Objekto numeris
         tKompleksas = Mid(sSuBuDirektoriju, InStr(sSuBuDirektoriju, " ") + 1, 999)
         If tsPath <> "" Then tKompleksas = tsPath
 
-        sSuBuDirektoriju = Split(FileIO.FileSystem.GetParentPath(tPath), "\")(UBound(Split(FileIO.FileSystem.GetParentPath(tPath), "\")))
+        sSuBuDirektoriju = Split(FileIO.FileSystem.GetParentPath(tPath), IO.Path.DirectorySeparatorChar)(UBound(Split(FileIO.FileSystem.GetParentPath(tPath), IO.Path.DirectorySeparatorChar)))
         tKompleksoKodas = Split(sSuBuDirektoriju, " ")(0)
         tObjektas = Mid(sSuBuDirektoriju, InStr(sSuBuDirektoriju, " ") + 1, 999)
         ' Parent properties.dat lines are client, contractor, contract, value, one skipped line
@@ -90,7 +90,7 @@ Module GatherData
             .ActiveWorkbookSet.Workbooks.Close()
             ' The template is read from Templates under the startup folder's parent and is named
             ' by price level, e.g. Objektine.Standartinė.xls.
-            .ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\Objektine." & tKainuLygis & ".xls")
+            .ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\objektine." & tKainuLygis & ".xls")
 
             Dim osheet As IWorksheet = .ActiveWorksheet
 
@@ -126,7 +126,7 @@ Module GatherData
 
             For Each sSuBuDirektoriju In odirectories
                 iKopa = 0 : i1 = 0 : i2 = 0 : i3 = 0
-                oSarasoEile = Split(sSuBuDirektoriju, "\")(UBound(Split(sSuBuDirektoriju, "\")))
+                oSarasoEile = Split(sSuBuDirektoriju, IO.Path.DirectorySeparatorChar)(UBound(Split(sSuBuDirektoriju, IO.Path.DirectorySeparatorChar)))
                 ' The output folder "objektine -=1ae" also matches the "* -=?a?" pattern, so it
                 ' has to be skipped by name here.
                 If InStr(UCase(oSarasoEile), stringObjektine) > 0 Then GoTo skip_loop

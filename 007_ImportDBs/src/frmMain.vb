@@ -72,7 +72,7 @@ Public Class frmMain
         Label4.Text = "Bazė importuota"
         ' File name without folder, then the part before the first dot, upper-cased:
         ' "C:\SES3\Databases\NB.db3" gives "NB".
-        Dim dbn As String = Split(ButtonEdit2.Text, "\")(UBound(Split(ButtonEdit2.Text, "\")))
+        Dim dbn As String = Split(ButtonEdit2.Text, IO.Path.DirectorySeparatorChar)(UBound(Split(ButtonEdit2.Text, IO.Path.DirectorySeparatorChar)))
         dbn = UCase(Split(dbn, ".")(0))
         Dim des As New Simple3DES(dbn)
         Dim sze As String

@@ -223,7 +223,7 @@ NextJobNr:
             dbPath = Replace(dbPath, "\\", "\\\\")
         End If
 
-        conD.ConnectionString = "Data Source=" & dbPath & "\DATABASES\dblist.db3;Read Only=True"
+        conD.ConnectionString = "Data Source=" & IO.Path.Combine(dbPath, "DATABASES", "dblist.db3") & ";Read Only=True"
         conD.Open()
         Dim dbCommand As New SQLiteCommand
         dbCommand = conD.CreateCommand
@@ -254,7 +254,7 @@ NextJobNr:
         End If
 
         Dim conD As New SQLiteConnection
-        conD.ConnectionString = "Data Source=" & dbPath & "\DATABASES\dblist.db3;Read Only=True"
+        conD.ConnectionString = "Data Source=" & IO.Path.Combine(dbPath, "DATABASES", "dblist.db3") & ";Read Only=True"
         conD.Open()
 
         Dim dbCommand As New SQLiteCommand

@@ -208,8 +208,8 @@ Partial Module dbProcs
 
         ' Every later write opens the result file in append mode, so any file left from an earlier
         ' run is removed first.
-        If FileIO.FileSystem.FileExists("c:\ses3\temp\FromAllPlan_res.dat") = True Then
-            FileIO.FileSystem.DeleteFile("c:\ses3\temp\FromAllPlan_res.dat")
+        If FileIO.FileSystem.FileExists(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "TEMP", "FromAllPlan_res.dat")) = True Then
+            FileIO.FileSystem.DeleteFile(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "TEMP", "FromAllPlan_res.dat"))
         End If
 
         File1 = FileIO.FileSystem.OpenTextFileReader(Parameters)
@@ -248,7 +248,7 @@ Partial Module dbProcs
                 Dim res2fileString As String = ""
                 ' The echoed parameter line, prefixed "C|", always comes before the "I|" records
                 ' priced from it.
-                File2 = FileIO.FileSystem.OpenTextFileWriter("c:\ses3\temp\FromAllPlan_res.dat", True)
+                File2 = FileIO.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "TEMP", "FromAllPlan_res.dat"), True)
                 File2.WriteLine("C|" & AllparamString)
                 File2.Close()
 
@@ -263,7 +263,7 @@ Partial Module dbProcs
                                 'iškviesime eilutės versiją su kaina
                                 If .Cells(r, 10).Text = "" Then
                                     If Not res2fileString = "" And Not res2fileString = "" Then
-                                        File2 = FileIO.FileSystem.OpenTextFileWriter("c:\ses3\temp\FromAllPlan_res.dat", True)
+                                        File2 = FileIO.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "TEMP", "FromAllPlan_res.dat"), True)
                                         File2.WriteLine(res2fileString)
                                         File2.Close()
                                     End If
@@ -302,14 +302,14 @@ Partial Module dbProcs
                     frmIkainis.wbFragmentas.ReleaseLock()
                     'ir paskutinę eilutę reikia įrašyt
                     If Not res2fileString = "" Then
-                        File2 = FileIO.FileSystem.OpenTextFileWriter("c:\ses3\temp\FromAllPlan_res.dat", True)
+                        File2 = FileIO.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "TEMP", "FromAllPlan_res.dat"), True)
                         File2.WriteLine(res2fileString)
                         File2.Close()
                     End If
                 End With
             Else
                 'jeigu ne, tada įrašyti į failą nepakeistą
-                File2 = FileIO.FileSystem.OpenTextFileWriter("c:\ses3\temp\FromAllPlan_res.dat", True)
+                File2 = FileIO.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "TEMP", "FromAllPlan_res.dat"), True)
                 File2.WriteLine("C|" & AllparamString)
                 File2.Close()
             End If

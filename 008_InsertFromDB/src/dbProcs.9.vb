@@ -18,8 +18,8 @@ Partial Module dbProcs
         ' The .dat file is only ever appended to, so both files are removed first. Otherwise an
         ' earlier run's lines would precede this run's, and a leftover .fin would already say
         ' "Finished".
-        If My.Computer.FileSystem.FileExists("c:\SAS\FromAECOSIM_res.fin") Then My.Computer.FileSystem.DeleteFile("c:\SAS\FromAECOSIM_res.fin")
-        If My.Computer.FileSystem.FileExists("c:\SAS\FromAECOSIM_res.dat") Then My.Computer.FileSystem.DeleteFile("c:\SAS\FromAECOSIM_res.dat")
+        If My.Computer.FileSystem.FileExists(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.fin")) Then My.Computer.FileSystem.DeleteFile(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.fin"))
+        If My.Computer.FileSystem.FileExists(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat")) Then My.Computer.FileSystem.DeleteFile(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat"))
         Dim fileReader As System.IO.StreamReader
         fileReader = My.Computer.FileSystem.OpenTextFileReader(Parameters, System.Text.Encoding.UTF7)
         Do Until fileReader.EndOfStream
@@ -48,7 +48,7 @@ Partial Module dbProcs
                 ' An "S|" line is written only when the group changes, so a group that returns
                 ' after another one gets a second "S|" line.
                 If tmp_Dabartine_Grupe <> Dabartine_Grupe Then
-                    objFileWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SAS\FromAECOSIM_res.dat", True)
+                    objFileWriter = My.Computer.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat"), True)
                     objFileWriter.WriteLine("S|" & tmp_Dabartine_Grupe)
                     objFileWriter.Close()
                     Dabartine_Grupe = tmp_Dabartine_Grupe
@@ -76,7 +76,7 @@ Partial Module dbProcs
                 frmMain.AlwaysDelZeros = True
                 LoadFragmentas(aecosimID, FailoTekstas)
                 KofigacijosConvert = ""
-                objFileWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SAS\FromAECOSIM_res.dat", True)
+                objFileWriter = My.Computer.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat"), True)
                 ' The source line is written as "C|" before its "I|" records.
                 objFileWriter.WriteLine("C|" & original)
                 objFileWriter.Close()
@@ -91,7 +91,7 @@ Partial Module dbProcs
                                 ' rows append their resource fields, and every row ends with "~".
                                 If .Cells(lineCount, 10).Text = "" Then
                                     If KofigacijosConvert <> "" AndAlso KofigacijosConvert <> "" Then
-                                        objFileWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SAS\FromAECOSIM_res.dat", True)
+                                        objFileWriter = My.Computer.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat"), True)
                                         objFileWriter.WriteLine(KofigacijosConvert)
                                         objFileWriter.Close()
                                     End If
@@ -132,13 +132,13 @@ Partial Module dbProcs
                 End With
                 ' The last record has no following head row to flush it.
                 If KofigacijosConvert <> "" Then
-                    objFileWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SAS\FromAECOSIM_res.dat", True)
+                    objFileWriter = My.Computer.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat"), True)
                     objFileWriter.WriteLine(KofigacijosConvert)
                     objFileWriter.Close()
                 End If
             Else
                 ' Lines without SASID are copied unchanged.
-                objFileWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SAS\FromAECOSIM_res.dat", True)
+                objFileWriter = My.Computer.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.dat"), True)
                 objFileWriter.WriteLine("C|" & original)
                 objFileWriter.Close()
             End If
@@ -147,7 +147,7 @@ Partial Module dbProcs
         fileReader.Close()
 
         ' The .fin file is written only after every line has been appended to the .dat file.
-        objFileWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SAS\FromAECOSIM_res.fin", True)
+        objFileWriter = My.Computer.FileSystem.OpenTextFileWriter(IO.Path.Combine(IO.Directory.GetParent(Application.StartupPath).FullName, "SAS", "FromAECOSIM_res.fin"), True)
         objFileWriter.WriteLine("Finished")
         objFileWriter.Close()
         frmMain.Close()

@@ -12,6 +12,14 @@ Partial Module dbProcs
     Public Valiuta_Kursas As Double = 1
     Public ExtendedLogic_Public As Boolean = False
 
+    ' The SQL here writes string literals in double quotes ("PAGRRES", GLOB "*…*"); the SQLite library
+    ' served here is built without them, so every connection turns them back on when it opens.
+    Sub New()
+        AddHandler SQLiteConnection.Changed, Sub(sender As Object, e As ConnectionEventArgs)
+                                                 If e.EventType = SQLiteConnectionEventType.Opened Then CType(sender, SQLiteConnection).SetConfigurationOption(SQLiteConfigDbOpsEnum.SQLITE_DBCONFIG_DQS_DML, True)
+                                             End Sub
+    End Sub
+
     Public Sub CompactDatabase()
         Dim conn As New SQLiteConnection
         ' The password comes from GetPassForDB, which returns "" for any path not ending in
@@ -35,7 +43,7 @@ Partial Module dbProcs
         ' its first dot, and the encrypted text is the file size in bytes. For "D:\x\NB3.db3p" the
         ' key is "NB3". Renaming the file or changing its length changes the password.
         If UCase(Right(dbPath, 5)) = ".DB3P" Then
-            Dim dbFileName As String = Split(dbPath, "\")(UBound(Split(dbPath, "\")))
+            Dim dbFileName As String = Split(dbPath, IO.Path.DirectorySeparatorChar)(UBound(Split(dbPath, IO.Path.DirectorySeparatorChar)))
             dbFileName = UCase(Split(dbFileName, ".")(0))
 
             Dim vcrypto As New Simple3DES(dbFileName)

@@ -33,6 +33,7 @@ Partial Class frmIkainis
         resources.ApplyResources(Me.wbFragmentas, "wbFragmentas")
         Me.wbFragmentas.Name = "wbFragmentas"
         Me.wbFragmentas.WorkbookSetState = resources.GetString("wbFragmentas.WorkbookSetState")
+        Me.wbFragmentas.ActiveWorkbook = Me.wbFragmentas.ActiveWorkbookSet.Workbooks.Open(IO.Path.Combine(Application.StartupPath, "frmIkainis.xls"))
         '
         'tPavadinimas
         '

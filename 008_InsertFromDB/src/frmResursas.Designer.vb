@@ -214,6 +214,7 @@ Partial Class frmResursas
         resources.ApplyResources(Me.wbFragmentas, "wbFragmentas")
         Me.wbFragmentas.Name = "wbFragmentas"
         Me.wbFragmentas.WorkbookSetState = resources.GetString("wbFragmentas.WorkbookSetState")
+        Me.wbFragmentas.ActiveWorkbook = Me.wbFragmentas.ActiveWorkbookSet.Workbooks.Open(IO.Path.Combine(Application.StartupPath, "frmResursas.xls"))
         '
         'RadioGroup2
         '

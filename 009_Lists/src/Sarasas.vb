@@ -179,7 +179,7 @@ Module Sarasas
                         tWrite.WriteLine(Objektas)
                         tWrite.Close()
                         ' --------
-                        Dim ThisNode = K.TreeList.AppendNode(New Object() {.TextBox1.Text & " " & Objektas}, K, K.Tag & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae" & "|" & 0)
+                        Dim ThisNode = K.TreeList.AppendNode(New Object() {.TextBox1.Text & " " & Objektas}, K, K.Tag & IO.Path.DirectorySeparatorChar & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae" & "|" & 0)
                         ' --------
                     Else
                         ' A non-empty Button4.Tag makes K's children reload from disk instead.
@@ -241,14 +241,14 @@ Module Sarasas
                         Dim RealSourcePath = Directory.GetParent(Application.StartupPath).FullName & "\Templates\samata." & .ComboSablonas.Text & ".xls"
                         My.Computer.FileSystem.CopyFile(RealSourcePath, tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae\samata.xls")
                     End If
-                    Dim PassToExcel = tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae\samata.xls"
+                    Dim PassToExcel = tPath & IO.Path.DirectorySeparatorChar & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae" & IO.Path.DirectorySeparatorChar & "samata.xls"
                     ' The flags follow the path directly, joined by "|": "|N", or "|NO" when
                     ' open-immediately is checked.
                     If .checkOpenImmediately.Checked Then blnProtected &= "O"
-                    Shell(Application.StartupPath & "\estimate.exe " & PassToExcel & blnProtected, AppWinStyle.MinimizedFocus)
+                    Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & PassToExcel & blnProtected, AppWinStyle.MinimizedFocus)
 
                     ' --------
-                    Dim ThisNode = O.TreeList.AppendNode(New Object() {.TextBox1.Text & " " & Samata}, O, tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae" & "|" & SamatosTipas & "|" & 0)
+                    Dim ThisNode = O.TreeList.AppendNode(New Object() {.TextBox1.Text & " " & Samata}, O, tPath & IO.Path.DirectorySeparatorChar & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae" & "|" & SamatosTipas & "|" & 0)
                     O.ExpandAll()
                     ' --------
                 Catch ex As Exception
@@ -278,7 +278,7 @@ Module Sarasas
         Dim Aktai = My.Computer.FileSystem.GetDirectories(Split(S.Tag, "|")(0), FileIO.SearchOption.SearchTopLevelOnly, "* -=?a?")
         If Aktai.Count > 0 Then
             For Each Sdir In Aktai
-                SamatosKodas = Split(Sdir, "\")(UBound(Split(Sdir, "\")))
+                SamatosKodas = Split(Sdir, IO.Path.DirectorySeparatorChar)(UBound(Split(Sdir, IO.Path.DirectorySeparatorChar)))
                 SamatosKodas = Mid(SamatosKodas, InStr(SamatosKodas, " ") + 1, 999) 'Nuo kelintos simbolio eina kodas
                 SamatosKodas = Split(SamatosKodas, " -=")(0) 'Iki kurios paskutinės raidės eina kodas
                 ' After the code, the folder name holds "start-end" from ToShortDateString, and
@@ -333,7 +333,7 @@ Module Sarasas
                         My.Computer.FileSystem.CopyFile(Directory.GetParent(Application.StartupPath).FullName & "\Templates\aktas." & .ComboSablonas.Text & ".xls", tPath & "\" & AktoData & " -=1ae\aktas.xls")
                     End If
 
-                    Dim Mypath = tPath & "\" & AktoData & " -=1ae\aktas.xls"
+                    Dim Mypath = tPath & IO.Path.DirectorySeparatorChar & AktoData & " -=1ae" & IO.Path.DirectorySeparatorChar & "aktas.xls"
 
                     With frmDOCtoDOC
                         With .wbTo
@@ -620,10 +620,10 @@ Module Sarasas
                     ' estimate.exe gets the workbook path with "|N" appended, or "|NO" when
                     ' open-immediately is checked.
                     If .checkOpenImmediately.Checked Then tProtected &= "O"
-                    Shell(Application.StartupPath & "\estimate.exe " & Mypath & tProtected, AppWinStyle.MinimizedFocus)
+                    Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & Mypath & tProtected, AppWinStyle.MinimizedFocus)
 
                     ' --------
-                    Dim ThisNode = S.TreeList.AppendNode(New Object() {AktoData}, S, tPath & "\" & AktoData & " -=1ae" & "|" & SamatosKodas & "|" & 0 & "|" & 0)
+                    Dim ThisNode = S.TreeList.AppendNode(New Object() {AktoData}, S, tPath & IO.Path.DirectorySeparatorChar & AktoData & " -=1ae" & "|" & SamatosKodas & "|" & 0 & "|" & 0)
                     ' The act node appended above has three "|" in its tag, which the Select in
                     ' VariantNode and ActivateVariant treats as the act level.
                     S.ExpandAll()
@@ -648,7 +648,7 @@ Module Sarasas
         Dim fnt As New System.Drawing.Font("Tahoma", 8, FontStyle.Bold)
         Dim RootNode As TreeListNode = Nothing
         Dim intActiveV As Integer
-        Dim strNodeName As String = Split(K, "\")(UBound(Split(K, "\")))
+        Dim strNodeName As String = Split(K, IO.Path.DirectorySeparatorChar)(UBound(Split(K, IO.Path.DirectorySeparatorChar)))
         Dim strNewTitle As String
         Dim strBeforeSlash As String
         Dim path As String
@@ -703,7 +703,7 @@ Module Sarasas
         NewPath = Left(Path, Len(Path) - 1) & newState
         If Path <> NewPath Then
             Try
-                FileIO.FileSystem.RenameDirectory(Path, Split(NewPath, "\")(UBound(Split(NewPath, "\"))))
+                FileIO.FileSystem.RenameDirectory(Path, Split(NewPath, IO.Path.DirectorySeparatorChar)(UBound(Split(NewPath, IO.Path.DirectorySeparatorChar))))
                 RenamePaths(tNode, NewPath)
             Catch ex As Exception
                 MsgBox("Klaida pervadinant: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
@@ -729,18 +729,18 @@ Module Sarasas
         For Each N In tNode.Nodes
             tObject = N.tag
             tPath = Split(tObject, "|")(0)
-            Dim Temp = Split(tPath, "\")
-            N.tag = NewPath & "\" & Temp(UBound(Temp)) & Mid(tObject, InStr(tObject, "|"), 999)
+            Dim Temp = Split(tPath, IO.Path.DirectorySeparatorChar)
+            N.tag = NewPath & IO.Path.DirectorySeparatorChar & Temp(UBound(Temp)) & Mid(tObject, InStr(tObject, "|"), 999)
             For Each N1 In N.nodes
                 tObject = N1.tag
                 tPath = Split(tObject, "|")(0)
-                Temp = Split(tPath, "\")
-                N1.tag = NewPath & "\" & Temp(UBound(Temp) - 1) & "\" & Temp(UBound(Temp)) & Mid(tObject, InStr(tObject, "|"), 999)
+                Temp = Split(tPath, IO.Path.DirectorySeparatorChar)
+                N1.tag = NewPath & IO.Path.DirectorySeparatorChar & Temp(UBound(Temp) - 1) & IO.Path.DirectorySeparatorChar & Temp(UBound(Temp)) & Mid(tObject, InStr(tObject, "|"), 999)
                 For Each N2 In N1.nodes
                     tObject = N2.tag
                     tPath = Split(tObject, "|")(0)
-                    Temp = Split(tPath, "\")
-                    N2.tag = NewPath & "\" & Temp(UBound(Temp) - 2) & "\" & Temp(UBound(Temp) - 1) & "\" & Temp(UBound(Temp)) & Mid(tObject, InStr(tObject, "|"), 999)
+                    Temp = Split(tPath, IO.Path.DirectorySeparatorChar)
+                    N2.tag = NewPath & IO.Path.DirectorySeparatorChar & Temp(UBound(Temp) - 2) & IO.Path.DirectorySeparatorChar & Temp(UBound(Temp) - 1) & IO.Path.DirectorySeparatorChar & Temp(UBound(Temp)) & Mid(tObject, InStr(tObject, "|"), 999)
                 Next
             Next
         Next
@@ -760,7 +760,7 @@ Module Sarasas
     Public Sub RenameInDocuments_samata(ByVal tPath As String)
         Dim strTitle As String = ""
         ' For example, "S003 Walls -=1ae" leaves "Walls" after the two steps below.
-        Dim SamatosKodas = Split(tPath, "\")(UBound(Split(tPath, "\")))
+        Dim SamatosKodas = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)))
         Dim AditionalInfoTexts As String
         SamatosKodas = Mid(SamatosKodas, InStr(SamatosKodas, " ") + 1, 999)
         SamatosKodas = Trim(Split(SamatosKodas, " -=")(0))
@@ -798,11 +798,11 @@ Module Sarasas
         Dim Name As String
         Tag = tNode.Tag
         If InStr(Tag, "|") > 0 Then Path0 = Left(Tag, InStr(Tag, "|") - 1) Else Path0 = Tag
-        Name = Split(Path0, "\")(UBound(Split(Path0, "\")))
+        Name = Split(Path0, IO.Path.DirectorySeparatorChar)(UBound(Split(Path0, IO.Path.DirectorySeparatorChar)))
 
         ' The text after the last space of the path is the suffix, e.g. "-=1ae".
         AdditionalInfoText = Mid(Path0, InStrRev(Path0, " ") + 1, 999)
-        Path = Left(Path0, Len(Path0) - Len(Name) - 1) & "\" & tCode & " " & tName & " " & AdditionalInfoText
+        Path = Left(Path0, Len(Path0) - Len(Name) - 1) & IO.Path.DirectorySeparatorChar & tCode & " " & tName & " " & AdditionalInfoText
         If Path <> Path0 Then
             Try
                 FileIO.FileSystem.RenameDirectory(Path0, tCode & " " & tName & " " & AdditionalInfoText)
@@ -856,7 +856,7 @@ Module Sarasas
             ' This is the path up to the last " -=" in the whole tag. The fields after "|" hold no
             ' " -=", so the result is the folder path without its suffix.
             Dim tPath0 As String = Left(tObject, InStrRev(tObject, " -=") - 1)
-            Dim Name = Split(tPath1, "\")(UBound(Split(tPath1, "\")))
+            Dim Name = Split(tPath1, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath1, IO.Path.DirectorySeparatorChar)))
             Dim Name0 = Left(Name, InStr(Name, " -=") - 1)
             Dim Name0R = Right(Name, 1)
             Try
@@ -895,7 +895,7 @@ Module Sarasas
             If InStr(tObject, "|") > 0 Then tCodesDir = Mid(tObject, InStr(tObject, "|"), 999)
             Dim tPath1 As String = Split(tObject, "|")(0)
             Dim tPath0 As String = Left(tObject, InStrRev(tObject, " -=") - 1)
-            Dim Name = Split(tPath1, "\")(UBound(Split(tPath1, "\")))
+            Dim Name = Split(tPath1, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath1, IO.Path.DirectorySeparatorChar)))
             Dim Name0 = Left(Name, InStr(Name, " -=") - 1)
             Dim Name0R = Right(Name, 1)
             Try
@@ -924,7 +924,7 @@ Module Sarasas
             ' Dropping three characters leaves the path ending in " -=", ready for a one-digit
             ' variant and two letters.
             Dim tPath0 = Left(tObject, Len(tObject) - 3)
-            Dim Name = Split(tPath0, "\")(UBound(Split(tPath0, "\")))
+            Dim Name = Split(tPath0, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath0, IO.Path.DirectorySeparatorChar)))
             Dim Name0R = Right(tObject, 1)
             Try
                 FileIO.FileSystem.RenameDirectory(tObject, Name & tNode.GetValue(10) & "u" & Name0R)
@@ -1062,7 +1062,7 @@ Module Sarasas
             Dim myDir = IO.Directory.EnumerateDirectories(myTreeListView.Tag, "* -=?a?", IO.SearchOption.TopDirectoryOnly)
             For Each FolderNです In myDir
                 Try
-                    Dim strNodeName As String = Split(FolderNです, "\")(UBound(Split(FolderNです, "\")))
+                    Dim strNodeName As String = Split(FolderNです, IO.Path.DirectorySeparatorChar)(UBound(Split(FolderNです, IO.Path.DirectorySeparatorChar)))
                     ActiveVariant = Mid(strNodeName, InStr(strNodeName, " -=") + 3, 1)
                     strNodeName = Left(strNodeName, InStr(strNodeName, " -=") - 1)
                     Dim strBeforeSlash As String = Split(strNodeName, " ")(0)
@@ -1134,7 +1134,7 @@ Module Sarasas
         myDir = (IO.Directory.EnumerateDirectories(Split(Path, "|")(0), "* -=?a?", IO.SearchOption.TopDirectoryOnly))
         If myDir.Count > 0 Then
             For Each FolderNです In myDir
-                strNodeName = Split(FolderNです, "\")(UBound(Split(FolderNです, "\")))
+                strNodeName = Split(FolderNです, IO.Path.DirectorySeparatorChar)(UBound(Split(FolderNです, IO.Path.DirectorySeparatorChar)))
                 ActiveVariant = Mid(strNodeName, InStr(strNodeName, " -=") + 3, 1)
                 strNodeName = Left(strNodeName, InStr(strNodeName, " -=") - 1)
                 strBeforeSlash = Split(strNodeName, " ")(0)
@@ -1206,7 +1206,7 @@ Module Sarasas
             _timer2 += CLng(tDelta.TotalMilliseconds)
             If myDir.Count > 0 Then
                 For Each itemPath In myDir
-                    strNodeName = Split(itemPath, "\")(UBound(Split(itemPath, "\")))
+                    strNodeName = Split(itemPath, IO.Path.DirectorySeparatorChar)(UBound(Split(itemPath, IO.Path.DirectorySeparatorChar)))
                     ActiveVariant = Mid(strNodeName, InStr(strNodeName, " -=") + 3, 1)
                     strNodeName = Left(strNodeName, InStr(strNodeName, " -=") - 1)
                     strBeforeSlash = Split(strNodeName, " ")(0)
@@ -1269,7 +1269,7 @@ Module Sarasas
         myDir = System.IO.Directory.EnumerateDirectories(path, "* -=?a?", System.IO.SearchOption.TopDirectoryOnly)
         If myDir.Count > 0 Then
             For Each FolderNです In myDir
-                strNodeName = Split(FolderNです, "\")(UBound(Split(FolderNです, "\")))
+                strNodeName = Split(FolderNです, IO.Path.DirectorySeparatorChar)(UBound(Split(FolderNです, IO.Path.DirectorySeparatorChar)))
                 Varint = Mid(strNodeName, InStr(strNodeName, " -=") + 3, 1)
                 strNodeName = Left(strNodeName, InStr(strNodeName, " -=") - 1)
                 tName = Split(strNodeName, " ")(0)
@@ -1302,7 +1302,7 @@ Module Sarasas
 
         If myDir.Count > 0 Then
             For Each FolderNです In myDir
-                tVariantNumber = Split(FolderNです, "\")(UBound(Split(FolderNです, "\")))
+                tVariantNumber = Split(FolderNです, IO.Path.DirectorySeparatorChar)(UBound(Split(FolderNです, IO.Path.DirectorySeparatorChar)))
                 intVariantNumber = Val(Mid(tVariantNumber, InStr(tVariantNumber, " -=") + 3, 1))
                 tVariantBooleanList(intVariantNumber) = intVariantNumber
             Next FolderNです
@@ -1461,7 +1461,7 @@ Module Sarasas
                     If .CheckEdit1.Checked Then strTemplate_ = "O"
                     ' The argument is one "|"-separated string: path, author, the six fields,
                     ' template, then "N" or "O".
-                    Shell(Application.StartupPath & "\complexestimate.exe " & tPath & "|" & .ComboBoxSudarytojas.Text & "|" & .Label1.Text & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_, AppWinStyle.NormalFocus)
+                    Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "complexestimate.exe " & tPath & "|" & .ComboBoxSudarytojas.Text & "|" & .Label1.Text & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_, AppWinStyle.NormalFocus)
                     ' --------
                     Dim ThisNode = K.TreeList.AppendNode(New Object() {"Kompleksinė suvestinė sąmata"}, K, tPath & "\suvestine -=1ae|" & 0)
                     K.ExpandAll()
@@ -1502,7 +1502,7 @@ Module Sarasas
                     If .CheckIskartAtidaryt.Checked Then strTemplate_ = "O"
                     strTemplate = tPath & "|" & .ComboBoxSudarytojas.Text & "|" & sudare & "|" & strTag & "|" & strUzsakovas & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_
 
-                    Shell(Application.StartupPath & "\objectestimate.exe " & tPath & "|" & .ComboBoxSudarytojas.Text & "|" & sudare & "|" & strTag & "|" & strUzsakovas & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_, AppWinStyle.NormalFocus)
+                    Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "objectestimate.exe " & tPath & "|" & .ComboBoxSudarytojas.Text & "|" & sudare & "|" & strTag & "|" & strUzsakovas & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_, AppWinStyle.NormalFocus)
 
                     ' --------
                     Dim ThisNode = K.TreeList.AppendNode(New Object() {"Objektinė sąmata"}, K, tPath & "\objektine -=1ae|0|0")
@@ -1527,7 +1527,7 @@ Module Sarasas
         If x.Count > 0 Then
             CB.Items.Clear()
             For Each xx In x
-                xx = Split(xx, "\")(UBound(Split(xx, "\")))
+                xx = Split(xx, IO.Path.DirectorySeparatorChar)(UBound(Split(xx, IO.Path.DirectorySeparatorChar)))
                 xx = Mid(xx, Len(TemplateName) + 2, 999)
                 xx = Left(xx, Len(xx) - 4)
                 CB.Items.Add(xx)

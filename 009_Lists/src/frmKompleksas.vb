@@ -113,7 +113,7 @@ ByRef pMarinset As MARGINS) As Integer
     End Sub
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim ImportDialog As Process
-        Dim sinfo As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim sinfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         ' Me.Tag later keeps this same "Tag|code|name" string.
         Dim Data As String = Label1.Tag & "|" & TextBox1.Text & "|" & TextBox2.Text
         sinfo.WindowStyle = ProcessWindowStyle.Normal

@@ -20,7 +20,7 @@ Partial Public Class frmMain
             writer.WriteStartElement("Lists")
             ' Elements are written in current tab order, and LoadUserLists rebuilds tabs in file
             ' order, which is how a reordering survives a restart.
-            For Each tab In TabControl1.TabPages
+            For Each tab As TabPage In TabControl1.TabPages
                 If tab.name = "TabPage1" Then
                     writer.WriteStartElement("MainList")
                     writer.WriteAttributeString("Name", tab.text)

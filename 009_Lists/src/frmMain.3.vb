@@ -135,7 +135,7 @@ Partial Public Class frmMain
             For Each Node As TreeListNode In ListView.Selection(0).Nodes
                 If Node.GetDisplayText(0) = "Kompleksinė suvestinė sąmata" Then
                     Try
-                        Shell(Application.StartupPath & "\complexestimate.exe " & Split(Node.Tag, "|")(0) & "\suvestine.xls", AppWinStyle.MinimizedFocus)
+                        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "complexestimate.exe " & Split(Node.Tag, "|")(0) & IO.Path.DirectorySeparatorChar & "suvestine.xls", AppWinStyle.MinimizedFocus)
                         Exit Sub
                     Catch ex As Exception
                         MsgBox("Klaida paleidžiant suvestinės modulį: " & ex.Message, vbOKOnly, "Dėmesio!")
@@ -188,10 +188,10 @@ Partial Public Class frmMain
         Dim ObjectName As String = CStr(Sarasas.KCopy.GetValue(0))
         ' ComplexName is the last folder of the Tag, minus the code and anything from " -=" on.
         ' For example, "...\K12 Mokykla -=x" becomes "Mokykla".
-        Dim ComplexName As String = Split(CStr(Sarasas.KCopy.Tag), "\")(UBound(Split(CStr(Sarasas.KCopy.Tag), "\")))
+        Dim ComplexName As String = Split(CStr(Sarasas.KCopy.Tag), IO.Path.DirectorySeparatorChar)(UBound(Split(CStr(Sarasas.KCopy.Tag), IO.Path.DirectorySeparatorChar)))
         ComplexName = Mid(ComplexName, InStr(ComplexName, " ") + 1, 999)
         ComplexName = Trim(Split(ComplexName, " -=")(0))
-        Path = Microsoft.VisualBasic.Left(Sarasas.KCopy.Tag, InStrRev(Sarasas.KCopy.Tag, "\") - 1)
+        Path = Microsoft.VisualBasic.Left(Sarasas.KCopy.Tag, InStrRev(Sarasas.KCopy.Tag, IO.Path.DirectorySeparatorChar) - 1)
 
         List = Sarasas.GetSelectedList()
         NewFolder = List.Tag
@@ -199,7 +199,7 @@ Partial Public Class frmMain
         Directories = My.Computer.FileSystem.GetDirectories(NewFolder, FileIO.SearchOption.SearchTopLevelOnly, OldNodeName & "-* " & ComplexName & " -=*")
         NewFolderIndex = -1
         For Each CodeDir In Directories
-            DirName = Mid(CodeDir, InStrRev(CodeDir, "\") + 1, 999)
+            DirName = Mid(CodeDir, InStrRev(CodeDir, IO.Path.DirectorySeparatorChar) + 1, 999)
             NewFolderName = Split(DirName, " ")(0)
             NewFolderName = Split(NewFolderName, "-")(UBound(Split(NewFolderName, "-")))
             If Val(NewFolderName) > NewFolderIndex Then NewFolderIndex = Val(NewFolderName)
@@ -213,7 +213,7 @@ Partial Public Class frmMain
         Directories = My.Computer.FileSystem.GetDirectories(Path, FileIO.SearchOption.SearchTopLevelOnly, OldNodeName & " " & ComplexName & " -=*")
         DirName = NewFolder
         For Each CodeDir In Directories
-            ComplexName = Mid(CodeDir, InStrRev(CodeDir, "\") + 1, 999) 'Objekto katalogas sąmatoje
+            ComplexName = Mid(CodeDir, InStrRev(CodeDir, IO.Path.DirectorySeparatorChar) + 1, 999) 'Objekto katalogas sąmatoje
             ComplexName = Mid(ComplexName, InStr(ComplexName, " ") + 1, 999)
             Try
                 Dim SourceDirectory As String = CodeDir
@@ -275,8 +275,8 @@ Partial Public Class frmMain
         End If
         If response = Windows.Forms.DialogResult.OK Or Me.Pasalinti_DontAsk Then
             Dim list As DevExpress.XtraTreeList.TreeList = Sarasas.GetSelectedList()
-            Dim FolderName As String = Microsoft.VisualBasic.Left(list.Selection(0).Tag, InStrRev(list.Selection(0).Tag, "\"))
-            Dim DirName As String = Mid(list.Selection(0).Tag, InStrRev(list.Selection(0).Tag, "\") + 1, 999)
+            Dim FolderName As String = Microsoft.VisualBasic.Left(list.Selection(0).Tag, InStrRev(list.Selection(0).Tag, IO.Path.DirectorySeparatorChar))
+            Dim DirName As String = Mid(list.Selection(0).Tag, InStrRev(list.Selection(0).Tag, IO.Path.DirectorySeparatorChar) + 1, 999)
             ' The folder name must contain " -=". Otherwise Left gets -1 and throws before
             ' anything is moved.
             Dim NodeName As String = Microsoft.VisualBasic.Left(DirName, InStr(DirName, " -=") - 1)
@@ -287,7 +287,7 @@ Partial Public Class frmMain
             ' together.
             NodesDirectories = My.Computer.FileSystem.GetDirectories(SearchDirectory, FileIO.SearchOption.SearchTopLevelOnly, NodeName & " -=*")
             For Each NodeDir In NodesDirectories
-                NodeName = Mid(NodeDir, InStrRev(NodeDir, "\") + 1, 999)
+                NodeName = Mid(NodeDir, InStrRev(NodeDir, IO.Path.DirectorySeparatorChar) + 1, 999)
                 ' On a name clash in the trash, "-N" is added to the code using the lowest free N.
                 ' For example, "K12 Mokykla -=x" becomes "K12-1 Mokykla -=x", or "K12-2" if that
                 ' is taken. TrashFolder must end with a backslash.

@@ -21,7 +21,7 @@ Partial Public Class frmMain
         ' same tool with "|O".
         Dim path As String = Split(currList.Selection(0).Tag, "|")(0) & "|K"
         Try
-            Shell(Application.StartupPath & "\extracts.exe " & path, AppWinStyle.NormalFocus)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe " & path, AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant išrankų modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
         End Try
@@ -36,7 +36,7 @@ Partial Public Class frmMain
             ASprogramos(0).StandardInput.WriteLine("Hoho")
         Else
             ' Redirecting standard input and output requires UseShellExecute to be False.
-            Dim myProcessStartInfo As New ProcessStartInfo(Application.StartupPath & "\statementreports.exe")
+            Dim myProcessStartInfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "statementreports.exe")
             myProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
             myProcessStartInfo.Arguments = currList.Selection(0).Tag
             myProcessStartInfo.UseShellExecute = False
@@ -73,9 +73,9 @@ Partial Public Class frmMain
         Dim strAfterDir As String
         Dim strObjName As String
 
-        strDir = Strings.Left(currList.Selection(0).Tag, InStrRev(currList.Selection(0).Tag, "\"))
+        strDir = Strings.Left(currList.Selection(0).Tag, InStrRev(currList.Selection(0).Tag, IO.Path.DirectorySeparatorChar))
 
-        strAfterDir = Mid(currList.Selection(0).Tag, InStrRev(currList.Selection(0).Tag, "\") + 1, 999)
+        strAfterDir = Mid(currList.Selection(0).Tag, InStrRev(currList.Selection(0).Tag, IO.Path.DirectorySeparatorChar) + 1, 999)
         ' Tag is the object's folder path. With "...\K1\12 Road -=x", strDir is "...\K1\" with its
         ' trailing slash, and strCode is "12 Road". A folder name without " -=" gives Left a
         ' length of -1, which throws.
@@ -93,14 +93,14 @@ Partial Public Class frmMain
         End If
 
         frmMessageBox.OK_Button.Text = "Šalinti"
-        If frmMessageBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If frmMessageBox.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim myDirs As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
             If UCase(strCode) = "SUVESTINE" Then
                 ' Every folder with this code and name is deleted, whatever follows " -=".
                 myDirs = FileIO.FileSystem.GetDirectories(strDir, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, strCode & " -=*")
 
                 For Each strsubDir In myDirs
-                    strCode = Mid(strsubDir, InStrRev(strsubDir, "\") + 1, 999)
+                    strCode = Mid(strsubDir, InStrRev(strsubDir, IO.Path.DirectorySeparatorChar) + 1, 999)
                     strObjName = Mid(strsubDir, InStrRev(strsubDir, " -="), 9899)
                     FileIO.FileSystem.DeleteDirectory(strsubDir, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
                 Next
@@ -157,7 +157,7 @@ Partial Public Class frmMain
                     myDirs = FileIO.FileSystem.GetDirectories(strDir, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, strCode & " -=*")
 
                     For Each strsubDir In myDirs
-                        strCode = Mid(strsubDir, InStrRev(strsubDir, "\") + 1, 999)
+                        strCode = Mid(strsubDir, InStrRev(strsubDir, IO.Path.DirectorySeparatorChar) + 1, 999)
                         strObjName = Mid(strsubDir, InStrRev(strsubDir, " -="), 9899)
                         ' The part of the folder name from " -=" onward is kept, so the moved
                         ' folders stay distinct under the one new code.
@@ -221,7 +221,7 @@ Partial Public Class frmMain
             If strObjNot <> "" Then .TextBox2.Text = strObjNot
 
             .Label1.Tag = Split(currList.Selection(0).Tag, "|")(0)
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Names over 50 characters show in the tree as the first 50 plus "...". The full
                 ' name is saved as the fourth line of properties.dat.
                 If Len(.TextBox2.Text) > 50 Then
@@ -282,11 +282,11 @@ Partial Public Class frmMain
 
         ' The bare name is taken from the folder name: the leading code and everything from " -="
         ' on are dropped.
-        Dim strObjName As String = Split(Sarasas.OCopy.Tag, "\")(UBound(Split(Sarasas.OCopy.Tag, "\")))
+        Dim strObjName As String = Split(Sarasas.OCopy.Tag, IO.Path.DirectorySeparatorChar)(UBound(Split(Sarasas.OCopy.Tag, IO.Path.DirectorySeparatorChar)))
         strObjName = Mid(strObjName, InStr(strObjName, " ") + 1, 999)
         strObjName = Trim(Split(strObjName, " -=")(0))
 
-        Dim dir As String = Strings.Left(Sarasas.OCopy.Tag, InStrRev(Sarasas.OCopy.Tag, "\") - 1)
+        Dim dir As String = Strings.Left(Sarasas.OCopy.Tag, InStrRev(Sarasas.OCopy.Tag, IO.Path.DirectorySeparatorChar) - 1)
         Dim selListas As DevExpress.XtraTreeList.TreeList = Sarasas.GetSelectedList()
         Dim parentNode As TreeListNode
         ' A selected object pastes into its complex, and a selected complex pastes into itself.
@@ -300,7 +300,7 @@ Partial Public Class frmMain
 
         Dim num As Integer = 0
         For Each strsubDir In myDirs
-            numName = Mid(strsubDir, InStrRev(strsubDir, "\") + 1, 999)
+            numName = Mid(strsubDir, InStrRev(strsubDir, IO.Path.DirectorySeparatorChar) + 1, 999)
             strEilioNum = Split(numName, " ")(0)
             strEilioNum = Split(strEilioNum, "-")(UBound(Split(strEilioNum, "-")))
             If Val(strEilioNum) > num Then num = Val(strEilioNum)
@@ -310,8 +310,8 @@ Partial Public Class frmMain
         ' name and suffix under the new "code-N" code.
         myDirs = FileIO.FileSystem.GetDirectories(dir, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, strEiles & " " & strObjName & " -=*")
         For Each strsubDir In myDirs
-            numName = Strings.Left(strsubDir, InStrRev(strsubDir, "\"))
-            strObjName = Mid(strsubDir, InStrRev(strsubDir, "\") + 1, 999)
+            numName = Strings.Left(strsubDir, InStrRev(strsubDir, IO.Path.DirectorySeparatorChar))
+            strObjName = Mid(strsubDir, InStrRev(strsubDir, IO.Path.DirectorySeparatorChar) + 1, 999)
             strObjName = Mid(strObjName, InStr(strObjName, " ") + 1, 999)
             FileIO.FileSystem.CopyDirectory(strsubDir, parentNode.Tag & "\" & strEiles & "-" & num & " " & strObjName)
         Next
@@ -339,7 +339,7 @@ Partial Public Class frmMain
         End If
         Dim path As String = Split(currList.Selection(0).Tag, "|")(0) & "|O"
         Try
-            Shell(Application.StartupPath & "\extracts.exe " & path, AppWinStyle.NormalFocus)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe " & path, AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant išrankų modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
         End Try

@@ -23,7 +23,7 @@ Partial Public Class frmMain
             For Each Node In TreeList.Selection(0).Nodes
                 If Node.GetDisplayText(0) = "Objektinė sąmata" Then
                     Try
-                        Shell(Application.StartupPath & "\objectestimate.exe " & Split(Node.Tag, "|")(0) & "\objektine.xls")
+                        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "objectestimate.exe " & Split(Node.Tag, "|")(0) & IO.Path.DirectorySeparatorChar & "objektine.xls")
                     Catch ex As Exception
                         MsgBox("Klaida paleidžiant objektinės modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
                     End Try
@@ -80,13 +80,13 @@ Partial Public Class frmMain
                             Case 0
                                 .ContextMenuStrip = mnuKompleksas
                             Case 1
-                                If InStr(Split(Split(Ref, "|")(0), "\")(UBound(Split(Split(Ref, "|")(0), "\"))), "suvestine") <> 0 Then
+                                If InStr(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar)(UBound(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar))), "suvestine") <> 0 Then
                                     .ContextMenuStrip = mnuSuvestine
                                 Else
                                     .ContextMenuStrip = mnuObjektas
                                 End If
                             Case 2
-                                If InStr(Split(Split(Ref, "|")(0), "\")(UBound(Split(Split(Ref, "|")(0), "\"))), "objektine") > 0 Then
+                                If InStr(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar)(UBound(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar))), "objektine") > 0 Then
                                     .ContextMenuStrip = mnuObjektine
                                 Else
                                     .ContextMenuStrip = mnuSamata
@@ -122,7 +122,7 @@ Partial Public Class frmMain
                 ' Value 10 of a node holds the absolute column index of its active variant. That
                 ' column is drawn black and bold, and every other column is gray.
                 If e.Column.AbsoluteIndex = e.Node.GetValue(10) Then
-                    e.Appearance.ForeColor = Drawing.Color.Black
+                    e.Appearance.ForeColor = System.Drawing.Color.Black
                     e.Appearance.Font = New System.Drawing.Font(e.Appearance.Font, System.Drawing.FontStyle.Bold)
                 Else
                     e.Appearance.ForeColor = System.Drawing.Color.Gray
@@ -139,9 +139,9 @@ Partial Public Class frmMain
                     ' double-click.
                     TreeList.FocusedNode.Expanded = Not TreeList.FocusedNode.Expanded
                 Case 1
-                    If InStr(Split(Split(Ref, "|")(0), "\")(UBound(Split(Split(Ref, "|")(0), "\"))), "suvestine") > 0 Then
+                    If InStr(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar)(UBound(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar))), "suvestine") > 0 Then
                         Try
-                            Shell(Application.StartupPath & "\complexestimate.exe " & Split(Ref, "|")(0) & "\suvestine.xls", AppWinStyle.NormalFocus)
+                            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "complexestimate.exe " & Split(Ref, "|")(0) & IO.Path.DirectorySeparatorChar & "suvestine.xls", AppWinStyle.NormalFocus)
                         Catch ex As Exception
                             MsgBox("Klaida paleidžiant suvestinės modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
                         End Try
@@ -149,9 +149,9 @@ Partial Public Class frmMain
                         TreeList.FocusedNode.Expanded = Not TreeList.FocusedNode.Expanded
                     End If
                 Case 2
-                    If InStr(Split(Split(Ref, "|")(0), "\")(UBound(Split(Split(Ref, "|")(0), "\"))), "objektine") > 0 Then
+                    If InStr(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar)(UBound(Split(Split(Ref, "|")(0), IO.Path.DirectorySeparatorChar))), "objektine") > 0 Then
                         Try
-                            Shell(Application.StartupPath & "\objectestimate.exe " & Split(Ref, "|")(0) & "\objektine.xls", AppWinStyle.NormalFocus)
+                            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "objectestimate.exe " & Split(Ref, "|")(0) & IO.Path.DirectorySeparatorChar & "objektine.xls", AppWinStyle.NormalFocus)
                         Catch ex As Exception
                             MsgBox("Klaida paleidžiant objektinės modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
                         End Try
@@ -161,14 +161,14 @@ Partial Public Class frmMain
                             If UserName = "DEMO" Then sDemo = "|DEMO"
                             ' The workbook path is followed by "|O", and by "|DEMO" when UserName
                             ' is DEMO.
-                            Shell(Application.StartupPath & "\estimate.exe " & Split(Ref, "|")(0) & "\samata.xls|O" & sDemo, AppWinStyle.NormalFocus)
+                            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & Split(Ref, "|")(0) & IO.Path.DirectorySeparatorChar & "samata.xls|O" & sDemo, AppWinStyle.NormalFocus)
                         Catch ex As Exception
                             MsgBox("Klaida paleidžiant sąmatos modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
                         End Try
                     End If
                 Case 3
                     Try
-                        Shell(Application.StartupPath & "\estimate.exe " & Split(Ref, "|")(0) & "\aktas.xls|O", AppWinStyle.NormalFocus)
+                        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & Split(Ref, "|")(0) & IO.Path.DirectorySeparatorChar & "aktas.xls|O", AppWinStyle.NormalFocus)
                     Catch ex As Exception
                         MsgBox("Klaida paleidžiant objektinės modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
                     End Try

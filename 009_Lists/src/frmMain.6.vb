@@ -263,7 +263,7 @@ Partial Public Class frmMain
         Try
             ' The module gets a single string: the estimate workbook path followed by "|O". With
             ' Wait set to False, Shell returns without waiting for the module to finish.
-            Shell((Application.StartupPath & "\estimate.exe " & Split(aliases, "|")(0) & "\samata.xls|O"), AppWinStyle.NormalFocus, False, -1)
+            Shell((Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & Split(aliases, "|")(0) & IO.Path.DirectorySeparatorChar & "samata.xls|O"), AppWinStyle.NormalFocus, False, -1)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant sąmatos modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
         End Try
@@ -294,9 +294,9 @@ Partial Public Class frmMain
 
         ' The Tag is split into the parent path, which keeps its trailing backslash, and the
         ' folder name "<code> <name> -=<suffix>".
-        Dim tPath As String = Strings.Left(TreeList.Selection(0).Tag, InStrRev(TreeList.Selection(0).Tag, "\"))
+        Dim tPath As String = Strings.Left(TreeList.Selection(0).Tag, InStrRev(TreeList.Selection(0).Tag, IO.Path.DirectorySeparatorChar))
 
-        Dim aliases As String = Mid(TreeList.Selection(0).Tag, InStrRev(TreeList.Selection(0).Tag, "\") + 1, 999)
+        Dim aliases As String = Mid(TreeList.Selection(0).Tag, InStrRev(TreeList.Selection(0).Tag, IO.Path.DirectorySeparatorChar) + 1, 999)
 
         ' If the folder name has no " -=", InStr gives 0 and Left with -1 throws.
         Dim prefix As String = Strings.Left(aliases, InStr(aliases, " -=") - 1)
@@ -312,13 +312,13 @@ Partial Public Class frmMain
             frmMessageBox.Label2.Text = "Pašalinta sąmata bus perkelta į šiukšliadėžę"
         End If
         frmMessageBox.OK_Button.Text = "Šalinti"
-        If frmMessageBox.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frmMessageBox.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             If UCase(prefix) = "OBJEKTINE" Then
                 ' Every sibling folder whose name starts with the same prefix and " -=" is
                 ' deleted, not only the selected one.
                 Dim files As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(tPath, FileIO.SearchOption.SearchTopLevelOnly, prefix & " -=*")
                 For Each file As String In files
-                    prefix = Mid(file, InStrRev(file, "\") + 1, 999)
+                    prefix = Mid(file, InStrRev(file, IO.Path.DirectorySeparatorChar) + 1, 999)
                     name = Mid(file, InStrRev(file, " -="), 9899)
                     My.Computer.FileSystem.DeleteDirectory(file, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 Next
@@ -387,7 +387,7 @@ Partial Public Class frmMain
                 'Atliekame faktinį samatu šalinimą
                 Dim folders As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(tPath, FileIO.SearchOption.SearchTopLevelOnly, prefix & " -=*")
                 For Each folder As String In folders
-                    prefix = Mid(folder, InStrRev(folder, "\") + 1, 999)
+                    prefix = Mid(folder, InStrRev(folder, IO.Path.DirectorySeparatorChar) + 1, 999)
                     ' This strips the code and the " -=" tail to leave the name. The tail kept in
                     ' name is added back, so "12 Wall -=<suffix>" moves to "12-1 Wall -=<suffix>".
                     prefix = Mid(prefix, Len(Split(prefix, " ")(0)) + 2, 999)

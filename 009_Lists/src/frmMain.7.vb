@@ -52,7 +52,7 @@ Partial Public Class frmMain
 
             End If
 
-            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 If Len(.TextBox2.Text) > 50 Then
                     ValueTMP = .TextBox2.Text
                     .TextBox2.Text = Strings.Left(.TextBox2.Text, 50) & "..."
@@ -112,13 +112,13 @@ Partial Public Class frmMain
 
         ' pav is the last path segment with its leading code dropped, cut before " -=". For
         ' example, "12 Roof -=A" gives "Roof".
-        pav = Split(SCopy.Tag, "\")(UBound(Split(SCopy.Tag, "\")))
+        pav = Split(SCopy.Tag, IO.Path.DirectorySeparatorChar)(UBound(Split(SCopy.Tag, IO.Path.DirectorySeparatorChar)))
 
         pav = Mid(pav, InStr(pav, " ") + 1, 999)
         pav = Trim(Split(pav, " -=")(0))
 
         ' parentfolder is the folder that holds the copied estimate and its variants.
-        Dim parentfolder As String = Strings.Left(SCopy.Tag, InStrRev(SCopy.Tag, "\") - 1)
+        Dim parentfolder As String = Strings.Left(SCopy.Tag, InStrRev(SCopy.Tag, IO.Path.DirectorySeparatorChar) - 1)
 
         LST = GetSelectedList()
         ' Only level 1 and level 2 selections are handled: a level 2 node pastes into its parent,
@@ -140,7 +140,7 @@ Partial Public Class frmMain
         Dim newid As Integer = 0, ID As String
 
         For Each ids As String In presult
-            Dim res As String = Mid(ids, InStrRev(ids, "\") + 1, 999)
+            Dim res As String = Mid(ids, InStrRev(ids, IO.Path.DirectorySeparatorChar) + 1, 999)
             res = Split(res, " ")(0)
 
             ID = Split(res, "-")(UBound(Split(res, "-")))
@@ -156,8 +156,8 @@ Partial Public Class frmMain
         Dim pathFrom As String, pathMid As String, PathTo As String
 
         For Each path As String In presult
-            pathFrom = Strings.Left(path, InStrRev(path, "\"))
-            pathMid = Mid(path, InStrRev(path, "\") + 1, 999)
+            pathFrom = Strings.Left(path, InStrRev(path, IO.Path.DirectorySeparatorChar))
+            pathMid = Mid(path, InStrRev(path, IO.Path.DirectorySeparatorChar) + 1, 999)
 
             ' PathTo drops the leading code and keeps the rest, including the " -=" suffix.
             PathTo = Mid(pathMid, InStr(pathMid, " ") + 1, 999)
@@ -201,7 +201,7 @@ Partial Public Class frmMain
         folder = Split(LST.Selection(0).Tag, "|")(0) + "|S"
 
         Try
-            Shell(Application.StartupPath & "\extracts.exe " & folder, AppWinStyle.NormalFocus, False)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "extracts.exe " & folder, AppWinStyle.NormalFocus, False)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant išrankų modulį: " & ex.Message(), MsgBoxStyle.OkOnly, "Dėmesio!")
         End Try
@@ -219,7 +219,7 @@ Partial Public Class frmMain
             procs(0).StandardInput.WriteLine("Hoho")
         Else
             Dim newprocess As Process
-            Dim psi As New ProcessStartInfo(Application.StartupPath & "\statementreports.exe")
+            Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "statementreports.exe")
 
             psi.WindowStyle = ProcessWindowStyle.Normal
             Dim fld As String = LST.Selection(0).Tag
@@ -248,7 +248,7 @@ Partial Public Class frmMain
             procs(0).StandardInput.WriteLine("Hoho")
         Else
             Dim newprocess As Process
-            Dim psi As New ProcessStartInfo(Application.StartupPath & "\statementreports.exe")
+            Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "statementreports.exe")
 
             psi.WindowStyle = ProcessWindowStyle.Normal
             Dim fld As String = LST.Selection(0).Tag
@@ -273,7 +273,7 @@ Partial Public Class frmMain
             procs(0).StandardInput.WriteLine("Hoho")
         Else
             Dim newprocess As Process
-            Dim psi As New ProcessStartInfo(Application.StartupPath & "\statementreports.exe")
+            Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "statementreports.exe")
 
             psi.WindowStyle = ProcessWindowStyle.Normal
             Dim fld As String = LST.Selection(0).Tag
@@ -302,7 +302,7 @@ Partial Public Class frmMain
             procs(0).StandardInput.WriteLine("Hoho")
         Else
             Dim newprocess As Process
-            Dim psi As New ProcessStartInfo(Application.StartupPath & "\statementreports.exe")
+            Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "statementreports.exe")
 
             psi.WindowStyle = ProcessWindowStyle.Normal
             Dim fld As String = LST.Selection(0).Tag
@@ -324,12 +324,12 @@ Partial Public Class frmMain
         Dim LST As DevExpress.XtraTreeList.TreeList, root As String, folder As String, aktas As String
         Dim FoldersSA As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
 
-        If frmMessageBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If frmMessageBox.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             LST = GetSelectedList()
             ' root keeps its trailing backslash. The folder name must contain " -=", or the Left
             ' call below gets a negative length.
-            root = Strings.Left(LST.Selection(0).Tag, InStrRev(LST.Selection(0).Tag, "\"))
-            folder = Mid(LST.Selection(0).Tag, InStrRev(LST.Selection(0).Tag, "\") + 1, 999)
+            root = Strings.Left(LST.Selection(0).Tag, InStrRev(LST.Selection(0).Tag, IO.Path.DirectorySeparatorChar))
+            folder = Mid(LST.Selection(0).Tag, InStrRev(LST.Selection(0).Tag, IO.Path.DirectorySeparatorChar) + 1, 999)
             aktas = Strings.Left(folder, InStr(folder, " -=") - 1)
 
             Try

@@ -85,7 +85,7 @@ Partial Public Class frmMain
         Try
             ' The module gets a single argument, "<folder>\aktas.xls|O". Shell style 1 opens it
             ' with normal focus.
-            Shell(Application.StartupPath & "\estimate.exe " & Split(Path, "|")(0) & "\aktas.xls" & "|" & "O", 1)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & Split(Path, "|")(0) & IO.Path.DirectorySeparatorChar & "aktas.xls" & "|" & "O", 1)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant sąmatos (akto) modulį: " & ex.Message, , "Dėmesio!")
         End Try
@@ -101,7 +101,7 @@ Partial Public Class frmMain
     Private Sub mnuSarasas_naujas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSarasas_naujas.Click
         Do 'kol DialogResult.Retry
             frmSarasas.ShowDialog()
-            If frmSarasas.DialogResult = Windows.Forms.DialogResult.OK Then
+            If frmSarasas.DialogResult = System.Windows.Forms.DialogResult.OK Then
                 ' The new tab is inserted before the last tab, so the trash tab stays last. After
                 ' the insert, Count - 2 is the new tab.
                 TabControl1.TabPages.Insert(TabControl1.TabPages.Count - 1, frmSarasas.TextBox1.Text)
@@ -112,7 +112,7 @@ Partial Public Class frmMain
                     .Dock = DockStyle.Fill
                     ' The list's Tag holds the folder path that LoadList reads.
                     .Tag = frmSarasas.TextBox2.Text
-                    .BorderStyle = Windows.Forms.BorderStyle.None
+                    .BorderStyle = System.Windows.Forms.BorderStyle.None
                     .ContextMenuStrip = mnuKompleksas
                     .OptionsBehavior.Editable = False
                     .OptionsSelection.EnableAppearanceFocusedCell = False
@@ -142,8 +142,8 @@ Partial Public Class frmMain
                 ' Cancel disposes the form.
                 Exit Sub
             End If
-        Loop While frmSarasas.DialogResult = Windows.Forms.DialogResult.Retry
-        If frmSarasas.DialogResult = Windows.Forms.DialogResult.Cancel Then
+        Loop While frmSarasas.DialogResult = System.Windows.Forms.DialogResult.Retry
+        If frmSarasas.DialogResult = System.Windows.Forms.DialogResult.Cancel Then
             frmSarasas.Dispose()
         End If
     End Sub
@@ -152,7 +152,7 @@ Partial Public Class frmMain
         frmMessageBox.Label1.Text = "Ar tikrai norite pašalinti sąrašą?"
         frmMessageBox.Label2.Text = "Pašalintas sąrašas NEBUS fiziškai ištrintas"
         frmMessageBox.OK_Button.Text = "Šalinti"
-        If frmMessageBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If frmMessageBox.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' Only the tab is removed. The folders stay on disk, as the dialog text says, and
             ' SaveUserLists persists the new set of tabs.
             TabControl1.TabPages.Remove(TabControl1.SelectedTab)
@@ -165,7 +165,7 @@ Partial Public Class frmMain
             .TextBox1.Text = TabControl1.SelectedTab.Text
             .TextBox2.Text = GetSelectedList.Tag
             Dim OldTag As String = .TextBox2.Text
-            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ' The list is reloaded only when the folder changed. A rename alone just updates
                 ' the tab text.
                 If OldTag <> .TextBox2.Text Then
@@ -186,7 +186,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub TabControl1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TabControl1.MouseDown
-        If e.Button = Windows.Forms.MouseButtons.Left Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
             If TabControl1.SelectedTab IsNot Nothing Then
                 If TabControl1.GetTabRect(TabControl1.SelectedIndex).IsEmpty = False Then
                     _SourceTabPage = TabControl1.SelectedTab
@@ -195,7 +195,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Function GetTabPageFromXY(ByVal x As Integer, ByVal y As Integer) As Windows.Forms.TabPage
+    Private Function GetTabPageFromXY(ByVal x As Integer, ByVal y As Integer) As System.Windows.Forms.TabPage
         For i As Integer = 0 To TabControl1.TabPages.Count - 1
             If TabControl1.GetTabRect(i).Contains(x, y) Then
                 Return TabControl1.TabPages(i) 'Radom tabpage
@@ -207,7 +207,7 @@ Partial Public Class frmMain
     Private Sub TabControl1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TabControl1.MouseMove
         ' Dragging is tracked only while the left button is held and a source tab was recorded on
         ' MouseDown.
-        If e.Button = Windows.Forms.MouseButtons.Left AndAlso _SourceTabPage IsNot Nothing Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left AndAlso _SourceTabPage IsNot Nothing Then
             Dim tp As TabPage = GetTabPageFromXY(e.X, e.Y)
             If tp IsNot Nothing Then
                 Dim rect As Rectangle = TabControl1.GetTabRect(TabControl1.TabPages.IndexOf(tp))
@@ -228,7 +228,7 @@ Partial Public Class frmMain
 
     Private Sub TabControl1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TabControl1.MouseUp
         Dim tp As TabPage = GetTabPageFromXY(e.X, e.Y)
-        If e.Button = Windows.Forms.MouseButtons.Left AndAlso _
+        If e.Button = System.Windows.Forms.MouseButtons.Left AndAlso _
             _SourceTabPage IsNot Nothing AndAlso _
             tp IsNot Nothing AndAlso _
             Not tp.Equals(_SourceTabPage) Then
@@ -288,7 +288,7 @@ Partial Public Class frmMain
 
     Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         Try
-            Shell(Application.StartupPath & "\TeamViewerQS.exe", 1)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "TeamViewerQS.exe", 1)
         Catch ex As Exception
             MsgBox("Klaida bandant paleisti pagalbą internetu: " & ex.Message, , "Dėmesio!")
         End Try
@@ -370,7 +370,7 @@ Partial Public Class frmMain
         ' This uses the focused node, unlike the act handlers, which use Selection(0).
         Dim Path As String = MyList.FocusedNode.Tag
         Try
-            Shell(Application.StartupPath & "\objectestimate.exe " & Split(Path, "|")(0) & "\objektine.xls", 1)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "objectestimate.exe " & Split(Path, "|")(0) & IO.Path.DirectorySeparatorChar & "objektine.xls", 1)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant objektinės modulį: " & ex.Message, , "Dėmesio!")
         End Try
@@ -380,7 +380,7 @@ Partial Public Class frmMain
         Dim MyList As DevExpress.XtraTreeList.TreeList = GetSelectedList()
         Dim Path As String = MyList.FocusedNode.Tag
         Try
-            Shell(Application.StartupPath & "\complexestimate.exe " & Split(Path, "|")(0) & "\suvestine.xls", 1)
+            Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "complexestimate.exe " & Split(Path, "|")(0) & IO.Path.DirectorySeparatorChar & "suvestine.xls", 1)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant suvestinės modulį: " & ex.Message, , "Dėmesio!")
         End Try

@@ -62,10 +62,10 @@ Partial Public Class frmMain
         If InStr(tag, "|") > 0 Then tag = Split(tag, "|")(0)
         ' The list's tag supplies the second-to-last backslash part. With a trailing backslash
         ' that is the last folder: "C:\A\B\" gives "B".
-        samataPattern &= Split(tag, "\")(UBound(Split(tag, "\")) - 1)
+        samataPattern &= Split(tag, IO.Path.DirectorySeparatorChar)(UBound(Split(tag, IO.Path.DirectorySeparatorChar)) - 1)
         tag = selectedList.Selection(0).Tag
         If InStr(tag, "|") > 0 Then tag = Split(tag, "|")(0)
-        Dim dirs As String() = Split(tag, "\")
+        Dim dirs As String() = Split(tag, IO.Path.DirectorySeparatorChar)
         ' This takes the first space-delimited word of each of the node's last three folders.
         ' "...\01 X\02 Y\03 Z" yields "samata_B_01_02_03_*.xls". Paths with fewer than three parts
         ' make the index negative and throw.
@@ -110,7 +110,7 @@ Partial Public Class frmMain
     ''' "..._12345678901234_S.xls" gives "1234-56-78 90:12:34". A name without "_" gives "".
     ''' </summary>
     Function GetDateTime(s As String) As String
-        s = Split(s, "\")(UBound(Split(s, "\")))
+        s = Split(s, IO.Path.DirectorySeparatorChar)(UBound(Split(s, IO.Path.DirectorySeparatorChar)))
         Dim s2() As String = Split(s, "_")
         If UBound(s2) > 0 Then
             Dim op As String = s2(UBound(s2) - 1)
@@ -121,7 +121,7 @@ Partial Public Class frmMain
 
     End Function
     Function GetLastOp(s As String) As String
-        s = Split(s, "\")(UBound(Split(s, "\")))
+        s = Split(s, IO.Path.DirectorySeparatorChar)(UBound(Split(s, IO.Path.DirectorySeparatorChar)))
         Dim s2() As String = Split(s, "_")
         If UBound(s2) > 0 Then
             ' The suffix after the last "_" picks the label. Any suffix other than S, C or A
@@ -150,7 +150,7 @@ Partial Public Class frmMain
     ''' children and do not wait for the helper.
     ''' </summary>
     Private Sub mnuKompleksas_SaveAs_Click(sender As Object, e As EventArgs) Handles mnuKompleksas_SaveAs.Click
-        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         Dim Proc As Process
         Dim list As TreeList = GetSelectedList()
         If list.Selection(0).HasChildren Then
@@ -165,7 +165,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuObjektas_SaveAs_Click(sender As Object, e As EventArgs) Handles mnuObjektas_SaveAs.Click
-        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         Dim Proc As Process
         Dim list As TreeList = GetSelectedList()
         If list.Selection(0).HasChildren Then
@@ -180,7 +180,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuSamata_SaveAs_Click(sender As Object, e As EventArgs) Handles mnuSamata_SaveAs.Click
-        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         Dim Proc As Process
         Dim list As TreeList = GetSelectedList()
         If list.Selection(0).HasChildren Then
@@ -195,7 +195,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuSamata_iPVS_Click(sender As Object, e As EventArgs) Handles mnuSamata_iPVS.Click
-        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         Dim ProcPath As Process
         Dim Proc As Process
         Dim list As TreeList = GetSelectedList()
@@ -238,7 +238,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuAktas_iPVS_Click(sender As Object, e As EventArgs) Handles mnuAktas_iPVS.Click
-        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim StartInfo As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         Dim ProcPath As Process
         Dim Proc As Process
         Dim list As TreeList = GetSelectedList()

@@ -125,7 +125,7 @@ Public Class frmObjektas
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim procItem As ProcessStartInfo
         Dim proc As Process
-        procItem = New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        procItem = New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         ' Format is folder\|code|name; it is kept in Me.Tag for the caller.
         Dim arg As String = Label1.Tag & "\" & "|" & TextBox1.Text & "|" & TextBox2.Text
         procItem.WindowStyle = ProcessWindowStyle.Normal

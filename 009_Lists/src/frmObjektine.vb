@@ -43,7 +43,7 @@ Public Class frmObjektine
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
         Try
-            Shell(Application.StartupPath + "\Templates.exe Objektinė sąmata}}objektine", vbNormalFocus)
+            Shell(Application.StartupPath + IO.Path.DirectorySeparatorChar + "Templates.exe Objektinė sąmata}}objektine", vbNormalFocus)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant šablonų modulį: " + ex.Message, vbOKOnly, "Dėmesio!")
         End Try

@@ -30,7 +30,7 @@ Public Class frmPreviousVersions
             dataInfoAd = Split(listTag, "|")(1)
             dataInfoBo = Split(listTag, "|")(2)
             fullPath = Split(listTag, "|")(0)
-            ltmp = Split(fullPath, "\")
+            ltmp = Split(fullPath, IO.Path.DirectorySeparatorChar)
             fd = ltmp(UBound(ltmp))
             ' This splits the path into its parent, which keeps the trailing backslash, and the
             ' last folder name. For example, "C:\d\K1 abc" gives "C:\d\" and "K1 abc".
@@ -135,7 +135,7 @@ Public Class frmPreviousVersions
             dataInfoAd = Split(listTag, "|")(1)
             dataInfoBo = Split(listTag, "|")(2)
             fullPath = Split(listTag, "|")(0)
-            ltmp = Split(fullPath, "\")
+            ltmp = Split(fullPath, IO.Path.DirectorySeparatorChar)
             fd = ltmp(UBound(ltmp))
             fullPath = Strings.Left(fullPath, Len(fullPath) - Len(fd))
             dataInfoRa = ""

@@ -115,14 +115,14 @@ Public Class frmSamata
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 
         ' Shell starts the process and returns at once without waiting for it.
-        Shell(Application.StartupPath & "\Templates.exe Lokalinė sąmata}}samata", 1)
+        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Templates.exe Lokalinė sąmata}}samata", 1)
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
 
         Dim p As System.Diagnostics.Process
 
-        Dim si As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+        Dim si As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         Dim ImportFilename As String = Application.StartupPath & "\..\TEMP\tempimport.xls"
 
         si.WindowStyle = ProcessWindowStyle.Normal

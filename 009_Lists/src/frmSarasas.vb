@@ -42,10 +42,10 @@ Public Class frmSarasas
             If FileIO.FileSystem.DirectoryExists(TextBox2.Text) = False Then
                 FileIO.FileSystem.CreateDirectory(TextBox2.Text)
             End If
-            ' The path is always returned ending in a backslash, so a file name can be appended
+            ' The path is always returned ending in a path separator, so a file name can be appended
             ' directly.
-            If Microsoft.VisualBasic.Right(TextBox2.Text, 1) <> "\" Then
-                TextBox2.Text = TextBox2.Text & "\"
+            If Microsoft.VisualBasic.Right(TextBox2.Text, 1) <> IO.Path.DirectorySeparatorChar Then
+                TextBox2.Text = TextBox2.Text & IO.Path.DirectorySeparatorChar
             End If
             Me.Hide()
         Else

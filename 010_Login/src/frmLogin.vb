@@ -107,7 +107,7 @@ Public Class frmLogin
                         Progress.Label1.Text = "Luktelėkite, vykdomas atnaujinimas"
                         Progress.Show()
                     Else
-                        Shell(My.Application.Info.DirectoryPath & "\lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
+                        Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
                     End If
 
                 Catch ex As Exception
@@ -143,7 +143,7 @@ Public Class frmLogin
 
     Private Sub pbSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbSupport.Click
         Try
-            Shell(My.Application.Info.DirectoryPath & "\TeamViewerQS.exe", AppWinStyle.NormalFocus)
+            Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "TeamViewerQS.exe", AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox(My.Resources.KlaidaPaleidžiantPagalbosInternetuModulį & ex.Message, MsgBoxStyle.OkOnly, My.Resources.Demesio)
         End Try
@@ -290,7 +290,7 @@ Public Class frmLogin
     Private Sub AutomaticUpdater1_UpdateSuccessful(ByVal sender As System.Object, ByVal e As wyDay.Controls.SuccessArgs) Handles AutomaticUpdater1.UpdateSuccessful
         If HiddenUpdate Then
             HiddenUpdate = False
-            Shell(My.Application.Info.DirectoryPath & "\lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
+            Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
             Me.Close()
         End If
     End Sub
@@ -304,7 +304,7 @@ Public Class frmLogin
                 If FileIO.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\UpdateDatabases.exe") Then
                     Dim enc2 As New Simple3DES(CStr(Now.Year) & CStr(DateAndTime.Now.Month) & CStr(Now.Day) & CStr(Now.Hour))
                     Dim par1 = enc2.EncryptData(My.Computer.Info.OSFullName)
-                    Shell(My.Application.Info.DirectoryPath & "\UpdateDatabases.exe " & par1, AppWinStyle.NormalFocus)
+                    Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "UpdateDatabases.exe " & par1, AppWinStyle.NormalFocus)
                 End If
             Else
                 Label6.ForeColor = Color.Red
@@ -316,7 +316,7 @@ Public Class frmLogin
 
         If HiddenUpdate Then
             HiddenUpdate = False
-            Shell(My.Application.Info.DirectoryPath & "\lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
+            Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
             Me.Close()
         End If
     End Sub

@@ -32,14 +32,14 @@ Module security
             vRetVal = vRetVal & Objid("ProcessorID") & "|"
         Next
 
-        If vRetVal <> "|" Then
+        If vRetVal <> "|" And Not vRetVal = "" Then
             GetCPUID = Left$(vRetVal, Len(vRetVal) - 1)
         Else
             GetCPUID = vRetVal
         End If
         Search.Dispose()
         Search = Nothing
-        Objid.Dispose()
+        If Objid IsNot Nothing Then Objid.Dispose()
         Objid = Nothing
     End Function
     '-------------------------------------------------------

@@ -12,7 +12,7 @@ Partial Module GatherData
         Dim eil_kodas As String = ""
         Dim eil_pavadinimas As String = ""
 
-        b = Split(o, "\", , )(UBound(Split(o, "\", , )))
+        b = Split(o, IO.Path.DirectorySeparatorChar, , )(UBound(Split(o, IO.Path.DirectorySeparatorChar, , )))
         ' Summary folders, matched case-insensitively, add no rows and leave atld_eil unchanged.
         If InStr(UCase(b), stringSuvestine) > 0 Then Exit Sub                                                                    'Praleidziam visa darbu rusiuojancia sub'a ir faila
         eil_pozymis = Mid(b, InStr(b, " -=") + 3, 1)

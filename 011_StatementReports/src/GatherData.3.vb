@@ -88,7 +88,7 @@ Partial Module GatherData
 
             ' The folder path s must not end with a backslash. Otherwise this last segment is
             ' empty and the " -=" parsing below throws.
-            _Folder = Split(s, "\")(UBound(Split(s, "\")))
+            _Folder = Split(s, IO.Path.DirectorySeparatorChar)(UBound(Split(s, IO.Path.DirectorySeparatorChar)))
 
             If InStr(UCase(_Folder), stringSuvestine) > 0 Then Exit Sub
 
@@ -187,7 +187,7 @@ Partial Module GatherData
 
                 Dim Aktas_1 As String = "" : Dim Aktas_2 As String = "" : Dim Data_Nuo As String = ""
 
-                Aktas_1 = Split(foundFile, "\")(UBound(Split(foundFile, "\")))
+                Aktas_1 = Split(foundFile, IO.Path.DirectorySeparatorChar)(UBound(Split(foundFile, IO.Path.DirectorySeparatorChar)))
                 Aktas_1 = Mid(Aktas_1, InStr(Aktas_1, " ") + 1, 999)
                 Aktas_1 = Left(Aktas_1, InStr(Aktas_1, " -=") - 1)
                 ' The name must hold two texts of equal length separated by one character. For a
@@ -215,7 +215,7 @@ Partial Module GatherData
                 frmDOC.WB.ActiveWorkbookSet.Workbooks.Open(foundFile & "\" & "aktas.xls")
 
 
-                _Folder = Split(foundFile, "\")(UBound(Split(foundFile, "\")))
+                _Folder = Split(foundFile, IO.Path.DirectorySeparatorChar)(UBound(Split(foundFile, IO.Path.DirectorySeparatorChar)))
                 ' This leaves the whole routine, not just this act. The totals and remaining rows
                 ' are then never written, and earlier act rows stay in place.
                 If InStr(UCase(_Folder), stringSuvestine) > 0 Then Exit Sub

@@ -131,9 +131,10 @@ Partial Module GatherData
                             Dim dEndDate As Date
                             Dim dYear As String
                             tPav = frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cPavadinimas").Column).Text
-                            ' An act name must begin with a date before its first "-". CDate
-                            ' parses it with the current culture and throws if it is not a date.
-                            tDate = CDate(Split(tPav, "-")(0))
+                            ' An act name is "<start>-<end>" with two dates of equal length, so its
+                            ' first half is the start date (as in Gather_Samata). CDate parses it with
+                            ' the current culture and throws if it is not a date.
+                            tDate = CDate(Left(tPav, Len(tPav) \ 2))
                             tDate1 = CDate(frmMain.BarEditItem4.EditValue)
                             dEndDate = CDate(frmMain.BarEditItem3.EditValue)
                             dYear = dEndDate.Year
@@ -141,7 +142,7 @@ Partial Module GatherData
                             ' An act counts toward the period if its date is on or after the
                             ' period start (BarEditItem4). The end date (BarEditItem3) is used
                             ' only for its year.
-                            If CDate(Split(tPav, "-")(0)) >= CDate(frmMain.BarEditItem4.EditValue) Then
+                            If CDate(Left(tPav, Len(tPav) \ 2)) >= CDate(frmMain.BarEditItem4.EditValue) Then
                                 aPrisVisoBePVM += frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsVisoBePVM").Column).Value
                                 aPrIrengBePVM += frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIrengimaiBePVM").Column).Value
                                 aPrisViso += frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsViso").Column).Value
@@ -149,7 +150,7 @@ Partial Module GatherData
                             End If
                             ' Year-to-date sums count acts dated from the first day of the end
                             ' date's year.
-                            If CDate(Split(tPav, "-")(0)) >= CDate(dYear + ".01.01") Then
+                            If CDate(Left(tPav, Len(tPav) \ 2)) >= CDate(dYear + ".01.01") Then
                                 aPrPrisVisoBePVM += frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsVisoBePVM").Column).Value
                                 aPrPrIrengBePVM += frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIrengimaiBePVM").Column).Value
                                 aPrPrisViso += frmMain.WorkbookView1.ActiveWorksheet.Cells(lIrengPrad, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsViso").Column).Value

@@ -122,7 +122,7 @@ Partial Module GatherData
             ' Folder names are read as "code name -=suffix". For example, "K01 Namas -=xa1"
             ' gives code "K01" and name "Namas". If the name has no space, both code and name
             ' become the whole folder name.
-            tDlgSt = Split(tPath, "\")(UBound(Split(tPath, "\")))
+            tDlgSt = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)))
             tKompleksoKodas = Split(tDlgSt, " ")(0)
             tKompleksoPavadinimas = Mid(tDlgSt, InStr(tDlgSt, " ") + 1, 999)
             tKompleksoPavadinimas = Split(tKompleksoPavadinimas, " -=")(0)
@@ -206,11 +206,11 @@ Partial Module GatherData
                 .Cells(i001 + 1, .Cells("cPozymis").Column).FormulaR1C1 = "end"
                 ' For O, the last path segment is the object and the one above it is the
                 ' project.
-                tDlgSt = Split(tPath, "\")(UBound(Split(tPath, "\")))
+                tDlgSt = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)))
                 tObjektoKodas = Split(tDlgSt, " ")(0)
                 tObjektoPavadinimas = Mid(tDlgSt, InStr(tDlgSt, " ") + 1, 999)
                 tObjektoPavadinimas = Split(tObjektoPavadinimas, " -=")(0)
-                tDlgSt = Split(tPath, "\")(UBound(Split(tPath, "\")) - 1)
+                tDlgSt = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)) - 1)
                 tKompleksoKodas = Split(tDlgSt, " ")(0)
                 tKompleksoPavadinimas = Mid(tDlgSt, InStr(tDlgSt, " ") + 1, 999)
                 tKompleksoPavadinimas = Split(tKompleksoPavadinimas, " -=")(0)
@@ -261,17 +261,17 @@ Partial Module GatherData
 
                 ' For S, the last three path segments are, from the bottom, the estimate, the
                 ' object and the project.
-                tDlgSt = Split(tPath, "\")(UBound(Split(tPath, "\")))
+                tDlgSt = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)))
                 tSamatosKodas = Split(tDlgSt, " ")(0)
                 tSamatosPavadinimas = Mid(tDlgSt, InStr(tDlgSt, " ") + 1, 999)
                 tSamatosPavadinimas = Split(tSamatosPavadinimas, " -=")(0)
 
-                tDlgSt = Split(tPath, "\")(UBound(Split(tPath, "\")) - 1)
+                tDlgSt = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)) - 1)
                 tObjektoKodas = Split(tDlgSt, " ")(0)
                 tObjektoPavadinimas = Mid(tDlgSt, InStr(tDlgSt, " ") + 1, 999)
                 tObjektoPavadinimas = Split(tObjektoPavadinimas, " -=")(0)
 
-                tDlgSt = Split(tPath, "\")(UBound(Split(tPath, "\")) - 2)
+                tDlgSt = Split(tPath, IO.Path.DirectorySeparatorChar)(UBound(Split(tPath, IO.Path.DirectorySeparatorChar)) - 2)
                 tKompleksoKodas = Split(tDlgSt, " ")(0)
                 tKompleksoPavadinimas = Mid(tDlgSt, InStr(tDlgSt, " ") + 1, 999)
                 tKompleksoPavadinimas = Split(tKompleksoPavadinimas, " -=")(0)

@@ -127,7 +127,7 @@ Public Class PrintPreview
             ' wide, the result is 336 + 481 - 200 = 617.
             .Left = Me.PrintPreviewControl1.Left + Fix(Me.PrintPreviewControl1.Width / 2) - Fix(.Width / 2)
             .Top = Me.PrintPreviewControl1.Top + 30
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Workbook_Document.ActiveWorksheet.PageSetup.LeftHeader = .LeftPanel.Text
                 Workbook_Document.ActiveWorksheet.PageSetup.CenterHeader = .CenterPanel.Text
                 Workbook_Document.ActiveWorksheet.PageSetup.RightHeader = .RightPanel.Text
@@ -148,7 +148,7 @@ Public Class PrintPreview
             .RightPanel.Text = Workbook_Document.ActiveWorksheet.PageSetup.RightFooter
             .Left = Me.PrintPreviewControl1.Left + Fix(Me.PrintPreviewControl1.Width / 2) - Fix(.Width / 2)
             .Top = Me.PrintPreviewControl1.Height - .Height - 30
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Workbook_Document.ActiveWorksheet.PageSetup.LeftFooter = .LeftPanel.Text
                 Workbook_Document.ActiveWorksheet.PageSetup.CenterFooter = .CenterPanel.Text
                 Workbook_Document.ActiveWorksheet.PageSetup.RightFooter = .RightPanel.Text

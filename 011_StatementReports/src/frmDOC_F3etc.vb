@@ -56,7 +56,7 @@ Public Class frmDOC_F3etc
         With dSaveFile
             .Filter = "Microsoft Excel (*.xls)|*.xls|Microsoft Excel (*.xml)|*xml|PDF (*.pdf)|*.pdf|Tekstinis (*txt)|*.txt"
             Select Case .ShowDialog
-                Case Windows.Forms.DialogResult.Cancel
+                Case System.Windows.Forms.DialogResult.Cancel
                     'Nieko nedaroma
                 Case Else
                     ' FilterIndex is 1-based and follows the order of entries in Filter, so

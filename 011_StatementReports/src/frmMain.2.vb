@@ -51,7 +51,7 @@ Partial Public Class frmMain
             Me.Height = Settings.FormHeight
         End If
         ' The saved index must still exist among the ribbon pages.
-        Me.Ribbon.SelectedPage = Me.Ribbon.Pages(Settings.Ribbon_ActiveTab)
+        Me.Ribbon.SelectedPage = Me.Ribbon.Pages(CInt(Val(Settings.Ribbon_ActiveTab)))
         BarEditItem2.EditValue = Settings.Nuo
         BarEditItem3.EditValue = Settings.Iki
         BarEditItem4.EditValue = Settings.AtaskaitinisNuo
@@ -64,7 +64,8 @@ Partial Public Class frmMain
 
         'Toliau iš komandinės eilutės
 
-        If Left(cmdLine, 1) = "/" Then 'Yra kazkoks parametras
+        ' A switch is one word after "/"; an absolute Linux path also starts with "/" but has more.
+        If Microsoft.VisualBasic.Left(cmdLine, 1) = "/" And InStr(2, Split(cmdLine, " ")(0), "/") = 0 Then 'Yra kazkoks parametras
             Dim strFileName As String = ""
             Dim strFullFileName As String = ""
             ' The switch must match exactly, including case. An unknown switch leaves strFileName
@@ -84,8 +85,8 @@ Partial Public Class frmMain
                 strFullFileName = Mid(cmdLine, 14, 999)
                 strFileName = GatherData.Create_Sankaupinis(strFullFileName)
             ElseIf Split(cmdLine, " ")(0) = "/SANKAUPINIS_GRISTA" Then
-                ' "/SANKAUPINIS_GRISTA" plus a space is 20 characters, so the folder starts at 20.
-                strFullFileName = Mid(cmdLine, 20, 999)
+                ' "/SANKAUPINIS_GRISTA" plus a space is 20 characters, so the folder starts at 21.
+                strFullFileName = Mid(cmdLine, 21, 999)
                 strFileName = GatherData.Grista_Sankaupinis(strFullFileName)
                 ' Because strFileName is empty, the estimate module is not started and the form is
                 ' not closed.
@@ -97,7 +98,7 @@ Partial Public Class frmMain
                     Dim sCelias As String = strFullFileName & "\" & strFileName
                     ' The folder, file name and the "|O" suffix are passed as one unquoted
                     ' argument string. estimate.exe must sit in the startup folder.
-                    Shell(Application.StartupPath & "\estimate.exe " & strFullFileName & "\" & strFileName & "|O", AppWinStyle.NormalFocus)
+                    Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & strFullFileName & "\" & strFileName & "|O", AppWinStyle.NormalFocus)
                 Catch ex As Exception
                     MsgBox("Klaida paleidžiant sąmatos modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
                 End Try
@@ -107,7 +108,7 @@ Partial Public Class frmMain
             End If
         Else
             Try
-                ' If CreateNew throws, the error is swallowed and the visibility of pgGrista below
+                ' If CreateNew throws, the error is swallowed and the visibility of pgTeldaren below
                 ' is never set.
                 GatherData.CreateNew(cmdLine)
                 'Isigalioja TIK kai automatiskai paleidziam totalini sankaupini
@@ -115,10 +116,10 @@ Partial Public Class frmMain
                 ' Templates are looked for in the parent of the startup folder, not in the startup
                 ' folder itself.
                 strTemplateFolder = System.IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\"
-                If FileIO.FileSystem.FileExists(strTemplateFolder & "sankaup.Grista.xls") Then
-                    Me.Ribbon.Pages(0).Groups("pgGrista").Visible = True
+                If FileIO.FileSystem.FileExists(strTemplateFolder & "Sankaup.Grista.xls") Then
+                    Me.Ribbon.Pages(0).Groups("pgTeldaren").Visible = True
                 Else
-                    Me.Ribbon.Pages(0).Groups("pgGrista").Visible = False
+                    Me.Ribbon.Pages(0).Groups("pgTeldaren").Visible = False
                 End If
             Catch ex As Exception
 

@@ -139,7 +139,7 @@ Partial Public Class frmMain
         comm = "Akto forma Nr. 3}}AktoF3" & sav
         ' Shell starts Templates.exe from the application folder and returns without waiting for
         ' it to exit.
-        Shell(Application.StartupPath & "\Templates.exe " & comm, AppWinStyle.NormalFocus)
+        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "Templates.exe " & comm, AppWinStyle.NormalFocus)
     End Sub
 
     Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -81,7 +81,7 @@ Partial Public Class frmMain
     Friend WithEvents BarButtonItem7 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents BarButtonItem9 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents BarButtonItem35 As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents pgGrista As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents pgTeldaren As DevExpress.XtraBars.Ribbon.RibbonPageGroup
     Friend WithEvents BarButtonItem10 As DevExpress.XtraBars.BarButtonItem
 
 End Class

@@ -4,6 +4,12 @@ Imports DevExpress.Skins
 Partial Public Class frmMain
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm
 
+    Private ReadOnly Property IsWindowMinimized() As Boolean
+        Get
+            Return Me.WindowState = FormWindowState.Minimized
+        End Get
+    End Property
+
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         With My.Settings
             ' Bounds are stored only for a non-minimized window, so the next start restores the

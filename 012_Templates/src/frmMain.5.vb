@@ -179,8 +179,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OpenTemplate(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bLokaloneSamata.ItemClick, _
-    bFormaKonkursine.ItemClick, bObjektine.ItemClick, bKompleksine.ItemClick, bFormaPilnaSiaura.ItemClick, bFormaPilnaPlati.ItemClick, bTurinys.ItemClick, bAtliktuDarbuSuvestine.ItemClick, bSankaupinisZurnalasHanerio.ItemClick, _
-    bSaskaitaFaktura.ItemClick, bAktoForma30.ItemClick, bAtliktuDarbuAktas.ItemClick, bAktoForma3siaura.ItemClick, bAktoForma3plati.ItemClick, bAktoForma3hanerio.ItemClick, _
+    bFormaKonkursine.ItemClick, bObjektine.ItemClick, bKompleksine.ItemClick, bFormaPilnaSiaura.ItemClick, bFormaPilnaPlati.ItemClick, bTurinys.ItemClick, bAtliktuDarbuSuvestine.ItemClick, bSankaupinisZurnalasDortalio.ItemClick, _
+    bSaskaitaFaktura.ItemClick, bAktoForma30.ItemClick, bAtliktuDarbuAktas.ItemClick, bAktoForma3siaura.ItemClick, bAktoForma3plati.ItemClick, bAktoForma3dortalio.ItemClick, _
     bAktoForma2.ItemClick, bAktoForma29gamybine.ItemClick, bAktoForma29buh.ItemClick, bDarbuSarasas.ItemClick, bIkainotasVeiklosGrafikas.ItemClick, bIsrankaDJatask.ItemClick, bIsrankaDJred.ItemClick, bIsrankaMedziagu.ItemClick, bIsrankaIrengimu.ItemClick, bIsrankaMechanizmu.ItemClick, bDefektinis.ItemClick, bFormaBeResursu.ItemClick
         ' The resolution is late-bound. The pressed item's caption is the displayed template
         ' title, and its Tag holds the template's base file name.
@@ -242,11 +242,11 @@ Partial Public Class frmMain
         'Rodom visas to failo versijas
         For Each foundFile As String In My.Computer.FileSystem.GetFiles(xThisDestination, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, TemplateFile & ".*.xls")
             xThisSource = foundFile
-            zDefault = Split(xThisSource, "\")(UBound(Split(xThisSource, "\")))
+            zDefault = Split(xThisSource, IO.Path.DirectorySeparatorChar)(UBound(Split(xThisSource, IO.Path.DirectorySeparatorChar)))
             ' Reduces a full path to the variant name. For TemplateFile "Aktas" and file
             ' "Aktas.Standard.xls", removing ".xls" leaves "Aktas.Standard", and reading from
             ' character 7 gives "Standard".
-            zDefault = Mid(Left(zDefault, Len(zDefault) - 4), Len(TemplateFile) + 2, 999)
+            zDefault = Mid(Strings.Left(zDefault, Len(zDefault) - 4), Len(TemplateFile) + 2, 999)
             RepositoryItemComboBox4.Items.Add(zDefault)
             If listVariantai.EditValue = "" Then
                 listVariantai.EditValue = zDefault

@@ -110,7 +110,7 @@ Partial Class frmMain
     Friend WithEvents PopupMenu1 As DevExpress.XtraBars.PopupMenu
     Friend WithEvents PopupMenu2 As DevExpress.XtraBars.PopupMenu
     Friend WithEvents bAktoForma3plati As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents bAktoForma3hanerio As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bAktoForma3dortalio As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bAktoForma29gamybine As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bAktoForma29buh As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents BarLinkContainerItem1 As DevExpress.XtraBars.BarLinkContainerItem
@@ -123,7 +123,7 @@ Partial Class frmMain
     Friend WithEvents bAtliktuDarbuAktas As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bAktoForma30 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bSaskaitaFaktura As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents bSankaupinisZurnalasHanerio As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bSankaupinisZurnalasDortalio As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bAtliktuDarbuSuvestine As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bObjektine As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bKompleksine As DevExpress.XtraBars.BarButtonItem

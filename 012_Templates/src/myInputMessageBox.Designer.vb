@@ -27,6 +27,7 @@ Partial Class myInputMessageBox
     Me.CheckEdit1 = New DevExpress.XtraEditors.CheckEdit()
     Me.Label2 = New System.Windows.Forms.Label()
     Me.SimpleButton2 = New DevExpress.XtraEditors.SimpleButton()
+    Me.SimpleButton3 = New DevExpress.XtraEditors.SimpleButton()
     Me.SimpleButton1 = New DevExpress.XtraEditors.SimpleButton()
     Me.ButtonEdit1 = New DevExpress.XtraEditors.ButtonEdit()
     Me.Label1 = New System.Windows.Forms.Label()
@@ -43,6 +44,7 @@ Partial Class myInputMessageBox
     Me.Panel1.Controls.Add(Me.CheckEdit1)
     Me.Panel1.Controls.Add(Me.Label2)
     Me.Panel1.Controls.Add(Me.SimpleButton2)
+    Me.Panel1.Controls.Add(Me.SimpleButton3)
     Me.Panel1.Controls.Add(Me.SimpleButton1)
     Me.Panel1.Controls.Add(Me.ButtonEdit1)
     Me.Panel1.Controls.Add(Me.Label1)
@@ -82,6 +84,17 @@ Partial Class myInputMessageBox
     Me.SimpleButton2.Size = New System.Drawing.Size(79, 28)
     Me.SimpleButton2.TabIndex = 6
     Me.SimpleButton2.Text = "Atsisakyti"
+    '
+    'SimpleButton3
+    '
+    Me.SimpleButton3.DialogResult = System.Windows.Forms.DialogResult.Cancel
+    Me.SimpleButton3.Location = New System.Drawing.Point(529, 135)
+    Me.SimpleButton3.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
+    Me.SimpleButton3.Name = "SimpleButton3"
+    Me.SimpleButton3.Size = New System.Drawing.Size(79, 28)
+    Me.SimpleButton3.TabIndex = 9
+    Me.SimpleButton3.Text = "Atšaukti"
+    Me.SimpleButton3.Visible = False
     '
     'SimpleButton1
     '
@@ -140,6 +153,7 @@ Partial Class myInputMessageBox
   Friend WithEvents Label2 As System.Windows.Forms.Label
   Friend WithEvents SimpleButton2 As DevExpress.XtraEditors.SimpleButton
   Friend WithEvents SimpleButton1 As DevExpress.XtraEditors.SimpleButton
+  Friend WithEvents SimpleButton3 As DevExpress.XtraEditors.SimpleButton
   Friend WithEvents ButtonEdit1 As DevExpress.XtraEditors.ButtonEdit
   Friend WithEvents CheckEdit1 As DevExpress.XtraEditors.CheckEdit
 End Class

@@ -64,7 +64,11 @@ Public Class myInputMessageBox
     Me.Dispose()
   End Function
 
-  Public Sub MyMessageBox(ByVal Title As String, ByVal Message As String, Optional ByVal Comment As String = "")
+  ''' <summary>
+  ''' Buttons lists the captions, separated by "|" or ",", of up to three buttons answering Yes, No and
+  ''' Cancel in that order; empty gives the single OK button.
+  ''' </summary>
+  Public Function MyMessageBox(ByVal Title As String, ByVal Message As String, Optional ByVal Comment As String = "", Optional ByVal Buttons As String = "") As MsgBoxResult
     Label1.Text = Message
     Label1.AutoSize = False
     Label1.Height = 70
@@ -72,16 +76,28 @@ Public Class myInputMessageBox
     Me.Text = Title
     Label2.Visible = False
     ButtonEdit1.Visible = False
-    ' The OK button moves right by the cancel width, from 365 to 444, so it stands alone near the
-    ' cancel button's place.
-    SimpleButton1.Left += SimpleButton2.Width
-    SimpleButton2.Visible = False
     CheckEdit1.Visible = False
     Label2.Top = CheckEdit1.Top
     Label2.Height = Label2.Height + CheckEdit1.Height + 2
-    Me.ShowDialog()
+    Dim Captions() As String = Split(Replace(Buttons, ",", "|"), "|")
+    If Buttons = "" Then
+      ' The OK button moves right by the cancel width, from 365 to 444, so it stands alone near the
+      ' cancel button's place.
+      SimpleButton1.Left += SimpleButton2.Width
+      SimpleButton2.Visible = False
+    Else
+      SimpleButton1.Text = Trim(Captions(0)) : SimpleButton1.DialogResult = Windows.Forms.DialogResult.Yes
+      SimpleButton1.Width = SimpleButton2.Width : SimpleButton1.Left = SimpleButton2.Left - SimpleButton2.Width - 4
+      SimpleButton2.Text = Trim(Captions(1)) : SimpleButton2.DialogResult = Windows.Forms.DialogResult.No
+      If UBound(Captions) > 1 Then
+        SimpleButton3.Text = Trim(Captions(2))
+        SimpleButton3.Visible = True
+        SimpleButton1.Left -= SimpleButton2.Width + 4 : SimpleButton2.Left -= SimpleButton2.Width + 4
+      End If
+    End If
+    MyMessageBox = CType(Me.ShowDialog(), MsgBoxResult)
     Me.Dispose()
-  End Sub
+  End Function
 
   Private Sub SimpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton1.Click
     Me.Hide()

@@ -1,0 +1,3 @@
+Public Class frmDOC
+
+End Class

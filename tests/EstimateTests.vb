@@ -1,0 +1,147 @@
+Imports System.Globalization
+Imports System.Threading
+Imports Estimate
+
+''' <summary>
+''' estimate.exe main-window jobs on a fresh estimate made from Templates/samata.Standartinė.xls in a
+''' complex\object\estimate folder tree with its properties.dat files.
+''' </summary>
+<Collection("Samata")>
+Public Class EstimateTests
+
+    Private Shared ReadOnly Property Forma As frmMain
+        Get
+            Return Estimate.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Ws As SpreadsheetGear.IWorksheet
+        Get
+            Return Forma.WorkbookView1.ActiveWorksheet
+        End Get
+    End Property
+
+    ''' <summary>Makes the folder tree, opens its samata.xls in the main window and returns its path.</summary>
+    Friend Shared Function Atidaryti() As String
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Dim root As String = Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName
+        Dim K As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "01 Mokykla -=1ae")
+        Dim S As String = Path.Combine(K, "1 Korpusas -=1ae", "S1 Stogas -=1ae")
+        Directory.CreateDirectory(S)
+        File.WriteAllText(Path.Combine(K, "properties.dat"), "UAB Užsakovas" & vbLf & "UAB Rangovas" & vbLf & "Sutartis Nr. 5" & vbLf & "Jonas Jonaitis" & vbLf & vbLf & "Vilniaus mokykla" & vbLf)
+        File.WriteAllText(Path.Combine(K, "1 Korpusas -=1ae", "properties.dat"), vbLf & vbLf & vbLf & "Mokyklos korpusas" & vbLf)
+        File.WriteAllText(Path.Combine(S, "properties.dat"), "Petras Petraitis" & vbLf & vbLf & "Stogo remontas" & vbLf)
+        Dim f As String = Path.Combine(S, "samata.xls")
+        File.Copy(Path.Combine(root, "Templates", "samata.Standartinė.xls"), f)
+        With Forma.WorkbookView1
+            .GetLock()
+            .ActiveWorkbookSet.Workbooks.Close()
+            .ActiveWorkbookSet.Workbooks.Open(f)
+            .ReleaseLock()
+        End With
+        Forma.UndoIndex = 0
+        Estimate.My.MyProject.Forms.frmMetodikos.LoadMetodikos()
+        Return f
+    End Function
+
+    Private Shared Function Eilute(ByVal pozymis As String) As Integer
+        Dim r As Integer = Ws.Cells("cPozymis").Row + 1
+        While Ws.Cells(r, Ws.Cells("cPozymis").Column).Text <> pozymis
+            r += 1
+            If r > 500 Then Throw New Exception("nėra " & pozymis)
+        End While
+        Return r
+    End Function
+
+    Private Shared Function Suma(ByVal r As Integer) As Double
+        Return CDbl(Ws.Cells(r, Ws.Cells("cSuma").Column).Value)
+    End Function
+
+    ''' <summary>Inserts the placeholder item (one item row, labour, material and machine rows) above the end row.</summary>
+    Private Shared Sub Ikainis()
+        Ws.Cells(Eilute("4000-01"), 1).Select()
+        Forma.bInsert_FiktyvusIkainis.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Naujas_Dokumentas_Saugomas_Su_Kopijomis_Ir_Atsaukiamas()
+        Dim f As String = Atidaryti()
+        Forma.ReplaceEtas(f, Ws)
+        Forma.SetInitialCostLevel()
+        Assert.Equal("Stogo remontas", Ws.Cells("Samata").Text)
+        Assert.Equal("Vilniaus mokykla", Ws.Cells("Kompleksas").Text)
+        Assert.Equal("Mokyklos korpusas", Ws.Cells("Objektas").Text)
+        Assert.DoesNotContain("@", Ws.Cells("KainuLygis").Text)
+
+        Forma.bSave.PerformClick()
+        Dim backups As Integer = Directory.GetFiles(Path.Combine(Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath), "Backup"), "samata_01_1_S1_*_S.xls").Length
+        Assert.True(backups > 0)
+        Forma.SaveForUndo()
+        Ws.Cells("Samata").Value = "Kitas"
+        Forma.MyUndo()
+        Assert.Equal("Stogo remontas", Ws.Cells("Samata").Text)
+        Forma.bRedo.PerformClick()
+        Assert.Equal("Kitas", Ws.Cells("Samata").Text)
+
+        Dim wb As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(f)
+        Assert.Equal("Stogo remontas", wb.ActiveWorksheet.Cells("Samata").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Formatavimas_Ir_Eilutes()
+        Atidaryti()
+        Dim r As Integer = Eilute("4000-05")
+        Ws.Cells(r, 1).EntireRow.Select()
+        Forma.bFontBold.PerformClick()
+        Assert.True(Ws.Cells(r, Ws.Cells("cSuma").Column).Font.Bold)
+        Forma.bInsertRow.PerformClick()
+        Assert.Equal("4000-05", Ws.Cells(r + 1, Ws.Cells("cPozymis").Column).Text)
+        Ws.Cells(r + 1, Ws.Cells("cSuma").Column).Select()
+        Forma.bPercent.PerformClick()
+        Assert.Contains("%", Ws.Cells(r + 1, Ws.Cells("cSuma").Column).NumberFormat)
+    End Sub
+
+    <Fact>
+    Public Sub Fiktyvus_Ikainis_Iterpiamas_Su_Formulemis()
+        Atidaryti()
+        Ikainis()
+        Dim r As Integer = Eilute("4000-01")
+        Dim i As Integer = r - 4
+        Assert.Equal("Įkainio ruošinys", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.True(Ws.Cells(i, Ws.Cells("cSuma").Column).HasFormula)
+        ' Base price of the labour row 10 and the item sum follows into the estimate total.
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Assert.True(Suma(i) > 0)
+        Assert.Equal(Suma(i), Suma(r), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Koeficientas_Ikainiui_Padvigubina_Suma()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Dim pries As Double = Suma(i)
+        Forma.RibbonControl.SelectedPage = Forma.pageKoeficientai
+        Ws.Cells(i, 1).Select()
+        Forma.bK4.EditValue = "2"
+        Forma.BarButtonItem11.PerformClick()
+        Assert.Equal(2, CDbl(Ws.Cells(i, Ws.Cells("cKoefNormai").Column).Value))
+        Assert.Equal(2 * pries, Suma(i), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Isrankos_Resursas_Pakeiciamas()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Dim dj As Integer = i + 1
+        Dim c As Integer = Ws.Cells("cKaina").Column
+        Forma.dFromExtracts_StartRow = Ws.Cells("cPavadinimas").Row
+        Forma.dFromExtracts_Sections = False
+        Forma.mResourceChanged("R|Darbininkas|D0035|žm.val|12,5|1|" & Ws.Cells(dj, Ws.Cells("cPavadinimas").Column).Text & "|110010000|žm.val|" & Ws.Cells(dj, c).Value & "|1|" & Ws.Cells(dj, Ws.Cells("cPozymis").Column).Text)
+        Assert.Equal("D0035", Ws.Cells(dj, Ws.Cells("cKodas").Column).Text)
+        Assert.Equal(12.5, CDbl(Ws.Cells(dj, c).Value), 2)
+    End Sub
+
+End Class

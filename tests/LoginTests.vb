@@ -1,0 +1,131 @@
+Imports System.Globalization
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+
+' 010_Login. The licence check stays in force (no licence file exists here): the first test shows it
+' failing; the others call the parts behind it directly, on the default form instances as Login joins them.
+Public Class LoginTests
+
+    Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Thread.CurrentThread.CurrentUICulture = New CultureInfo("lt-LT")
+    End Sub
+
+    Private Shared Function Handler(target As Object, name As String) As MethodInfo
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+    End Function
+
+    ''' <summary>Runs the action and returns the caption and text of each message box it opens, closing them.</summary>
+    Private Shared Function MessageBoxesOf(action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Using t As New System.Windows.Forms.Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If f.GetType().Name = "MessageBoxForm" Then
+                                           texts.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return texts
+    End Function
+
+    Private Shared ReadOnly Property UsersDir As String
+        Get
+            Return Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "Users")
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub Unlicensed_CheckFails_WithMessageForInfo()
+        Assert.False(File.Exists(Path.Combine(Directory.GetCurrentDirectory(), "lorvalio.lic")))
+        Login.My.MyProject.Forms.frmLogin.InfoMessage = ""
+        Assert.False(Login.security.LicencePresent())
+        Assert.Contains("> Licencijos aplanke " & Directory.GetCurrentDirectory() & " nerasta.", Login.My.MyProject.Forms.frmLogin.InfoMessage)
+    End Sub
+
+    <Fact>
+    Public Sub LicenceData_WrittenToDesktop_WithMachineFacts()
+        Dim failas = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "licence.dat")
+        File.Delete(failas)
+        ' The board id comes through COM WMI, which Mono lacks: Login says so in a message box.
+        Dim boxes = MessageBoxesOf(Sub() Login.My.MyProject.Forms.info.GenerateLicenceData())
+        Assert.Contains(boxes, Function(b) b.Contains("Klaida gaunant Motininės plokštės ID"))
+        Dim turinys = File.ReadAllText(failas)
+        File.Delete(failas)
+        Assert.StartsWith(">>CPU:", turinys)
+        Assert.Contains(">>IP:", turinys)
+        Assert.Contains(">>NETID:", turinys)
+    End Sub
+
+    <Fact>
+    Public Sub Users_LoadedFromPropertiesDat()
+        Dim buvo = Directory.Exists(UsersDir)
+        Dim aplankas = Path.Combine(UsersDir, "Testas_Login_1")
+        Directory.CreateDirectory(aplankas)
+        File.WriteAllLines(Path.Combine(aplankas, "properties.dat"), {"3", "P", "slaptas"})
+        Try
+            Login.Vartotojai.LoadUsersNEW()
+            Dim usr = Login.Vartotojai.QUASATORUsers.Single(Function(u) u.Vardas = "Testas_Login_1")
+            Assert.Equal(3, usr.PictureIndex)
+            Assert.Equal("P", usr.Tipas)
+            Assert.Equal("slaptas", usr.Slaptazodis)
+        Finally
+            Directory.Delete(If(buvo, aplankas, UsersDir), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Pass_WrongPassword_Refused()
+        Dim item As New ListViewItem("Jonas") With {.Tag = "teisingas"}
+        Dim sarasas = Login.My.MyProject.Forms.frmLogin.UsersList
+        Dim langas = sarasas.Handle ' Mono keeps a selection only in a list with a window
+        sarasas.Items.Add(item)
+        item.Selected = True
+        Dim forma = Login.My.MyProject.Forms.pass
+        Handler(forma, "pass_VisibleChanged").Invoke(forma, {forma, EventArgs.Empty})
+        forma.tbSlaptazodis.Text = "neteisingas"
+        Handler(forma, "bOK_Click").Invoke(forma, {forma, EventArgs.Empty})
+        Assert.Equal("Neteisingas slaptažodis.", forma.lKlaida.Text)
+        Assert.False(Login.My.MyProject.Forms.frmLogin.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub UserEditor_AddsUser_AndSaveWritesPropertiesDat()
+        Login.Vartotojai.SESUsers = {}
+        Dim redaktorius = Login.My.MyProject.Forms.EditUser
+        redaktorius.lOriginalName.Text = ""
+        Handler(redaktorius, "EditUser_VisibleChanged").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
+        redaktorius.tbVardas.Text = "Testas_Login_2"
+        redaktorius.tbSlaptazodis.Text = "s2"
+        redaktorius.cbTipas.SelectedIndex = 1
+        Handler(redaktorius, "bOK_Click").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
+        Assert.Equal("Testas_Login_2", Login.My.MyProject.Forms.frmUsers.Users.Items(0).SubItems(1).Text)
+        Dim buvo = Directory.Exists(UsersDir)
+        Dim aplankas = Path.Combine(UsersDir, "Testas_Login_2")
+        Try
+            Handler(Login.My.MyProject.Forms.frmUsers, "bSave_Click").Invoke(Login.My.MyProject.Forms.frmUsers, {Login.My.MyProject.Forms.frmUsers, EventArgs.Empty})
+            Assert.Equal({"0", "A", "s2"}, File.ReadAllLines(Path.Combine(aplankas, "properties.dat")))
+        Finally
+            If Directory.Exists(aplankas) Then Directory.Delete(If(buvo, aplankas, UsersDir), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemoteSupport_WithoutTeamViewer_ReportsError()
+        Dim forma = Login.My.MyProject.Forms.frmLogin
+        Dim boxes = MessageBoxesOf(Sub() Handler(forma, "pbSupport_Click").Invoke(forma, {forma, EventArgs.Empty}))
+        Assert.Single(boxes)
+        Assert.StartsWith("Dėmesio!: Klaida paleidžiant pagalbos internetu modulį: ", boxes(0))
+    End Sub
+
+    <Fact>
+    Public Sub UpdatePeriod_WithoutDateFromWeb_AllowsNoUpdate()
+        ' "Today" comes from the vendor's web page; unreachable, the check throws and Load turns updates off.
+        Assert.ThrowsAny(Of Exception)(Function() Login.My.MyProject.Forms.frmLogin.InUpdatePeriod("2099.12.31"))
+    End Sub
+End Class

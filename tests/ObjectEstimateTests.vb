@@ -1,0 +1,31 @@
+Imports ObjectEstimate
+
+''' <summary>objectestimate.exe: the object estimate from its estimates, in both form kinds.</summary>
+<Collection("Ataskaitos")>
+Public Class ObjectEstimateTests
+
+    <Fact>
+    Public Sub Objektine_Su_PVM_Ir_Su_Irengimais()
+        Dim O As String = Path.Combine(StatementReportsTests.Duomenys(), "1 Pagrindinis pastatas -=1ae")
+        Dim Forma As frmMain = ObjectEstimate.My.MyProject.Forms.frmMain
+        Forma.optionsForm = New DevExpress.XtraBars.BarEditItem() With {.EditValue = CShort(1)}
+        ' As Sarasas.vb passes it: path|Sudarytojas|vadovas|pastabos|full name|template|O
+        GatherData.CreateNew(O & "|Ona|Petras||Pagrindinis pastatas|Standartinė|O")
+        Assert.True(GatherData.tOpenImmediately)
+        Assert.True(File.Exists(Path.Combine(O, "objektine -=1ae", "objektine.xls")))
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim s1 As Integer = ws.Cells("cEilNr").Row + 1
+        Assert.Equal("S1", ws.Cells(s1, ws.Cells("cKodas").Column).Text)
+        Assert.Equal(4841.21, CDbl(ws.Cells(s1, ws.Cells("cViso").Column).Value), 2)
+        Assert.Equal(840.21, CDbl(ws.Cells(s1, ws.Cells("cIreng_PVM").Column).Value), 2)
+        Assert.Equal("PVM", ws.Cells("cIreng_PVM").Text)
+
+        ' "Forma su įrengimais": equipment 500 with VAT.
+        Forma.optionsForm.EditValue = CShort(2)
+        GatherData.CreateNew(Path.Combine(O, "objektine -=1ae", "objektine.xls"))
+        ws = Forma.WorkbookView1.ActiveWorksheet
+        Assert.Equal(605.0, CDbl(ws.Cells(s1, ws.Cells("cIreng_PVM").Column).Value), 2)
+        Assert.Equal("Įrengimai", ws.Cells("cIreng_PVM").Text)
+    End Sub
+
+End Class

@@ -1,0 +1,151 @@
+Imports System.Globalization
+Imports System.Threading
+Imports StatementReports
+
+''' <summary>
+''' statementreports.exe jobs on a complex with two objects, three estimates and three acts
+''' (tests/data/StatementReports), each run on a fresh copy of that folder.
+''' </summary>
+<Collection("Ataskaitos")>
+Public Class StatementReportsTests
+
+    Friend Shared Function Duomenys() As String
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Dim src As String = Path.Combine(Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName, "tests", "data", "StatementReports")
+        Dim dst As String = Path.Combine(Path.GetTempPath(), "srtest_" & Guid.NewGuid().ToString("N"))
+        For Each f As String In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
+            Dim t As String = dst & f.Substring(src.Length)
+            Directory.CreateDirectory(Path.GetDirectoryName(t))
+            File.Copy(f, t)
+        Next
+        Return Path.Combine(dst, "01 Mokykla -=1ae")
+    End Function
+
+    Private Shared ReadOnly Property Forma As frmMain
+        Get
+            Return StatementReports.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    Private Shared Sub Laikotarpis(ByVal nuo As Date, ByVal iki As Date, ByVal ataskaitinis As Date)
+        Forma.BarEditItem2.EditValue = nuo
+        Forma.BarEditItem3.EditValue = iki
+        Forma.BarEditItem4.EditValue = ataskaitinis
+    End Sub
+
+    ''' <summary>Reads column <paramref name="vardas"/> of the first row below the header whose cPozymis is <paramref name="pozymis"/>, counting from row <paramref name="nuo"/>.</summary>
+    Private Shared Function Eilute(ByVal ws As SpreadsheetGear.IWorksheet, ByVal pozymis As String, Optional ByVal nuo As Integer = 0) As Integer
+        Dim r As Integer = Math.Max(nuo, ws.Cells("cPozymis").Row + 1)
+        While ws.Cells(r, ws.Cells("cPozymis").Column).Text <> pozymis
+            r += 1
+            If r > 500 Then Throw New Exception("nėra " & pozymis)
+        End While
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub Suvestine_Komplekso_Aktai_Per_Laikotarpi()
+        Dim K As String = Duomenys()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(K)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim s1 As Integer = Eilute(ws, "s")
+        While ws.Cells(s1, ws.Cells("cPavadinimas").Column).Text <> "Stogo darbai"
+            s1 = Eilute(ws, "s", s1 + 1)
+        End While
+        ' Both acts of S1 (1573,48 + 1573,36 with VAT) are done; 4841,21 - 3146,84 remains.
+        Assert.Equal(3146.84, CDbl(ws.Cells(Eilute(ws, "ts1", s1), ws.Cells("cIsViso").Column).Value), 2)
+        Assert.Equal(1694.37, CDbl(ws.Cells(Eilute(ws, "ts2", s1), ws.Cells("cIsViso").Column).Value), 2)
+
+        ' A period ending in January keeps only the January act.
+        Laikotarpis(#2024-01-01#, #2024-01-31#, #2024-01-01#)
+        GatherData.CreateNew(K)
+        ws = Forma.WorkbookView1.ActiveWorksheet
+        s1 = Eilute(ws, "s")
+        While ws.Cells(s1, ws.Cells("cPavadinimas").Column).Text <> "Stogo darbai"
+            s1 = Eilute(ws, "s", s1 + 1)
+        End While
+        Assert.Equal(1573.48, CDbl(ws.Cells(Eilute(ws, "ts1", s1), ws.Cells("cIsViso").Column).Value), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Likutine_Ispildomoji_Sankaupinis()
+        Dim S1 As String = Path.Combine(Duomenys(), "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae")
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        Dim ws As SpreadsheetGear.IWorksheet
+        Dim item As Integer
+
+        Assert.Equal("Likutinė samata.xls", GatherData.Create_Likutine_Ispildomoji(S1, "Likutinė"))
+        Assert.True(File.Exists(Path.Combine(S1, "Likutinė samata.xls")))
+        ws = Forma.WorkbookView1.ActiveWorksheet
+        item = ws.Cells("cPozymis").Row + 1
+        Assert.Equal(30.0, CDbl(ws.Cells(item, ws.Cells("cKiekis").Column).Value), 3)
+
+        Assert.Equal("Išpildomoji samata.xls", GatherData.Create_Likutine_Ispildomoji(S1, "Išpildomoji"))
+        ws = Forma.WorkbookView1.ActiveWorksheet
+        Assert.Equal(70.0, CDbl(ws.Cells(item, ws.Cells("cKiekis").Column).Value), 3)
+
+        Assert.Equal("Sankaupinis samata.xls", GatherData.Create_Sankaupinis(S1))
+        ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim galas As Integer = ws.Cells("cAdditionalEnd").Column
+        Assert.Equal(30.0, CDbl(ws.Cells(item, galas - 8).Value), 3)   ' už ataskaitinį (vasaris)
+        Assert.Equal(70.0, CDbl(ws.Cells(item, galas - 5).Value), 3)   ' nuo statybos pradžios
+        Assert.Equal(30.0, CDbl(ws.Cells(item, galas - 2).Value), 3)   ' likutis
+    End Sub
+
+    <Fact>
+    Public Sub Grista_Sankaupinis_Rodo_Zurnala()
+        Dim S1 As String = Path.Combine(Duomenys(), "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae")
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.Grista_Sankaupinis(S1)
+        Dim F3 = StatementReports.My.MyProject.Forms.frmDOC_F3etc
+        Dim ws = F3.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
+        Assert.Equal("Stogo dangos įrengimas", ws.Cells(r, ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal(70.0, CDbl(ws.Cells(r, ws.Cells("cKiekis_NuoStatybuPradzios").Column).Value), 3)
+        Assert.Equal(40.0, CDbl(ws.Cells(r, ws.Cells("cKiekis_IkiAtaskaitinio").Column).Value), 3)
+        Forma.GristaF3 = False
+        F3.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Formos_F3_Resursai_Glausta_Teldaren()
+        Dim K As String = Duomenys()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(K)
+        Dim F3 = StatementReports.My.MyProject.Forms.frmDOC_F3etc
+        Dim Uzverti As EventHandler = Sub() F3.BeginInvoke(New Action(AddressOf F3.Close))
+        AddHandler F3.Shown, Uzverti
+        AddHandler F3.Activated, Uzverti
+        Try
+            Forma.BarEditItem8.EditValue = CByte(2)
+            GatherData.MakeF3()
+            Dim ws = F3.WorkbookView1.ActiveWorksheet
+            ' February acts with VAT: S1 A2 (1573,36) and S2 A1 (1392,11).
+            Assert.Equal(2965.47, CDbl(ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Value), 2)
+            Assert.StartsWith("Du tūkstančiai devyni šimtai šešiasdešimt penki", ws.Cells("SumaZodziais").Text)
+
+            GatherData.MakeUBU()
+            ws = F3.WorkbookView1.ActiveWorksheet
+            Assert.Equal("Medžiagos", ws.Cells(10, 2).Text)
+
+            GatherData.MakeUBU2()
+            ws = F3.WorkbookView1.ActiveWorksheet
+            ' Each object row takes its "Iš viso atlikta" totals ("to1").
+            Assert.Equal("to1", ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cPozymis").Column).Text)
+
+            GatherData.Grista_F3()
+            ws = F3.WorkbookView1.ActiveWorksheet
+            Dim r As Integer = ws.Cells("cDarbai").Row + 1
+            While ws.Cells(r, ws.Cells("cDarbai").Column).Text <> "   Stogo darbai"
+                r += 1
+            End While
+            ' S1 without VAT since the start: 1300,40 + 1300,30.
+            Assert.Equal(2600.7, CDbl(ws.Cells(r, ws.Cells("cNuoStatybosPradzios").Column).Value), 2)
+        Finally
+            RemoveHandler F3.Shown, Uzverti
+            RemoveHandler F3.Activated, Uzverti
+        End Try
+    End Sub
+
+End Class

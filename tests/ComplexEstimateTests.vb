@@ -1,11 +1,11 @@
 Imports ComplexEstimate
 
-''' <summary>complexestimate.exe: the complex summary from the objects' estimates, reopened and recalculated.</summary>
+''' <summary>complexestimate.exe: the complex summary from the objects' estimates (reopening and recalculating read Command(), run from the exe).</summary>
 <Collection("Ataskaitos")>
 Public Class ComplexEstimateTests
 
     <Fact>
-    Public Sub Suvestine_Sukuriama_Atidaroma_Perskaiciuojama()
+    Public Sub Suvestine_Sukuriama_Is_Objektu_Samatu()
         Dim K As String = StatementReportsTests.Duomenys()
         Dim Forma As frmMain = ComplexEstimate.My.MyProject.Forms.frmMain
         ' As Sarasas.vb passes it: path|Sudarytojas|6 lines of properties.dat|template|N
@@ -14,18 +14,15 @@ Public Class ComplexEstimateTests
         Assert.True(File.Exists(failas))
         Assert.False(GatherData.tOpenImmediately)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
-        ' Object 1 (skyrius 2): S1 4841,21 + S2 with VAT; object 2 (skyrius 3) just above cTotal3.
+        ' Each object sums its estimates' 4000-17 above the total of its skyrius (properties.dat line 1):
+        ' object 1 (skyrius 2) S1 4841,21 + S2 5568,42, object 2 (skyrius 3) S3 2662,97.
         Dim o1 As Integer = ws.Cells("cTotal2").Row - 1
         Assert.Equal("Pagrindinis pastatas", ws.Cells(o1, ws.Cells("cPavadinimas").Column).Text)
         Dim o2 As Integer = ws.Cells("cTotal3").Row - 1
         Assert.Equal("2", ws.Cells(o2, ws.Cells("cKodas").Column).Text)
-        Dim suma2 As Double = CDbl(ws.Cells(o2, ws.Cells("cSuma").Column).Value)
-        Assert.True(suma2 > 0)
-
-        ' Reopened from the file, the sums are read again from the estimates.
-        ws.Cells(o2, ws.Cells("cSuma").Column).Value = 0
-        GatherData.ReloadSums()
-        Assert.Equal(suma2, CDbl(Forma.WorkbookView1.ActiveWorksheet.Cells(o2, ws.Cells("cSuma").Column).Value), 2)
+        Assert.Equal(10409.63, CDbl(ws.Cells(o1, ws.Cells("cSuma").Column).Value), 2)
+        Assert.Equal(2662.97, CDbl(ws.Cells(o2, ws.Cells("cSuma").Column).Value), 2)
+        Assert.Equal(2662.97, CDbl(ws.Cells("cTotal3").Offset(0, ws.Cells("cSuma").Column).Value), 2)
     End Sub
 
 End Class

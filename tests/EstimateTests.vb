@@ -25,6 +25,8 @@ Public Class EstimateTests
     Friend Shared Function Atidaryti() As String
         Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
         Dim root As String = Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName
+        ' The programs run from the suite's root, where dblist.db3's relative DATABASES/ points.
+        Directory.SetCurrentDirectory(root)
         Dim K As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "01 Mokykla -=1ae")
         Dim S As String = Path.Combine(K, "1 Korpusas -=1ae", "S1 Stogas -=1ae")
         Directory.CreateDirectory(S)
@@ -74,7 +76,7 @@ Public Class EstimateTests
         Assert.DoesNotContain("@", Ws.Cells("KainuLygis").Text)
 
         Forma.bSave.PerformClick()
-        Dim backups As Integer = Directory.GetFiles(Path.Combine(Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath), "Backup"), "samata_01_1_S1_*_S.xls").Length
+        Dim backups As Integer = Directory.GetFiles(Path.Combine(Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath), "Backup"), "samata_*_01_1_S1_*_S.xls").Length
         Assert.True(backups > 0)
         Forma.SaveForUndo()
         Ws.Cells("Samata").Value = "Kitas"
@@ -142,6 +144,76 @@ Public Class EstimateTests
         Forma.mResourceChanged("R|Darbininkas|D0035|žm.val|12,5|1|" & Ws.Cells(dj, Ws.Cells("cPavadinimas").Column).Text & "|110010000|žm.val|" & Ws.Cells(dj, c).Value & "|1|" & Ws.Cells(dj, Ws.Cells("cPozymis").Column).Text)
         Assert.Equal("D0035", Ws.Cells(dj, Ws.Cells("cKodas").Column).Text)
         Assert.Equal(12.5, CDbl(Ws.Cells(dj, c).Value), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Ikainio_Eilutes_Kopijuojamos_Ir_Iklijuojamos()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Ws.Range(i, 0, i + 3, 0).EntireRow.Select()
+        Forma.bCopy.PerformClick()
+        Ws.Cells(Eilute("4000-01"), 0).Select()
+        Forma.bPaste.PerformClick()
+        Dim r As Integer = Eilute("4000-01")
+        Assert.Equal(i + 8, r)
+        Assert.Equal("Įkainio ruošinys", Ws.Cells(i + 4, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.True(Ws.Cells(i + 4, Ws.Cells("cSuma").Column).HasFormula)
+        Assert.Equal(2 * Suma(i), Suma(r), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Skyrius_Sumuoja_Savo_Ikainius()
+        Atidaryti()
+        Ws.Cells(Eilute("4000-01"), 0).Select()
+        GetType(frmMain).GetMethod("mInsertSection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma, New Object() {"Stogas|0"})
+        Dim s As Integer = Eilute("1000")
+        Assert.Equal("Skyrius Stogas", Ws.Cells(s, Ws.Cells("cPavadinimas").Column).Text)
+        Ws.Cells(Eilute("1000-01"), 0).Select()
+        Forma.bInsert_FiktyvusIkainis.PerformClick()
+        Ws.Cells(s + 2, Ws.Cells("cBazineKaina").Column).Value = 10
+        Assert.Equal(Suma(s + 1), Suma(Eilute("1000-01")), 2)
+        Assert.Equal(Suma(s + 1), Suma(Eilute("4000-01")), 2)
+    End Sub
+
+    <Fact>
+    Public Sub InsertFromDB_Ikainio_Eilute_Iterpiama_Su_Formulemis()
+        Atidaryti()
+        Ws.Cells(Eilute("4000-01"), 0).Select()
+        ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
+        Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|10,1~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|2,21~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|98~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|1,08~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|3,5|1|1|1|1|1|1|3,5~"
+        Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({linija})
+        Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
+        Dim r As Integer = Eilute("4000-01")
+        Dim i As Integer = r - 6
+        Assert.Equal("N7-43-1", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
+        ' The default methodology rounds norms, prices and sums to one decimal:
+        ' 3,1 x 10,1 + 25 x 2,2 + 0,1 x 98 + 3 x 1,1 + 1 x 3,5 = 102,9
+        Assert.Equal(102.9, Suma(i), 2)
+        Assert.Equal(Suma(i), Suma(r), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Valiuta_Is_Banko_Kursu()
+        Atidaryti()
+        ' The central bank's rate service is the CurrencyRates stand-in, reached as an HTTP proxy.
+        Dim psi As New System.Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CurrencyRates.exe") & """ 8097")
+        psi.UseShellExecute = False
+        Using server As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+            Try
+                Thread.Sleep(1500)
+                Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:8097")
+                Forma.LoadCurrencies()
+                Forma.bEdit_Currencies.EditValue = "USD JAV doleris"
+                Assert.Equal(3.4528 / 1.0856, CDbl(Forma.bEdit_kursas.EditValue), 6)
+                Forma.bRefresh_Valiuta.PerformClick()
+                Assert.Equal("USD", Ws.Cells("Valiuta_Kodas").Text)
+                Assert.Equal(3.4528 / 1.0856, CDbl(Ws.Cells("Valiuta_Kursas").Value), 6)
+            Finally
+                server.Kill()
+            End Try
+        End Using
     End Sub
 
 End Class

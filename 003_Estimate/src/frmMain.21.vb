@@ -163,11 +163,12 @@ Partial Public Class frmMain
         End Try
     End Sub
     ''' <summary>
-    ''' Loads copy UndoIndex+1 and steps forward only if that file exists.
+    ''' Loads copy UndoIndex+2, the state MyUndo saved before stepping back, and steps forward only if
+    ''' that file exists.
     ''' </summary>
     Sub MyRedo()
         Dim f As String = WorkbookView1.ActiveWorkbook.FullName
-        Dim fundo As String = Replace(f, ".xls", "." & UndoIndex + 1 & ".xls")
+        Dim fundo As String = Replace(f, ".xls", "." & UndoIndex + 2 & ".xls")
         Try
 
             WorkbookView1.GetLock()

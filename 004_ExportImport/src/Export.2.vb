@@ -47,7 +47,7 @@ Partial Module Export
                 Dim Sys0301k As String
                 ' Templates are read from the TEMPLATES folder next to the parent of the startup
                 ' folder.
-                Sys0301k = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMPLATES\"
+                Sys0301k = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Templates\"
 
                 Try
                     ' Each template is copied over any earlier export of the same name (overwrite
@@ -765,9 +765,9 @@ Partial Module Export
 
                 ' Masyvo sujungimas
                 If nEil2 > 1 Then
-                    Dim sortKey1 As New SortKey(1, SortOrder.Ascending, SortDataOption.TextAsNumbers)
-                    Dim sortKey2 As New SortKey(2, SortOrder.Ascending, SortDataOption.TextAsNumbers)
-                    Dim sortKey3 As New SortKey(3, SortOrder.Ascending, SortDataOption.TextAsNumbers)
+                    Dim sortKey1 As New SpreadsheetGear.SortKey(1, SpreadsheetGear.SortOrder.Ascending, SortDataOption.TextAsNumbers)
+                    Dim sortKey2 As New SpreadsheetGear.SortKey(2, SpreadsheetGear.SortOrder.Ascending, SortDataOption.TextAsNumbers)
+                    Dim sortKey3 As New SpreadsheetGear.SortKey(3, SpreadsheetGear.SortOrder.Ascending, SortDataOption.TextAsNumbers)
 
                     ' Sorting by section, code and name makes rows with equal keys adjacent, which
                     ' the merge loop needs. TextAsNumbers sorts numeric text by value, so "9"

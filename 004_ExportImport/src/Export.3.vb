@@ -126,7 +126,7 @@ Partial Module Export
     End Function
 
     Sub LoadMVNT()
-        Dim FileName As String = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMPLATES\SISTELA\"
+        Dim FileName As String = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Templates\SISTELA\"
         Try
             Dim sTxt As String = My.Computer.FileSystem.ReadAllText(FileName & "matovnt.txt", System.Text.Encoding.UTF8)
             MVNT = Split(sTxt, vbLf)

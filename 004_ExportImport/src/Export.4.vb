@@ -15,7 +15,7 @@ Imports Aspose.Tasks
 Partial Module Export
     Public Sub Export_Astera(ByVal FileName As String)
         Dim iEil As Long
-        Dim TemplatePath As String = GetParentPath(Application.StartupPath) & "\TEMPLATES\"
+        Dim TemplatePath As String = GetParentPath(Application.StartupPath) & "\Templates\"
         Try
             ' Overwrite is on, so an existing file of that name is replaced. The template itself
             ' is only read.

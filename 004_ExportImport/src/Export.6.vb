@@ -31,15 +31,15 @@ Partial Module Export
             ' The file sits three folders deep: complex\object\estimate\samata.xls. Each code is
             ' the first space-separated word of its folder name, e.g. "K001 Name\O002 Name\S003
             ' Name" gives K001, O002 and S003.
-            If InStr(OriginPath, "\samata.xls") > 0 Then
-                OriginPath = Replace(OriginPath, "\samata.xls", "")
-                Dim a() As String = Split(OriginPath, "\")
+            If InStr(OriginPath, IO.Path.DirectorySeparatorChar & "samata.xls") > 0 Then
+                OriginPath = Replace(OriginPath, IO.Path.DirectorySeparatorChar & "samata.xls", "")
+                Dim a() As String = Split(OriginPath, IO.Path.DirectorySeparatorChar)
                 SamataKodas = Trim(Split(a(UBound(a)), " ")(0))
                 ObjektoKodas = Trim(Split(a(UBound(a) - 1), " ")(0))
                 KompleksoKodas = Trim(Split(a(UBound(a) - 2), " ")(0))
-            ElseIf InStr(OriginPath, "\aktas.xls") > 0 Then
-                OriginPath = Replace(OriginPath, "\aktas.xls", "")
-                Dim a() As String = Split(OriginPath, "\")
+            ElseIf InStr(OriginPath, IO.Path.DirectorySeparatorChar & "aktas.xls") > 0 Then
+                OriginPath = Replace(OriginPath, IO.Path.DirectorySeparatorChar & "aktas.xls", "")
+                Dim a() As String = Split(OriginPath, IO.Path.DirectorySeparatorChar)
                 ' An act sits one folder deeper than an estimate, so every index shifts up by one.
                 SamataKodas = Trim(Split(a(UBound(a) - 1), " ")(0))
                 ObjektoKodas = Trim(Split(a(UBound(a) - 2), " ")(0))
@@ -47,7 +47,7 @@ Partial Module Export
                 SamataFilePrefix = "aktas"
             End If
             MajorFolder = FileIO.FileSystem.GetParentPath(OriginPath)
-            ObjektoID = Split(OriginPath, "\")(UBound(Split(OriginPath, "\")))
+            ObjektoID = Split(OriginPath, IO.Path.DirectorySeparatorChar)(UBound(Split(OriginPath, IO.Path.DirectorySeparatorChar)))
 
             ' Variant folders are named "<object> -=<suffix>". Cutting at " -=" leaves the shared
             ' base name used to find the sibling variants.
@@ -67,7 +67,7 @@ Partial Module Export
                         .ListBoxControl1.Items.Clear()
                         For Each ObjektoID In objektoNameSearch
                             Dim [Variant] As String
-                            [Variant] = Split(ObjektoID, "\")(UBound(Split(ObjektoID, "\")))
+                            [Variant] = Split(ObjektoID, IO.Path.DirectorySeparatorChar)(UBound(Split(ObjektoID, IO.Path.DirectorySeparatorChar)))
                             [Variant] = Split([Variant], " -=")(1)
                             ' Only the first character of the suffix is used as the variant
                             ' letter.
@@ -79,7 +79,7 @@ Partial Module Export
                 Else
                     For Each ObjektoID In objektoNameSearch
                         Dim [Variant] As String
-                        [Variant] = Split(ObjektoID, "\")(UBound(Split(ObjektoID, "\")))
+                        [Variant] = Split(ObjektoID, IO.Path.DirectorySeparatorChar)(UBound(Split(ObjektoID, IO.Path.DirectorySeparatorChar)))
                         [Variant] = Split([Variant], " -=")(1)
                         ' A single match is exported without asking.
                         VariantsToExport = Left([Variant], 1)

@@ -88,7 +88,7 @@ Partial Module Export
 
         ' This temporary path must match sInputFile, which the converter reads after the workbook
         ' is saved.
-        obj.ActiveWorkbook.SaveAs(Environ("TEMP") & "\ses3topdf.xls", FileFormat.Excel8)
+        obj.ActiveWorkbook.SaveAs(IO.Path.GetTempPath() & "ses3topdf.xls", FileFormat.Excel8)
         obj.ReleaseLock()
         obj = Nothing
         '' We will export this Excel file to PDF
@@ -99,7 +99,7 @@ Partial Module Export
         out.Serial = "YOUR-SERIAL"
         'Set the output format as PDF 
         out.OutputFormat = SautinSoft.ExcelToPdf.eOutputFormat.Pdf
-        Dim sInputFile As String = Environ("TEMP") & "\ses3topdf.xls"
+        Dim sInputFile As String = IO.Path.GetTempPath() & "ses3topdf.xls"
 
         Dim sOutputFile As String = FileName
         With out.PageStyle
@@ -141,7 +141,7 @@ Partial Module Export
         Dim fPath As String = tPath
         GetCode = ""
         Try
-            GetCode = Split(Split(fPath, "\")(UBound(Split(fPath, "\")) - (3 - level)), " ")(0)
+            GetCode = Split(Split(fPath, IO.Path.DirectorySeparatorChar)(UBound(Split(fPath, IO.Path.DirectorySeparatorChar)) - (3 - level)), " ")(0)
         Catch ex As Exception
 
         End Try

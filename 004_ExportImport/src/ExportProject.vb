@@ -7,7 +7,7 @@ Module ExportProject
 
         ' The template must stop inside an open Project element. The code below appends the Tasks
         ' block and the closing Project tag itself.
-        Dim sTemplate As String = My.Computer.FileSystem.ReadAllText("C:\SES3\TEMPLATES\project.xml")
+        Dim sTemplate As String = My.Computer.FileSystem.ReadAllText(FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Templates\project.xml")
 
         sTemplate = sTemplate.Replace("@@ProjectName@@", "Test")
         sTemplate = sTemplate.Replace("@@CreationDate@@", "2016-01-01T08:00:00")

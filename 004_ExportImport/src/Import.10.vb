@@ -48,7 +48,7 @@ Partial Module Import
             .ActiveWorkbookSet.Workbooks.Close()
             ' Any open workbook is closed first. The template is taken from Templates under the
             ' parent of the application folder.
-            .ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\Samata.Standartinė.XLS")
+            .ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\samata.Standartinė.xls")
             .ReleaseLock()
         End With
 

@@ -92,7 +92,7 @@ Partial Module Import
 
         Dim ss() As String
 
-        s = My.Computer.FileSystem.ReadAllText("E:\Downloads\Nuotekos.ifcxml", System.Text.Encoding.UTF8)
+        s = My.Computer.FileSystem.ReadAllText(FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Downloads\Nuotekos.ifcxml", System.Text.Encoding.UTF8)
 
         ' Parsing is line-based, so each tag the code looks for must start its own line.
         ss = Split(s, vbLf)
@@ -140,7 +140,7 @@ Partial Module Import
 
         Dim sw As IO.StreamWriter
 
-        sw = FileIO.FileSystem.OpenTextFileWriter("c:\ses3\temp\FromAllPlan.dat", False)
+        sw = FileIO.FileSystem.OpenTextFileWriter(FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\FromAllPlan.dat", False)
 
         For ii = 1 To elementq
             ' Each property entry starts with vbLf. Mid drops the first one and the rest become
@@ -152,7 +152,7 @@ Partial Module Import
         ' program.
         sw.Close()
 
-        Shell(Application.StartupPath & "\InsertFromDB.exe EUR|3,4528/AUTO " & "c:\ses3\temp\FromAllPlan.dat", AppWinStyle.NormalFocus)
+        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe EUR|3,4528/AUTO " & FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\FromAllPlan.dat", AppWinStyle.NormalFocus)
 
     End Sub
 
@@ -413,19 +413,19 @@ Partial Module Import
 
         ' Shell returns at once, so polling for the .fin marker is the only wait for the result.
         ' The thread blocks until it appears.
-        Do Until FileIO.FileSystem.FileExists("c:\sas\FromAECOSIM_res.fin")
+        Do Until FileIO.FileSystem.FileExists(FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\SAS\FromAECOSIM_res.fin")
             Threading.Thread.Sleep(2000)
         Loop
 
-        LoadEstimate("c:\sas\FromAECOSIM_res.dat")
+        LoadEstimate(FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\SAS\FromAECOSIM_res.dat")
 
-        Shell(Application.StartupPath & "\Estimate.exe c:\sas\samata.xls|O", AppWinStyle.NormalFocus)
+        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "estimate.exe " & FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\SAS\samata.xls|O", AppWinStyle.NormalFocus)
 
     End Sub
 
     Sub ProcessElements(ByVal inputfile As String)
 
-        Shell(Application.StartupPath & "\InsertFromDB.exe EUR|3,4528/AUTOAECOSIM " & inputfile, AppWinStyle.NormalFocus)
+        Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe EUR|3,4528/AUTOAECOSIM " & inputfile, AppWinStyle.NormalFocus)
 
     End Sub
 
@@ -442,7 +442,7 @@ Partial Module Import
         ' Closes every open workbook so that only the template remains open.
         v.ActiveWorkbookSet.Workbooks.Close()
 
-        pth = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMPLATES\Samata.Standartinė.XLS"
+        pth = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Templates\samata.Standartinė.xls"
 
         v.ActiveWorkbookSet.Workbooks.Open(pth)
 

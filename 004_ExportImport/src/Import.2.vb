@@ -15,7 +15,7 @@ Partial Module Import
         With frmSPG.WorkbookView1
             .GetLock()
             .ActiveWorkbookSet.Workbooks.Close()
-            Dim S_FILE As String = Microsoft.VisualBasic.FileIO.FileSystem.GetParentPath(Application.StartupPath) + "\TEMPLATES\Samata.Standartinė.XLS"
+            Dim S_FILE As String = Microsoft.VisualBasic.FileIO.FileSystem.GetParentPath(Application.StartupPath) + "\Templates\samata.Standartinė.xls"
             .ActiveWorkbookSet.Workbooks.Open(S_FILE)
             ' Rows are inserted after the template's "cPozymis" row, and l_eil_g advances by one
             ' per written row.
@@ -33,7 +33,7 @@ Partial Module Import
 
         ' FilePath keeps its trailing backslash, so the extracted files are placed next to the
         ' source file.
-        FileName = Split(S_Doc, "\")(UBound(Split(S_Doc, "\")))
+        FileName = Split(S_Doc, IO.Path.DirectorySeparatorChar)(UBound(Split(S_Doc, IO.Path.DirectorySeparatorChar)))
         FilePath = Left(S_Doc, Len(S_Doc) - Len(FileName))
 
         Dim f As VSFlexGrid
@@ -45,8 +45,7 @@ Partial Module Import
         Dim Valiuta_Kursas As Double = 1
 
         Try
-            Dim adder As New Guid("C0A63B86-4B21-11D3-BD95-D426EF2C7949")
-            f = Activator.CreateInstance(Type.GetTypeFromCLSID(adder))
+            f = CreateObject("VSFlex7L.VSFlexGrid")
 
             With f
                 If Dir(FilePath + FileName, vbNormal) = "" Then Exit Sub
@@ -313,7 +312,7 @@ Partial Module Import
         Finally
             ' The extracted files are deleted even when the import fails.
             If Dir(FilePath + "FG", vbNormal) <> "" Then Kill(FilePath + "FG")
-            If Dir(FilePath + "celldata", vbNormal) <> "" Then Kill(FilePath + "celldata")
+            If Dir(FilePath + "CellData", vbNormal) <> "" Then Kill(FilePath + "CellData")
         End Try
 
         With frmSPG.WorkbookView1

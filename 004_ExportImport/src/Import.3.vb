@@ -95,11 +95,11 @@ Partial Module Import
                         .Filter = "SES2004 sąmata (sdata.ini)|sdata.ini"
                     Case Else
                 End Select
-                If .ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+                If .ShowDialog = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
                 Dim CurrentFile As String = frmMainMinimal.dFileOpen.FileName
                 ' The folder of the picked file is the source: "C:\x\0012.A05\kdata.ini" gives
                 ' tOldPath "C:\x\0012.A05".
-                Dim tFilename As String = Split(CurrentFile, "\")(UBound(Split(CurrentFile, "\")))
+                Dim tFilename As String = Split(CurrentFile, IO.Path.DirectorySeparatorChar)(UBound(Split(CurrentFile, IO.Path.DirectorySeparatorChar)))
                 Dim tOldPath As String = Left(CurrentFile, Len(CurrentFile) - Len(tFilename) - 1)
                 Select Case level
                     Case Is = 1
@@ -136,7 +136,7 @@ Partial Module Import
                 Next d
             End If
         Else
-            If frmMainMinimal.dFolderOpen.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
+            If frmMainMinimal.dFolderOpen.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
             Dim Force_source As String   'pirminis aplankas kampe
             Force_source = frmMainMinimal.dFolderOpen.SelectedPath
             Dim d As String
@@ -152,7 +152,7 @@ Partial Module Import
         End If
     End Sub
     Sub Import_SES2004_Kompleksas(ByVal OldPath As String, ByVal DestinationPath As String)
-        Dim tOldkompleksoSuv As String = Split(OldPath, "\")(UBound(Split(OldPath, "\")))
+        Dim tOldkompleksoSuv As String = Split(OldPath, IO.Path.DirectorySeparatorChar)(UBound(Split(OldPath, IO.Path.DirectorySeparatorChar)))
         Dim tPavadinimas As String = ""
         Dim tUzsakovas As String = ""
         Dim tRangovas As String = ""
@@ -252,7 +252,7 @@ Partial Module Import
     End Sub
     Sub Import_SES2004_Objektas(ByVal OldPath As String, ByVal DestinationPath As String)
         Dim ExtraPath As String = ""
-        Dim tOldObjektoSuv As String = Split(OldPath, "\")(UBound(Split(OldPath, "\")))
+        Dim tOldObjektoSuv As String = Split(OldPath, IO.Path.DirectorySeparatorChar)(UBound(Split(OldPath, IO.Path.DirectorySeparatorChar)))
         ' Folders with "SUV." in the name are skipped, ignoring case.
         If InStr(UCase(tOldObjektoSuv), "SUV.") <> 0 Then Exit Sub
         Dim tObjNr As String = Split(tOldObjektoSuv, ".", )(0)

@@ -27,7 +27,7 @@ Partial Module Import
 
         Dim sF As String
         ' sF is the last path segment, the estimate folder's own name.
-        sF = Split(OldPath, "\")(UBound(Split(OldPath, "\")))
+        sF = Split(OldPath, IO.Path.DirectorySeparatorChar)(UBound(Split(OldPath, IO.Path.DirectorySeparatorChar)))
 
         If (InStr(UCase(sF), "OBJ.") = 0) Then
 
@@ -200,7 +200,7 @@ Partial Module Import
         Try
             ' The table name drops the 4-character extension and the first character, e.g.
             ' "a123.dbc" gives table "n123".
-            sName = Split(sisFile, "\")(UBound(Split(sisFile, "\")))
+            sName = Split(sisFile, IO.Path.DirectorySeparatorChar)(UBound(Split(sisFile, IO.Path.DirectorySeparatorChar)))
             sName = Left(sName, Len(sName) - 4)
             sName = Mid(sName, 2, 999)
 
@@ -279,7 +279,7 @@ Partial Module Import
 
         Dim sName As String
         Try
-            sName = Split(sisFile, "\")(UBound(Split(sisFile, "\")))
+            sName = Split(sisFile, IO.Path.DirectorySeparatorChar)(UBound(Split(sisFile, IO.Path.DirectorySeparatorChar)))
             sName = Left(sName, Len(sName) - 4)
             sName = Mid(sName, 2, 999)
 
@@ -365,7 +365,7 @@ Partial Module Import
             Dim tName As String = ""
             Dim skycName As String = ""
             l_pavadinimas = 70
-            sName = Split(sisFile, "\")(UBound(Split(sisFile, "\")))
+            sName = Split(sisFile, IO.Path.DirectorySeparatorChar)(UBound(Split(sisFile, IO.Path.DirectorySeparatorChar)))
             sName = Left(sName, Len(sName) - 4)
             sName = Mid(sName, 2, 999)
             frmMainMinimal.ListBox1.Tag = sisFile

@@ -13,7 +13,7 @@ Partial Module Import
         frmSPG.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
         ' The template is looked up in a Templates folder next to the application folder, one
         ' level above the startup path.
-        frmSPG.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\Templates\Samata.Standartinė.XLS")
+        frmSPG.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\Templates\samata.Standartinė.xls")
         frmSPG.WorkbookView1.ReleaseLock()
 
         Dim Cn As OleDbConnection
@@ -25,7 +25,7 @@ Partial Module Import
         ' Builds the table suffix from the database path: keep the last path segment, drop its
         ' last four characters, then drop its first character. For example "C:\x\a123.dbf" gives
         ' "a123.dbf", then "a123", then "123", so the tables read are n123, d123 and t123.
-        SpreadCode = Split(SpreadCode, "\")(UBound(Split(SpreadCode, "\")))
+        SpreadCode = Split(SpreadCode, IO.Path.DirectorySeparatorChar)(UBound(Split(SpreadCode, IO.Path.DirectorySeparatorChar)))
         SpreadCode = Left(SpreadCode, Len(SpreadCode) - 4)
         SpreadCode = Mid(SpreadCode, 2, 999)
         Cn = New OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & frmMainMinimal.ListBox1.Tag & ";codepage=1252")

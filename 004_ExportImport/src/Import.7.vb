@@ -332,7 +332,7 @@ ew1:
 
                 ' The file name is split on "_" into object, section and work codes. For
                 ' A12_03_005.xls this gives "A12" here, "03" as the section and "005" as the work.
-                tiek_fail = Split(FileToImport, "\")(UBound(Split(FileToImport, "\")))
+                tiek_fail = Split(FileToImport, IO.Path.DirectorySeparatorChar)(UBound(Split(FileToImport, IO.Path.DirectorySeparatorChar)))
                 tiek_fail = Split(tiek_fail, "_")(0)
                 .ReleaseLock()
             End With
@@ -377,7 +377,7 @@ ew1:
 
             For Each sfile In tiek_fail_list
 
-                sav_kurso_kodas = Split(sfile, "\")(UBound(Split(sfile, "\")))
+                sav_kurso_kodas = Split(sfile, IO.Path.DirectorySeparatorChar)(UBound(Split(sfile, IO.Path.DirectorySeparatorChar)))
                 sav_kurso_kodas = Split(sav_kurso_kodas, "_")(1)
 
                 ' Only the first file seen for a section code creates that section. All of the
@@ -425,7 +425,7 @@ ew1:
 
                     For Each kompl_darbo_failas2 In kompl_darbo_failu_list
 
-                        kompl_darbo_kodas = Split(kompl_darbo_failas2, "\")(UBound(Split(kompl_darbo_failas2, "\")))
+                        kompl_darbo_kodas = Split(kompl_darbo_failas2, IO.Path.DirectorySeparatorChar)(UBound(Split(kompl_darbo_failas2, IO.Path.DirectorySeparatorChar)))
                         kompl_darbo_kodas = Split(kompl_darbo_kodas, "_")(2)
                         ' Only the part before the first "." is kept, so the extension is dropped.
                         kompl_darbo_kodas = Split(kompl_darbo_kodas, ".")(0)

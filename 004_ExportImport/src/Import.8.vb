@@ -26,7 +26,7 @@ Partial Module Import
                 ' Workbooks are closed first so that ActiveWorksheet refers to the file opened
                 ' next.
                 .ActiveWorkbookSet.Workbooks.Close()
-                Dim tTemplate As String = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMPLATES\Samata.Standartinė.XLS"
+                Dim tTemplate As String = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Templates\samata.Standartinė.xls"
                 .ActiveWorkbookSet.Workbooks.Open(tTemplate)
                 ' Imported items are written from the row below cPozymis downward. Each added
                 ' rate, section or subsection takes the next row.

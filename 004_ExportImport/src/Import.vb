@@ -109,13 +109,12 @@ endm:
 
     Public Function TestForSES2004(ByVal FileName As String) As Boolean
         ' For example, "C:\d\a.smt" gives FN "a.smt" and ZRC "C:\d\".
-        Dim AR() As String = Split(FileName, "\")
+        Dim AR() As String = Split(FileName, IO.Path.DirectorySeparatorChar)
         Dim FN As String = AR(UBound(AR))
         Dim ZRC As String = Left(FileName, Len(FileName) - Len(FN))
         Dim VSGrid As VSFlex7L.VSFlexGrid
         Try
-            Dim guid As System.Guid = New System.Guid("C0A63B86-4B21-11D3-BD95-D426EF2C7949")
-            VSGrid = System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid))
+            VSGrid = CreateObject("VSFlex7L.VSFlexGrid")
             With VSGrid
                 ' Both archive entries are extracted next to the source file. The file counts as
                 ' SES2004 only if the extracted grid loads without an exception.
@@ -127,10 +126,10 @@ endm:
         Catch ex As Exception
             Return False
         Finally
-            ' This runs on success and failure alike. Windows paths ignore case, so "celldata"
+            ' This runs on success and failure alike. "CellData" is spelled as extracted, so this
             ' removes the CellData extract.
             Kill(ZRC & "FG")
-            Kill(ZRC & "celldata")
+            Kill(ZRC & "CellData")
         End Try
     End Function
 

@@ -106,9 +106,9 @@ Public Class frmMainMinimal
                             .Title = "Pasirinkite importuojamo komplekso bylą"
                             If .ShowDialog <> Windows.Forms.DialogResult.Cancel Then
                                 'Extract file name
-                                Dim rfile As String = Split(.FileName, "\")(UBound(Split(.FileName, "\")))
+                                Dim rfile As String = Split(.FileName, IO.Path.DirectorySeparatorChar)(UBound(Split(.FileName, IO.Path.DirectorySeparatorChar)))
                                 'Extract folder name
-                                realx = Split(.FileName, "\")(UBound(Split(.FileName, "\")) - 1)
+                                realx = Split(.FileName, IO.Path.DirectorySeparatorChar)(UBound(Split(.FileName, IO.Path.DirectorySeparatorChar)) - 1)
                                 ' KDATA.INI identifies the folder itself. For example,
                                 ' "C:\a\b\KDATA.INI" gives "C:\a\b".
                                 If UCase(rfile) = "KDATA.INI" Then
@@ -177,9 +177,9 @@ Public Class frmMainMinimal
                             .Title = "Pasirinkite importuojamo komplekso bylą"
                             If .ShowDialog <> Windows.Forms.DialogResult.Cancel Then
                                 'Extract file name
-                                Dim rfile As String = Split(.FileName, "\")(UBound(Split(.FileName, "\")))
+                                Dim rfile As String = Split(.FileName, IO.Path.DirectorySeparatorChar)(UBound(Split(.FileName, IO.Path.DirectorySeparatorChar)))
                                 'Extract folder name
-                                realx = Split(.FileName, "\")(UBound(Split(.FileName, "\")) - 1)
+                                realx = Split(.FileName, IO.Path.DirectorySeparatorChar)(UBound(Split(.FileName, IO.Path.DirectorySeparatorChar)) - 1)
                                 If UCase(rfile) = "ODATA.INI" Then
                                     realx = Microsoft.VisualBasic.Left(.FileName, Len(.FileName) - Len(rfile) - 1)
                                     Import_SES2004_Objektas(realx, filter)
@@ -438,6 +438,6 @@ Public Class frmMainMinimal
     End Sub
 
     Private Sub SimpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton1.Click
-        Call ExportToProjectXML("samata.xls", "c:\temp\test.xml")
+        Call ExportToProjectXML("samata.xls", FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\test.xml")
     End Sub
 End Class

@@ -88,15 +88,15 @@ Partial Public Class frmMain
                     ' The last path segment is cut after its first space and before " -=", so "3
                     ' Stogas -=x" gives "Stogas". With no space, InStr gives 0 and the whole
                     ' segment is kept.
-                    sPavadinimas = Split(EstimateToLoad, "\")(UBound(Split(EstimateToLoad, "\"))) 'išskiriamas sąmatos pavadinimas
+                    sPavadinimas = Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)(UBound(Split(EstimateToLoad, IO.Path.DirectorySeparatorChar))) 'išskiriamas sąmatos pavadinimas
                     sPavadinimas = Mid(sPavadinimas, InStr(sPavadinimas, " ") + 1, 999)
                     sPavadinimas = Split(sPavadinimas, " -=")(0)
                     ' The object name comes from the parent folder and the complex name from the
                     ' grandparent, with the same cutting rules.
-                    oPavadinimas = Split(FileSystem.GetParentPath(EstimateToLoad), "\")(UBound(Split(FileSystem.GetParentPath(EstimateToLoad), "\"))) 'išskiriamas objekto pavadinimas
+                    oPavadinimas = Split(FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar)(UBound(Split(FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar))) 'išskiriamas objekto pavadinimas
                     oPavadinimas = Mid(oPavadinimas, InStr(oPavadinimas, " ") + 1, 999)
                     oPavadinimas = Split(oPavadinimas, " -=")(0)
-                    kPavadinimas = Split(FileSystem.GetParentPath(FileSystem.GetParentPath(EstimateToLoad)), "\")(UBound(Split(FileSystem.GetParentPath(FileSystem.GetParentPath(EstimateToLoad)), "\"))) 'išskiriamas komplekso pavadinimas
+                    kPavadinimas = Split(FileSystem.GetParentPath(FileSystem.GetParentPath(EstimateToLoad)), IO.Path.DirectorySeparatorChar)(UBound(Split(FileSystem.GetParentPath(FileSystem.GetParentPath(EstimateToLoad)), IO.Path.DirectorySeparatorChar))) 'išskiriamas komplekso pavadinimas
                     kPavadinimas = Mid(kPavadinimas, InStr(kPavadinimas, " ") + 1, 999)
                     kPavadinimas = Split(kPavadinimas, " -=")(0)
                     WorkbookView1.GetLock()
@@ -160,10 +160,10 @@ Partial Public Class frmMain
                     DocumentReady = True
                 End If
                 Try
-                    oPavadinimas = Split(EstimateToLoad, "\")(UBound(Split(EstimateToLoad, "\"))) 'išskiriamas objekto pavadinimas
+                    oPavadinimas = Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)(UBound(Split(EstimateToLoad, IO.Path.DirectorySeparatorChar))) 'išskiriamas objekto pavadinimas
                     oPavadinimas = Mid(oPavadinimas, InStr(oPavadinimas, " ") + 1, 999)
                     oPavadinimas = Split(oPavadinimas, " -=")(0)
-                    kPavadinimas = Split(FileSystem.GetParentPath(EstimateToLoad), "\")(UBound(Split(FileSystem.GetParentPath(EstimateToLoad), "\"))) 'išskiriamas komplekso pavadinimas
+                    kPavadinimas = Split(FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar)(UBound(Split(FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar))) 'išskiriamas komplekso pavadinimas
                     kPavadinimas = Mid(kPavadinimas, InStr(kPavadinimas, " ") + 1, 999)
                     kPavadinimas = Split(kPavadinimas, " -=")(0)
                     WorkbookView1.GetLock()
@@ -246,7 +246,7 @@ Partial Public Class frmMain
                     MsgBox(ex.Message)
                 End Try
                 Try
-                    kPavadinimas = Split(EstimateToLoad, "\")(UBound(Split(EstimateToLoad, "\"))) 'išskiriamas komplekso pavadinimas
+                    kPavadinimas = Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)(UBound(Split(EstimateToLoad, IO.Path.DirectorySeparatorChar))) 'išskiriamas komplekso pavadinimas
                     kPavadinimas = Mid(kPavadinimas, InStr(kPavadinimas, " ") + 1, 999)
                     kPavadinimas = Split(kPavadinimas, " -=")(0)
                     WorkbookView1.GetLock()
@@ -300,7 +300,7 @@ Partial Public Class frmMain
                     Dim EstimateToLoad As String = WorkbookView1.ActiveWorkbook.FullName
                     ' For a startup folder C:\App\bin this gives C:\App\TEMP\forexport.xls. Each
                     ' PDF export overwrites that file.
-                    Dim SavedFileName As String = FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\forexport.xls"
+                    Dim SavedFileName As String = IO.Path.Combine(FileSystem.GetParentPath(Application.StartupPath), "TEMP", "forexport.xls")
                     With WorkbookView1
                         .GetLock()
                         .ActiveWorkbook.SaveAs(SavedFileName, FileFormat.Excel8)
@@ -312,7 +312,7 @@ Partial Public Class frmMain
 
                     ' exportimport.exe receives "E|source|PDF|target" and is not waited for, so
                     ' the PDF may appear after this method returns.
-                    Dim psi As New ProcessStartInfo(Application.StartupPath & "\exportimport.exe")
+                    Dim psi As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
                     psi.WindowStyle = ProcessWindowStyle.Normal
                     psi.Arguments = "E|" & SavedFileName & "|PDF|" & dialog.FileName
                     psi.UseShellExecute = False

@@ -31,16 +31,16 @@ Partial Public Class frmMain
                 ' Names come from folder names: the text after the first space and before " -=".
                 ' E.g. "05 Roof -=Xa1" gives "Roof". With no space the whole name is kept, and Mid
                 ' caps it at 999 characters.
-                Dim CName As String = Split(EstimateToLoad, "\")(UBound(Split(EstimateToLoad, "\")))
+                Dim CName As String = Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)(UBound(Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)))
                 CName = Mid(CName, InStr(CName, " ") + 1, 999)
                 CName = Split(CName, " -=")(0)
                 ' The object name comes from the parent folder and the complex name from the
                 ' grandparent, so the estimate folder must sit two levels below the complex.
-                Dim TName As String = Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), "\")(UBound(Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), "\")))
+                Dim TName As String = Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar)(UBound(Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar)))
                 TName = Mid(TName, InStr(TName, " ") + 1, 999)
                 TName = Split(TName, " -=")(0)
 
-                Dim BtName As String = Split(FileIO.FileSystem.GetParentPath(FileIO.FileSystem.GetParentPath(EstimateToLoad)), "\")(UBound(Split(FileIO.FileSystem.GetParentPath(FileIO.FileSystem.GetParentPath(EstimateToLoad)), "\")))
+                Dim BtName As String = Split(FileIO.FileSystem.GetParentPath(FileIO.FileSystem.GetParentPath(EstimateToLoad)), IO.Path.DirectorySeparatorChar)(UBound(Split(FileIO.FileSystem.GetParentPath(FileIO.FileSystem.GetParentPath(EstimateToLoad)), IO.Path.DirectorySeparatorChar)))
                 BtName = Mid(BtName, InStr(BtName, " ") + 1, 999)
                 BtName = Split(BtName, " -=")(0)
 
@@ -89,11 +89,11 @@ Partial Public Class frmMain
                 DocumentReady = True
             End If
             Try
-                Dim OName As String = Split(EstimateToLoad, "\")(UBound(Split(EstimateToLoad, "\")))
+                Dim OName As String = Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)(UBound(Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)))
                 OName = Mid(OName, InStr(OName, " ") + 1, 999)
                 OName = Split(OName, " -=")(0)
 
-                Dim BtName As String = Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), "\")(UBound(Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), "\")))
+                Dim BtName As String = Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar)(UBound(Split(FileIO.FileSystem.GetParentPath(EstimateToLoad), IO.Path.DirectorySeparatorChar)))
                 BtName = Mid(BtName, InStr(BtName, " ") + 1, 999)
                 BtName = Split(BtName, " -=")(0)
 
@@ -155,7 +155,7 @@ Partial Public Class frmMain
                 MsgBox(ex.Message)
             End Try
             Try
-                Dim CName As String = Split(EstimateToLoad, "\")(UBound(Split(EstimateToLoad, "\")))
+                Dim CName As String = Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)(UBound(Split(EstimateToLoad, IO.Path.DirectorySeparatorChar)))
                 CName = Mid(CName, InStr(CName, " ") + 1, 999)
                 CName = Split(CName, " -=")(0)
 
@@ -237,7 +237,7 @@ Partial Public Class frmMain
                             If DarboJega > 0 Then
                                 rowCounter = rowCounter + 1
                                 tSheet.Cells(rowCounter, 1).EntireRow.Insert()
-                                tSheet.Cells(rowCounter, tSheet.Cells("cKodas").Column).FormulaR1C1 = .Cells(SctRowA, .Cells("cKodas").Column).Text
+                                tSheet.Cells(rowCounter, tSheet.Cells("cKodas").Column).Value = .Cells(SctRowA, .Cells("cKodas").Column).Text
                                 tSheet.Cells(rowCounter, tSheet.Cells("cPavadinimas").Column).FormulaR1C1 = .Cells(SctRowA, .Cells("cPavadinimas").Column).Text
                                 tSheet.Cells(rowCounter, tSheet.Cells("cMatoVnt").Column).FormulaR1C1 = .Cells(SctRowA, .Cells("cMatoVnt").Column).Text
                                 tSheet.Cells(rowCounter, tSheet.Cells("cKiekis").Column).Value = .Cells(SctRowA, .Cells("cKiekis").Column).Value

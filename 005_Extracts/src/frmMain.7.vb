@@ -53,8 +53,8 @@ Partial Public Class frmMain
                             tSheet.Cells(tR, 1).EntireRow.Insert()
                             'pridedu duomenis:
 
-                            tSheet.Cells(tR, tSheet.Cells("cKodas").Column).FormulaR1C1 = .Cells(i, .Cells("cKodas").Column).Text
-                            tSheet.Cells(tR, tSheet.Cells("cKodas_old").Column).FormulaR1C1 = .Cells(i, .Cells("cKodas").Column).Text
+                            tSheet.Cells(tR, tSheet.Cells("cKodas").Column).Value = .Cells(i, .Cells("cKodas").Column).Text
+                            tSheet.Cells(tR, tSheet.Cells("cKodas_old").Column).Value = .Cells(i, .Cells("cKodas").Column).Text
 
                             tSheet.Cells(tR, tSheet.Cells("cPavadinimas").Column).FormulaR1C1 = .Cells(i, .Cells("cPavadinimas").Column).Text
                             tSheet.Cells(tR, tSheet.Cells("cPavadinimas_old").Column).FormulaR1C1 = .Cells(i, .Cells("cPavadinimas").Column).Text
@@ -458,6 +458,7 @@ Partial Public Class frmMain
         Using document As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreatePrintDocument(WorkbookView1.ActiveWorkbook)
             ' Open a print preview dialog.
             With PrintPreview
+                .Workbook_Document = WorkbookView1
                 ' Assign the print document to the preview dialog.
                 .Document = document
                 ' Show the dialog.

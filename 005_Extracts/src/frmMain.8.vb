@@ -283,7 +283,7 @@ Partial Public Class frmMain
                         Math.Round(MyCDbl(.Cells(i, .Cells("cKaina").Column).Value), 7) = Math.Round(MyCDbl(Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKaina_old").Column).Text), 7) And _
                         .Cells(i, .Cells("cPozymis").Column).Text = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cPozymis").Column).Text Then
 
-                        .Cells(i, .Cells("cKodas").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column).Text
+                        .Cells(i, .Cells("cKodas").Column).Value = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column).Text
                         .Cells(i, .Cells("cPavadinimas").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cPavadinimas").Column).Text
                         .Cells(i, .Cells("cMatoVnt").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cMatoVnt").Column).Text
                         ' The base price is scaled by the price change: base 50, old price 20, new
@@ -301,11 +301,11 @@ Partial Public Class frmMain
 
                 Next i
             Else 'by sections third scenario
-                ' Section sknr is the sknr-th row, counted from 1, whose cPozymis value lies in
-                ' 1000–1999.
+                ' Section sknr is the sknr-th section start (cPozymis 1000–1999 without "-"),
+                ' counted from 1 as bISamata_ItemClick counts them.
                 For i As Integer = .Cells("cPozymis").Row + 1 To .UsedRange.RowCount - 3 'note to add rows here - 10
                     pozymis = .Cells(i, .Cells("cPozymis").Column).Text
-                    If Val(pozymis) >= 1000 And Val(pozymis) < 2000 Then 'contains section only
+                    If Val(pozymis) >= 1000 And Val(pozymis) < 2000 And InStr(pozymis, "-") = 0 Then 'contains section only
                         cSkNr += 1
                         If cSkNr = sknr Then
                             For j As Integer = i + 1 To .UsedRange.RowCount - 3
@@ -319,7 +319,7 @@ Partial Public Class frmMain
                                     'summary kiekis  and summuma issikraipo
 
 
-                                    .Cells(j, .Cells("cKodas").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column).Text
+                                    .Cells(j, .Cells("cKodas").Column).Value = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column).Text
                                     .Cells(j, .Cells("cPavadinimas").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cPavadinimas").Column).Text
                                     .Cells(j, .Cells("cMatoVnt").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cMatoVnt").Column).Text
                                     ' This branch writes the new price itself, while the

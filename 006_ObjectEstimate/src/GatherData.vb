@@ -250,7 +250,7 @@ skip_loop:
             ' TextAsNumbers sorts code "10" after "9". cEilNr numbers move with their rows, so
             ' they keep folder enumeration order.
             Dim sort1 As New SortKey(osheet.Cells("cKodas").Column, SortOrder.Ascending, SortDataOption.TextAsNumbers)
-            osheet.Cells(osheet.Cells("cEilNr").Row + 1, osheet.Cells("cEilNr").Column, para, osheet.Cells("cViso").Column).Sort(SortOrientation.Columns, False, sort1)
+            osheet.Cells(osheet.Cells("cEilNr").Row + 1, osheet.Cells("cEilNr").Column, para, osheet.Cells("cViso").Column).Sort(SortOrientation.Rows, False, sort1)
 
             ' Option 3 values are in thousands, so the unit reads "tūkst. " plus the currency
             ' code.

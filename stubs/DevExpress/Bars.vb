@@ -38,12 +38,6 @@ Namespace DevExpress.XtraBars
         LargeImagesTextDescription = 2
         SmallImagesText = 3
     End Enum
-    Public Enum BarItemPaintStyle
-        Standard = 0
-        Caption = 1
-        CaptionGlyph = 2
-        CaptionInMenu = 3
-    End Enum
 
     Public Class BarShortcut
         Public ReadOnly Property Key As Keys
@@ -71,7 +65,6 @@ Namespace DevExpress.XtraBars
     Public Class BarItemLink
         Public ReadOnly Property Item As BarItem
         Public Property BeginGroup As Boolean
-        Public Property KeyTip As String = ""
         Public Property Visible As Boolean = True
         Public Sub New(item As BarItem)
             Me.Item = item
@@ -94,9 +87,7 @@ Namespace DevExpress.XtraBars
             Return l
         End Function
         Public Overloads Function Add(item As BarItem, beginGroup As Boolean, keyTip As String, dropDownKeyTip As String, visible As Boolean) As BarItemLink
-            Dim l = Add(item, beginGroup)
-            l.KeyTip = keyTip
-            Return l
+            Return Add(item, beginGroup)
         End Function
         Public Overloads Sub Remove(item As BarItem)
             For i = Count - 1 To 0 Step -1
@@ -171,10 +162,7 @@ Namespace DevExpress.XtraBars
         Private _enabled As Boolean = True
         Private _visibility As BarItemVisibility
         Private _superTip As SuperToolTip
-        Private _hint As String = ""
         Public Event ItemClick As ItemClickEventHandler
-        Public Event ItemPress As ItemClickEventHandler
-        Public Event ItemDoubleClick As ItemClickEventHandler
         ''' <summary>Raised when the item looks different; the places showing it redraw.</summary>
         Friend Event StateChanged As EventHandler
         Public Property Id As Integer
@@ -187,9 +175,6 @@ Namespace DevExpress.XtraBars
         Public Property ImageIndex As Integer = -1
         Public Property LargeImageIndex As Integer = -1
         Public Property Alignment As BarItemLinkAlignment
-        Public Property PaintStyle As BarItemPaintStyle
-        Public Property CategoryGuid As Guid
-        Public Property AllowRightClickInMenu As Boolean = True
         Public ReadOnly Property ItemAppearance As New BarItemAppearance
         Public Property Appearance As New AppearanceObject
         Public ReadOnly Property Links As New List(Of BarItemLink)
@@ -247,14 +232,6 @@ Namespace DevExpress.XtraBars
                 _superTip = value : Changed()
             End Set
         End Property
-        Public Property Hint As String
-            Get
-                Return _hint
-            End Get
-            Set(value As String)
-                _hint = If(value, "") : Changed()
-            End Set
-        End Property
         Friend ReadOnly Property Shown As Boolean
             Get
                 Return _visibility <> BarItemVisibility.Never AndAlso _visibility <> BarItemVisibility.OnlyInCustomizing
@@ -278,8 +255,7 @@ Namespace DevExpress.XtraBars
             Return Nothing
         End Function
         Friend Function TipText() As String
-            If _superTip IsNot Nothing Then Return _superTip.ToString()
-            Return _hint
+            Return If(_superTip Is Nothing, "", _superTip.ToString())
         End Function
         Public Sub PerformClick()
             PerformClick(If(Links.Count > 0, Links(0), New BarItemLink(Me)))
@@ -289,7 +265,6 @@ Namespace DevExpress.XtraBars
             If Not _enabled Then Return
             Manager.PressedLink = link
             Dim e As New ItemClickEventArgs(Me, link)
-            RaiseEvent ItemPress(Manager, e)
             RaiseEvent ItemClick(Manager, e)
         End Sub
         ''' <summary>A control showing a link to this item in a ribbon group or bar.</summary>
@@ -315,10 +290,6 @@ Namespace DevExpress.XtraBars
         Inherits BarItem
         Private _down As Boolean
         Public Property ButtonStyle As BarButtonStyle
-        Public Property GroupIndex As Integer
-        Public Property AllowAllUp As Boolean = True
-        Public Property ActAsDropDown As Boolean
-        Public Property DropDownEnabled As Boolean = True
         ''' <summary>The PopupMenu shown by the arrow of a drop-down button.</summary>
         Public Property DropDownControl As Object
         Public Property Down As Boolean
@@ -347,7 +318,7 @@ Namespace DevExpress.XtraBars
         Friend Overrides Sub PerformClick(link As BarItemLink)
             If Not Enabled Then Return
             If ButtonStyle = BarButtonStyle.Check OrElse ButtonStyle = BarButtonStyle.CheckDropDown Then
-                Down = If(GroupIndex <> 0 AndAlso Not AllowAllUp, True, Not Down)
+                Down = Not Down
             End If
             MyBase.PerformClick(link)
         End Sub
@@ -362,7 +333,6 @@ Namespace DevExpress.XtraBars
     Public Class BarCheckItem
         Inherits BarBaseButtonItem
         Public Event CheckedChanged As ItemClickEventHandler
-        Public Property CheckBoxVisibility As Integer
         Public Sub New()
             ButtonStyle = BarButtonStyle.Check
         End Sub
@@ -386,7 +356,6 @@ Namespace DevExpress.XtraBars
         Public Property Width As Integer
         Public Property TextAlignment As StringAlignment = StringAlignment.Near
         Public Property LeftIndent As Integer
-        Public Property RightIndent As Integer
         Friend Overrides Function CreateView(link As BarItemLink, large As Boolean) As Control
             Return New BarLinkButton(link, False) With {.IsStatic = True}
         End Function
@@ -404,14 +373,6 @@ Namespace DevExpress.XtraBars
         Friend Overrides Function DropDownLinks() As BarItemLinkCollection
             Return ItemLinks
         End Function
-        Public Sub AddItem(item As BarItem)
-            ItemLinks.Add(item)
-        End Sub
-        Public Sub AddItems(items As BarItem())
-            For Each i In items
-                ItemLinks.Add(i)
-            Next
-        End Sub
     End Class
 
     Public Class BarLinkContainerItem
@@ -424,14 +385,6 @@ Namespace DevExpress.XtraBars
         Public ReadOnly Property ItemLinks As New BarItemLinkCollection
         Public Sub New()
             AddHandler ItemLinks.Changed, Sub() Changed()
-        End Sub
-        Public Sub AddItem(item As BarItem)
-            ItemLinks.Add(item)
-        End Sub
-        Public Sub AddItems(items As BarItem())
-            For Each i In items
-                ItemLinks.Add(i)
-            Next
         End Sub
         Friend Overrides Function CreateView(link As BarItemLink, large As Boolean) As Control
             Dim p As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False, .Margin = New Padding(1), .Padding = Padding.Empty}
@@ -450,7 +403,6 @@ Namespace DevExpress.XtraBars
         Private _edit As RepositoryItem
         Private _value As Object
         Public Event EditValueChanged As EventHandler
-        Public Event ShownEditor As ItemClickEventHandler
         Public Property EditHeight As Integer = -1
         Public Property ItemClickFireMode As BarItemEventFireMode
         Public Property Width As Integer = 100
@@ -461,14 +413,6 @@ Namespace DevExpress.XtraBars
             End Get
             Set(value As RepositoryItem)
                 _edit = value : Changed()
-            End Set
-        End Property
-        Public Property EditWidth As Integer
-            Get
-                Return Width
-            End Get
-            Set(value As Integer)
-                Width = value
             End Set
         End Property
         Public Property EditValue As Object
@@ -498,11 +442,6 @@ Namespace DevExpress.XtraBars
         Public Property Manager As BarManager
         Public Property Ribbon As RibbonControl
         Public Property MenuDrawMode As MenuDrawMode
-        Public Property MenuCaption As String = ""
-        Public Property ShowCaption As Boolean
-        Public Event BeforePopup As CancelEventHandler
-        Public Event Popup As EventHandler
-        Public Event CloseUp As EventHandler
         Private _menu As ContextMenuStrip
         Public Sub New()
         End Sub
@@ -511,17 +450,9 @@ Namespace DevExpress.XtraBars
         End Sub
         ''' <summary>Builds the menu of the links and shows it at a screen point.</summary>
         Public Sub ShowPopup(p As Point)
-            Dim e As New CancelEventArgs
-            RaiseEvent BeforePopup(Me, e)
-            If e.Cancel Then Return
             HidePopup()
             _menu = BarMenus.Build(ItemLinks)
-            AddHandler _menu.Closed, Sub() RaiseEvent CloseUp(Me, EventArgs.Empty)
             _menu.Show(p)
-            RaiseEvent Popup(Me, EventArgs.Empty)
-        End Sub
-        Public Sub ShowPopup(manager As BarManager, p As Point)
-            ShowPopup(p)
         End Sub
         Public Sub HidePopup()
             If _menu IsNot Nothing Then _menu.Close() : _menu.Dispose() : _menu = Nothing
@@ -531,14 +462,6 @@ Namespace DevExpress.XtraBars
                 Return _menu IsNot Nothing AndAlso _menu.Visible
             End Get
         End Property
-        Public Sub AddItem(item As BarItem)
-            ItemLinks.Add(item)
-        End Sub
-        Public Sub AddItems(items As BarItem())
-            For Each i In items
-                ItemLinks.Add(i)
-            Next
-        End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
@@ -672,7 +595,7 @@ Namespace DevExpress.XtraBars
             Dim subs = item.DropDownLinks()
             Dim p = PointToClient(MousePosition)
             Dim onArrow = If(_large, p.Y > Height - 18, p.X > Width - 14)
-            If subs IsNot Nothing AndAlso (TypeOf item Is BarSubItem OrElse onArrow OrElse CType(item, BarBaseButtonItem).ActAsDropDown) Then
+            If subs IsNot Nothing AndAlso (TypeOf item Is BarSubItem OrElse onArrow) Then
                 Dim m = BarMenus.Build(subs)
                 m.Show(Me, New Point(0, Height))
             Else
@@ -711,6 +634,7 @@ Namespace DevExpress.XtraBars
                     If _editor Is Nothing OrElse _editor.Properties IsNot _item.Edit Then
                         _editor?.Dispose()
                         _editor = _item.Edit.CreateEditor()
+                        _editor.InBar = True
                         _editor.Margin = New Padding(1)
                         AddHandler _editor.EditValueChanged, Sub()
                                                                  If Not _busy Then _item.EditValue = _editor.EditValue
@@ -718,7 +642,7 @@ Namespace DevExpress.XtraBars
                         Controls.Add(_editor)
                     End If
                     _editor.Width = If(_item.Width > 0, _item.Width, 100)
-                    If _item.EditHeight > 0 Then _editor.Height = _item.EditHeight Else _editor.Height = If(TypeOf _editor Is TrackBarControl, 26, 21)
+                    _editor.Height = If(_item.EditHeight > 0, _item.EditHeight, If(TypeOf _editor Is TrackBarControl, 26, 22))
                     _editor.SetValueSilently(_item.EditValue)
                     _editor.Enabled = _item.Enabled
                 End If

@@ -14,10 +14,18 @@ Namespace DevExpress.XtraEditors
         Inherits Button
         Public Sub New()
             SetStyle(ControlStyles.Selectable, False)
-            FlatStyle = FlatStyle.Flat
-            FlatAppearance.BorderSize = 0
-            Padding = Padding.Empty
             Margin = Padding.Empty
+        End Sub
+        ''' <summary>Painted here: the toolkit leaves out a caption that does not fit a low button.</summary>
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim r = ClientRectangle
+            Dim pressed = Capture AndAlso MouseButtons = MouseButtons.Left AndAlso r.Contains(PointToClient(MousePosition))
+            ControlPaint.DrawButton(e.Graphics, r, If(pressed, ButtonState.Pushed, If(Enabled, ButtonState.Normal, ButtonState.Inactive)))
+            If Image IsNot Nothing Then
+                e.Graphics.DrawImage(Image, 3, (Height - Image.Height) \ 2, Image.Width, Image.Height)
+                r = New Rectangle(Image.Width + 3, 0, Width - Image.Width - 3, Height)
+            End If
+            If Text <> "" Then TextRenderer.DrawText(e.Graphics, Text, Font, r, If(Enabled, ForeColor, SystemColors.GrayText), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoClipping Or TextFormatFlags.NoPrefix)
         End Sub
     End Class
 
@@ -34,10 +42,8 @@ Namespace DevExpress.XtraEditors
         Protected Updating As Boolean
         Public Event EditValueChanged As EventHandler
         Public Event EditValueChanging As ChangingEventHandler
-        Public Property ErrorText As String = ""
         Public Property IsModified As Boolean
         Public Property ToolTip As String = ""
-        Public Property ToolTipTitle As String = ""
 
         Protected Sub New(props As RepositoryItem)
             _props = props
@@ -86,6 +92,24 @@ Namespace DevExpress.XtraEditors
                 Return New Size(100, 20)
             End Get
         End Property
+        ''' <summary>The height the editor takes when Properties.AutoHeight is set (or in a bar); 0 for none.</summary>
+        Protected Overridable Function AutoHeightValue() As Integer
+            Return 0
+        End Function
+        Friend InBar As Boolean
+        Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+            Dim h = If(_props IsNot Nothing AndAlso (_props.AutoHeight OrElse InBar), AutoHeightValue(), 0)
+            If h > 0 Then height = h
+            MyBase.SetBoundsCore(x, y, width, height, specified)
+        End Sub
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            Height = Height
+        End Sub
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            ApplyProperties()
+        End Sub
         Public ReadOnly Property Properties As RepositoryItem
             Get
                 Return _props
@@ -130,7 +154,6 @@ Namespace DevExpress.XtraEditors
                 OnEditValueChanged()
             End Set
         End Property
-        Public Property OldEditValue As Object
         ''' <summary>Shows a value without raising events (an editor's first value, a bar item's value).</summary>
         Friend Sub SetValueSilently(value As Object)
             _value = value
@@ -153,7 +176,6 @@ Namespace DevExpress.XtraEditors
                 Updating = False
                 Return
             End If
-            OldEditValue = _value
             _value = e.NewValue
             If Not Object.Equals(e.NewValue, newValue) Then
                 Updating = True
@@ -205,12 +227,6 @@ Namespace DevExpress.XtraEditors
         End Sub
         Public Overridable Sub SelectAll()
         End Sub
-        Public Function DoValidate() As Boolean
-            Return True
-        End Function
-        Public Sub Reset()
-            EditValue = Nothing
-        End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
@@ -245,9 +261,6 @@ Namespace DevExpress.XtraEditors
             If Box Is Nothing Then Return
             Dim p = Properties
             Box.ReadOnly = p.ReadOnly
-            Box.MaxLength = If(p.MaxLength > 0, p.MaxLength, 32767)
-            If p.PasswordChar <> Nothing Then Box.PasswordChar = p.PasswordChar
-            Box.CharacterCasing = p.CharacterCasing
             Box.BorderStyle = If(p.BorderStyle = BorderStyles.NoBorder, Windows.Forms.BorderStyle.None, Windows.Forms.BorderStyle.FixedSingle)
             Select Case p.Appearance.TextOptions.HAlignment
                 Case HorzAlignment.Center : Box.TextAlign = HorizontalAlignment.Center
@@ -258,6 +271,9 @@ Namespace DevExpress.XtraEditors
         Public Overrides Sub SelectAll()
             Box.SelectAll()
         End Sub
+        Protected Overrides Function AutoHeightValue() As Integer
+            Return If(Box Is Nothing OrElse Box.Multiline, 0, Box.PreferredHeight + 2)
+        End Function
         Public Property SelectionStart As Integer
             Get
                 Return Box.SelectionStart
@@ -274,14 +290,6 @@ Namespace DevExpress.XtraEditors
                 Box.SelectionLength = value
             End Set
         End Property
-        Public Property SelectedText As String
-            Get
-                Return Box.SelectedText
-            End Get
-            Set(value As String)
-                Box.SelectedText = value
-            End Set
-        End Property
         Public Sub Copy()
             Box.Copy()
         End Sub
@@ -290,9 +298,6 @@ Namespace DevExpress.XtraEditors
         End Sub
         Public Sub Cut()
             Box.Cut()
-        End Sub
-        Public Sub DeselectAll()
-            Box.SelectionLength = 0
         End Sub
     End Class
 
@@ -433,7 +438,6 @@ Namespace DevExpress.XtraEditors
         Inherits ButtonEdit
         Protected Friend Combo As ComboBox
         Public Event SelectedIndexChanged As EventHandler
-        Public Event SelectedValueChanged As EventHandler
         Public Sub New()
             Me.New(New RepositoryItemComboBox)
         End Sub
@@ -451,7 +455,6 @@ Namespace DevExpress.XtraEditors
                                                        If Updating Then Return
                                                        UserValue(ItemValue(Combo.SelectedItem))
                                                        RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
-                                                       RaiseEvent SelectedValueChanged(Me, EventArgs.Empty)
                                                        Properties.RaiseSelectedIndexChanged(Me, EventArgs.Empty)
                                                    End Sub
             AddHandler Combo.TextChanged, Sub() If Combo.SelectedIndex < 0 AndAlso Combo.DropDownStyle = ComboBoxStyle.DropDown Then UserValue(Combo.Text)
@@ -470,7 +473,6 @@ Namespace DevExpress.XtraEditors
             Try
                 Combo.DropDownStyle = If(Properties.TextEditStyle = TextEditStyles.Standard AndAlso Not Properties.ReadOnly, ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)
                 Combo.Enabled = Not Properties.ReadOnly
-                Combo.MaxDropDownItems = Math.Max(1, Properties.DropDownRows)
                 Combo.Items.Clear()
                 For Each i In SourceItems()
                     Combo.Items.Add(i)
@@ -520,12 +522,9 @@ Namespace DevExpress.XtraEditors
         Public Overrides Sub SelectAll()
             Combo.SelectAll()
         End Sub
-        Public Sub ShowPopup()
-            Combo.DroppedDown = True
-        End Sub
-        Public Sub ClosePopup()
-            Combo.DroppedDown = False
-        End Sub
+        Protected Overrides Function AutoHeightValue() As Integer
+            Return If(Combo Is Nothing, 0, Combo.PreferredHeight + 2)
+        End Function
     End Class
 
     Public Class FontEdit
@@ -621,11 +620,8 @@ Namespace DevExpress.XtraEditors
             _num.ReadOnly = p.ReadOnly
             _num.Increment = If(p.Increment = 0, 1D, p.Increment)
             _num.DecimalPlaces = Decimals(p)
-            Select Case p.Appearance.TextOptions.HAlignment
-                Case HorzAlignment.Near : _num.TextAlign = HorizontalAlignment.Left
-                Case HorzAlignment.Center : _num.TextAlign = HorizontalAlignment.Center
-                Case Else : _num.TextAlign = HorizontalAlignment.Right
-            End Select
+            ' Right-aligned, the toolkit's number box shows no text: numbers stand at the left.
+            _num.TextAlign = If(p.Appearance.TextOptions.HAlignment = HorzAlignment.Center, HorizontalAlignment.Center, HorizontalAlignment.Left)
         End Sub
         ''' <summary>Places shown: none for whole numbers, else those of Increment or of the mask ("n2", "0.00").</summary>
         Private Shared Function Decimals(p As RepositoryItemSpinEdit) As Integer
@@ -636,6 +632,9 @@ Namespace DevExpress.XtraEditors
             If dot >= 0 Then d = Math.Max(d, m.Length - dot - 1)
             If m.Length = 2 AndAlso Char.IsLetter(m(0)) AndAlso Char.IsDigit(m(1)) Then d = Math.Max(d, CInt(Val(m(1))))
             Return Math.Min(d, 10)
+        End Function
+        Protected Overrides Function AutoHeightValue() As Integer
+            Return If(_num Is Nothing, 0, _num.PreferredHeight + 2)
         End Function
         Protected Overrides Sub ValueToInner()
             _num.Value = Value
@@ -681,8 +680,11 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Sub ApplyProperties()
             If _picker IsNot Nothing Then _picker.Enabled = Not Properties.ReadOnly
         End Sub
+        Protected Overrides Function AutoHeightValue() As Integer
+            Return If(_picker Is Nothing, 0, _picker.PreferredHeight + 2)
+        End Function
         Protected Overrides Sub ValueToInner()
-            If TypeOf EditValue Is Date Then _picker.Value = CDate(EditValue)
+            If TypeOf EditValue Is Date AndAlso CDate(EditValue) >= _picker.MinDate AndAlso CDate(EditValue) <= _picker.MaxDate Then _picker.Value = CDate(EditValue)
         End Sub
         Public Property DateTime As Date
             Get
@@ -721,7 +723,7 @@ Namespace DevExpress.XtraEditors
         Public Sub ShowPopup()
             If Properties.ReadOnly Then Return
             Using d As New ColorDialog With {.Color = Color, .FullOpen = True}
-                If d.ShowDialog(FindForm()) = DialogResult.OK Then UserValue(If(Properties.StoreColorAsInteger, CObj(d.Color.ToArgb()), d.Color))
+                If d.ShowDialog(FindForm()) = DialogResult.OK Then UserValue(d.Color)
             End Using
         End Sub
         Protected Overrides Sub ValueToInner()
@@ -750,7 +752,6 @@ Namespace DevExpress.XtraEditors
         Inherits BaseEdit
         Private _box As CheckBox
         Public Event CheckedChanged As EventHandler
-        Public Event CheckStateChanged As EventHandler
         Public Sub New()
             Me.New(New RepositoryItemCheckEdit)
         End Sub
@@ -792,7 +793,6 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Sub OnEditValueChanged()
             MyBase.OnEditValueChanged()
             RaiseEvent CheckedChanged(Me, EventArgs.Empty)
-            RaiseEvent CheckStateChanged(Me, EventArgs.Empty)
             Properties.RaiseCheckedChanged(Me, EventArgs.Empty)
         End Sub
         Public Property Checked As Boolean
@@ -1013,12 +1013,6 @@ Namespace DevExpress.XtraEditors
                 If IsHandleCreated Then _bar.Update()
             End Set
         End Property
-        Public Sub PerformStep()
-            Position += Properties.Step
-        End Sub
-        Public Sub Increment(value As Integer)
-            Position += value
-        End Sub
     End Class
 
     ''' <summary>A track bar; EditValue and Value are the position.</summary>
@@ -1049,8 +1043,7 @@ Namespace DevExpress.XtraEditors
             p.Appearance.ApplyTo(Track)
             Updating = True
             Track.Minimum = Math.Min(p.Minimum, p.Maximum) : Track.Maximum = p.Maximum
-            Track.SmallChange = p.SmallChange : Track.LargeChange = p.LargeChange
-            Track.TickFrequency = Math.Max(1, p.TickFrequency) : Track.TickStyle = p.TickStyle : Track.Orientation = p.Orientation
+            Track.LargeChange = p.LargeChange : Track.TickStyle = p.TickStyle : Track.Orientation = p.Orientation
             Track.Enabled = Not p.ReadOnly
             ValueToInner()
             Updating = False
@@ -1099,8 +1092,6 @@ Namespace DevExpress.XtraEditors
         Private _mode As LabelAutoSizeMode
         Public ReadOnly Property Appearance As New AppearanceObject
         Public ReadOnly Property LookAndFeel As New UserLookAndFeel
-        Public Property AllowHtmlString As Boolean
-        Public Property LineVisible As Boolean
         Public Shadows Property BorderStyle As BorderStyles
         Public Sub New()
             AutoSize = True
@@ -1134,7 +1125,6 @@ Namespace DevExpress.XtraEditors
         Public ReadOnly Property Appearance As New AppearanceObject
         Public ReadOnly Property LookAndFeel As New UserLookAndFeel
         Public Property ButtonStyle As BorderStyles
-        Public Property AllowHtmlDraw As DefaultBoolean
         Public Sub New()
             AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)
             UseVisualStyleBackColor = True
@@ -1204,7 +1194,6 @@ Namespace DevExpress.XtraEditors
         Inherits SimpleButton
         Private _checked As Boolean
         Public Event CheckedChanged As EventHandler
-        Public Property GroupIndex As Integer = -1
         Public Property Checked As Boolean
             Get
                 Return _checked
@@ -1214,16 +1203,11 @@ Namespace DevExpress.XtraEditors
                 _checked = value
                 FlatStyle = If(value, FlatStyle.Flat, FlatStyle.Standard)
                 If value Then BackColor = SystemColors.ControlDark Else UseVisualStyleBackColor = True
-                If value AndAlso GroupIndex >= 0 AndAlso Parent IsNot Nothing Then
-                    For Each c In Parent.Controls.OfType(Of CheckButton)()
-                        If c IsNot Me AndAlso c.GroupIndex = GroupIndex Then c.Checked = False
-                    Next
-                End If
                 RaiseEvent CheckedChanged(Me, EventArgs.Empty)
             End Set
         End Property
         Protected Overrides Sub OnClick(e As EventArgs)
-            Checked = If(GroupIndex >= 0, True, Not Checked)
+            Checked = Not Checked
             MyBase.OnClick(e)
         End Sub
     End Class
@@ -1234,7 +1218,6 @@ Namespace DevExpress.XtraEditors
         Public ReadOnly Property Appearance As New AppearanceObject
         Public ReadOnly Property LookAndFeel As New UserLookAndFeel
         Public Property HighlightedItemStyle As HighlightStyle
-        Public Property HotTrackItems As Boolean
         Public Sub New()
             AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)
         End Sub
@@ -1391,7 +1374,6 @@ Namespace DevExpress.XtraEditors
         Inherits Panel
         Private ReadOnly _owner As SplitContainerControl
         Private ReadOnly _first As Boolean
-        Public Property ShowCaption As Boolean
         Friend Sub New(owner As SplitContainerControl, first As Boolean)
             _owner = owner : _first = first
             Dock = DockStyle.Fill

@@ -90,8 +90,6 @@ Namespace DevExpress.XtraEditors.Mask
     Public Class MaskProperties
         Public Property EditMask As String = ""
         Public Property MaskType As MaskType
-        Public Property UseMaskAsDisplayFormat As Boolean
-        Public Property IgnoreMaskBlank As Boolean = True
     End Class
 End Namespace
 
@@ -248,8 +246,14 @@ Namespace DevExpress.XtraEditors.Controls
             item.Collection = Me
             MyBase.InsertItem(index, item)
         End Sub
+        ''' <summary>The button a new item starts with; the Designer's AddRange replaces it.</summary>
+        Friend DefaultButton As EditorButton
         Public Overloads Sub AddRange(items As EditorButton())
+            BeginUpdate()
+            If Count = 1 AndAlso Item(0) Is DefaultButton Then Clear()
+            DefaultButton = Nothing
             MyBase.AddRange(items)
+            EndUpdate()
         End Sub
         Public Sub Assign(other As EditorButtonCollection)
             BeginUpdate() : Clear()
@@ -390,7 +394,6 @@ Namespace DevExpress.XtraEditors.Controls
         Implements ISupportInitialize
         Private ReadOnly _images As New ItemList(Of Image)
         Private _current As Integer
-        Public Property LayoutMode As Integer
         Public Property AllowLooping As Boolean
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)

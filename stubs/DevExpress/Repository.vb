@@ -33,11 +33,8 @@ Namespace DevExpress.XtraEditors.Repository
         Public Property BorderStyle As BorderStyles
         Public Property Appearance As New AppearanceObject
         Public Property AppearanceFocused As New AppearanceObject
-        Public Property AppearanceDisabled As New AppearanceObject
-        Public Property AppearanceReadOnly As New AppearanceObject
         Public ReadOnly Property LookAndFeel As New UserLookAndFeel
         Public Property EditValueChangedFiringMode As EditValueChangedFiringMode
-        Public Property NullText As String = ""
         Public Property Tag As Object
         Public Sub New()
             AddHandler Appearance.Changed, Sub() OnChanged()
@@ -96,25 +93,14 @@ Namespace DevExpress.XtraEditors.Repository
         Public Property NullValuePrompt As String = ""
         Public Property NullValuePromptShowForEmptyValue As Boolean
         Public Property ValidateOnEnterKey As Boolean
-        Public Property MaxLength As Integer
-        Public Property PasswordChar As Char
-        Public Property CharacterCasing As CharacterCasing
-        Public Property DisplayFormat As New FormatInfo
-        Public Property EditFormat As New FormatInfo
         Public Overrides Function CreateEditor() As BaseEdit
             Return New TextEdit(Me)
         End Function
     End Class
 
-    <TypeConverter(GetType(ExpandableObjectConverter))>
-    Public Class FormatInfo
-        Public Property FormatString As String = ""
-        Public Property FormatType As Integer
-    End Class
 
     Public Class RepositoryItemMemoEdit
         Inherits RepositoryItemTextEdit
-        Public Property ScrollBars As ScrollBars = ScrollBars.Vertical
         Public Property WordWrap As Boolean = True
         Public Property LinesCount As Integer
         Public Overrides Function CreateEditor() As BaseEdit
@@ -130,7 +116,8 @@ Namespace DevExpress.XtraEditors.Repository
         Public Property TextEditStyle As TextEditStyles
         Public Sub New()
             AddHandler Buttons.Changed, Sub() OnChanged()
-            Buttons.Add(New EditorButton())
+            Buttons.DefaultButton = New EditorButton()
+            Buttons.Add(Buttons.DefaultButton)
         End Sub
         Friend Sub RaiseButtonPressed(sender As Object, e As ButtonPressedEventArgs)
             RaiseEvent ButtonPressed(sender, e)
@@ -165,17 +152,13 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemComboBox
         Inherits RepositoryItemButtonEdit
         Public Event SelectedIndexChanged As EventHandler
-        Public Event SelectedValueChanged As EventHandler
         Public ReadOnly Property Items As New ComboBoxItemCollection
-        Public Property DropDownRows As Integer = 7
-        Public Property Sorted As Boolean
         Public Sub New()
             Buttons(0).Kind = ButtonPredefines.Combo
             AddHandler Items.Changed, Sub() OnChanged()
         End Sub
         Friend Sub RaiseSelectedIndexChanged(sender As Object, e As EventArgs)
             RaiseEvent SelectedIndexChanged(sender, e)
-            RaiseEvent SelectedValueChanged(sender, e)
         End Sub
         Public Overrides Function CreateEditor() As BaseEdit
             Return New ComboBoxEdit(Me)
@@ -231,8 +214,6 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemDateEdit
         Inherits RepositoryItemButtonEdit
         Public ReadOnly Property VistaTimeProperties As New RepositoryItemButtonEdit
-        Public Property VistaDisplayMode As DefaultBoolean = DefaultBoolean.Default
-        Public Property VistaEditTime As DefaultBoolean = DefaultBoolean.Default
         Public Property MinValue As Date
         Public Property MaxValue As Date
         Public Sub New()
@@ -246,9 +227,6 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemColorEdit
         Inherits RepositoryItemButtonEdit
         Public Event ColorChanged As EventHandler
-        Public Property StoreColorAsInteger As Boolean
-        Public Property ShowSystemColors As Boolean = True
-        Public Property ShowWebColors As Boolean = True
         Public Sub New()
             Buttons(0).Kind = ButtonPredefines.Combo
         End Sub
@@ -263,8 +241,6 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemPictureEdit
         Inherits RepositoryItem
         Public Property SizeMode As PictureSizeMode
-        Public Property ShowMenu As Boolean = True
-        Public Property PictureAlignment As ContentAlignment = ContentAlignment.MiddleCenter
         Public Overrides Function CreateEditor() As BaseEdit
             Return New PictureEdit(Me)
         End Function
@@ -275,7 +251,8 @@ Namespace DevExpress.XtraEditors.Repository
         Inherits RepositoryItemPictureEdit
         Public ReadOnly Property Buttons As New EditorButtonCollection
         Public Sub New()
-            Buttons.Add(New EditorButton(ButtonPredefines.Combo))
+            Buttons.DefaultButton = New EditorButton(ButtonPredefines.Combo)
+            Buttons.Add(Buttons.DefaultButton)
         End Sub
     End Class
 
@@ -284,7 +261,6 @@ Namespace DevExpress.XtraEditors.Repository
         Public Event CheckedChanged As EventHandler
         Private _caption As String = ""
         Public Property AllowGrayed As Boolean
-        Public Property GlyphAlignment As HorzAlignment
         Public Property ValueChecked As Object = True
         Public Property ValueUnchecked As Object = False
         Public Property ValueGrayed As Object
@@ -342,9 +318,7 @@ Namespace DevExpress.XtraEditors.Repository
         Public Event ValueChanged As EventHandler
         Public Property Minimum As Integer
         Public Property Maximum As Integer = 10
-        Public Property SmallChange As Integer = 1
         Public Property LargeChange As Integer = 5
-        Public Property TickFrequency As Integer = 1
         Public Property TickStyle As TickStyle = TickStyle.BottomRight
         Public Property Orientation As Orientation
         Public Property AutoSize As Boolean = True
@@ -375,13 +349,10 @@ Namespace DevExpress.XtraEditors.Repository
         Public Event CustomDisplayText As CustomDisplayTextEventHandler
         Public Property Minimum As Integer
         Public Property Maximum As Integer = 100
-        Public Property [Step] As Integer = 10
         Public Property PercentView As Boolean = True
         Public Property ShowTitle As Boolean
         Public Property ProgressViewStyle As ProgressViewStyle
-        Public Property StartColor As Color
         Public Property EndColor As Color
-        Public Property ProgressKind As Integer
         Friend Sub RaiseCustomDisplayText(sender As Object, e As CustomDisplayTextEventArgs)
             RaiseEvent CustomDisplayText(sender, e)
         End Sub

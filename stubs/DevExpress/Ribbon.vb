@@ -28,9 +28,26 @@ Namespace DevExpress.XtraBars.Ribbon
     ''' <summary>A form with a ribbon at the top and a status bar at the bottom.</summary>
     Public Class RibbonForm
         Inherits Form
+        ''' <summary>A key that is an item's ItemShortcut clicks that item, but editing keys stay with a text box being edited.</summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+            Dim c As Control = Me
+            While TypeOf c Is ContainerControl AndAlso CType(c, ContainerControl).ActiveControl IsNot Nothing
+                c = CType(c, ContainerControl).ActiveControl
+            End While
+            Dim k = keyData And Keys.KeyCode
+            Dim editKey = k = Keys.Delete OrElse k = Keys.Back OrElse (keyData And Keys.Modifiers) = Keys.Control AndAlso "CVXZYA".Contains(ChrW(k))
+            If _ribbon IsNot Nothing AndAlso Not (TypeOf c Is TextBoxBase AndAlso editKey) Then
+                For Each item In _ribbon.Items
+                    If item IsNot Nothing AndAlso item.ItemShortcut IsNot Nothing AndAlso item.ItemShortcut.Key = keyData AndAlso item.Enabled AndAlso item.Shown Then
+                        item.PerformClick()
+                        Return True
+                    End If
+                Next
+            End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
         Private _ribbon As RibbonControl
         Public Property StatusBar As RibbonStatusBar
-        Public Property AllowFormGlass As DefaultBoolean
         Public ReadOnly Property LookAndFeel As New LookAndFeel.UserLookAndFeel
         ' The forms' code calls the string functions Left and Right by their bare names; with a
         ' string and a length these give them, without arguments the form's edges.
@@ -120,7 +137,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Property Name As String = ""
         Public Property Tag As Object
         Public Property Image As Image
-        Public Property KeyTip As String = ""
         Public Sub New()
             Groups = New RibbonPageGroupCollection(Me)
             AddHandler Groups.Changed, Sub() Ribbon?.RequestRebuild()
@@ -161,12 +177,7 @@ Namespace DevExpress.XtraBars.Ribbon
         Public ReadOnly Property ItemLinks As New BarItemLinkCollection
         Public Property Name As String = ""
         Public Property Tag As Object
-        Public Property ShowCaptionButton As Boolean = True
-        Public Property AllowMinimize As Boolean = True
-        Public Property AllowTextClipping As Boolean = True
         Public Property Glyph As Image
-        Public Property KeyTip As String = ""
-        Public Event CaptionButtonClick As EventHandler
         Public Sub New()
             AddHandler ItemLinks.Changed, Sub() Page?.Ribbon?.RequestRebuild()
         End Sub
@@ -201,7 +212,6 @@ Namespace DevExpress.XtraBars.Ribbon
     Public Class RibbonQuickAccessToolbar
         Private ReadOnly _ribbon As RibbonControl
         Public ReadOnly Property ItemLinks As New BarItemLinkCollection
-        Public Property ShowCustomizeItem As Boolean = True
         Friend Sub New(ribbon As RibbonControl)
             _ribbon = ribbon
             AddHandler ItemLinks.Changed, Sub() _ribbon.RequestRebuild()
@@ -259,7 +269,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Private _appCaption As String = ""
         Private _statusBar As RibbonStatusBar
         Public Event SelectedPageChanged As EventHandler
-        Public Event ApplicationButtonClick As EventHandler
         Public ReadOnly Property Pages As RibbonPageCollection
         Public ReadOnly Property Items As RibbonBarItems
         Public ReadOnly Property Toolbar As RibbonQuickAccessToolbar
@@ -271,20 +280,15 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Property ShowApplicationButton As DefaultBoolean = DefaultBoolean.Default
         Public Property ApplicationButtonText As String
         Public Property ApplicationIcon As Bitmap
-        Public Property ApplicationDocumentCaption As String = ""
         Public Property ApplicationButtonDropDownControl As Object
         Public Property AutoSizeItems As Boolean
         Public Property Images As Object
         Public Property LargeImages As Object
-        Public Property ShowToolbarCustomizeItem As Boolean = True
-        Public Property ShowPageHeadersMode As Integer
         Public Property Minimized As Boolean
-        Public Property AllowMinimizeRibbon As Boolean = True
         Public Property AllowKeyTips As Boolean = True
-        Public Property ShowExpandCollapseButton As DefaultBoolean
-        Public Property ToolbarLocation As Integer
-        Public Property SelectedPageWhenLoading As RibbonPage
 
+        ''' <summary>Top row, tab headers, a group (88) and room for the page's scroll bar.</summary>
+        Private Const RibbonHeight = 168
         Public Sub New()
             Pages = New RibbonPageCollection(Me)
             Items = New RibbonBarItems(Me)
@@ -292,13 +296,13 @@ Namespace DevExpress.XtraBars.Ribbon
             Manager.Form = Me
             AddHandler Pages.Changed, Sub() RequestRebuild()
             Dock = DockStyle.Top
-            Height = 148
+            Height = RibbonHeight
             Controls.Add(_tabs)
             Controls.Add(_top)
             AddHandler _tabs.SelectedIndexChanged, AddressOf TabChanged
         End Sub
         Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
-            MyBase.SetBoundsCore(x, y, width, 148, specified)
+            MyBase.SetBoundsCore(x, y, width, RibbonHeight, specified)
         End Sub
         Public Property ApplicationCaption As String
             Get
@@ -338,9 +342,6 @@ Namespace DevExpress.XtraBars.Ribbon
             _selected = CType(_tabs.SelectedTab.Tag, RibbonPage)
             RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
         End Sub
-        Public Function GetPageByText(text As String) As RibbonPage
-            Return Pages(text)
-        End Function
         ''' <summary>Asks for the tabs to be built again once the current work is done.</summary>
         Friend Sub RequestRebuild()
             If _pending OrElse Not IsHandleCreated Then Return
@@ -365,10 +366,7 @@ Namespace DevExpress.XtraBars.Ribbon
                 If menu IsNot Nothing OrElse ShowApplicationButton = DefaultBoolean.True Then
                     Dim b As New Button With {.Text = If(String.IsNullOrEmpty(ApplicationButtonText), "≡", ApplicationButtonText), .AutoSize = True, .Height = 22, .Margin = New Padding(1),
                                               .FlatStyle = FlatStyle.Flat, .Image = ApplicationIcon, .TextImageRelation = TextImageRelation.ImageBeforeText}
-                    AddHandler b.Click, Sub()
-                                            RaiseEvent ApplicationButtonClick(Me, EventArgs.Empty)
-                                            menu?.ShowPopup(b.PointToScreen(New Point(0, b.Height)))
-                                        End Sub
+                    AddHandler b.Click, Sub() menu?.ShowPopup(b.PointToScreen(New Point(0, b.Height)))
                     _top.Controls.Add(b)
                 End If
                 For Each l In Toolbar.ItemLinks
@@ -401,7 +399,7 @@ Namespace DevExpress.XtraBars.Ribbon
         End Sub
         ''' <summary>A group: its links in columns (large ones full height, small ones three high) over its caption.</summary>
         Private Function BuildGroup(g As RibbonPageGroup) As Control
-            Dim box As New Panel With {.Height = 92, .Margin = New Padding(1, 1, 3, 1)}
+            Dim box As New Panel With {.Height = 88, .Margin = New Padding(1, 1, 3, 1)}
             Dim cap As New Label With {.Text = g.Text, .Dock = DockStyle.Bottom, .Height = 16, .TextAlign = ContentAlignment.MiddleCenter, .ForeColor = SystemColors.GrayText}
             Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .WrapContents = True, .Padding = Padding.Empty}
             For Each l In g.ItemLinks
@@ -428,17 +426,11 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             RequestRebuild()
         End Sub
-        Public Sub ShowApplicationMenu()
-            TryCast(ApplicationButtonDropDownControl, PopupMenuBase)?.ShowPopup(PointToScreen(Point.Empty))
-        End Sub
     End Class
 
     ''' <summary>The menu of the ribbon's application button.</summary>
     Public Class ApplicationMenu
         Inherits PopupMenuBase
-        Public Property RightPaneControlContainer As Control
-        Public Property ShowRightPane As Boolean
-        Public Property BottomPaneControlContainer As Control
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
@@ -491,11 +483,8 @@ Namespace DevExpress.XtraBars.Ribbon
         Friend Group As GalleryItemGroup
         Public Property Description As String = ""
         Public Property ImageIndex As Integer = -1
-        Public Property HoverImageIndex As Integer = -1
         Public Property Image As Image
-        Public Property HoverImage As Image
         Public Property Tag As Object
-        Public Property Hint As String = ""
         Public Property Visible As Boolean = True
         Public Property SuperTip As SuperToolTip
         Public Sub New()
@@ -583,11 +572,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Sub New(gallery As Gallery.BaseGallery, item As GalleryItem)
             MyBase.New(gallery, item)
         End Sub
-        Public ReadOnly Property InRibbonGallery As Gallery.InRibbonGallery
-            Get
-                Return TryCast(Gallery, Gallery.InRibbonGallery)
-            End Get
-        End Property
     End Class
     Public Delegate Sub GalleryItemClickEventHandler(sender As Object, e As GalleryItemClickEventArgs)
 
@@ -599,13 +583,10 @@ Namespace DevExpress.XtraBars.Ribbon.Gallery
     Public Class BaseGallery
         Public ReadOnly Property Groups As GalleryItemGroupCollection
         Public Property Images As Object
-        Public Property HoverImages As Object
         Public Property ImageSize As New Size(32, 32)
         Public Property ColumnCount As Integer
         Public Property RowCount As Integer
         Public Property ShowItemText As Boolean
-        Public Property AllowHoverImages As Boolean
-        Public Property ItemCheckMode As Integer
         Public Property Appearance As New AppearanceObject
         Public Event ItemClick As GalleryItemClickEventHandler
         Public Sub New()
@@ -617,9 +598,6 @@ Namespace DevExpress.XtraBars.Ribbon.Gallery
         End Function
         Public Function GetItemByCaption(caption As String) As GalleryItem
             Return GetAllItems().FirstOrDefault(Function(i) i.Caption = caption)
-        End Function
-        Public Function GetCheckedItems() As List(Of GalleryItem)
-            Return GetAllItems().Where(Function(i) i.Checked).ToList()
         End Function
         Friend Function ImageOf(item As GalleryItem) As Image
             Return If(item.Image, ImageComboBoxEdit.ImageOf(Images, item.ImageIndex))

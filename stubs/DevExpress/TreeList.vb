@@ -14,10 +14,7 @@ Namespace DevExpress.XtraTreeList.Columns
     Public Class OptionsColumn
         Public Property AllowEdit As Boolean = True
         Public Property AllowMove As Boolean = True
-        Public Property AllowSize As Boolean = True
-        Public Property AllowSort As Boolean = True
         Public Property [ReadOnly] As Boolean
-        Public Property FixedWidth As Boolean
     End Class
 
     Public Class TreeListColumn
@@ -32,9 +29,6 @@ Namespace DevExpress.XtraTreeList.Columns
         Public Property MinWidth As Integer = 20
         Public Property Tag As Object
         Public ReadOnly Property OptionsColumn As New OptionsColumn
-        Public ReadOnly Property AppearanceCell As New AppearanceObject
-        Public ReadOnly Property AppearanceHeader As New AppearanceObject
-        Public Property Format As New XtraEditors.Repository.FormatInfo
         Public ReadOnly Property AbsoluteIndex As Integer
             Get
                 Return If(Owner Is Nothing, -1, Owner.Columns.IndexOf(Me))
@@ -109,11 +103,6 @@ Namespace DevExpress.XtraTreeList.Columns
                 Return Me.FirstOrDefault(Function(c) c.FieldName = fieldName OrElse c.Name = fieldName)
             End Get
         End Property
-        Public ReadOnly Property ColumnByFieldName(fieldName As String) As TreeListColumn
-            Get
-                Return Item(fieldName)
-            End Get
-        End Property
     End Class
 
 End Namespace
@@ -136,16 +125,6 @@ Namespace DevExpress.XtraTreeList.Nodes
         Public ReadOnly Property Count As Integer
             Get
                 Return _list.Count
-            End Get
-        End Property
-        Public ReadOnly Property FirstNode As TreeListNode
-            Get
-                Return _list.FirstOrDefault()
-            End Get
-        End Property
-        Public ReadOnly Property LastNode As TreeListNode
-            Get
-                Return _list.LastOrDefault()
             End Get
         End Property
         Public Function IndexOf(node As TreeListNode) As Integer
@@ -190,11 +169,17 @@ Namespace DevExpress.XtraTreeList.Nodes
         Friend Parent As TreeListNode
         Public Property Tag As Object
         Public Property Id As Integer
-        Public Property Visible As Boolean = True
+        Private _visible As Boolean = True
+        Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(value As Boolean)
+                _visible = value : _owner.Invalidate()
+            End Set
+        End Property
         Public Property Checked As Boolean
         Public Property ImageIndex As Integer = -1
-        Public Property SelectImageIndex As Integer = -1
-        Public Property StateImageIndex As Integer = -1
         Public ReadOnly Property Nodes As TreeListNodes
         Friend Sub New(owner As TreeList, parent As TreeListNode)
             _owner = owner : Me.Parent = parent
@@ -226,23 +211,6 @@ Namespace DevExpress.XtraTreeList.Nodes
                 Return If(Parent Is Nothing, Me, Parent.RootNode)
             End Get
         End Property
-        Public ReadOnly Property PrevNode As TreeListNode
-            Get
-                Dim l = Owner.List : Dim i = l.IndexOf(Me)
-                Return If(i > 0, l(i - 1), Nothing)
-            End Get
-        End Property
-        Public ReadOnly Property NextNode As TreeListNode
-            Get
-                Dim l = Owner.List : Dim i = l.IndexOf(Me)
-                Return If(i >= 0 AndAlso i < l.Count - 1, l(i + 1), Nothing)
-            End Get
-        End Property
-        Public ReadOnly Property FirstNode As TreeListNode
-            Get
-                Return Nodes.FirstNode
-            End Get
-        End Property
         Friend ReadOnly Property Owner As TreeListNodes
             Get
                 Return If(Parent Is Nothing, _owner.Nodes, Parent.Nodes)
@@ -266,12 +234,6 @@ Namespace DevExpress.XtraTreeList.Nodes
             For Each n As TreeListNode In Nodes
                 n.ExpandAll()
             Next
-        End Sub
-        Public Sub CollapseAll()
-            For Each n As TreeListNode In Nodes
-                n.CollapseAll()
-            Next
-            Expanded = False
         End Sub
         Public Property Selected As Boolean
             Get
@@ -345,9 +307,6 @@ Namespace DevExpress.XtraTreeList.Nodes
             n._expanded = _expanded
             Return n
         End Function
-        Public Function IsVisible() As Boolean
-            Return Parent Is Nothing OrElse (Parent.Expanded AndAlso Parent.IsVisible())
-        End Function
     End Class
 
 End Namespace
@@ -376,7 +335,6 @@ Namespace DevExpress.XtraTreeList
         Public Property HitInfoType As HitInfoType
         Public Property Node As TreeListNode
         Public Property Column As TreeListColumn
-        Public Property MousePoint As Point
     End Class
 
     Public Class NodeEventArgs
@@ -444,8 +402,6 @@ Namespace DevExpress.XtraTreeList
         Public Property AutoMoveRowFocus As Boolean
         Public Property AutoFocusNewNode As Boolean
         Public Property Enabled As Boolean = True
-        Public Property ImmediateEditor As Boolean = True
-        Public Property KeepSelectedOnClick As Boolean = True
     End Class
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class TreeListOptionsView
@@ -454,18 +410,12 @@ Namespace DevExpress.XtraTreeList
         Public Property ShowVertLines As Boolean = True
         Public Property ShowIndicator As Boolean = True
         Public Property ShowRoot As Boolean = True
-        Public Property ShowButtons As Boolean = True
-        Public Property ShowFocusedFrame As Boolean = True
         Public Property AutoWidth As Boolean = True
-        Public Property EnableAppearanceEvenRow As Boolean
-        Public Property EnableAppearanceOddRow As Boolean
     End Class
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class TreeListOptionsSelection
         Public Property EnableAppearanceFocusedCell As Boolean = True
-        Public Property EnableAppearanceFocusedRow As Boolean = True
         Public Property MultiSelect As Boolean
-        Public Property InvertSelection As Boolean
     End Class
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class TreeListAppearanceCollection
@@ -473,14 +423,10 @@ Namespace DevExpress.XtraTreeList
         Public ReadOnly Property FocusedRow As New AppearanceObject
         Public ReadOnly Property FocusedCell As New AppearanceObject
         Public ReadOnly Property SelectedRow As New AppearanceObject
-        Public ReadOnly Property HideSelectionRow As New AppearanceObject
         Public ReadOnly Property EvenRow As New AppearanceObject
-        Public ReadOnly Property OddRow As New AppearanceObject
         Public ReadOnly Property HorzLine As New AppearanceObject
         Public ReadOnly Property VertLine As New AppearanceObject
-        Public ReadOnly Property HeaderPanel As New AppearanceObject
         Public ReadOnly Property Empty As New AppearanceObject
-        Public ReadOnly Property TreeLine As New AppearanceObject
     End Class
 
     ''' <summary>The selected nodes: the focused one.</summary>
@@ -535,8 +481,6 @@ Namespace DevExpress.XtraTreeList
         Public Property FixedLineWidth As Integer = 2
         Public Property TreeLevelWidth As Integer = 18
         Public Property RowHeight As Integer = -1
-        Public Property StateImageList As Object
-        Public Property SelectImageList As Object
         Public Event FocusedNodeChanged As FocusedNodeChangedEventHandler
         Public Event AfterFocusNode As NodeEventHandler
         Public Event BeforeExpand As BeforeExpandEventHandler
@@ -545,7 +489,6 @@ Namespace DevExpress.XtraTreeList
         Public Event AfterCollapse As NodeEventHandler
         Public Event NodeCellStyle As GetCustomNodeCellStyleEventHandler
         Public Event CustomDrawNodeCell As CustomDrawNodeCellEventHandler
-        Public Event NodeChanged As NodeEventHandler
 
         Public Sub New()
             Nodes = New TreeListNodes(Me, Nothing)
@@ -591,7 +534,7 @@ Namespace DevExpress.XtraTreeList
             n.SetValues(nodeData)
             If parentNode Is Nothing Then Nodes.Append(n) Else parentNode.Nodes.Append(n)
             Changed()
-            If _focused Is Nothing AndAlso _load = 0 AndAlso _update = 0 Then FocusedNode = n
+            If (_focused Is Nothing OrElse OptionsBehavior.AutoFocusNewNode) AndAlso _load = 0 AndAlso _update = 0 Then FocusedNode = n
             Return n
         End Function
         Friend Sub ResetIds()
@@ -619,14 +562,8 @@ Namespace DevExpress.XtraTreeList
         Public Sub ClearNodes()
             Nodes.Clear()
         End Sub
-        Public Sub DeleteNode(node As TreeListNode)
-            Nodes.Remove(node)
-        End Sub
         Public Function FindNodeByID(id As Integer) As TreeListNode
             Return AllNodes(Nodes).FirstOrDefault(Function(n) n.Id = id)
-        End Function
-        Public Function FindNodeByFieldValue(fieldName As String, value As Object) As TreeListNode
-            Return AllNodes(Nodes).FirstOrDefault(Function(n) Object.Equals(n.GetValue(fieldName), value))
         End Function
         Private Shared Iterator Function AllNodes(list As TreeListNodes) As IEnumerable(Of TreeListNode)
             For Each n As TreeListNode In list
@@ -639,11 +576,6 @@ Namespace DevExpress.XtraTreeList
         Public Sub ExpandAll()
             For Each n As TreeListNode In Nodes
                 n.ExpandAll()
-            Next
-        End Sub
-        Public Sub CollapseAll()
-            For Each n As TreeListNode In Nodes
-                n.CollapseAll()
             Next
         End Sub
         Friend Function ChangeExpanded(n As TreeListNode, value As Boolean) As Boolean
@@ -677,18 +609,13 @@ Namespace DevExpress.XtraTreeList
         Public Sub EndUpdate()
             _update = Math.Max(0, _update - 1)
             Changed()
+            If _update = 0 AndAlso _load = 0 AndAlso _focused Is Nothing AndAlso Rows.Count > 0 Then FocusedNode = Rows(0)
         End Sub
         Public Sub BeginSort()
             _update += 1
         End Sub
         Public Sub EndSort()
             EndUpdate()
-        End Sub
-        Public Sub LayoutChanged()
-            Changed()
-        End Sub
-        Public Sub RefreshDataSource()
-            Changed()
         End Sub
 
         ' ---- focus ----
@@ -717,12 +644,6 @@ Namespace DevExpress.XtraTreeList
             RaiseEvent FocusedNodeChanged(Me, New FocusedNodeChangedEventArgs(old, _focused))
             RaiseEvent AfterFocusNode(Me, New NodeEventArgs(_focused))
         End Sub
-        Public Sub SetFocusedNode(node As TreeListNode)
-            FocusedNode = node
-        End Sub
-        Public Sub SelectNode(node As TreeListNode)
-            FocusedNode = node
-        End Sub
         Public Sub MakeNodeVisible(node As TreeListNode)
             Dim i = Rows.IndexOf(node)
             If i < 0 Then Return
@@ -732,15 +653,6 @@ Namespace DevExpress.XtraTreeList
                 TopVisibleNodeIndex = i - VisibleRowCount + 1
             End If
         End Sub
-        Public Function GetVisibleIndexByNode(node As TreeListNode) As Integer
-            Return Rows.IndexOf(node)
-        End Function
-        Public Function GetNodeByVisibleIndex(index As Integer) As TreeListNode
-            Return If(index >= 0 AndAlso index < Rows.Count, Rows(index), Nothing)
-        End Function
-        Public Function GetNodeList() As List(Of TreeListNode)
-            Return AllNodes(Nodes).ToList()
-        End Function
 
         ' ---- layout ----
 
@@ -770,11 +682,10 @@ Namespace DevExpress.XtraTreeList
             _rows = Nothing
             If _update = 0 AndAlso _load = 0 Then Invalidate()
         End Sub
+        ''' <summary>The shown rows are worked out again at the next paint (not while loading or updating).</summary>
         Public Shadows Sub Invalidate()
             _rows = Nothing
-            If _update > 0 Then Return
-            UpdateScroll()
-            MyBase.Invalidate()
+            If _update = 0 AndAlso _load = 0 Then MyBase.Invalidate()
         End Sub
         Private ReadOnly Property RowH As Integer
             Get
@@ -833,7 +744,7 @@ Namespace DevExpress.XtraTreeList
         End Function
 
         Public Function CalcHitInfo(pt As Point) As TreeListHitInfo
-            Dim h As New TreeListHitInfo With {.MousePoint = pt, .HitInfoType = HitInfoType.None}
+            Dim h As New TreeListHitInfo With {.HitInfoType = HitInfoType.None}
             If pt.Y < HeaderH Then
                 h.HitInfoType = HitInfoType.Column
                 h.Column = ColumnBounds().FirstOrDefault(Function(c) pt.X >= c.Item2 AndAlso pt.X < c.Item2 + c.Item3)?.Item1
@@ -858,6 +769,7 @@ Namespace DevExpress.XtraTreeList
         ' ---- painting ----
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            UpdateScroll()
             Dim g = e.Graphics
             g.Clear(If(Appearance.Empty.BackColor.IsEmpty, BackColor, Appearance.Empty.BackColor))
             Dim cols = ColumnBounds()
@@ -904,7 +816,7 @@ Namespace DevExpress.XtraTreeList
                     End If
                     If OptionsView.ShowVertLines Then g.DrawLine(SystemPens.ControlLight, x + w - 1, y, x + w - 1, y + rh)
                 Next
-                If OptionsView.ShowButtons AndAlso n.HasChildren AndAlso (OptionsView.ShowRoot OrElse n.Level > 0) Then
+                If n.HasChildren AndAlso (OptionsView.ShowRoot OrElse n.Level > 0) Then
                     Dim bx = Indicator + (n.Level + If(OptionsView.ShowRoot, 1, 0) - 1) * TreeLevelWidth + (TreeLevelWidth - 9) \ 2
                     Dim by = y + (rh - 9) \ 2
                     g.FillRectangle(SystemBrushes.Window, bx, by, 8, 8)
@@ -913,7 +825,7 @@ Namespace DevExpress.XtraTreeList
                     If Not n.Expanded Then g.DrawLine(SystemPens.ControlText, bx + 4, by + 2, bx + 4, by + 6)
                 End If
                 If OptionsView.ShowHorzLines Then g.DrawLine(SystemPens.ControlLight, 0, y + rh - 1, ClientSize.Width, y + rh - 1)
-                If focused AndAlso Focused AndAlso OptionsView.ShowFocusedFrame Then ControlPaint.DrawFocusRectangle(g, New Rectangle(0, y, ClientSize.Width - If(_scroll.Visible, _scroll.Width, 0), rh))
+                If focused AndAlso Focused Then ControlPaint.DrawFocusRectangle(g, New Rectangle(0, y, ClientSize.Width - If(_scroll.Visible, _scroll.Width, 0), rh))
             Next
             If _borderStyle <> BorderStyles.NoBorder Then ControlPaint.DrawBorder(g, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
             MyBase.OnPaint(e)
@@ -933,10 +845,23 @@ Namespace DevExpress.XtraTreeList
             End If
             MyBase.OnMouseDown(e)
         End Sub
+        Private _menuPending As Boolean
+        ''' <summary>The context menu opens after MouseUp, so a menu chosen in a MouseUp handler is the one shown.</summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            If m.Msg = &H7B AndAlso (MouseButtons And MouseButtons.Right) <> 0 Then _menuPending = True : Return
+            MyBase.WndProc(m)
+        End Sub
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If _menuPending Then
+                _menuPending = False
+                If ContextMenuStrip IsNot Nothing AndAlso Not ContextMenuStrip.Visible Then ContextMenuStrip.Show(MousePosition)
+            End If
+        End Sub
         Protected Overrides Sub OnDoubleClick(e As EventArgs)
             Dim h = CalcHitInfo(PointToClient(MousePosition))
-            If OptionsBehavior.AllowExpandOnDblClick AndAlso h.Node IsNot Nothing AndAlso h.Node.HasChildren AndAlso h.HitInfoType <> HitInfoType.Button Then h.Node.Expanded = Not h.Node.Expanded
             MyBase.OnDoubleClick(e)
+            If OptionsBehavior.AllowExpandOnDblClick AndAlso h.Node IsNot Nothing AndAlso h.Node.HasChildren AndAlso h.HitInfoType <> HitInfoType.Button Then h.Node.Expanded = Not h.Node.Expanded
         End Sub
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
             TopVisibleNodeIndex -= Math.Sign(e.Delta) * 3

@@ -260,21 +260,11 @@ End Namespace
 
 Namespace DevExpress.LookAndFeel
 
-    Public Enum LookAndFeelStyle
-        Flat = 0
-        UltraFlat = 1
-        Style3D = 2
-        Office2003 = 3
-        Skin = 4
-    End Enum
-
     ''' <summary>Skin settings: stored only, the stand-in paints plainly.</summary>
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class UserLookAndFeel
         Public Property SkinName As String = "DevExpress Style"
         Public Property UseDefaultLookAndFeel As Boolean = True
-        Public Property UseWindowsXPTheme As Boolean
-        Public Property Style As LookAndFeelStyle = LookAndFeelStyle.Skin
         Public Shared ReadOnly Property [Default] As New UserLookAndFeel
         Public Sub SetSkinStyle(name As String)
             SkinName = name

@@ -234,7 +234,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("1010")>  _
         Public Property Resursai_RelativeLeft() As Long
             Get
                 Return CType(Me("Resursai_RelativeLeft"),Long)

@@ -1,0 +1,175 @@
+Imports System.Globalization
+Imports System.Reflection
+Imports System.Threading
+Imports Extracts
+
+Public Class ExtractsTests
+
+    ''' <summary>A copy of DOCS' sample complex; in S001 Pamatai two sections, a resource flagged 55 and two equal labour rows.</summary>
+    Friend Shared Function Duomenys(Optional ByVal dst As String = Nothing) As String
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Dim src As String = Path.Combine(Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName, "DOCS", "K001 Gyvenamasis namas Vilniuje -=1ae")
+        If dst Is Nothing Then dst = Path.Combine(Path.GetTempPath(), "extest_" & Guid.NewGuid().ToString("N"), Path.GetFileName(src))
+        For Each f As String In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
+            Dim t As String = dst & f.Substring(src.Length)
+            Directory.CreateDirectory(Path.GetDirectoryName(t))
+            File.Copy(f, t, True)
+        Next
+        Dim S As String = Path.Combine(dst, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls")
+        Dim wb = SpreadsheetGear.Factory.GetWorkbook(S)
+        With wb.ActiveWorksheet
+            Dim p As Integer = .Cells("cPozymis").Column, n As Integer = .Cells("cPavadinimas").Column
+            .Cells(19, n).Value = "Darbininkas 3 kat."
+            .Cells(20, p).Value = 55
+            For Each e As Object() In New Object()() {New Object() {21, "1000-01", ""}, New Object() {13, "1000", "Pamatai"}, New Object() {13, "1000-01", ""}, New Object() {10, "1000", "Žemės darbai"}}
+                .Cells(e(0), 0).EntireRow.Insert()
+                .Cells(e(0), p).Value = e(1) : .Cells(e(0), n).Value = e(2)
+            Next
+        End With
+        wb.Save() : wb.Close()
+        Return dst
+    End Function
+
+    Private Shared ReadOnly Property Forma As frmMain
+        Get
+            Return Extracts.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    Private Shared Sub Kviesti(ByVal vardas As String, ByVal ParamArray args() As Object)
+        GetType(frmMain).GetMethod(vardas, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public).Invoke(Forma, args)
+    End Sub
+
+    ''' <summary>Opens the estimate in frmDOC and sets the three options (Tag 1 = on), as MakeExtract and the ribbon leave them.</summary>
+    Private Shared Sub Samata(ByVal failas As String, ByVal skyriai As Integer, ByVal kainos As Integer, ByVal kodas As Integer)
+        With Extracts.My.MyProject.Forms.frmDOC.WorkbookView1.ActiveWorkbookSet.Workbooks
+            .Close() : .Open(failas)
+        End With
+        Forma.checkSkyriai.Tag = skyriai : Forma.checkKainosSumos.Tag = kainos : Forma.checkKodas.Tag = kodas
+    End Sub
+
+    Private Shared Function Eilute(ByVal ws As SpreadsheetGear.IWorksheet, ByVal pavadinimas As String, Optional ByVal nuo As Integer = 0) As Integer
+        For r As Integer = Math.Max(nuo, ws.Cells("cPavadinimas").Row + 1) To 200
+            If ws.Cells(r, ws.Cells("cPavadinimas").Column).Text = pavadinimas Then Return r
+        Next
+        Throw New Exception("nėra " & pavadinimas)
+    End Function
+
+    Private Shared Function Langelis(ByVal ws As SpreadsheetGear.IWorksheet, ByVal r As Integer, ByVal vardas As String) As SpreadsheetGear.IRange
+        Return ws.Cells(r, ws.Cells(vardas).Column)
+    End Function
+
+    <Fact>
+    Public Sub Medziagos_Samatai_Su_Skyriais()
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 1, 1, 1)
+        Kviesti("ExtractMED", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim p As Integer = Eilute(ws, "Pamatai")
+        ' Sections in source order; inside "Pamatai" the rows sorted by sum, largest first.
+        Assert.Equal("1000-01", Langelis(ws, p - 1, "cPozymis").Text)
+        Assert.Equal({"Betonas C20/25", "Armatūra A-III", "Bituminė mastika", ""}, Enumerable.Range(p + 1, 4).Select(Function(r) Langelis(ws, r, "cPavadinimas").Text).ToArray)
+        Assert.Equal("21-0045", Langelis(ws, p + 1, "cKodas").Text)
+        Assert.Equal(3114.06, CDbl(Langelis(ws, p + 1, "cSuma").Value), 2)
+        Assert.Equal(4733.07, CDbl(Langelis(ws, p + 4, "cSuma").Value), 2)
+        Assert.Equal(4733.07, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Pakeitimai_I_Samata_Skyriuje()
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 1, 1, 1)
+        Forma.ExtractWhat = "S" : Forma.EstimateToLoad = S
+        Kviesti("bDarboJegaRed_ItemClick", Forma, Nothing)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Betonuotojas 4 kat.")
+        Langelis(ws, r, "cKaina").Value = 12 : Langelis(ws, r, "cKiekis").Value = 70
+        Forma.DocumentReady = True
+        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {ws.Cells(r, 0).EntireRow}, Nothing))
+        Assert.Equal("x", ws.Cells(r, 18).Text)
+        Kviesti("bISamata_ItemClick", Forma, Nothing)
+        Dim sam = SpreadsheetGear.Factory.GetWorkbook(Path.Combine(S, "samata.xls")).ActiveWorksheet
+        Dim b As Integer = Eilute(sam, "Betonuotojas 4 kat.")
+        Assert.Equal(12.0, CDbl(Langelis(sam, b, "cKaina").Value), 6)
+        Assert.Equal("1-04", Langelis(sam, b, "cKodas").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Pakeitimai_Samatos_Programai()
+        ' File mode (estimate.exe's copy, no EstimateToSave): the edits go to stdout.
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Forma.EstimateToSave = ""
+        Kviesti("ExtractMED", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Betonas C20/25")
+        Langelis(ws, r, "cPavadinimas").Value = "Betonas C25/30"
+        Forma.DocumentReady = True
+        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {Langelis(ws, r, "cPavadinimas")}, Nothing))
+        Dim isvestis As New StringWriter, senas As TextWriter = Console.Out
+        Console.SetOut(isvestis)
+        Try
+            Kviesti("bISamata_ItemClick", Forma, Nothing)
+        Finally
+            Console.SetOut(senas)
+        End Try
+        Assert.Equal({"MoveToTop", "NoSections", "R|Betonas C25/30|21-0045|m3|86|36,21|Betonas C20/25|21-0045|m3|86|36,21|21", "TheEnd"},
+                     isvestis.ToString.Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
+    <Fact>
+    Public Sub Darbo_Jega_Kompleksui()
+        ' Complex mode, options off: labour of both objects, equal rows merged, codes and prices cleared.
+        Dim K As String = Duomenys()
+        Forma.checkSkyriai.Tag = 0 : Forma.checkKainosSumos.Tag = 0 : Forma.checkKodas.Tag = 0
+        Forma.ExtractWhat = "K" : Forma.EstimateToLoad = K
+        Kviesti("bDarboJegaRed_ItemClick", Forma, Nothing)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Darbininkas 3 kat.")
+        Assert.Equal(32.88, CDbl(Langelis(ws, r, "cKiekis").Value), 2)
+        Assert.Throws(Of Exception)(Function() Eilute(ws, "Darbininkas 3 kat.", r + 1))
+        Assert.Equal(1.6 * 12, CDbl(Langelis(ws, Eilute(ws, "Santechnikas 4 kat."), "cKiekis").Value), 6)
+        Assert.Equal("", Langelis(ws, r, "cKodas").Text)
+        Assert.Equal("", Langelis(ws, r, "cKaina").Text)
+        Assert.Equal("Gyvenamasis namas Vilniuje", ws.Cells("B2").Text)
+        Assert.Equal("...", ws.Cells("B3").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Darbo_Sanaudos_Ataskaitoms()
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Kviesti("bDarboJegaAtask_ItemClick", Forma, Nothing)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Betoniniai juostiniai pamatai")
+        ' 35,5 m3 × 1,9 h = 67,45 h at 11,20 €/h.
+        Assert.Equal(67.45, CDbl(Langelis(ws, r, "cNorma").Value), 6)
+        Assert.Equal(11.2, CDbl(Langelis(ws, r, "cKaina").Value), 6)
+        Assert.Equal(755.44, CDbl(Langelis(ws, r, "cSuma").Value), 6)
+        Assert.Equal(1067.8, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 6)
+    End Sub
+
+    <Fact>
+    Public Sub Pagal_Pozymi()
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Forma.ePozymis.EditValue = "55"
+        Kviesti("bPagalPozymi_CheckedChanged", Forma, Nothing)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
+        Assert.Equal({"Bituminė mastika", "Iš viso:"}, {Langelis(ws, r, "cPavadinimas").Text, Langelis(ws, r + 1, "cPavadinimas").Text})
+    End Sub
+
+    <Fact>
+    Public Sub Spausdinimo_Sritis()
+        ' The print document covers the extract down to the "Iš viso" row after rows are inserted.
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractMED", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Using d = Forma.CreatePrintDocument(Forma.WorkbookView1.ActiveWorkbook)
+            Assert.True(ws.Range(ws.PageSetup.PrintArea).Row + ws.Range(ws.PageSetup.PrintArea).RowCount > Eilute(ws, "Darbo užmokestis pagal sąmatą:"))
+        End Using
+    End Sub
+
+End Class

@@ -177,14 +177,19 @@ Public Class EstimateTests
         Assert.Equal(Suma(s + 1), Suma(Eilute("4000-01")), 2)
     End Sub
 
-    <Fact>
-    Public Sub InsertFromDB_Ikainio_Eilute_Iterpiama_Su_Formulemis()
-        Atidaryti()
+    ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row.</summary>
+    Private Shared Sub IterptiIsDB()
         Ws.Cells(Eilute("4000-01"), 0).Select()
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
         Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|10,1~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|2,21~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|98~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|1,08~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|3,5|1|1|1|1|1|1|3,5~"
         Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({linija})
         Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
+    End Sub
+
+    <Fact>
+    Public Sub InsertFromDB_Ikainio_Eilute_Iterpiama_Su_Formulemis()
+        Atidaryti()
+        IterptiIsDB()
         Dim r As Integer = Eilute("4000-01")
         Dim i As Integer = r - 6
         Assert.Equal("N7-43-1", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
@@ -214,6 +219,21 @@ Public Class EstimateTests
                 server.Kill()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Kainos_Perskaiciuojamos_Pagal_Kainu_Lygi()
+        Atidaryti()
+        IterptiIsDB()
+        Forma.LoadKainuLygiai()
+        Assert.True(False, String.Join(" ## ", Forma.RepositoryItemComboBox4.Items.Cast(Of Object).Select(Function(x) CStr(x))))
+        Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("KR2401"))
+        Forma.bRefresh_KainuLygis.PerformClick()
+        Dim i As Integer = Eilute("4000-01") - 6
+        ' D0035 has a KR2401 price; M1203 has none and takes the next level's price without transport.
+        Assert.Equal(11.2, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 2)
+        Assert.Equal(2.05, CDbl(Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value), 2)
+        Assert.StartsWith("Remonto darbų kainos", Ws.Cells("KainuLygis").Text)
     End Sub
 
 End Class

@@ -41,12 +41,12 @@ Partial Module PrintForms
         xlPrintBaseCosts = ns.GetName("PrintBaseCosts") 'Atspausdinti pagrindu naudotus bazinius įkainius bei jų kodus"
         xlPrintBaseNorms = ns.GetName("PrintBaseNorms") 'Atspausdinti pagrindu naudotas bazines sąnaudų normas bei jų kodus"
 
-        ' Four presets in a fixed order: "Pilna plati", "Pilna siaura", "Be resursų" and
-        ' "Konkursinė". Column and Row values are 1 to show and 0 to hide. For example, "Pilna
+        ' Five presets in a fixed order: "Pilna plati", "Pilna siaura", "Be resursų",
+        ' "Konkursinė" and the act form "F2"; Picture is the image index in the forms gallery. Column and Row values are 1 to show and 0 to hide. For example, "Pilna
         ' siaura" differs from "Pilna plati" only by hiding the Darbas, Medžiagos and Mechanzimai
         ' columns. Flag elements hold the strings TRUE or FALSE.
         root = <PrintForms>
-                   <PrintForm Name="Pilna plati">
+                   <PrintForm Name="Pilna plati" Picture="1">
                        <Template>samata.tpl</Template>
                        <TemplateVariant>0</TemplateVariant>
                        <Columns>
@@ -82,7 +82,7 @@ Partial Module PrintForms
                        <PrintBaseCosts>FALSE</PrintBaseCosts>
                        <PrintBaseNorms>FALSE</PrintBaseNorms>
                    </PrintForm>
-                   <PrintForm Name="Pilna siaura">
+                   <PrintForm Name="Pilna siaura" Picture="0">
                        <Template>samata.tpl</Template>
                        <TemplateVariant>0</TemplateVariant>
                        <Columns>
@@ -118,7 +118,7 @@ Partial Module PrintForms
                        <PrintBaseCosts>FALSE</PrintBaseCosts>
                        <PrintBaseNorms>FALSE</PrintBaseNorms>
                    </PrintForm>
-                   <PrintForm Name="Be resursų">
+                   <PrintForm Name="Be resursų" Picture="2">
                        <Template>samataBR.tpl</Template>
                        <TemplateVariant>0</TemplateVariant>
                        <Columns>
@@ -154,9 +154,45 @@ Partial Module PrintForms
                        <PrintBaseCosts>FALSE</PrintBaseCosts>
                        <PrintBaseNorms>FALSE</PrintBaseNorms>
                    </PrintForm>
-                   <PrintForm Name="Konkursinė">
+                   <PrintForm Name="Konkursinė" Picture="3">
                        <Template>samataK.tpl</Template>
                        <TemplateVariant>0</TemplateVariant>
+                       <Columns>
+                           <Column Name="Eil.Nr.">1</Column>
+                           <Column Name="Pavadinimas">1</Column>
+                           <Column Name="Kodas">1</Column>
+                           <Column Name="Mato vnt">1</Column>
+                           <Column Name="Norma">0</Column>
+                           <Column Name="Kaina">1</Column>
+                           <Column Name="Kiekis">1</Column>
+                           <Column Name="Suma">1</Column>
+                           <Column Name="Darbas">0</Column>
+                           <Column Name="Medžiagos">0</Column>
+                           <Column Name="Mechanzimai">0</Column>
+                       </Columns>
+                       <Rows>
+                           <Row Name="Darbas">1</Row>
+                           <Row Name="Medžiagos">1</Row>
+                           <Row Name="Mechanizmai">1</Row>
+                           <Row Name="Įrengimai">1</Row>
+                           <Row Name="Su požymiu">1</Row>
+                           <Row Name="Įkainiai">1</Row>
+                           <Row Name="Skyriai, poskyriai">1</Row>
+                           <Row Name="Pastabos">1</Row>
+                       </Rows>
+                       <WithIndice_value>55</WithIndice_value>
+                       <Calculations>1</Calculations>
+                       <SwapCostAndQuality>FALSE</SwapCostAndQuality>
+                       <UnboldTasks>TRUE</UnboldTasks>
+                       <UnboldSections>TRUE</UnboldSections>
+                       <DoNotPrintZeroValuedRows>TRUE</DoNotPrintZeroValuedRows>
+                       <DoNotPrintEmptySectios>TRUE</DoNotPrintEmptySectios>
+                       <PrintBaseCosts>FALSE</PrintBaseCosts>
+                       <PrintBaseNorms>FALSE</PrintBaseNorms>
+                   </PrintForm>
+                   <PrintForm Name="F2" Picture="2">
+                       <Template>AktoF2</Template>
+                       <TemplateVariant>Standartinė</TemplateVariant>
                        <Columns>
                            <Column Name="Eil.Nr.">1</Column>
                            <Column Name="Pavadinimas">1</Column>

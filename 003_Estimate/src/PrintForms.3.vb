@@ -16,6 +16,7 @@ Partial Module PrintForms
             ggroup.Items.Clear()
 
             g = New System.Xml.XmlDocument
+            If Not IO.File.Exists(Application.StartupPath + "\printforms.xml") Then _FirstSave()
             g.Load(Application.StartupPath + "\printforms.xml")
 
             Dim gr As System.Xml.XmlNode
@@ -144,7 +145,7 @@ Partial Module PrintForms
     Sub LoadVariants(ByVal TemplateFile As String)
         ' The templates folder sits beside the program folder, one level up. For template T,
         ' T.v1.xls yields the variant v1.
-        Dim Files = My.Computer.FileSystem.GetFiles(System.IO.Directory.GetParent(Application.StartupPath).FullName + "\templates\", FileIO.SearchOption.SearchTopLevelOnly, TemplateFile + ".*.xls")
+        Dim Files = My.Computer.FileSystem.GetFiles(System.IO.Directory.GetParent(Application.StartupPath).FullName + "\Templates\", FileIO.SearchOption.SearchTopLevelOnly, TemplateFile + ".*.xls")
         Dim fff As String
         PrintForms_parameters.TemplateVariant.Properties.Items.Clear()
         For Each fff In Files

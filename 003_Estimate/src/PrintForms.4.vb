@@ -54,8 +54,8 @@ Partial Module PrintForms
                 With oView.ActiveWorkbookSet.Workbooks
 
                     ' For example, TemplateFile "A" and TemplateVariant "1" open "<parent of
-                    ' startup folder>\templates\A.1.xls".
-                    .Open(System.IO.Directory.GetParent(Application.StartupPath).FullName & "\templates\" & CType(PrintForms_parameters.TemplateFile, DevExpress.XtraEditors.TextEdit).Text & "." & CType(PrintForms_parameters.TemplateVariant, DevExpress.XtraEditors.TextEdit).Text & ".xls")
+                    ' startup folder>\Templates\A.1.xls".
+                    .Open(System.IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\" & CType(PrintForms_parameters.TemplateFile, DevExpress.XtraEditors.TextEdit).Text & "." & CType(PrintForms_parameters.TemplateVariant, DevExpress.XtraEditors.TextEdit).Text & ".xls")
                 End With
 
                 Dim tBook As SpreadsheetGear.IWorkbook

@@ -80,7 +80,7 @@ Public Class PrintForms_parameters
         ' Runs Templates.exe with one argument: form name, "}}", then the template file name
         ' lowercased without ".xls". Example: form "A" with "Budget.XLS" gives "Templates.exe
         ' A}}budget".
-        Shell(System.Windows.Forms.Application.StartupPath & "\Templates.exe " & PrintForms_list.SelectedItem & "}}" & Replace(LCase(TemplateFile.Text), ".xls", ""), AppWinStyle.NormalFocus)
+        Shell(System.Windows.Forms.Application.StartupPath & IO.Path.DirectorySeparatorChar & "Templates.exe " & PrintForms_list.SelectedItem & "}}" & Replace(LCase(TemplateFile.Text), ".xls", ""), AppWinStyle.NormalFocus)
     End Sub
 
     Private Sub SimpleButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton4.Click

@@ -404,17 +404,17 @@ Public Class frmDOC
 
     Sub MakeF3(ByVal plati As Boolean)
         Dim SuLt As Boolean
-        Dim AktoForma As String = "AktoF3p.Standartinė.XLS"
+        Dim AktoForma As String = "AktoF3p.Standartinė.xls"
 
         Me.Text = "Akto forma Nr. 3 (plati)"
         If plati = False Then
-            AktoForma = "AktoF3s.Standartinė.XLS"
+            AktoForma = "AktoF3s.Standartinė.xls"
             Me.Text = "Akto forma Nr. 3 (siaura)"
         End If
         With WorkbookView1
             .GetLock()
             .ActiveWorkbookSet.Workbooks.Close()
-            .ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\templates\" & AktoForma)
+            .ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\Templates\" & AktoForma)
 
             Dim irengimaiSuma As Double
             Dim iseVISO As Long
@@ -524,11 +524,11 @@ Public Class frmDOC
     End Sub
 
     Sub MakeF29(ByVal gamybine As Boolean)
-        Dim AktoForma As String = "AktoF29g.Standartinė.XLS"
+        Dim AktoForma As String = "AktoF29g.Standartinė.xls"
         Dim PozymisTxt As String
         Me.Text = "Akto forma Nr. 29 (gamybinė)"
         If gamybine = False Then
-            AktoForma = "AktoF29buh.Standartinė.XLS"
+            AktoForma = "AktoF29buh.Standartinė.xls"
             Me.Text = "Akto forma Nr. 29 (buhalterinė)"
         End If
         With WorkbookView1
@@ -539,7 +539,7 @@ Public Class frmDOC
             frmMain.WorkbookView1.GetLock()
             Kodas = frmMain.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column
             .ActiveWorkbookSet.Workbooks.Close()
-            .ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\templates\" & AktoForma)
+            .ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\Templates\" & AktoForma)
             Dim cCurrentRow As Long = .ActiveWorksheet.Cells("cPavadinimas").Row + 1
             Dim i As Integer
             'filter zeros
@@ -646,7 +646,7 @@ Public Class frmDOC
     End Sub
 
     Sub MakeF30()
-        Dim AktoForma As String = "AktoF30.Standartinė.XLS"
+        Dim AktoForma As String = "AktoF30.Standartinė.xls"
         Dim PozymisTxt As String
         Dim cLastRowCol As Long
         Dim cLastColumnCol As Long
@@ -659,7 +659,7 @@ Public Class frmDOC
             .GetLock()
             frmMain.WorkbookView1.GetLock()
             .ActiveWorkbookSet.Workbooks.Close()
-            .ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\templates\" & AktoForma)
+            .ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\Templates\" & AktoForma)
             currentPavadinimas = ""
             DarboApimtis = 0
             EilNr = 0
@@ -726,7 +726,7 @@ Public Class frmDOC
             .GetLock()
             ' The same temp file is overwritten on every print. The preview opens that copy, not
             ' the live workbook.
-            Dim currentFile As String = Directory.GetParent(Application.StartupPath).FullName & "\temp\F3temp.xls"
+            Dim currentFile As String = Directory.GetParent(Application.StartupPath).FullName & "\TEMP\F3temp.xls"
             .ActiveWorkbook.SaveAs(currentFile, FileFormat.Excel8)
             .ReleaseLock()
 

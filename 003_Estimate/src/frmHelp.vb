@@ -24,7 +24,7 @@ Public Class frmHelp
 
         End Try
         Try
-            Shell(My.Application.Info.DirectoryPath & "\TeamViewerQS.exe", AppWinStyle.NormalFocus)
+            Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "TeamViewerQS.exe", AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox("Klaida paleidžiant Pagalbos Internetu modulį: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
         End Try

@@ -107,7 +107,7 @@ Partial Public Class frmMain
         Dim myProcess As Process
 
 
-        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\"
+        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & IO.Path.DirectorySeparatorChar & "TEMP" & IO.Path.DirectorySeparatorChar
         strFileName = "for_extracts_samata.xls"
         ' The undo point comes before any price the extracts program writes back.
         Call SaveForUndo()
@@ -159,7 +159,7 @@ Partial Public Class frmMain
         Dim ipName() As System.Diagnostics.Process
         Dim myProcess As Process
 
-        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\"
+        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & IO.Path.DirectorySeparatorChar & "TEMP" & IO.Path.DirectorySeparatorChar
         strFileName = "for_extracts_samata.xls"
         Call SaveForUndo()
         sSaveName = WorkbookView1.ActiveWorkbook.FullName
@@ -203,7 +203,7 @@ Partial Public Class frmMain
         Dim myProcess As Process
 
 
-        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\"
+        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & IO.Path.DirectorySeparatorChar & "TEMP" & IO.Path.DirectorySeparatorChar
         strFileName = "for_extracts_samata.xls"
         Call SaveForUndo()
         sSaveName = WorkbookView1.ActiveWorkbook.FullName
@@ -247,7 +247,7 @@ Partial Public Class frmMain
         Dim myProcess As Process
 
 
-        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\"
+        strFilePath = FileIO.FileSystem.GetParentPath(Application.StartupPath) & IO.Path.DirectorySeparatorChar & "TEMP" & IO.Path.DirectorySeparatorChar
         strFileName = "for_extracts_samata.xls"
         Call SaveForUndo()
         sSaveName = WorkbookView1.ActiveWorkbook.FullName

@@ -387,7 +387,7 @@ skipPozButton:
             sw.Close()
             myProcessStartInfo = New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "InsertFromDB.exe")
             myProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
-            myProcessStartInfo.Arguments = WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kodas").Text & "|" & WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kursas").Value & "/AUTOG" & path & "\datatoautogeneral.txt"
+            myProcessStartInfo.Arguments = WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kodas").Text & "|" & WorkbookView1.ActiveWorksheet.Cells("Valiuta_Kursas").Value & "/AUTOG" & path & IO.Path.DirectorySeparatorChar & "datatoautogeneral.txt"
             myProcessStartInfo.UseShellExecute = False
             myProcessStartInfo.RedirectStandardOutput = True
             myProcessStartInfo.RedirectStandardInput = True

@@ -319,7 +319,7 @@ Partial Public Class frmMain
         ' SaveAs renames the open workbook, so its original name is restored after the export copy
         ' is written.
         Dim ofln_orig As String = WorkbookView1.ActiveWorkbook.FullName
-        Dim ofln As String = Microsoft.VisualBasic.FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\TEMP\" & "forexport.xls"
+        Dim ofln As String = Microsoft.VisualBasic.FileIO.FileSystem.GetParentPath(Application.StartupPath) & IO.Path.DirectorySeparatorChar & "TEMP" & IO.Path.DirectorySeparatorChar & "forexport.xls"
         With WorkbookView1
             .GetLock()
             .ActiveWorkbook.SaveAs(ofln, SpreadsheetGear.FileFormat.Excel8)

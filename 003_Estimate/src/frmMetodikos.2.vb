@@ -322,9 +322,7 @@ Partial Public Class frmMetodikos
 
                                     N5.InnerText = TextBox41.Text
 
-                                ' Element names must match the file exactly. This case matches
-                                ' Stulpelis31_NR.
-                                Case "Stulpelis31_NR"
+                                Case "Stulpelis3_NR"
 
                                     N5.InnerText = TextBox31.Text
 

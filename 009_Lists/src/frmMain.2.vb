@@ -251,7 +251,7 @@ Partial Public Class frmMain
         ' Patikrinti ar yra netikrintibusenos.cfg
         If FileExists(GetParentPath(Application.ExecutablePath) & "\netikrintibusenos.cfg") Then TikrintiBusena = False
         ' The template is looked for two folders above the executable, in TEMPLATES.
-        If FileExists(GetParentPath(GetParentPath(Application.ExecutablePath)) & "\TEMPLATES\Sankaup.Grista.xls") Then
+        If FileExists(GetParentPath(GetParentPath(Application.ExecutablePath)) & "\Templates\Sankaup.Grista.xls") Then
             mnuSamata_GRISTOSSankaupinis.Visible = True
         Else
             mnuSamata_GRISTOSSankaupinis.Visible = False

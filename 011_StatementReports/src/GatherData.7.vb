@@ -15,9 +15,9 @@ Partial Module GatherData
 
         ' Closing first makes each run start from a fresh template instead of the previous result.
         WorkbookViewFunctions2.ActiveWorkbookSet.Workbooks.Close()
-        Dim FileNameBatch As String = "Atld.UBU.xls"
+        Dim FileNameBatch As String = "atld.UBU.xls"
         ' The template is read from Templates under the startup folder's parent, so for a startup
-        ' folder X\bin the file is X\Templates\Atld.UBU.xls.
+        ' folder X\bin the file is X\Templates\atld.UBU.xls.
         WorkbookViewFunctions2.ActiveWorkbookSet.Workbooks.Open(Directory.GetParent(Application.StartupPath).FullName & "\Templates\" & FileNameBatch)
 
 

@@ -977,7 +977,7 @@ Partial Class frmMain
         Me.bSankaupinisZurnalasDortalio.Caption = "Sankaupinis žurnalas (Taldaro'io forma)"
         Me.bSankaupinisZurnalasDortalio.Id = 126
         Me.bSankaupinisZurnalasDortalio.Name = "bSankaupinisZurnalasDortalio"
-        Me.bSankaupinisZurnalasDortalio.Tag = "sankaup"
+        Me.bSankaupinisZurnalasDortalio.Tag = "Sankaup"
         '
         'bAtliktuDarbuSuvestine
         '

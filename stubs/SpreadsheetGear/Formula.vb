@@ -261,7 +261,7 @@ Namespace SpreadsheetGear
             If String.Equals(t, "FALSE", StringComparison.OrdinalIgnoreCase) Then Return False
             Dim dt As DateTime
             If (Char.IsDigit(t(0))) AndAlso (t.Contains("-") OrElse t.Contains(".") OrElse t.Contains("/") OrElse t.Contains(":")) AndAlso
-               DateTime.TryParse(t, ci, DateTimeStyles.None, dt) Then
+               DateTime.TryParse(t, ci, DateTimeStyles.None, dt) AndAlso dt.Year >= 1900 Then
                 fmt = If(t.Contains(":"), If(dt.Date = DateTime.MinValue.Date, "h:mm", "yyyy-mm-dd h:mm"), "yyyy-mm-dd")
                 Return DateUtilSerial(dt)
             End If

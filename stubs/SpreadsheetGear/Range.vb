@@ -306,6 +306,7 @@ Namespace SpreadsheetGear
         End Property
 
         Friend Sub SetValue(ByVal c As NP.ICell, ByVal v As Object)
+            If c.CellType = NP.CellType.Formula Then c.SetBlank()
             If v Is Nothing OrElse TypeOf v Is DBNull OrElse (TypeOf v Is String AndAlso CStr(v) = "") Then
                 c.SetBlank()
             ElseIf TypeOf v Is String OrElse TypeOf v Is Char Then

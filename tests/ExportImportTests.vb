@@ -1,0 +1,230 @@
+Imports System.Globalization
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports ExportImport
+
+' 004_ExportImport (exportimport.exe): each job through the program's own code on its default form
+' instances, on a copy of the DOCS sample estimate and on inputs in tests/data/ExportImport.
+Public Class ExportImportTests
+    Implements IDisposable
+
+    Private ReadOnly Aplankas As String
+    Private ReadOnly Samata As String
+    Private Shared ReadOnly Duomenys As String = Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "tests", "data", "ExportImport")
+
+    Public Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Thread.CurrentThread.CurrentUICulture = New CultureInfo("lt-LT")
+        Aplankas = Path.Combine(Path.GetTempPath(), "ExportImportTests_" & Guid.NewGuid().ToString("N"))
+        Dim s As String = Path.Combine(Aplankas, "K001 Namas -=1ae", "O001 Statyba -=1ae", "S001 Pamatai -=1ae")
+        Directory.CreateDirectory(s)
+        Samata = Path.Combine(s, "samata.xls")
+        File.Copy(Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "DOCS", "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), Samata)
+        Forma.ListBox1.Items.Clear()
+        Forma.Button2.Tag = ""
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Aplankas, True)
+    End Sub
+
+    Private Shared ReadOnly Property Forma As frmMainMinimal
+        Get
+            Return ExportImport.My.MyProject.Forms.frmMainMinimal
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Lapas As SpreadsheetGear.IWorksheet
+        Get
+            Return ExportImport.My.MyProject.Forms.frmSPG.WorkbookView1.ActiveWorksheet
+        End Get
+    End Property
+
+    ''' <summary>The estimate opened in frmSPG, as the E|… launch does before an export.</summary>
+    Private Sub Atidaryta(Optional ByVal failas As String = "")
+        With ExportImport.My.MyProject.Forms.frmSPG.WorkbookView1
+            .ActiveWorkbookSet.Workbooks.Close()
+            .ActiveWorkbookSet.Workbooks.Open(If(failas = "", Samata, failas))
+        End With
+    End Sub
+
+    ''' <summary>Runs a job, closing its message boxes (their texts are returned), answering a file
+    ''' dialog with failas and pressing OK on the program's own dialogs.</summary>
+    Private Shared Function Atsakant(ByVal darbas As Action, Optional ByVal failas As String = "") As List(Of String)
+        Dim tekstai As New List(Of String)
+        Using t As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each m As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If m.GetType().Name = "MessageBoxForm" Then
+                                           tekstai.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
+                                           m.Close()
+                                       ElseIf failas <> "" AndAlso m.GetType().Name = "DialogForm" Then
+                                           m.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = failas
+                                           m.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                       ElseIf TypeOf m Is frmSistela OrElse TypeOf m Is frmSelectVariants Then
+                                           If TypeOf m Is frmSelectVariants Then CType(m, frmSelectVariants).ListBoxControl1.SetSelected(0, True)
+                                           m.AcceptButton.PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            darbas()
+        End Using
+        Return tekstai
+    End Function
+
+    ''' <summary>The codes of the rates (rows with an empty cPozymis) of the estimate in frmSPG.</summary>
+    Private Shared Function Eilute(ByVal pozymis As String) As Integer
+        Return Lapas.Cells.Find(pozymis, Lapas.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+    End Function
+
+    Private Shared Function Kodai() As String()
+        Dim k As New List(Of String)
+        Dim p As Integer = Lapas.Cells("cPozymis").Column
+        For r As Integer = Lapas.Cells("cPavadinimas").Row + 1 To Lapas.UsedRange.RowCount
+            If Val(Lapas.Cells(r, p).Text) >= 4000 Then Exit For
+            If Lapas.Cells(r, p).Text = "" AndAlso Lapas.Cells(r, Lapas.Cells("cKodas").Column).Text <> "" Then k.Add(Lapas.Cells(r, Lapas.Cells("cKodas").Column).Text)
+        Next
+        Return k.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Automatinis_Importas_Atpazista_Savo_Samata()
+        Forma.dFileOpen.FileName = Samata
+        Import.xlsDocLoaded = False
+        Import.Import_Intelligent()
+        Assert.Contains("Sąmata: Pamatai", Forma.ListBox1.Items.Cast(Of String))
+        Assert.Contains("Kompleksas: Gyvenamasis namas Vilniuje", Forma.ListBox1.Items.Cast(Of String))
+    End Sub
+
+    <Fact>
+    Public Sub IS_Importas_Issaugo_Samata_Ir_Dat()
+        ' As IS|<target>: the import dialog, then the estimate saved to the target and its name to .dat.
+        Dim tikslas As String = Path.Combine(Aplankas, "tempimport.xls")
+        Forma.Button2.Tag = tikslas
+        Forma.PictureBox5.Tag = ""
+        Import.xlsDocLoaded = False
+        Atsakant(Sub() GetType(frmMainMinimal).GetMethod("Button1_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Forma, {Forma, EventArgs.Empty}), Samata)
+        ' The job ends with Application.Exit; its quit message is taken here so later dialogs still run.
+        Application.DoEvents()
+        Assert.True(File.Exists(tikslas))
+        Assert.Equal("Pamatai", File.ReadAllLines(Path.Combine(Aplankas, "tempimport.dat"))(0))
+    End Sub
+
+    <Fact>
+    Public Sub Eksportas_I_Xls_Ir_Teksta()
+        Atidaryta()
+        Dim xls As String = Path.Combine(Aplankas, "kopija.xls")
+        Dim txt As String = Path.Combine(Aplankas, "kopija.txt")
+        Export.Export_ExcelXLS(xls)
+        Atsakant(Sub() Export.Export_TXT(txt))
+        Assert.Equal(SpreadsheetGear.FileFormat.Excel8, SpreadsheetGear.Factory.GetWorkbook(xls).FileFormat)
+        Assert.Contains("Betoniniai juostiniai pamatai", File.ReadAllText(txt))
+    End Sub
+
+    <Fact>
+    Public Sub Eksportas_I_PDF()
+        Atidaryta()
+        Dim pdf As String = Path.Combine(Aplankas, "samata.pdf")
+        ' Opening the PDF in a viewer afterwards fails under Mono (no shell handler for a data file).
+        Record.Exception(Sub() Export.Export_PDF(pdf))
+        Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(pdf), 0, 4))
+    End Sub
+
+    <Fact>
+    Public Sub Eksportas_I_USF()
+        Atidaryta()
+        Dim usf As String = Path.Combine(Aplankas, "samata.usf")
+        Export.VariantsToExport = ""
+        Export.Export_Universal(usf, Samata)
+        Dim x = System.Xml.Linq.XDocument.Load(usf)
+        Assert.Equal("K001", x.Root.Element("Kodas").Value)
+        Dim darbai = x.Descendants("Darbas").ToList()
+        Assert.Equal(3, darbai.Count)
+        Assert.Equal("E6-5", darbai(1).Element("Kodas").Value)
+    End Sub
+
+    <Fact>
+    Public Sub ProSama_Eksportas_Ir_Importas()
+        Atidaryta()
+        Dim smt As String = Path.Combine(Aplankas, "samata.smt")
+        Export.Export_Prosama(smt)
+        Forma.dFileOpen.FileName = smt
+        Import.Import_ProSama()
+        Dim i As Integer = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
+        Import.ImportSpecificEstimateFromList(i)
+        ' The sample leaves the resources' price coefficients blank, so they come back as K5…K7=0 after the code.
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai().Select(Function(k) Split(k, " (")(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Eksportas_I_Astera()
+        Atidaryta()
+        Dim astera As String = Path.Combine(Aplankas, "astera.xls")
+        Export.Export_Astera(astera)
+        Dim ws = SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(astera).ActiveWorksheet
+        Assert.Equal("11", ws.Cells("C1").Text)
+        Assert.Equal("E6-5", ws.Cells(13, 2).Text)
+        Assert.Equal("Pamatai", ws.Cells("B8").Text)
+        Assert.Equal(0.21, CDbl(ws.Cells(29, 9).Value), 3)
+    End Sub
+
+    <Fact>
+    Public Sub Astera_Importas()
+        Forma.dFileOpen.FileName = Path.Combine(Duomenys, "astera.xls")
+        Import.xlsDocLoaded = False
+        Assert.Empty(Atsakant(Sub() Import.Import_Intelligent()))
+        Assert.Contains("Sąmata: Pamatai", Forma.ListBox1.Items.Cast(Of String))
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
+        Assert.Equal(0.21, CDbl(Lapas.Cells(Eilute("4000-16"), Lapas.Cells("cDarbas").Column).Value), 3)
+    End Sub
+
+    <Fact>
+    Public Sub Sistela_Eksportas_Ir_Importas()
+        Atidaryta()
+        Forma.Button2.Tag = Path.GetDirectoryName(Samata)
+        Dim dbf As String = Path.Combine(Aplankas, "pamatai.dbf")
+        Dim pranesimai = Atsakant(Sub() Export.Export_Sistela(dbf))
+        Assert.Empty(pranesimai)
+        Forma.dFileOpen.FileName = Path.Combine(Aplankas, "npamatai.dbf")
+        Assert.Empty(Atsakant(Sub() Import.Import_Sistela()))
+        Dim i As Integer = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
+        Import.ImportSpecificEstimateFromList(i)
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
+    End Sub
+
+    <Fact>
+    Public Sub Samata_2004_Importuojama()
+        Dim smt As String = Path.Combine(Aplankas, "samata.smt")
+        File.Copy(Path.Combine(Duomenys, "samata2004.smt"), smt)
+        Dim xls As String = Path.Combine(Aplankas, "is2004.xls")
+        Import.Import_SES2004(smt, xls)
+        Atidaryta(xls)
+        Assert.Equal({"K6-1"}, Kodai())
+    End Sub
+
+    <Fact>
+    Public Sub Eksportas_I_MS_Project()
+        Atidaryta()
+        Dim mpp As String = Path.Combine(Aplankas, "samata.mpp")
+        ExportProject.ExportToProject(mpp)
+        Dim ns As System.Xml.Linq.XNamespace = "http://schemas.microsoft.com/project"
+        Dim x = System.Xml.Linq.XDocument.Load(mpp)
+        Assert.Contains("Betoniniai juostiniai pamatai", x.Descendants(ns + "Task").Select(Function(t) t.Element(ns + "Name").Value))
+        Assert.Equal(2, x.Descendants(ns + "PredecessorLink").Count)
+    End Sub
+
+    <Fact>
+    Public Sub AECOSim_Duomenys_Tampa_Samata()
+        Dim dat As String = Path.Combine(Aplankas, "FromAECOSIM_res.dat")
+        File.Copy(Path.Combine(Duomenys, "FromAECOSIM_res.dat"), dat)
+        Import.InitializeEstimate()
+        Import.LoadEstimate(dat)
+        Atidaryta(Path.Combine(Aplankas, "samata.xls"))
+        Dim r As Integer = Lapas.Cells("cPavadinimas").Row
+        Assert.Equal("Skyrius Sienos", Lapas.Cells(r + 1, 1).Text)
+        Assert.Equal("E8-1", Lapas.Cells(r + 3, 2).Text)
+    End Sub
+
+End Class

@@ -386,6 +386,8 @@ Namespace SpreadsheetGear
             If c Is Nothing Then Return ""
             Try
                 Dim df As NP.DataFormatter = B.Formatter
+                ' NPOI's General format drops the leading zero outside the invariant culture (",21").
+                If c.CellStyle.DataFormat = 0 AndAlso TypeOf CellValue(c) Is Double Then Return CDbl(CellValue(c)).ToString("G10", Ci)
                 If c.CellType = NP.CellType.Formula AndAlso B.Owner.Calc <> Calculation.Manual Then Return B.Invariant(Function() df.FormatCellValue(c, B.Evaluator))
                 Return df.FormatCellValue(c)
             Catch ex As Exception

@@ -226,14 +226,13 @@ Public Class EstimateTests
         Atidaryti()
         IterptiIsDB()
         Forma.LoadKainuLygiai()
-        Assert.True(False, String.Join(" ## ", Forma.RepositoryItemComboBox4.Items.Cast(Of Object).Select(Function(x) CStr(x))))
-        Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("KR2401"))
+        Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("[ST2401, NB]"))
         Forma.bRefresh_KainuLygis.PerformClick()
         Dim i As Integer = Eilute("4000-01") - 6
-        ' D0035 has a KR2401 price; M1203 has none and takes the next level's price without transport.
-        Assert.Equal(11.2, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 2)
+        ' ST2401 prices of the sample database; M1203 is taken without transport (9,8 and 2,05).
+        Assert.Equal(9.8, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 2)
         Assert.Equal(2.05, CDbl(Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value), 2)
-        Assert.StartsWith("Remonto darbų kainos", Ws.Cells("KainuLygis").Text)
+        Assert.StartsWith("Statybos kainos 2024 m. I ketv.", Ws.Cells("KainuLygis").Text)
     End Sub
 
 End Class

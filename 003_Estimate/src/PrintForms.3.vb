@@ -24,10 +24,10 @@ Partial Module PrintForms
             frmMain.galleryForms.Gallery.GetAllItems.Clear()
             For Each gr In g.GetElementsByTagName("PrintForm")
                 ggi = New DevExpress.XtraBars.Ribbon.GalleryItem
-                ggi.Caption = gr.Attributes.Item("Name").Value
+                ggi.Caption = gr.Attributes("Name").Value
                 ' The attribute text converts implicitly to an integer; a non-numeric value
                 ' throws, so presets after it are not added but earlier ones stay.
-                ggi.ImageIndex = gr.Attributes.Item("Picture").Value
+                ggi.ImageIndex = gr.Attributes("Picture").Value
                 ggroup.Items.Add(ggi)
             Next
         Catch ex As Exception
@@ -73,7 +73,7 @@ Partial Module PrintForms
                         For Each colatt As System.Xml.XmlNode In att.ChildNodes
                             ' Keys must match the file text exactly, and the item indices follow
                             ' the list order of the dialog control.
-                            Select Case colatt.Attributes.Item("Name").Value
+                            Select Case colatt.Attributes("Name").Value
                                 Case "Eil.Nr."
                                     PrintForms_parameters.Columns.Items(0).CheckState = Val(colatt.InnerText)
                                 Case "Pavadinimas"
@@ -100,7 +100,7 @@ Partial Module PrintForms
                         Next
                     Case "Rows"
                         For Each rowatt As System.Xml.XmlNode In att.ChildNodes
-                            Select Case rowatt.Attributes.Item("Name").Value
+                            Select Case rowatt.Attributes("Name").Value
                                 Case "Darbas"
                                     PrintForms_parameters.Rows1.Items(0).CheckState = Val(rowatt.InnerText)
                                 Case "Medžiagos"

@@ -341,7 +341,7 @@ Namespace SpreadsheetGear
                 ' With calculation off an entered formula is still worked out once.
                 If B.Owner.Calc = Calculation.Manual Then
                     Try
-                        B.Invariant(Function() B.Evaluator.EvaluateFormulaCell(c))
+                        B.InCulture(Function() B.Evaluator.EvaluateFormulaCell(c))
                     Catch ex As Exception
                     End Try
                 End If
@@ -388,7 +388,7 @@ Namespace SpreadsheetGear
                 Dim df As NP.DataFormatter = B.Formatter
                 ' NPOI's General format drops the leading zero outside the invariant culture (",21").
                 If c.CellStyle.DataFormat = 0 AndAlso TypeOf CellValue(c) Is Double Then Return CDbl(CellValue(c)).ToString("G10", Ci)
-                If c.CellType = NP.CellType.Formula AndAlso B.Owner.Calc <> Calculation.Manual Then Return B.Invariant(Function() df.FormatCellValue(c, B.Evaluator))
+                If c.CellType = NP.CellType.Formula AndAlso B.Owner.Calc <> Calculation.Manual Then Return B.InCulture(Function() df.FormatCellValue(c, B.Evaluator))
                 Return df.FormatCellValue(c)
             Catch ex As Exception
                 Dim v As Object = CellValue(c)

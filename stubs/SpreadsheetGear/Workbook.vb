@@ -186,11 +186,11 @@ Namespace SpreadsheetGear
             Return Ev
         End Function
 
-        ' NPOI's functions (TEXT) fail under a culture with a decimal comma: evaluate under the
-        ' invariant culture, with TEXT formatting in the set's culture.
-        Friend Function Invariant(Of T)(ByVal f As Func(Of T)) As T
+        ' Formulas are evaluated in the set's culture, so text such as "3,1" counts as 3,1. NPOI's TEXT
+        ' fails under a decimal comma: it alone runs under the invariant culture, formatting in the set's.
+        Friend Function InCulture(Of T)(ByVal f As Func(Of T)) As T
             Dim th As Threading.Thread = Threading.Thread.CurrentThread, old As CultureInfo = th.CurrentCulture
-            th.CurrentCulture = CultureInfo.InvariantCulture
+            th.CurrentCulture = Culture
             NPOI.SS.Formula.Functions.Text.Formatter = Formatter
             Try
                 Return f()
@@ -199,8 +199,30 @@ Namespace SpreadsheetGear
             End Try
         End Function
 
+        Private Class InvariantText
+            Implements NPOI.SS.Formula.Functions.Function
+            Private ReadOnly Inner As NPOI.SS.Formula.Functions.Function
+            Friend Sub New(ByVal inner As NPOI.SS.Formula.Functions.Function)
+                Me.Inner = inner
+            End Sub
+            Public Function Evaluate(ByVal args As NPOI.SS.Formula.Eval.ValueEval(), ByVal row As Integer, ByVal col As Integer) As NPOI.SS.Formula.Eval.ValueEval Implements NPOI.SS.Formula.Functions.Function.Evaluate
+                Dim th As Threading.Thread = Threading.Thread.CurrentThread, old As CultureInfo = th.CurrentCulture
+                th.CurrentCulture = CultureInfo.InvariantCulture
+                Try
+                    Return Inner.Evaluate(args, row, col)
+                Finally
+                    th.CurrentCulture = old
+                End Try
+            End Function
+        End Class
+
+        Shared Sub New()
+            Dim table = CType(GetType(NPOI.SS.Formula.Eval.FunctionEval).GetField("functions", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), NPOI.SS.Formula.Functions.Function())
+            table(48) = New InvariantText(table(48))
+        End Sub
+
         Friend Function Evaluate(ByVal c As NP.ICell) As NP.CellValue
-            Return Invariant(Function() Evaluator.Evaluate(c))
+            Return InCulture(Function() Evaluator.Evaluate(c))
         End Function
 
         ' One cell's contents changed: NPOI's evaluator forgets only what depends on it.
@@ -236,7 +258,7 @@ Namespace SpreadsheetGear
                     For Each c As NP.ICell In row.Cells
                         If c.CellType = NP.CellType.Formula Then
                             Try
-                                Invariant(Function() e.EvaluateFormulaCell(c))
+                                InCulture(Function() e.EvaluateFormulaCell(c))
                             Catch ex As Exception
                                 Try
                                     c.SetCellErrorValue(NP.FormulaError.VALUE.Code)

@@ -141,8 +141,8 @@ Partial Public Class frmMain
 
         Dim oRc As SpreadsheetGear.IRange
         oRc = WB.UsedRange
-        oRc.Replace("@Samata", sSamata)
         oRc.Replace("@SamatosKodas", sSamatosKodas)
+        oRc.Replace("@Samata", sSamata)
         oRc.Replace("@Objektas", sObjektas)
         oRc.Replace("@ObjektoKodas", sObjektoKodas)
         oRc.Replace("@Kompleksas", sKompleksas)

@@ -161,8 +161,8 @@ Partial Module GatherData
                     ' are blanked rather than left visible.
                     .UsedRange.Replace("@Objektas", "")
                     .UsedRange.Replace("@ObjektoKodas", "")
-                    .UsedRange.Replace("@Samata", "")
                     .UsedRange.Replace("@SamatosKodas", "")
+                    .UsedRange.Replace("@Samata", "")
                     ' The reporting period comes from the two toolbar edit values.
                     .UsedRange.Replace("@Nuo", frmMain.BarEditItem2.EditValue)
                     .UsedRange.Replace("@Iki", frmMain.BarEditItem3.EditValue)
@@ -225,8 +225,8 @@ Partial Module GatherData
                 .UsedRange.Replace("@KompleksoKodas", tKompleksoKodas)
                 .UsedRange.Replace("@Objektas", tObjektoPavadinimas)
                 .UsedRange.Replace("@ObjektoKodas", tObjektoKodas)
-                .UsedRange.Replace("@Samata", "")
                 .UsedRange.Replace("@SamatosKodas", "")
+                .UsedRange.Replace("@Samata", "")
                 .UsedRange.Replace("@Nuo", frmMain.BarEditItem2.EditValue)
 
                 .UsedRange.Replace("@Iki", frmMain.BarEditItem3.EditValue)
@@ -281,8 +281,8 @@ Partial Module GatherData
                 .UsedRange.Replace("@Uzsakovas", tUzsakovas)
                 .UsedRange.Replace("@Rangovas", tRangovas)
                 .UsedRange.Replace("@Sutartis", tSutartis)
-                .UsedRange.Replace("@Samata", tSamatosPavadinimas)
                 .UsedRange.Replace("@SamatosKodas", tSamatosKodas)
+                .UsedRange.Replace("@Samata", tSamatosPavadinimas)
                 .UsedRange.Replace("@Objektas", tObjektoPavadinimas)
                 .UsedRange.Replace("@ObjektoKodas", tObjektoKodas)
                 .UsedRange.Replace("@Kompleksas", tKompleksoPavadinimas)

@@ -64,7 +64,7 @@ Namespace DevExpress.XtraEditors
                                    End Sub
             AddHandler c.KeyUp, Sub(s, e) OnKeyUp(e)
             AddHandler c.Click, Sub(s, e)
-                                    OnClick(e) : _props.RaiseClick(Me, e)
+                                    OnClick(e) : _props.RaiseClick(Me, If(TryCast(e, MouseEventArgs), New MouseEventArgs(MouseButtons.None, 1, 0, 0, 0)))
                                 End Sub
             AddHandler c.DoubleClick, Sub(s, e) OnDoubleClick(e)
             AddHandler c.MouseDown, Sub(s, e) OnMouseDown(e)

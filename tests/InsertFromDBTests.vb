@@ -48,6 +48,13 @@ Public Class InsertFromDBTests
         Return l
     End Function
 
+    ' Types a value into the parameter input named in the Logika VAR row, as the user does.
+    Private Shared Sub Param(ByVal name As String, ByVal value As String)
+        For Each c As Control In InsertFromDB.My.MyProject.Forms.frmMain.Panel3.Controls
+            If Not TypeOf c Is Label AndAlso c.Tag = name Then c.Text = value
+        Next
+    End Sub
+
     ' The row of the fragment sheet whose column B holds the code (1-based, as the code counts).
     Private Shared Function Row(ByVal code As String) As Integer
         Dim ws As SpreadsheetGear.IWorksheet = InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet
@@ -104,6 +111,41 @@ Public Class InsertFromDBTests
             If TypeOf c Is TextBox AndAlso c.Tag = "ARMUOTI" Then c.Text = "1"
         Next
         Assert.Equal(3.0, ws.Cells("T" & Row("M1301")).Value)
+    End Sub
+
+    <Fact>
+    Public Sub Job3_LogicRewritesNamesPricesAndHidesZeroRows()
+        Picker()
+        Dim ws As SpreadsheetGear.IWorksheet = InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet
+        ' R1-10: WT writes the name, REPLACE puts the layer count in it; IF sets the coefficient RECALC prices in.
+        dbProcs.LoadFragmentas("R1-10")
+        Param("SLUOKSNIAI", "3")
+        Param("SPALVOTI", "1")
+        Assert.Equal("Vidaus sienų dažymas dispersiniais dažais, 3 sl.", ws.Cells("A2").Text)
+        Assert.Equal(33.0, ws.Cells("T" & Row("M2101")).Value)
+        Assert.Equal(4.33 * 1.15, CDbl(ws.Cells("U" & Row("M2101")).Value), 6)
+        ' N2-12: CLEARRES empties the norms R( sets again; DELZERO hides the zero row, SETZEROS clears the item's price.
+        dbProcs.LoadFragmentas("N2-12")
+        Assert.True(ws.Cells("A" & Row("D0035")).EntireRow.Hidden)
+        Assert.Equal("", ws.Cells("E2").Formula)
+        Param("GYLIS", "4")
+        Param("RANKINIS", "1")
+        Assert.False(ws.Cells("A" & Row("D0035")).EntireRow.Hidden)
+        Assert.Equal(2.88, CDbl(ws.Cells("T" & Row("MAS01")).Value), 6)
+    End Sub
+
+    <Fact>
+    Public Sub Job4_ProcessFragmentTypedByCodeIsWrappedInCsasbCsasf()
+        Dim f As frmMain = Picker()
+        f.GreituojuBuduRodytiSarase = True
+        f.VedamaGreituoju = True
+        dbProcs.LoadFragmentas("N7-70")
+        Dim lines As String() = Run(f, "Button1_Click_1")
+        Assert.Equal(4, lines.Length)
+        Assert.Equal("CSASB|N7-70 Plytų pertvaros su dažymu|{Q=1;PLOTAS=10;DSLUOKS=2;DSPALV=0}", lines(0))
+        Assert.StartsWith("I|Plytų pertvarų mūrijimas, 12 cm storio|N7-2|m2|10|1|1|{}~", lines(1))
+        Assert.StartsWith("I|Vidaus sienų dažymas dispersiniais dažais, 2 sl.|R1-10|100 m2|0,2|1|1|{}~", lines(2))
+        Assert.Equal("CSASF|N7-70 Plytų pertvaros su dažymu", lines(3))
     End Sub
 
     <Fact>
@@ -193,5 +235,26 @@ Public Class InsertFromDBTests
         Assert.StartsWith("Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~", lines(0))
         Assert.Contains("|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|", lines(0))
         Assert.Equal({".", "Nothing"}, {lines(2), lines(3)})
+    End Sub
+
+    <Fact>
+    Public Sub Job9_AutoPricesEachLineOfThePlannersFile()
+        Dim exe As String = IO.Path.Combine(Application.StartupPath, "InsertFromDB.exe")
+        Dim input As String = IO.Path.Combine(IO.Path.GetTempPath(), "FromAllPlan.dat")
+        ' As ExportImport writes it: the element's id, then its properties, each after a "|".
+        IO.File.WriteAllLines(input, {"#201|    Name=Siena S1|    PavadinimoKodas=N7-43|    STOR=38|    ARMUOTI=1|    NetVolume=12,5", "#202|    Name=Langas L1"})
+        Dim result As String = IO.Path.Combine(Root, "TEMP", "FromAllPlan_res.dat")
+        Dim psi As New ProcessStartInfo("mono", """" & exe & """ EUR|3,4528/AUTO " & input)
+        psi.UseShellExecute = False
+        psi.WorkingDirectory = Root
+        Using p As Process = Process.Start(psi)
+            Assert.True(p.WaitForExit(120000))
+        End Using
+        Dim lines As String() = IO.File.ReadAllLines(result)
+        IO.File.Delete(result) : IO.File.Delete(input)
+        Assert.Equal("C|#201|    Name=Siena S1|    PavadinimoKodas=N7-43|    STOR=38|    ARMUOTI=1|    V=12,5", lines(0))
+        Assert.Contains("|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|", lines(1))
+        Assert.Contains("|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|", lines(1))
+        Assert.Equal("C|#202|    Name=Langas L1", lines(3))
     End Sub
 End Class

@@ -243,7 +243,7 @@ Partial Module dbProcs
                 frmMain.AlwaysDelZeros = True
 
                 'pakeliam į fragmentą
-                LoadFragmentas(resCode2, AllparamString)
+                LoadFragmentas(resCode2, Join(Array.ConvertAll(Array.FindAll([ParamArray], Function(p) InStr(p, "=") > 0), Function(p) Trim(p)), ";"))
                 'eksportuojam į ikainį
                 Dim res2fileString As String = ""
                 ' The echoed parameter line, prefixed "C|", always comes before the "I|" records

@@ -377,7 +377,7 @@ Partial Module dbProcs
                         LoadLogic(conn, fCode, PredefinedParams)
 
 
-                        If frmMain.GreituojuBuduRodytiSarase And frmMain.VedamaGreituoju Then
+                        If frmMain.GreituojuBuduRodytiSarase And frmMain.VedamaGreituoju And Not ExtendedLogic_Public Then
                             'first I need to remember cursor position
                             Dim CursorLocation As Integer = frmMain.TextEdit1.SelectionStart
                             frmMain.TextEdit1.SelectionStart = 0

@@ -649,16 +649,18 @@ Namespace SpreadsheetGear
                 Return Cells
             End Get
         End Property
-        ' From A1 to the last row and column holding a cell.
+        ' From the first to the last row and column holding a cell.
         Public ReadOnly Property UsedRange As IRange Implements IWorksheet.UsedRange
             Get
-                Dim lr As Integer = 0, lc As Integer = 0
+                Dim lr As Integer = 0, lc As Integer = 0, fr As Integer = Integer.MaxValue, fc As Integer = Integer.MaxValue
                 For Each row As NP.IRow In S
                     If row.LastCellNum > 0 Then
                         lr = Math.Max(lr, row.RowNum) : lc = Math.Max(lc, row.LastCellNum - 1)
+                        fr = Math.Min(fr, row.RowNum) : fc = Math.Min(fc, Math.Max(0, CInt(row.FirstCellNum)))
                     End If
                 Next
-                Return New Rng(Me, 0, 0, lr, lc)
+                If fr = Integer.MaxValue Then fr = 0 : fc = 0
+                Return New Rng(Me, fr, fc, lr, lc)
             End Get
         End Property
         Public ReadOnly Property PageSetup As IPageSetup Implements IWorksheet.PageSetup

@@ -485,6 +485,8 @@ Partial Public Class frmMain
 
             End If
 
+            ' As text, so that "2000-01" stays a code and is not read as a date.
+            .Cells(Row - 1, 11).NumberFormat = "@"
             .Cells(Row - 1, 11).FormulaR1C1 = ID
 
             With .Range(Row - 1, .Cells("cSuma").Column, Row - 1, .Cells("cMechanizmai").Column) 'sum data

@@ -258,6 +258,8 @@ Partial Public Class frmMain
                 ' R[-n] as rows between the subtotal and the start row disappear.
                 .Range(SectionSecondEnd & ":" & SectionSecondEnd).Delete()
                 .Range(SectionFirstEnd & ":" & SectionFirstEnd).Delete()
+                ' The sum column follows the methodology, as on every section end row.
+                Me.SectionEnd(SectionEnd - 2, SectionStart)
             Else
                 myInputMessageBox.MyMessageBox("Dėmesio!", "Skyrių apjungimas negalimas!", "", "")
             End If
@@ -347,6 +349,7 @@ Partial Public Class frmMain
                         .FormulaR1C1 = "=SUMIF(OFFSET(R[-" & SectionFirstEnd - StartRow & "]C[1];1;0):OFFSET(RC[1];-1;0);""<100"";OFFSET(R[-" & SectionFirstEnd - StartRow & "]C;1;0):OFFSET(RC;-1;0))"
                     End With
                     .Cells(SectionFirstEnd - 1, 1).FormulaR1C1 = "=""Iš viso už skyrių "" & MID(R[-" & SectionFirstEnd - StartRow & "]C;LEN(""Skyrius"")+2;999)"
+                    SectionEnd(SectionFirstEnd, StartRow)
                 End If
             End If
         End With

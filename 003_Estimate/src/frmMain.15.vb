@@ -191,7 +191,7 @@ Partial Public Class frmMain
                             Loop
                             Wks.Cells(y, 1).EntireRow.Delete()
                             Wks.Cells(z, 1).EntireRow.Delete()
-                            z -= y
+                            z -= 1
                         Else
                             z -= 1
                         End If

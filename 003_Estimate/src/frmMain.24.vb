@@ -31,8 +31,7 @@ Partial Public Class frmMain
             Dim ResultCoefficients As String
             Dim cKodas As String
 
-            ' Every row reached passes this test, so the loop ends only at "4000-01" or after one
-            ' replacement.
+            ' Every row reached passes this test, so the loop ends only at "4000-01".
             Do While r > .Cells("cPozymis").Row
                 s = .Cells(r, .Cells("cPozymis").Column).Text
                 If s = "4000-01" Then Exit Do
@@ -63,6 +62,8 @@ Partial Public Class frmMain
                             nednr = True
                         End If
                     End If
+                    ' The new lines go in where the old position stood.
+                    .Cells(r, 1).Select()
                     GoTo skip
 
 
@@ -73,12 +74,6 @@ skip:
                     ' File lines up to "." are inserted one by one at row r, so one position's
                     ' entry in the file ends with ".".
                     If dLine <> "." Then GoTo ATVIRKSCIAI
-                    ' Only the first position with an entry other than "Nothing" is replaced. The
-                    ' lock is released and the file closed before leaving.
-                    r = r - 1
-                    WorkbookView1.ReleaseLock()
-                    sr.Close()
-                    Exit Sub
                 End If
 NextRow:
                 r = r + 1
@@ -352,7 +347,7 @@ NextRow:
                                         If Not n4 Is Nothing Then
                                             ' Clearing the comment after restoring the norm lets
                                             ' the line be converted again later.
-                                            .Cells(NextRow, .Cells("cBazineNorma").Column).FormulaR1C1 = MyCDbl(n4.ToString)
+                                            .Cells(NextRow, .Cells("cBazineNorma").Column).FormulaR1C1 = MyCDbl(n4.Text)
                                             .Cells(NextRow, .Cells("cBazineNorma").Column).ClearComments()
                                         End If
                                         ' Every labour line with a non-zero sum gets this unit,

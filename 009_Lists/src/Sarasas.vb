@@ -1102,7 +1102,7 @@ Module Sarasas
             Next FolderNです
             .EndUnboundLoad()
             .BeginSort()
-            .Columns(0).SortOrder = SortOrder.Ascending
+            .Columns(0).SortOrder = System.Windows.Forms.SortOrder.Ascending
             .EndSort()
         End With
         Loading = False
@@ -1463,7 +1463,7 @@ Module Sarasas
                     ' template, then "N" or "O".
                     Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "complexestimate.exe " & tPath & "|" & .ComboBoxSudarytojas.Text & "|" & .Label1.Text & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_, AppWinStyle.NormalFocus)
                     ' --------
-                    Dim ThisNode = K.TreeList.AppendNode(New Object() {"Kompleksinė suvestinė sąmata"}, K, tPath & "\suvestine -=1ae|" & 0)
+                    Dim ThisNode = K.TreeList.AppendNode(New Object() {"Kompleksinė suvestinė sąmata"}, K, tPath & IO.Path.DirectorySeparatorChar & "suvestine -=1ae|" & 0)
                     K.ExpandAll()
                 Catch ex As Exception
                     MsgBox("Klaida sudarant suvestinę: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
@@ -1505,7 +1505,7 @@ Module Sarasas
                     Shell(Application.StartupPath & IO.Path.DirectorySeparatorChar & "objectestimate.exe " & tPath & "|" & .ComboBoxSudarytojas.Text & "|" & sudare & "|" & strTag & "|" & strUzsakovas & "|" & .ComboBoxSablonas.Text & "|" & strTemplate_, AppWinStyle.NormalFocus)
 
                     ' --------
-                    Dim ThisNode = K.TreeList.AppendNode(New Object() {"Objektinė sąmata"}, K, tPath & "\objektine -=1ae|0|0")
+                    Dim ThisNode = K.TreeList.AppendNode(New Object() {"Objektinė sąmata"}, K, tPath & IO.Path.DirectorySeparatorChar & "objektine -=1ae|0|0")
                     K.ExpandAll()
                 Catch ex As Exception
                     MsgBox("Klaida sudarant objektinę: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
@@ -1526,7 +1526,7 @@ Module Sarasas
         Dim xx As String
         If x.Count > 0 Then
             CB.Items.Clear()
-            For Each xx In x
+            For Each xx In x.OrderBy(Function(f) f)
                 xx = Split(xx, IO.Path.DirectorySeparatorChar)(UBound(Split(xx, IO.Path.DirectorySeparatorChar)))
                 xx = Mid(xx, Len(TemplateName) + 2, 999)
                 xx = Left(xx, Len(xx) - 4)

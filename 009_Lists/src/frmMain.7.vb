@@ -189,7 +189,7 @@ Partial Public Class frmMain
         Dim folder As String
 
         If TikrintiBusena = True Then
-            path = LST.Selection(0).Tag
+            path = Split(LST.Selection(0).Tag, "|")(0)
             matches = FileIO.FileSystem.GetFiles(path, FileIO.SearchOption.SearchAllSubDirectories, "*.1.xls")
             If matches.Count > 0 Then
                 MsgBox("Šiuo metu su sąmatomis (aktais) šiame komplekse (objekte) dirbama. Suskleidimo keisti negalima", MsgBoxStyle.Critical)

@@ -221,7 +221,7 @@ Partial Public Class frmMain
         Catch ex As Exception
 
         End Try
-        exportedfile = Split(list.Selection(0).Tag, "|")(0) & "\samata.xls"
+        exportedfile = Split(list.Selection(0).Tag, "|")(0) & IO.Path.DirectorySeparatorChar & "samata.xls"
         StartInfo.WindowStyle = ProcessWindowStyle.Normal
 
         StartInfo.Arguments = "EX|" & exportedfile & "|USF|" & path & up_file
@@ -271,7 +271,7 @@ Partial Public Class frmMain
         Catch ex As Exception
 
         End Try
-        exportedfile = Split(list.Selection(0).Tag, "|")(0) & "\aktas.xls"
+        exportedfile = Split(list.Selection(0).Tag, "|")(0) & IO.Path.DirectorySeparatorChar & "aktas.xls"
         StartInfo.WindowStyle = ProcessWindowStyle.Normal
 
         StartInfo.Arguments = "EX|" & exportedfile & "|USF|" & path & app

@@ -127,7 +127,7 @@ Public Class frmObjektas
         Dim proc As Process
         procItem = New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
         ' Format is folder\|code|name; it is kept in Me.Tag for the caller.
-        Dim arg As String = Label1.Tag & "\" & "|" & TextBox1.Text & "|" & TextBox2.Text
+        Dim arg As String = Label1.Tag & IO.Path.DirectorySeparatorChar & "|" & TextBox1.Text & "|" & TextBox2.Text
         procItem.WindowStyle = ProcessWindowStyle.Normal
         procItem.Arguments = "IO|" & arg
         procItem.UseShellExecute = False

@@ -123,7 +123,7 @@ Public Class frmSamata
         Dim p As System.Diagnostics.Process
 
         Dim si As New ProcessStartInfo(Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
-        Dim ImportFilename As String = Application.StartupPath & "\..\TEMP\tempimport.xls"
+        Dim ImportFilename As String = Application.StartupPath & IO.Path.DirectorySeparatorChar & ".." & IO.Path.DirectorySeparatorChar & "TEMP" & IO.Path.DirectorySeparatorChar & "tempimport.xls"
 
         si.WindowStyle = ProcessWindowStyle.Normal
         si.Arguments = "IS|" & ImportFilename

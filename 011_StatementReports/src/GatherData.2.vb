@@ -5,7 +5,7 @@ Partial Module GatherData
     ''' Adds one object row, the rows of each estimate subfolder, then a completed-total row and a
     ''' remaining row. atld_eil is the last used row and is left on the remaining row.
     ''' </summary>
-    Public Sub Gather_Objektas(ByRef wv As SpreadsheetGear.IWorksheet, ByVal o As String, ByVal Currency_Sign As String, ByRef tKainuLygis As String, ByRef atld_eil As Long, ByRef pozeil As Long, _
+    Public Sub Gather_Objektas(ByRef wv As SpreadsheetGear.IWorksheet, ByVal o As String, ByRef Currency_Sign As String, ByRef tKainuLygis As String, ByRef atld_eil As Long, ByRef pozeil As Long, _
                                     ByVal _digits As Long, ByVal _divider As Long, ByVal _NumberFormat As String)
         Dim b As String = ""
         Dim eil_pozymis As String = ""

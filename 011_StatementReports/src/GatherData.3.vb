@@ -15,7 +15,7 @@ Partial Module GatherData
     ''' fails.
     ''' </summary>
     Public Sub Gather_Samata(ByRef wv As IWorksheet _
-        , ByVal s As String, ByVal Currency_Sign As String, ByRef tKainuLygis As String _
+        , ByVal s As String, ByRef Currency_Sign As String, ByRef tKainuLygis As String _
         , ByRef atld_eil As Long, ByRef pozeil As Long, ByVal _digits As Long, ByVal _divider As Long)
 
         Dim _4000_14 As Long = 0 : Dim _4000_15 As Long = 0 : Dim _4000_16 As Long = 0

@@ -14,6 +14,7 @@ Public Class PrintPreview
         End Get
         Set(ByVal Value As PrintDocument)
             Me.PrintPreviewControl1.Document = Value
+            Me.PrintPreviewControl1.InvalidatePreview()
             ' Handlers go onto every document assigned here, so pagecount is recounted each time
             ' the preview control renders the pages.
             AddHandler Value.BeginPrint, AddressOf PrintDocument_BeginPrint

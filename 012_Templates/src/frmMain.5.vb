@@ -240,7 +240,7 @@ Partial Public Class frmMain
         xThisDestination = Directory.GetParent(Application.StartupPath).FullName & "\Templates"
 
         'Rodom visas to failo versijas
-        For Each foundFile As String In My.Computer.FileSystem.GetFiles(xThisDestination, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, TemplateFile & ".*.xls")
+        For Each foundFile As String In My.Computer.FileSystem.GetFiles(xThisDestination, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, TemplateFile & ".*.xls").OrderBy(Function(f) f)
             xThisSource = foundFile
             zDefault = Split(xThisSource, IO.Path.DirectorySeparatorChar)(UBound(Split(xThisSource, IO.Path.DirectorySeparatorChar)))
             ' Reduces a full path to the variant name. For TemplateFile "Aktas" and file

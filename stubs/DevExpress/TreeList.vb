@@ -579,6 +579,8 @@ Namespace DevExpress.XtraTreeList
             Next
         End Sub
         Friend Function ChangeExpanded(n As TreeListNode, value As Boolean) As Boolean
+            ' A node without children is not expanded, and no events are raised for it.
+            If value AndAlso Not n.HasChildren Then Return False
             If value Then
                 Dim e As New BeforeExpandEventArgs(n)
                 RaiseEvent BeforeExpand(Me, e)
@@ -615,6 +617,8 @@ Namespace DevExpress.XtraTreeList
             _update += 1
         End Sub
         Public Sub EndSort()
+            Dim sortCol = Columns.FirstOrDefault(Function(c) c.SortOrder <> SortOrder.None)
+            If sortCol IsNot Nothing Then SortNodes(Nodes, sortCol)
             EndUpdate()
         End Sub
 
@@ -656,26 +660,32 @@ Namespace DevExpress.XtraTreeList
 
         ' ---- layout ----
 
-        ''' <summary>The shown nodes in order: expanded branches, each level sorted by a column's SortOrder.</summary>
+        ''' <summary>The shown nodes in order: expanded branches, every level sorted by a column's SortOrder.</summary>
         Private ReadOnly Property Rows As List(Of TreeListNode)
             Get
                 If _rows Is Nothing Then
                     _rows = New List(Of TreeListNode)
                     Dim sortCol = Columns.FirstOrDefault(Function(c) c.SortOrder <> SortOrder.None)
-                    AddRows(Nodes, sortCol)
+                    If sortCol IsNot Nothing Then SortNodes(Nodes, sortCol)
+                    AddRows(Nodes)
                 End If
                 Return _rows
             End Get
         End Property
-        Private Sub AddRows(list As TreeListNodes, sortCol As TreeListColumn)
-            Dim items As IEnumerable(Of TreeListNode) = list.List.Where(Function(n) n.Visible)
-            If sortCol IsNot Nothing Then
-                Dim key = Function(n As TreeListNode) n.GetDisplayText(sortCol.AbsoluteIndex)
-                items = If(sortCol.SortOrder = SortOrder.Ascending, items.OrderBy(key, StringComparer.CurrentCulture), items.OrderByDescending(key, StringComparer.CurrentCulture))
-            End If
-            For Each n In items.ToList()
+        ''' <summary>Keeps the nodes of every level, collapsed or not, in the collections in the column's order.</summary>
+        Private Sub SortNodes(list As TreeListNodes, sortCol As TreeListColumn)
+            Dim key = Function(n As TreeListNode) n.GetDisplayText(sortCol.AbsoluteIndex)
+            Dim sorted = If(sortCol.SortOrder = SortOrder.Ascending, list.List.OrderBy(key, StringComparer.CurrentCulture), list.List.OrderByDescending(key, StringComparer.CurrentCulture)).ToList()
+            list.List.Clear()
+            list.List.AddRange(sorted)
+            For Each n In sorted
+                SortNodes(n.Nodes, sortCol)
+            Next
+        End Sub
+        Private Sub AddRows(list As TreeListNodes)
+            For Each n In list.List.Where(Function(x) x.Visible).ToList()
                 _rows.Add(n)
-                If n.Expanded Then AddRows(n.Nodes, sortCol)
+                If n.Expanded Then AddRows(n.Nodes)
             Next
         End Sub
         Private Sub Changed()
@@ -835,6 +845,7 @@ Namespace DevExpress.XtraTreeList
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             If CanFocus Then Focus()
+            _rightDown = (e.Button = MouseButtons.Right)
             Dim h = CalcHitInfo(e.Location)
             If h.Node IsNot Nothing Then
                 If h.HitInfoType = HitInfoType.Button AndAlso e.Button = MouseButtons.Left Then
@@ -845,14 +856,15 @@ Namespace DevExpress.XtraTreeList
             End If
             MyBase.OnMouseDown(e)
         End Sub
-        Private _menuPending As Boolean
+        Private _menuPending As Boolean, _rightDown As Boolean
         ''' <summary>The context menu opens after MouseUp, so a menu chosen in a MouseUp handler is the one shown.</summary>
         Protected Overrides Sub WndProc(ByRef m As Message)
-            If m.Msg = &H7B AndAlso (MouseButtons And MouseButtons.Right) <> 0 Then _menuPending = True : Return
+            If m.Msg = &H7B AndAlso _rightDown Then _menuPending = True : Return
             MyBase.WndProc(m)
         End Sub
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             MyBase.OnMouseUp(e)
+            _rightDown = False
             If _menuPending Then
                 _menuPending = False
                 If ContextMenuStrip IsNot Nothing AndAlso Not ContextMenuStrip.Visible Then ContextMenuStrip.Show(MousePosition)

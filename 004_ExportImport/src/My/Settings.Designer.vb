@@ -40,52 +40,40 @@ Namespace My
             End Get
         End Property
         
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Visos palaikomos bylos|*.xls;*.xlsx;*.smt;*.dbf;*.txt|Sąmata (*.xls)|*.xls|Sąmata 2004 (*.smt)|*.smt|Sistela (*.dbf)|*.dbf|Astera (*.xls;*.xlsx)|*.xls;*.xlsx|ProSama (*.smt)|*.smt|Universalus (*.txt)|*.txt")>  _
-        Public Property FilterImport() As String
+        Public ReadOnly Property FilterImport() As String
             Get
                 Return CType(Me("FilterImport"),String)
             End Get
-            Set
-                Me("FilterImport") = value
-            End Set
         End Property
         
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Sąmata (*.xls)|*.xls|Sąmata 2004 (*.smt)|*.smt|Sistela (*.dbf)|*.dbf|Astera (*.xls)|*.xls|ProSama (*.smt)|*.smt|Unifikuotas sąmatų formatas (*.usf)|*.usf|-|*.*|Excel (*.xls)|*.xls|Excel 2007 (*.xlsx)|*.xlsx|MS Project (*.mpp)|*.mpp|PDF (*.pdf)|*.pdf|Tekstas (*.txt)|*.txt")>  _
-        Public Property FilterExport() As String
+        Public ReadOnly Property FilterExport() As String
             Get
                 Return CType(Me("FilterExport"),String)
             End Get
-            Set
-                Me("FilterExport") = value
-            End Set
         End Property
         
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Kompleksas 2004 (kdata.ini)|kdata.ini|Kompleksas (properties.dat)|properties.dat|Sistela (*.dbf)|*.dbf|Sąmata 2004 (*.smt)|*.smt|Astera (*.xls;*.xlsx)|*.xls;*.xlsx")>  _
-        Public Property FilterImportKompleksas() As String
+        Public ReadOnly Property FilterImportKompleksas() As String
             Get
                 Return CType(Me("FilterImportKompleksas"),String)
             End Get
-            Set
-                Me("FilterImportKompleksas") = value
-            End Set
         End Property
         
-        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Objektas 2004 (odata.ini)|odata.ini|Objektas (properties.dat)|properties.dat|Sistela (*.dbf)|*.dbf")>  _
-        Public Property FilterImportObjektas() As String
+        Public ReadOnly Property FilterImportObjektas() As String
             Get
                 Return CType(Me("FilterImportObjektas"),String)
             End Get
-            Set
-                Me("FilterImportObjektas") = value
-            End Set
         End Property
         
     End Class

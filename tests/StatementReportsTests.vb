@@ -109,6 +109,19 @@ Public Class StatementReportsTests
     End Sub
 
     <Fact>
+    Public Sub Redagavimas_Sriftas_Ir_Eilutes()
+        GatherData.CreateNew(Duomenys())
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        ws.Cells(1, 2).Select()
+        Forma.bFontBold.PerformClick()
+        Forma.bInsertRow.PerformClick()
+        ' The bold "Kompleksas:" line moved down under the inserted row.
+        Assert.StartsWith("Kompleksas:", ws.Cells(2, 2).Text)
+        Assert.True(ws.Cells(2, 2).Font.Bold)
+        Assert.Equal("", ws.Cells(1, 2).Text)
+    End Sub
+
+    <Fact>
     Public Sub Formos_F3_Resursai_Glausta_Teldaren()
         Dim K As String = Duomenys()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)

@@ -34,18 +34,18 @@ Partial Module PrintForms
 
         ' A failed copy in one column is skipped so the other columns are still copied.
         On Error Resume Next
-        FromWS.Cells(FromEil, o_cEilNr.Column).Copy(ToWS.Cells(ToEil, t_cEilNr.Column))
-        FromWS.Cells(FromEil, o_cPavadinimas.Column).Copy(ToWS.Cells(ToEil, t_cPavadinimas.Column))
-        FromWS.Cells(FromEil, o_cKodas.Column).Copy(ToWS.Cells(ToEil, t_cKodas.Column))
-        FromWS.Cells(FromEil, o_cMatoVnt.Column).Copy(ToWS.Cells(ToEil, t_cMatoVnt.Column))
-        FromWS.Cells(FromEil, o_cNorma.Column).Copy(ToWS.Cells(ToEil, t_cNorma.Column))
-        FromWS.Cells(FromEil, o_cKaina.Column).Copy(ToWS.Cells(ToEil, t_cKaina.Column))
-        FromWS.Cells(FromEil, o_cKiekis.Column).Copy(ToWS.Cells(ToEil, t_cKiekis.Column))
-        FromWS.Cells(FromEil, o_cSuma.Column).Copy(ToWS.Cells(ToEil, t_cSuma.Column))
-        FromWS.Cells(FromEil, o_cDarbas.Column).Copy(ToWS.Cells(ToEil, t_cDarbas.Column))
-        FromWS.Cells(FromEil, o_cMedziagos.Column).Copy(ToWS.Cells(ToEil, t_cMedziagos.Column))
-        FromWS.Cells(FromEil, o_cMechanizmai.Column).Copy(ToWS.Cells(ToEil, t_cMechanizmai.Column))
-        FromWS.Cells(FromEil, o_cPozymis.Column).Copy(ToWS.Cells(ToEil, t_cPozymis.Column))
+        FromWS.Cells(FromEil, o_cEilNr.Column).Copy(ToWS.Cells(ToEil, t_cEilNr.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cPavadinimas.Column).Copy(ToWS.Cells(ToEil, t_cPavadinimas.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cKodas.Column).Copy(ToWS.Cells(ToEil, t_cKodas.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cMatoVnt.Column).Copy(ToWS.Cells(ToEil, t_cMatoVnt.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cNorma.Column).Copy(ToWS.Cells(ToEil, t_cNorma.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cKaina.Column).Copy(ToWS.Cells(ToEil, t_cKaina.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cKiekis.Column).Copy(ToWS.Cells(ToEil, t_cKiekis.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cSuma.Column).Copy(ToWS.Cells(ToEil, t_cSuma.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cDarbas.Column).Copy(ToWS.Cells(ToEil, t_cDarbas.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cMedziagos.Column).Copy(ToWS.Cells(ToEil, t_cMedziagos.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cMechanizmai.Column).Copy(ToWS.Cells(ToEil, t_cMechanizmai.Column), PasteType.Values, PasteOperation.None, False, False)
+        FromWS.Cells(FromEil, o_cPozymis.Column).Copy(ToWS.Cells(ToEil, t_cPozymis.Column), PasteType.Values, PasteOperation.None, False, False)
         On Error GoTo 0
         ' Scans right to the first cell that is not merged, so i - 1 is the last merged column.
         If FromWS.Cells(FromEil, o_cPavadinimas.Column).MergeCells Then

@@ -407,6 +407,7 @@ Partial Module Import
 
         InitializeEstimate()
 
+        FileIO.FileSystem.CreateDirectory(FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\SAS")
         ProcessElements(inputfile)
 
         Threading.Thread.Sleep(2000)

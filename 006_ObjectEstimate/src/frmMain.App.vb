@@ -27,7 +27,7 @@ Partial Public Class frmMain
         bSaveAs.Caption = "Išsaugoti"
         RibbonControl.Items.Add(bSaveAs)
         RibbonPageGroup8.ItemLinks.Add(bSaveAs, True)
-        optionsForm = New BarEditItem() With {.Name = "optionsForm", .Edit = RepositoryItemRadioGroup2, .EditValue = CShort(1), .EditHeight = 40, .Width = 130}
+        optionsForm = New BarEditItem() With {.Name = "optionsForm", .Edit = RepositoryItemRadioGroup2, .EditValue = CShort(1), .EditHeight = 40, .Width = 160}
         RibbonControl.Items.Add(optionsForm)
         RibbonPageGroup14.ItemLinks.Add(optionsForm, True)
 

@@ -37,6 +37,8 @@ Namespace SpreadsheetGear.Drawing.Printing
             With PrinterSettings
                 If .PrintRange = PrintRange.SomePages Then Pages = Pages.Where(Function(p) p.Number >= .FromPage AndAlso p.Number <= .ToPage).ToList
             End With
+            ' Mono takes the orientation of the whole job from the default page settings.
+            If Pages.Count > 0 Then DefaultPageSettings.Landscape = Pages(0).Landscape
         End Sub
 
         ' Splits the area into pages: down the rows, then across the columns (or across first).

@@ -51,7 +51,7 @@ Namespace SpreadsheetGear
         ' take the format of the row above.
         Friend Sub InsertRows(ByVal w As Ws, ByVal at As Integer, ByVal n As Integer)
             Dim s As NP.ISheet = w.S
-            If at <= s.LastRowNum AndAlso s.PhysicalNumberOfRows > 0 Then s.ShiftRows(at, s.LastRowNum, n, True, False)
+            If at <= s.LastRowNum AndAlso s.PhysicalNumberOfRows > 0 Then s.ShiftRows(at, s.LastRowNum, n, True, False) Else FixRefs(w, True, at, n, 0, w.MaxCol)
             Dim above As NP.IRow = If(at > 0, s.GetRow(at - 1), Nothing)
             If above Is Nothing Then Return
             For r As Integer = at To at + n - 1

@@ -235,4 +235,139 @@ Public Class EstimateTests
         Assert.StartsWith("Statybos kainos 2024 m. I ketv.", Ws.Cells("KainuLygis").Text)
     End Sub
 
+    ''' <summary>Runs one of the main window's private steps, as its handler does.</summary>
+    Private Shared Sub Kviesti(ByVal vardas As String, ByVal ParamArray args() As Object)
+        GetType(frmMain).GetMethod(vardas, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma, args)
+    End Sub
+
+    ''' <summary>Two sections above the end row, each holding a placeholder item with labour base price 10 and 20.</summary>
+    Private Shared Sub DuSkyriai()
+        Atidaryti()
+        For Each k As Integer In {10, 20}
+            Ws.Cells(Eilute("4000-01"), 0).Select()
+            Kviesti("mInsertSection", "S" & k & "|0")
+            Ws.Cells(Eilute("4000-01") - 1, 0).Select()
+            Forma.bInsert_FiktyvusIkainis.PerformClick()
+            Ws.Cells(Eilute("4000-01") - 4, Ws.Cells("cBazineKaina").Column).Value = k
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Tikslinis_Perskaiciavimas_Keicia_Resursu_Bazines_Kainas()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Dim pries As Double = Suma(i)
+        ' The first choice for a number typed over an item's sum: the ratio goes into its resources' base prices.
+        Kviesti("_GoalSeekIkainis", CLng(i), CLng(Ws.Cells("cSuma").Column), True, 2.0)
+        Assert.Equal(20, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 6)
+        Assert.Equal(2 * pries, Suma(i), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Skyriai_Apjungiami_Su_Suma()
+        DuSkyriai()
+        Ws.Cells(Eilute("1000-01"), 0).Select()
+        Forma.bSection_merge.PerformClick()
+        Dim g As Integer = Eilute("1000-01")
+        Assert.Equal(Suma(Eilute("4000-01")), Suma(g), 2)
+        Assert.True(Suma(g) > 30)
+    End Sub
+
+    <Fact>
+    Public Sub Pazymeti_Skyriai_Pasalinami_Visi()
+        DuSkyriai()
+        Ws.Range(Eilute("1000"), 0, Eilute("4000-01") - 1, 0).EntireRow.Select()
+        Forma.bDelete.PerformClick()
+        Assert.ThrowsAny(Of Exception)(Function() Eilute("1000"))
+        Assert.Equal(0, Suma(Eilute("4000-01")), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Poskyris_Ir_Grupavimas()
+        Atidaryti()
+        Ws.Cells(Eilute("4000-01"), 0).Select()
+        Kviesti("mInsertSection", "Stogas|0")
+        Ws.Cells(Eilute("1000-01"), 0).Select()
+        Kviesti("mInsertSubsection", "Danga|0")
+        Dim p As Integer = Eilute("2000-01")
+        Forma.BarButtonItem14.Down = True
+        Forma.BarButtonItem14.PerformClick()
+        Assert.Equal(2, Ws.Cells(p, 0).EntireRow.OutlineLevel)
+        Assert.Equal(1, Ws.Cells(Eilute("1000"), 0).EntireRow.OutlineLevel)
+    End Sub
+
+    <Fact>
+    Public Sub Suvestine_Eilute_Skyriui()
+        DuSkyriai()
+        Forma.BarButtonItem18.PerformClick()
+        Dim r As Integer = Eilute("3500")
+        Assert.Equal(Suma(Eilute("1000") + 1), Suma(r), 2)
+        Assert.Equal(1, CDbl(Ws.Cells(r, Ws.Cells("cKiekis").Column).Value), 6)
+    End Sub
+
+    <Fact>
+    Public Sub Priskaiciavimai_Iskaiciuojami_Ir_Grazinami()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Ws.Cells(Eilute("4000-08"), Ws.Cells("cDarbas").Column).Value = 0.5
+        Dim viso As Double = Suma(Eilute("4000-13"))
+        Forma.bPriskaiciavimai_ikiPVM.Tag = 1
+        Forma.bPriskaiciavimai_iskaiciuoti.PerformClick()
+        Assert.Equal(15, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 6)
+        Assert.Equal(viso, Suma(Eilute("4000-01")), 1)
+        Forma.bPriskaiciavimai_grazinti.PerformClick()
+        Assert.Equal(10, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 6)
+        Assert.Equal(viso, Suma(Eilute("4000-13")), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Darbo_Sanaudos_I_Vienetus_Ir_Atgal()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 1, Ws.Cells("cBazineNorma").Column).Value = 2
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Dim pries As Double = Suma(i + 1)
+        Ws.Cells(i, 0).Select()
+        Forma.bZmValToVNT.PerformClick()
+        Assert.Equal("vnt", Ws.Cells(i + 1, Ws.Cells("cMatoVnt").Column).Text)
+        Assert.Equal(pries, Suma(i + 1), 2)
+        Forma.BarButtonItem24.PerformClick()
+        Assert.Equal("žm.val.", Ws.Cells(i + 1, Ws.Cells("cMatoVnt").Column).Text)
+        Assert.Equal(2, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineNorma").Column).Value), 6)
+        Assert.Equal(pries, Suma(i + 1), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Irengimai_Perkeliami_I_Skyriu()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 2, Ws.Cells("cPozymis").Column).Value = 90
+        Forma.bSeparateEquipment.PerformClick()
+        Assert.True(Eilute("90") > Eilute("1100"))
+        Assert.True(Eilute("1100-01") < Eilute("4000-01"))
+    End Sub
+
+    <Fact>
+    Public Sub Perrinkti_Ikainiai_Keiciami_Savo_Vietose()
+        Atidaryti()
+        Ikainis()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 8
+        ' The picker's answer file: one entry per position row in order, the template's blank row first.
+        Dim f As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim d As String = "|vnt|1|1|1~Darbo jėga|110010000|žm.val|=U3*O3*O2*P3*Q3*R3|1|399999000|1|1|1|1|1|1|1|1~"
+        File.WriteAllLines(f, {"Nothing", "Naujas A|NA" & d, ".", "Naujas B|NB" & d, "."})
+        Forma.ReSetPositions(f)
+        File.Delete(f)
+        Assert.Equal("Naujas A", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal("Naujas B", Ws.Cells(i + 2, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal(i + 4, Eilute("4000-01"))
+    End Sub
+
 End Class

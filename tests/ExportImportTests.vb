@@ -227,4 +227,63 @@ Public Class ExportImportTests
         Assert.Equal("E8-1", Lapas.Cells(r + 3, 2).Text)
     End Sub
 
+    <Fact>
+    Public Sub Kompleksas_2004_Importuojamas_I_Sarasa()
+        ' As IK|<list folder>|… with a kdata.ini picked (also each complex of /FullFromSES2004 and,
+        ' one level down, IO with an odata.ini): the 2004 tree becomes complex, object and estimate folders.
+        Dim k As String = Path.Combine(Aplankas, "2004", "0007.A01")
+        Dim s As String = Path.Combine(k, "0003.A01", "0012.A02")
+        Directory.CreateDirectory(s)
+        Dim cp As Text.Encoding = Text.Encoding.GetEncoding(1257)
+        File.WriteAllText(Path.Combine(k, "kdata.ini"), "Pavadinimas=Mokykla" & vbCrLf & "Uzsakovas=Savivaldybė" & vbCrLf, cp)
+        File.WriteAllText(Path.Combine(k, "0003.A01", "odata.ini"), "Pavadinimas=Sporto salė" & vbCrLf & "Skyrius=2" & vbCrLf, cp)
+        File.WriteAllText(Path.Combine(s, "sdata.ini"), "Pavadinimas=Stogas" & vbCrLf, cp)
+        File.Copy(Path.Combine(Duomenys, "samata2004.smt"), Path.Combine(s, "samata.smt"))
+        Import.Import_SES2004_Kompleksas(k, Aplankas & Path.DirectorySeparatorChar)
+        Dim kompleksas As String = Path.Combine(Aplankas, "0007 Mokykla -=01ae")
+        Assert.Equal("Savivaldybė", File.ReadAllLines(Path.Combine(kompleksas, "properties.dat"))(0))
+        Atidaryta(Path.Combine(kompleksas, "0003 Sporto salė -=01ae", "0012 Stogas -=02ae", "samata.xls"))
+        Assert.Equal({"K6-1"}, Kodai())
+    End Sub
+
+    <Fact>
+    Public Sub Sistela_Kompleksas_Importuojamas_I_Sarasa()
+        ' As IK|<list folder>|K010|Sistelos with a Sistela .dbf picked: its complex, object and estimate become folders.
+        Atidaryta()
+        Forma.Button2.Tag = Path.GetDirectoryName(Samata)
+        Atsakant(Sub() Export.Export_Sistela(Path.Combine(Aplankas, "pamatai.dbf")))
+        Dim sarasas As String = Path.Combine(Aplankas, "DOCS") & Path.DirectorySeparatorChar
+        Assert.Empty(Atsakant(Sub() Import.Import_Sistela_Kompleksas(Path.Combine(Aplankas, "npamatai.dbf"), sarasas & "|K010|Sistelos")))
+        Dim samatos = Directory.GetFiles(Path.Combine(sarasas, "K010 Sistelos -=1ae"), "samata.xls", SearchOption.AllDirectories)
+        Atidaryta(samatos.Single())
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
+    End Sub
+
+    <Fact>
+    Public Sub ES_Eksportuoja_Pasirinkta_Varianta()
+        ' As ES|<estimate folder> from Lists with a second variant beside it: the variant picked in
+        ' frmSelectVariants (its first item) is the one written to the USF file.
+        Dim antras As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(Samata)), "S001 Pamatai -=2ue")
+        Directory.CreateDirectory(antras)
+        File.Copy(Samata, Path.Combine(antras, "samata.xls"))
+        Dim usf As String = Path.Combine(Aplankas, "samata.usf")
+        Atsakant(Sub() Export.Export_Universal(usf, Path.GetDirectoryName(Samata)))
+        Dim variantai = ExportImport.My.MyProject.Forms.frmSelectVariants.ListBoxControl1.Items
+        Assert.Equal(2, variantai.Count)
+        Dim x = System.Xml.Linq.XDocument.Load(usf)
+        Assert.Equal(CStr(variantai(0)), x.Descendants("Variantas").Single().Value)
+        Assert.Equal(3, x.Descendants("Darbas").Count)
+    End Sub
+
+    <Fact>
+    Public Sub PRJ_Mygtukas_Raso_Project_XML()
+        ' As the PRJ button: the Templates/project.xml head with its task, closed into MS Project XML.
+        Dim xml As String = Path.Combine(Aplankas, "test.xml")
+        ExportProject.ExportToProjectXML("samata.xls", xml)
+        Dim ns As System.Xml.Linq.XNamespace = "http://schemas.microsoft.com/project"
+        Dim x = System.Xml.Linq.XDocument.Load(xml)
+        Assert.Equal("Test", x.Root.Element(ns + "Name").Value)
+        Assert.Single(x.Descendants(ns + "Task"))
+    End Sub
+
 End Class

@@ -92,6 +92,7 @@ Public Class ListsTests
         Dim f = Pagrindinis()
         Assert.Equal("K001 Gyvenamasis namas Vilniuje", f.TreeList_Main.Nodes(0).GetDisplayText(0))
         Assert.Equal(2L, Lists.Sarasas.GetNodeCountAtLevel(1, f.TreeList_Main))
+        Assert.Equal("O001 Bendrastatybiniai darbai", f.TreeList_Main.Nodes(0).Nodes(0).GetDisplayText(0))
         Assert.Equal("A001 2024-03-01-2024-03-31", Mazgas(f, "K001", "O001", "S001").Nodes(0).GetDisplayText(0))
         Assert.Equal(Saknis & "/TRASH/", f.TrashFolder)
     End Sub

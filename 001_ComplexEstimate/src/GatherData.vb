@@ -152,7 +152,9 @@ RunPrints:
                     ' Only top-level folders whose names end with " -=", any character, "a", any
                     ' character are taken.
                     tSubFolders = My.Computer.FileSystem.GetDirectories((tPath), FileIO.SearchOption.SearchTopLevelOnly, ("* -=?a?"))
-                    System.Array.Sort(tSubFolders.ToArray)
+                    Dim tSorted As String() = tSubFolders.ToArray
+                    System.Array.Sort(tSorted)
+                    tSubFolders = Array.AsReadOnly(tSorted)
                 Catch e As Exception
                     MsgBox(e.Message)
                 End Try

@@ -21,7 +21,7 @@ Module AcquireSumsM
             Dim XSheet As IWorksheet, EilDe As Long
 
             PradzData = 0
-            VardoDalysA = Split(FileName, "\")
+            VardoDalysA = Split(FileName, IO.Path.DirectorySeparatorChar)
             SuZvaigzdutem = VardoDalysA(UBound(VardoDalysA) - 1)
             ' Dir is the statement file's grandparent, the folder holding samata.xls and every
             ' statement subfolder.
@@ -72,7 +72,7 @@ Module AcquireSumsM
 
                 ' Keeps the text between the first space and " -=", e.g. "7 03-2024.04 -=1a1"
                 ' gives "03-2024.04".
-                VardoDalysA = Split(S.ToString, "\")
+                VardoDalysA = Split(S.ToString, IO.Path.DirectorySeparatorChar)
                 S = VardoDalysA(UBound(VardoDalysA))
                 S = Mid(S, InStr(S, " ") + 1, 999)
                 S = Left(S, InStr(S, " -=") - 1)

@@ -80,7 +80,7 @@ GetMeOut:
             ' Picks the path segment (3 - level) places before the last backslash part and keeps
             ' the text before its first space. For "C:\a\b\c d", level 2 gives "b". An index out
             ' of range returns "".
-            tstCode = Split(Split(tCode, "\")(UBound(Split(tCode, "\")) - (3 - level)), " ")(0)
+            tstCode = Split(Split(tCode, IO.Path.DirectorySeparatorChar)(UBound(Split(tCode, IO.Path.DirectorySeparatorChar)) - (3 - level)), " ")(0)
         Catch ex As Exception
 
         End Try

@@ -514,7 +514,7 @@ Partial Module PrintForms
                         Dim atst As Integer = 0
                         ' When the command line names "\aktas.xls", the code indexes shift down by
                         ' one, so 0, 1, 2 become -1, 0, 1.
-                        If InStr(Command, "\aktas.xls") > 0 Then atst = atst - 1 'jei importuojamas skaiciuoklese aktas, atitinkamai paslinkiamos eilutes
+                        If InStr(Command, IO.Path.DirectorySeparatorChar & "aktas.xls") > 0 Then atst = atst - 1 'jei importuojamas skaiciuoklese aktas, atitinkamai paslinkiamos eilutes
                         .UsedRange.Replace("@KompleksoKodas", GetCode(0 + atst), 0, , 0)
                         .UsedRange.Replace("@ObjektoKodas", GetCode(1 + atst), 0, , 0)
                         .UsedRange.Replace("@SamatosKodas", GetCode(2 + atst), 0, , 0)

@@ -228,7 +228,7 @@ Public Class frmDOC
         For Each Direktorija In DirectoriesFound
             ' The current act is skipped here because its own sums are subtracted from the live
             ' sheet after the loop. Otherwise it would be counted twice.
-            If Direktorija & "\aktas.xls" <> frmMain.WorkbookView1.ActiveWorkbook.FullName Then
+            If Direktorija & IO.Path.DirectorySeparatorChar & "aktas.xls" <> frmMain.WorkbookView1.ActiveWorkbook.FullName Then
 
                 frmTempDOC.WorkbookView1.GetLock()
                 frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
@@ -331,7 +331,7 @@ Public Class frmDOC
         Dim_Pozymis_Value = ""
         DirectoriesFound = My.Computer.FileSystem.GetDirectories(ParentDir, FileIO.SearchOption.SearchTopLevelOnly, "* -=?a?")
         For Each Direktorija In DirectoriesFound
-            If Direktorija & "\aktas.xls" <> frmMain.WorkbookView1.ActiveWorkbook.FullName Then
+            If Direktorija & IO.Path.DirectorySeparatorChar & "aktas.xls" <> frmMain.WorkbookView1.ActiveWorkbook.FullName Then
                 frmTempDOC.WorkbookView1.GetLock()
                 frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
                 frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Direktorija & "\aktas.xls")

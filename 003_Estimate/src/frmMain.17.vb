@@ -49,7 +49,7 @@ Partial Public Class frmMain
         sVykdytojas = ""
         sAktoNr = ""
 
-        If InStr(UCase(sPath), "\AKTAS.XLS") > 0 Then
+        If InStr(UCase(sPath), IO.Path.DirectorySeparatorChar & "AKTAS.XLS") > 0 Then
             sPath = FileIO.FileSystem.GetParentPath(sPath)
             sStr = Split(sPath, IO.Path.DirectorySeparatorChar)(UBound(Split(sPath, IO.Path.DirectorySeparatorChar)))
             sAktoKodas = Split(sStr, " ")(0)

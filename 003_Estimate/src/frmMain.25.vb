@@ -27,6 +27,8 @@ Partial Public Class frmMain
 
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         Try
+            ' The menu lets go of the mouse before the wait below, so the picker's window can be used.
+            SheetMenu1.Capture = False
             Dim l_sData As String
             l_sData = ""
             WorkbookView1.GetLock()

@@ -107,6 +107,7 @@ Partial Class frmMainMinimal
         Me.ListBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ListBox1.BackColor = System.Drawing.SystemColors.Window
         Me.ListBox1.Font = New System.Drawing.Font("Tahoma", 8.25!)
         Me.ListBox1.FormattingEnabled = True
         Me.ListBox1.IntegralHeight = False

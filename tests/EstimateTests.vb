@@ -370,4 +370,14 @@ Public Class EstimateTests
         Assert.Equal(i + 4, Eilute("4000-01"))
     End Sub
 
+    <Fact>
+    Public Sub Klaidu_Zymes_Nuimamos()
+        Atidaryti()
+        Ikainis()
+        Dim c As SpreadsheetGear.IRange = Ws.Cells(Eilute("4000-01") - 4, Ws.Cells("cKaina").Column)
+        c.Interior.Color = System.Drawing.Color.Red
+        Forma.bNuimtiKlaiduPazymejima.PerformClick()
+        Assert.Equal(System.Drawing.Color.White.ToArgb, c.Interior.Color.ToArgb)
+    End Sub
+
 End Class

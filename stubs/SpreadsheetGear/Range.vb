@@ -499,6 +499,13 @@ Namespace SpreadsheetGear
         Public Sub Merge() Implements IRange.Merge
             UnMerge()
             If R1 <> R2 OrElse C1 <> C2 Then W.S.AddMergedRegion(New CellRangeAddress(R1, R2, C1, C2))
+            ' Only the top-left cell keeps its contents.
+            For r As Integer = R1 To R2
+                For c As Integer = C1 To C2
+                    Dim x As NP.ICell = W.GetCell(r, c, False)
+                    If x IsNot Nothing AndAlso (r <> R1 OrElse c <> C1) Then x.SetBlank()
+                Next
+            Next
             B.Changed()
         End Sub
         Public Sub UnMerge() Implements IRange.UnMerge

@@ -19,8 +19,8 @@ Partial Module PrintForms
                 ' freshly opened template rather than from the last output.
                 .Workbook_Document.ActiveWorkbookSet.Workbooks.Close()
                 ' The template folder sits beside the startup folder: running from ...\bin reads
-                ' ...\templates\samataBR.xls.
-                .Workbook_Document.ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\templates\samataBR.xls")
+                ' ...\Templates\samataBR.xls.
+                .Workbook_Document.ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\samataBR.xls")
                 Dim Row As Long
                 ' Cells() indices are zero-based while the "A1"-style Range strings are one-based,
                 ' hence the Row1 + 1 in every Range call. Row1 is raised before each write, so the
@@ -129,7 +129,7 @@ Partial Module PrintForms
             With PrintPreview
                 .Workbook_Document.GetLock()
                 .Workbook_Document.ActiveWorkbookSet.Workbooks.Close()
-                .Workbook_Document.ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\templates\samataK.xls")
+                .Workbook_Document.ActiveWorkbookSet.Workbooks.Open(IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\samataK.xls")
                 Dim Row, Row2 As Long
                 Dim Row1 As Long = 9
                 Row = 10

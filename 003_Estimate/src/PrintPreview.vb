@@ -390,14 +390,14 @@ Public Class PrintPreview
                 Case 2
                     ' For PDF, the workbook is first saved as xls to a TEMP folder under the
                     ' parent of the startup folder. That file is overwritten on every export.
-                    Dim tfile As String = FileIO.FileSystem.GetParentPath(Application.StartupPath) + "\TEMP\forexport.xls"
+                    Dim tfile As String = IO.Path.Combine(FileIO.FileSystem.GetParentPath(Application.StartupPath), "TEMP", "forexport.xls")
                     With Workbook_Document
                         .GetLock()
                         .ActiveWorkbook.SaveAs(tfile, SpreadsheetGear.FileFormat.Excel8)
                         .ReleaseLock()
                     End With
                     Dim p As New System.Diagnostics.ProcessStartInfo( _
-                        Application.StartupPath + "\exportimport.exe")
+                        Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
                     p.WindowStyle = ProcessWindowStyle.Normal
                     ' The arguments for exportimport.exe are pipe-separated: E, the source file,
                     ' PDF, and the target file.

@@ -98,6 +98,19 @@ Public Class ListsTests
     End Sub
 
     <Fact>
+    Public Sub Likutine_PaleidziaAtaskaitasSuSamatosAplanku()
+        Dim f = Pagrindinis()
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O001", "S001")
+        Paspausti(f, "mnuSamata_LikutineSamata_Click")
+        Dim aplankas = Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Dim iki = Now.AddSeconds(60)
+        Do While Directory.GetFiles(aplankas, "* samata.xls").Length = 0 AndAlso Now < iki
+            Thread.Sleep(500)
+        Loop
+        Assert.NotEmpty(Directory.GetFiles(aplankas, "* samata.xls"))
+    End Sub
+
+    <Fact>
     Public Sub Kompleksas_Naujas_SukuriaAplankaIrSavybes()
         Dim f = Pagrindinis()
         SuDialogu(Of Lists.frmKompleksas)(Sub(d)

@@ -424,10 +424,8 @@ Partial Public Class frmMetodikos
 
             If My.Computer.FileSystem.FileExists(apppath & "metodikos.xml") Then
 
-                ' This backup name stops at minutes. A second save within the same minute targets
-                ' a name that already exists, so RenameFile throws, the Catch shows the message
-                ' and nothing is saved.
-                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
+                ' The backup name carries seconds, as SaveMetodikos' does.
+                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & Strings.Right("00" & CStr(Second(Now)), 2) & ".xml")
 
                 frmMain.Metodikos.Save(apppath & "metodikos.xml")
 
@@ -465,7 +463,7 @@ Partial Public Class frmMetodikos
 
                 ' There is no Try here, so a failed rename or save propagates to the caller after
                 ' the name has already changed in memory.
-                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
+                My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & Strings.Right("00" & CStr(Second(Now)), 2) & ".xml")
 
                 frmMain.Metodikos.Save(apppath & "metodikos.xml")
 
@@ -490,7 +488,7 @@ Partial Public Class frmMetodikos
 
             ' A rename or save failure here propagates and skips the ListBox1 removal below,
             ' leaving the name listed although the node is gone from memory.
-            My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & ".xml")
+            My.Computer.FileSystem.RenameFile(apppath & "metodikos.xml", "metodikos_" & CStr(Year(Now)) & Strings.Right("00" & CStr(Month(Now)), 2) & Strings.Right("00" & CStr(DateAndTime.Day(Now)), 2) & Strings.Right("00" & CStr(Hour(Now)), 2) & Strings.Right("00" & CStr(Minute(Now)), 2) & Strings.Right("00" & CStr(Second(Now)), 2) & ".xml")
 
             frmMain.Metodikos.Save(apppath & "metodikos.xml")
 

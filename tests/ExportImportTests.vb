@@ -286,4 +286,93 @@ Public Class ExportImportTests
         Assert.Single(x.Descendants(ns + "Task"))
     End Sub
 
+    ''' <summary>The processes this test process started (read from /proc) that are still running.</summary>
+    Private Shared Function Vaikai() As List(Of Diagnostics.Process)
+        Dim mano As Integer = Diagnostics.Process.GetCurrentProcess().Id
+        Return Diagnostics.Process.GetProcesses().Where(Function(p)
+                                                              Dim s As String = ""
+                                                              Try
+                                                                  s = File.ReadAllText("/proc/" & p.Id & "/stat")
+                                                              Catch ex As Exception
+                                                              End Try
+                                                              Return s <> "" AndAlso s.Substring(s.LastIndexOf(")"c) + 2).Split(" "c)(1) = CStr(mano)
+                                                          End Function).ToList()
+    End Function
+
+    <Fact>
+    Public Sub IFC_Mygtukas_Perduoda_Elementus_InsertFromDB()
+        ' As the IFC button: the walls of <root>/Downloads/Nuotekos.ifcxml with their properties and
+        ' quantities go to TEMP/FromAllPlan.dat, which InsertFromDB /AUTO prices into FromAllPlan_res.dat.
+        Dim saknis As String = Directory.GetParent(Application.StartupPath).FullName
+        Dim ifc As String = Path.Combine(saknis, "Downloads", "Nuotekos.ifcxml")
+        Dim buvo As Boolean = Directory.Exists(Path.GetDirectoryName(ifc))
+        Dim savybe = Function(id As String, vardas As String, reiksme As String) String.Join(vbLf, {"<IfcPropertySingleValue id=""" & id & """>", "<Name>" & vardas & "</Name>", "<NominalValue>", "<IfcLabel-wrapper>" & reiksme & "</IfcLabel-wrapper>", "</NominalValue>", "</IfcPropertySingleValue>"})
+        Dim rysys = Function(tipas As String, id As String) String.Join(vbLf, {"<IfcRelDefinesByProperties>", "<RelatedObjects>", "<IfcWallStandardCase xsi:nil=""true"" ref=""i1""/>", "</RelatedObjects>", "<RelatingPropertyDefinition>", "<" & tipas & " xsi:nil=""true"" ref=""" & id & """/>", "</RelatingPropertyDefinition>", "</IfcRelDefinesByProperties>"})
+        Directory.CreateDirectory(Path.GetDirectoryName(ifc))
+        ' InsertFromDB opens the databases dblist.db3 names (DATABASES/…) from the suite's root.
+        Environment.CurrentDirectory = saknis
+        ' One tag a line and no blank line: the import reads the file line by line.
+        File.WriteAllText(ifc, String.Join(vbLf, {"<IfcWallStandardCase id=""i1"">", "</IfcWallStandardCase>", rysys("IfcPropertySet", "i2"), rysys("IfcElementQuantity", "i6"),
+            "<IfcPropertySet id=""i2"">", "<IfcPropertySingleValue xsi:nil=""true"" ref=""i3""/>", "<IfcPropertySingleValue xsi:nil=""true"" ref=""i4""/>", "<IfcPropertySingleValue xsi:nil=""true"" ref=""i5""/>", "</IfcPropertySet>",
+            savybe("i3", "PavadinimoKodas", "N7-43"), savybe("i4", "STOR", "38"), savybe("i5", "ARMUOTI", "1"),
+            "<IfcElementQuantity id=""i6"">", "<IfcQuantityVolume xsi:nil=""true"" ref=""i7""/>", "</IfcElementQuantity>",
+            "<IfcQuantityVolume id=""i7"">", "<Name>NetVolume</Name>", "<VolumeValue>12</VolumeValue>", "</IfcQuantityVolume>"}))
+        Dim pries = Vaikai().Select(Function(p) p.Id).ToList()
+        Dim dat As String = Path.Combine(saknis, "TEMP", "FromAllPlan.dat")
+        Dim rezultatas As String = Path.Combine(saknis, "TEMP", "FromAllPlan_res.dat")
+        Try
+            GetType(frmMainMinimal).GetMethod("Button3_Click_1", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Forma, {Forma, EventArgs.Empty})
+            For Each p In Vaikai().Where(Function(v) Not pries.Contains(v.Id))
+                If Not p.WaitForExit(120000) Then p.Kill()
+            Next
+            Assert.Equal({"i1|    PavadinimoKodas=N7-43|    STOR=38|    ARMUOTI=1|    NetVolume=12"}, File.ReadAllLines(dat))
+            Dim eilutes As String() = File.ReadAllLines(rezultatas)
+            Assert.Equal("C|i1|    PavadinimoKodas=N7-43|    STOR=38|    ARMUOTI=1|    V=12", eilutes(0))
+            Assert.StartsWith("I|", eilutes(1))
+        Finally
+            For Each f In {ifc, dat, rezultatas}
+                File.Delete(f)
+            Next
+            If Not buvo Then Directory.Delete(Path.GetDirectoryName(ifc))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AECOSim_Paleidimas_Issaugo_Samata()
+        ' As /AECOSim <file>: InsertFromDB /AUTOAECOSIM prices the model's lines into SAS/FromAECOSIM_res.dat
+        ' and .fin, the estimate built from it is saved as SAS/samata.xls and estimate.exe is started on it.
+        Dim sas As String = Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "SAS")
+        Dim buvo As Boolean = Directory.Exists(sas)
+        Dim ivestis As String = Path.Combine(Aplankas, "aecosim.txt")
+        File.WriteAllText(ivestis, "FAMILY:Wall;SASID=N7-43 a; STOR=38; ARMUOTI=1; Q=12;" & vbCrLf)
+        Dim pries = Vaikai().Select(Function(p) p.Id).ToList()
+        Environment.CurrentDirectory = Path.GetDirectoryName(sas)
+        ' Should InsertFromDB never answer, the job's wait for the .fin file is ended after 3 minutes.
+        Dim sargas As New Threading.Timer(Sub(o) File.WriteAllText(Path.Combine(sas, "FromAECOSIM_res.fin"), ""), Nothing, 180000, Timeout.Infinite)
+        Try
+            Dim pranesimai = Atsakant(Sub() Import.Import_AECOSim(ivestis))
+            ' The last process started is estimate.exe, ended at once; InsertFromDB ends itself.
+            Dim naujas As Boolean = True
+            For Each p In Vaikai().Where(Function(v) Not pries.Contains(v.Id)).OrderByDescending(Function(v) v.StartTime)
+                If Not p.WaitForExit(If(naujas, 0, 60000)) Then p.Kill()
+                naujas = False
+            Next
+            Assert.Empty(pranesimai)
+            Assert.Equal("C|FAMILY:Wall;SASID=N7-43 a; STOR=38; ARMUOTI=1; Q=12;", File.ReadAllLines(Path.Combine(sas, "FromAECOSIM_res.dat"))(1))
+            Atidaryta(Path.Combine(sas, "samata.xls"))
+            Dim r As Integer = Lapas.Cells("cPavadinimas").Row
+            Assert.Equal("Skyrius Sienos", Lapas.Cells(r + 1, 1).Text)
+            Assert.StartsWith("N7-43", Lapas.Cells(r + 3, 2).Text)
+        Finally
+            sargas.Dispose()
+            If buvo Then
+                For Each f In {"FromAECOSIM_res.dat", "FromAECOSIM_res.fin", "samata.xls"}
+                    File.Delete(Path.Combine(sas, f))
+                Next
+            ElseIf Directory.Exists(sas) Then
+                Directory.Delete(sas, True)
+            End If
+        End Try
+    End Sub
+
 End Class

@@ -88,6 +88,7 @@ Partial Module PrintForms
 
 
             _sourceNode.Attributes("Name").Value = frmFormEdit.TextBox1.Text
+            PrintForms_parameters.PrintForms_list.Items(PrintForms_parameters.PrintForms_list.Items.IndexOf(BaseForm)) = frmFormEdit.TextBox1.Text
             Try
                 ' SelectedIndex is an Integer converted to text, so it is -1 when no image is
                 ' selected. A form without a Picture attribute throws here, the error is

@@ -232,7 +232,7 @@ Public Class frmDOC
 
                 frmTempDOC.WorkbookView1.GetLock()
                 frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
-                frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Direktorija & "\aktas.xls")
+                frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Direktorija & IO.Path.DirectorySeparatorChar & "aktas.xls")
                 'get column numbers of above fields
                 Dim_cPozymis = frmTempDOC.WorkbookView1.ActiveWorksheet.Cells("cPozymis").Column
                 Dim_cSuma = frmTempDOC.WorkbookView1.ActiveWorksheet.Cells("cSuma").Column
@@ -334,7 +334,7 @@ Public Class frmDOC
             If Direktorija & IO.Path.DirectorySeparatorChar & "aktas.xls" <> frmMain.WorkbookView1.ActiveWorkbook.FullName Then
                 frmTempDOC.WorkbookView1.GetLock()
                 frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
-                frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Direktorija & "\aktas.xls")
+                frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Direktorija & IO.Path.DirectorySeparatorChar & "aktas.xls")
                 'get column numbers of above fields
                 Dim_cPozymis = frmTempDOC.WorkbookView1.ActiveWorksheet.Cells("cPozymis").Column
                 Dim_cKiekis = frmTempDOC.WorkbookView1.ActiveWorksheet.Cells("cKiekis").Column

@@ -172,4 +172,19 @@ Public Class ExtractsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Redagavimas_Sriftas_Ir_Eilutes()
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractMED", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Iš viso:")
+        Langelis(ws, r, "cPavadinimas").Select()
+        Forma.bFontBold.Down = True
+        Kviesti("bFontBold_ItemClick", Forma, Nothing)
+        Kviesti("bInsertRow_ItemClick", Forma, Nothing)
+        Assert.True(Langelis(ws, r + 1, "cPavadinimas").Font.Bold)
+        Assert.Equal("Iš viso:", Langelis(ws, r + 1, "cPavadinimas").Text)
+    End Sub
+
 End Class

@@ -46,7 +46,7 @@ Public Class EstimateTests
         Return f
     End Function
 
-    Private Shared Function Eilute(ByVal pozymis As String) As Integer
+    Friend Shared Function Eilute(ByVal pozymis As String) As Integer
         Dim r As Integer = Ws.Cells("cPozymis").Row + 1
         While Ws.Cells(r, Ws.Cells("cPozymis").Column).Text <> pozymis
             r += 1
@@ -55,7 +55,7 @@ Public Class EstimateTests
         Return r
     End Function
 
-    Private Shared Function Suma(ByVal r As Integer) As Double
+    Friend Shared Function Suma(ByVal r As Integer) As Double
         Return CDbl(Ws.Cells(r, Ws.Cells("cSuma").Column).Value)
     End Function
 
@@ -241,7 +241,7 @@ Public Class EstimateTests
     End Sub
 
     ''' <summary>Two sections above the end row, each holding a placeholder item with labour base price 10 and 20.</summary>
-    Private Shared Sub DuSkyriai()
+    Friend Shared Sub DuSkyriai()
         Atidaryti()
         For Each k As Integer In {10, 20}
             Ws.Cells(Eilute("4000-01"), 0).Select()

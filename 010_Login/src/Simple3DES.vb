@@ -1,7 +1,7 @@
 Imports System.Security.Cryptography
 
-' TripleDES over UTF-16 text with Base64 output; key and IV are the SHA1 hash of the key string,
-' truncated to their sizes. Used for the licence file and the .db3p database passwords.
+' TripleDES over UTF-16 text with Base64 output; the key is the SHA1 hash of the key string and the IV
+' that of the empty string, truncated to their sizes. Used for the licence file and the .db3p database passwords.
 Public NotInheritable Class Simple3DES
 
     Private TripleDes As New TripleDESCryptoServiceProvider
@@ -14,7 +14,7 @@ Public NotInheritable Class Simple3DES
 
     Sub New(ByVal key As String)
         TripleDes.Key = TruncateHash(key, TripleDes.KeySize \ 8)
-        TripleDes.IV = TruncateHash(key, TripleDes.BlockSize \ 8)
+        TripleDes.IV = TruncateHash("", TripleDes.BlockSize \ 8)
     End Sub
 
     Public Function EncryptData(ByVal plaintext As String) As String

@@ -22,7 +22,6 @@ Partial Class info
         Me.Label1 = New System.Windows.Forms.Label()
         Me.ListBox1 = New System.Windows.Forms.ListBox()
         Me.bDemo = New System.Windows.Forms.Button()
-        Me.bLicenceDat = New System.Windows.Forms.Button()
         Me.bUzdaryti = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -51,15 +50,6 @@ Partial Class info
         Me.bDemo.Text = "Paleisti DEMO režimu"
         Me.bDemo.UseVisualStyleBackColor = True
         '
-        'bLicenceDat
-        '
-        Me.bLicenceDat.Location = New System.Drawing.Point(168, 224)
-        Me.bLicenceDat.Name = "bLicenceDat"
-        Me.bLicenceDat.Size = New System.Drawing.Size(180, 28)
-        Me.bLicenceDat.TabIndex = 3
-        Me.bLicenceDat.Text = "Licencijos užklausa (licence.dat)"
-        Me.bLicenceDat.UseVisualStyleBackColor = True
-        '
         'bUzdaryti
         '
         Me.bUzdaryti.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -79,7 +69,6 @@ Partial Class info
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.ListBox1)
         Me.Controls.Add(Me.bDemo)
-        Me.Controls.Add(Me.bLicenceDat)
         Me.Controls.Add(Me.bUzdaryti)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -93,6 +82,5 @@ Partial Class info
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     Friend WithEvents bDemo As System.Windows.Forms.Button
-    Friend WithEvents bLicenceDat As System.Windows.Forms.Button
     Friend WithEvents bUzdaryti As System.Windows.Forms.Button
 End Class

@@ -45,11 +45,6 @@ Public Class info
         End Try
     End Sub
 
-    Private Sub bLicenceDat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bLicenceDat.Click
-        GenerateLicenceData()
-        MsgBox("Darbalaukyje suformuota licence.dat byla. Persiųskite ją adresu licencijos@pagalba.example.", MsgBoxStyle.Information, My.Resources.Licencija)
-    End Sub
-
     Private Sub bUzdaryti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bUzdaryti.Click
         Me.Close()
     End Sub

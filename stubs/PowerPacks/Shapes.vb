@@ -29,24 +29,6 @@ Namespace Microsoft.VisualBasic.PowerPacks
         Public Property X2 As Integer
         Public Property Y2 As Integer
 
-        Public Property StartPoint As Point
-            Get
-                Return New Point(X1, Y1)
-            End Get
-            Set(ByVal value As Point)
-                X1 = value.X : Y1 = value.Y
-            End Set
-        End Property
-
-        Public Property EndPoint As Point
-            Get
-                Return New Point(X2, Y2)
-            End Get
-            Set(ByVal value As Point)
-                X2 = value.X : Y2 = value.Y
-            End Set
-        End Property
-
         Friend Overrides Sub Draw(ByVal g As Graphics)
             Using p As Pen = BorderPen()
                 g.DrawLine(p, X1, Y1, X2, Y2)

@@ -54,14 +54,14 @@ Namespace System.Management
     End Class
 
     Public Class ManagementObjectCollection
-        Implements ICollection, IDisposable
+        Implements IEnumerable, IDisposable
         Private ReadOnly items As List(Of ManagementObject)
 
         Friend Sub New(ByVal found As List(Of ManagementObject))
             items = found
         End Sub
 
-        Public ReadOnly Property Count As Integer Implements ICollection.Count
+        Public ReadOnly Property Count As Integer
             Get
                 Return items.Count
             End Get
@@ -70,22 +70,6 @@ Namespace System.Management
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return items.GetEnumerator()
         End Function
-
-        Public Sub CopyTo(ByVal array As Array, ByVal index As Integer) Implements ICollection.CopyTo
-            CType(items, ICollection).CopyTo(array, index)
-        End Sub
-
-        Public ReadOnly Property IsSynchronized As Boolean Implements ICollection.IsSynchronized
-            Get
-                Return False
-            End Get
-        End Property
-
-        Public ReadOnly Property SyncRoot As Object Implements ICollection.SyncRoot
-            Get
-                Return Me
-            End Get
-        End Property
 
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub

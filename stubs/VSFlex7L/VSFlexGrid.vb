@@ -12,9 +12,6 @@ Imports System.Runtime.InteropServices
 Namespace VSFlex7L
 
     Public Enum ArchiveSettings
-        arcStore = 0
-        arcAdd = 1
-        arcDelete = 2
         arcExtract = 3
     End Enum
 
@@ -33,7 +30,6 @@ Namespace VSFlex7L
         Private ReadOnly Datas As New List(Of String)
 
         Public Sub Archive(ByVal ArcFileName As String, ByVal FileName As String, ByVal Action As ArchiveSettings)
-            If Action <> ArchiveSettings.arcExtract Then Throw New NotSupportedException(Action.ToString())
             Using z As ZipArchive = ZipFile.OpenRead(ArcFileName)
                 Dim name As String = Path.GetFileName(FileName)
                 For Each en As ZipArchiveEntry In z.Entries

@@ -23,8 +23,6 @@ Namespace wyDay.Controls
 
     Public Class FailArgs
         Inherits EventArgs
-        Public Property ErrorTitle As String
-        Public Property ErrorMessage As String
     End Class
 
     Public Class SuccessArgs
@@ -86,7 +84,7 @@ Namespace wyDay.Controls
                                 RaiseEvent UpdateSuccessful(Me, New SuccessArgs())
                             End Sub, Nothing)
                 Else
-                    ui.Send(Sub(state) RaiseEvent DownloadingOrExtractingFailed(Me, New FailArgs With {.ErrorTitle = "wyUpdate", .ErrorMessage = "wyUpdate exit code " & installed}), Nothing)
+                    ui.Send(Sub(state) RaiseEvent DownloadingOrExtractingFailed(Me, New FailArgs), Nothing)
                 End If
             End If
         End Sub

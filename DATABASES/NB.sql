@@ -12,6 +12,8 @@ CREATE TABLE Resursai (ResursoKodas TEXT, Pavadinimas TEXT, MatoVienetuKodas TEX
 CREATE TABLE ResursuSkyriai (SkyriausKodas TEXT, Pavadinimas TEXT);
 CREATE TABLE ResursuPoskyriai (PoskyrioKodas TEXT, SkyriausKodas TEXT, Pavadinimas TEXT);
 CREATE TABLE ResursuAprasymas (ResursoKodas TEXT, Aprasymas TEXT);
+-- Prices are in litas (Kaina, KainaBeTransporto, and Resursai.Koeficientas where KainosKodas 199999000 prices at 1):
+-- the programs divide them by the estimate's rate (EUR 3,4528).
 CREATE TABLE Kainos (KainosKodas TEXT, LygioKodas TEXT, Kaina REAL, KainaBeTransporto REAL);
 CREATE TABLE KainuLygiai (LygioKodas TEXT, Tekstas TEXT, Pastabos TEXT, Klase TEXT);
 CREATE TABLE KainuPavadinimai (KainosKodas TEXT, Pavadinimas TEXT);

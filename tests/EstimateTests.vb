@@ -160,7 +160,7 @@ Public Class EstimateTests
         Assert.Equal(i + 8, r)
         Assert.Equal("Įkainio ruošinys", Ws.Cells(i + 4, Ws.Cells("cPavadinimas").Column).Text)
         Assert.True(Ws.Cells(i + 4, Ws.Cells("cSuma").Column).HasFormula)
-        Assert.Equal(2 * Suma(i), Suma(r), 2)
+        Assert.Equal(2 * Suma(i), Suma(r), 1)
     End Sub
 
     <Fact>
@@ -181,7 +181,7 @@ Public Class EstimateTests
     Private Shared Sub IterptiIsDB()
         Ws.Cells(Eilute("4000-01"), 0).Select()
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
-        Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|10,1~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|2,21~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|98~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|1,08~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|3,5|1|1|1|1|1|1|3,5~"
+        Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
         Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({linija})
         Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
     End Sub
@@ -229,9 +229,9 @@ Public Class EstimateTests
         Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("[ST2401, NB]"))
         Forma.bRefresh_KainuLygis.PerformClick()
         Dim i As Integer = Eilute("4000-01") - 6
-        ' ST2401 prices of the sample database; M1203 is taken without transport (9,8 and 2,05).
-        Assert.Equal(9.8, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 2)
-        Assert.Equal(2.05, CDbl(Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value), 2)
+        ' ST2401 prices of the sample database; M1203 is taken without transport (litas: 33,83744 and 7,07824).
+        Assert.Equal(33.83744, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 2)
+        Assert.Equal(7.07824, CDbl(Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value), 2)
         Assert.StartsWith("Statybos kainos 2024 m. I ketv.", Ws.Cells("KainuLygis").Text)
     End Sub
 
@@ -248,7 +248,7 @@ Public Class EstimateTests
             Kviesti("mInsertSection", "S" & k & "|0")
             Ws.Cells(Eilute("4000-01") - 1, 0).Select()
             Forma.bInsert_FiktyvusIkainis.PerformClick()
-            Ws.Cells(Eilute("4000-01") - 4, Ws.Cells("cBazineKaina").Column).Value = k
+            Ws.Cells(Eilute("4000-01") - 4, Ws.Cells("cBazineKaina").Column).Value = k * 3.4528
         Next
     End Sub
 

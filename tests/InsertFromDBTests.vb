@@ -123,7 +123,7 @@ Public Class InsertFromDBTests
         Param("SPALVOTI", "1")
         Assert.Equal("Vidaus sienų dažymas dispersiniais dažais, 3 sl.", ws.Cells("A2").Text)
         Assert.Equal(33.0, ws.Cells("T" & Row("M2101")).Value)
-        Assert.Equal(4.33 * 1.15, CDbl(ws.Cells("U" & Row("M2101")).Value), 6)
+        Assert.Equal(14.950624 * 1.15, CDbl(ws.Cells("U" & Row("M2101")).Value), 6)
         ' N2-12: CLEARRES empties the norms R( sets again; DELZERO hides the zero row, SETZEROS clears the item's price.
         dbProcs.LoadFragmentas("N2-12")
         Assert.True(ws.Cells("A" & Row("D0035")).EntireRow.Hidden)
@@ -207,10 +207,10 @@ Public Class InsertFromDBTests
         Dim p As frmParams = InsertFromDB.My.MyProject.Forms.frmParams
         Using conn As New SQLiteConnection("Data Source=DATABASES/NB.db3;Read Only=True")
             conn.Open()
-            Assert.Equal(10.1, dbProcs.GetCost(conn, "D0035", True, "S"))
+            Assert.Equal(34.87328, dbProcs.GetCost(conn, "D0035", True, "S"))
             p.cGrid.CurrentCell = p.cGrid.Item(1, 0)
             Run(p, "cDown_Click")
-            Assert.Equal(9.8, dbProcs.GetCost(conn, "D0035", True, "S"))
+            Assert.Equal(33.83744, dbProcs.GetCost(conn, "D0035", True, "S"))
         End Using
         p.RadioGroup2.SelectedIndex = 2
         Run(p, "Button1_Click")

@@ -380,4 +380,33 @@ Public Class EstimateTests
         Assert.Equal(System.Drawing.Color.White.ToArgb, c.Interior.Color.ToArgb)
     End Sub
 
+    <Fact>
+    Public Sub Kaina_Eurais_Is_Litu_Bazes()
+        Atidaryti()
+        IterptiIsDB()
+        Forma.bEdit_Currencies.EditValue = "EUR Euras"
+        Forma.bRefresh_Valiuta.PerformClick()
+        Forma.LoadKainuLygiai()
+        Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("[ST2402, NB]"))
+        Forma.bRefresh_KainuLygis.PerformClick()
+        ' D0035 costs 34,87328 Lt in the database: 10,1 EUR at the rate the code gives EUR.
+        Assert.Equal(10.1, CDbl(Ws.Cells(Eilute("4000-01") - 5, Ws.Cells("cKaina").Column).Value), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Pavadinimu_Sinchronizavimas_Klausia()
+        Dim f As String = Atidaryti()
+        Dim klausta As Boolean = False
+        Using t As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each m As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                                       If m.GetType().Name = "MessageBoxForm" Then klausta = True : m.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            Forma.CheckForChangedNames(f)
+        End Using
+        Assert.True(klausta)
+    End Sub
+
 End Class

@@ -241,4 +241,63 @@ Public Class ListsTests
         f.ShowProgress(Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae"), 2)
         Assert.Equal(50, CInt(f.ProgressBarControl1.EditValue))
     End Sub
+
+    <Fact>
+    Public Sub IskirptasObjektas_KompleksoKopijaNetrinaSaltinio()
+        Dim f = Pagrindinis()
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O001")
+        GetType(Lists.frmMain).GetMethod("TreeList_Main_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.TreeList_Main, New KeyEventArgs(Keys.Control Or Keys.X)})
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001")
+        Paspausti(f, "mnuKompleksas_isiminti_Click")
+        Paspausti(f, "mnuKompleksas_iterpti_Click")
+        Assert.True(Directory.Exists(Path.Combine(Saknis, "K001-1 Gyvenamasis namas Vilniuje -=1ae")))
+        Assert.True(Directory.Exists(Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae")))
+    End Sub
+
+    <Fact>
+    Public Sub Aktas_Redaguotas_NumerisIrLaikotarpisKnygoje()
+        Dim a = Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "A003 2026-12-01-2026-12-31 -=1ae")
+        Directory.CreateDirectory(a)
+        File.WriteAllLines(Path.Combine(a, "properties.dat"), {"Petras Petraitis", "", ""})
+        File.Copy(Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "Templates", "aktas.Standartinė.xls"), Path.Combine(a, "aktas.xls"))
+        ' estimate.exe fills the new act's header as Lists starts it (|N).
+        Dim ws = Knyga(Path.Combine(a, "aktas.xls"))
+        Estimate.My.MyProject.Forms.frmMain.ReplaceEtas(Path.Combine(a, "aktas.xls"), ws)
+        ws.Workbook.Save()
+        Dim f = Pagrindinis()
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O001", "S001", "A003")
+        SuDialogu(Of Lists.frmAktas)(Sub(d)
+                                         d.TextBox1.Text = "A013"
+                                         d.MonthCalendar1.SetSelectionRange(New Date(2026, 12, 9), New Date(2026, 12, 9))
+                                         d.Button1.PerformClick()
+                                     End Sub, Sub() Paspausti(f, "mnuAktas_Redaguoti_Click"))
+        ws = Knyga(Path.Combine(Path.GetDirectoryName(a), "A013 2026-12-09-2026-12-09 -=1ae", "aktas.xls"))
+        Assert.Equal("2026-12-09 - 2026-12-09", ws.Cells("J8").Text)
+        Assert.Equal("A013", ws.Cells("J9").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Objektas_TuscioVardoIrKodoDublikatoNepriima()
+        Dim f = Pagrindinis()
+        Dim rezultatai As New List(Of DialogResult)
+        SuDialogu(Of Lists.frmObjektas)(Sub(d)
+                                             d.Button1.PerformClick()
+                                             rezultatai.Add(d.DialogResult)
+                                             d.DialogResult = DialogResult.None
+                                             d.TextBox1.Text = "O001"
+                                             d.TextBox2.Text = "Dublikatas"
+                                             d.Button1.PerformClick()
+                                             rezultatai.Add(d.DialogResult)
+                                             d.DialogResult = DialogResult.Cancel
+                                         End Sub, Sub() Lists.Sarasas.Objektas_New(Mazgas(f, "K001")))
+        Assert.Equal({DialogResult.None, DialogResult.None}, rezultatai)
+    End Sub
+
+    <Fact>
+    Public Sub Objektas_Trinamas_SiuksliadezejeVisuVardu()
+        Dim f = Pagrindinis()
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O002")
+        SuDialogu(Of Lists.frmMessageBox)(Sub(d) d.OK_Button.PerformClick(), Sub() Paspausti(f, "mnuObjektas_Pasalinti_Click"))
+        Assert.True(Directory.Exists(Path.Combine(Saknis, "TRASH", "S Bendras -=1ae", "O002 Vidaus inžinerinės sistemos -=1ae")))
+    End Sub
 End Class

@@ -128,4 +128,28 @@ Public Class LoginTests
         ' "Today" comes from the vendor's web page; unreachable, the check throws and Load turns updates off.
         Assert.ThrowsAny(Of Exception)(Function() Login.My.MyProject.Forms.frmLogin.InUpdatePeriod("2099.12.31"))
     End Sub
+
+    <Fact>
+    Public Sub NaujasVartotojas_ListsRodoTusciaSarasa()
+        Login.Vartotojai.SESUsers = {}
+        Dim redaktorius = Login.My.MyProject.Forms.EditUser
+        redaktorius.lOriginalName.Text = ""
+        Handler(redaktorius, "EditUser_VisibleChanged").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
+        redaktorius.tbVardas.Text = "Testas_Login_3"
+        Handler(redaktorius, "bOK_Click").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
+        Dim aplankas = Path.Combine(UsersDir, "Testas_Login_3")
+        Dim docs = Path.Combine(Directory.GetParent(UsersDir).FullName, "DOCS", "Testas_Login_3")
+        Try
+            Handler(Login.My.MyProject.Forms.frmUsers, "bSave_Click").Invoke(Login.My.MyProject.Forms.frmUsers, {Login.My.MyProject.Forms.frmUsers, EventArgs.Empty})
+            Dim f = Lists.My.MyProject.Forms.frmMain
+            f.UserName = "Testas_Login_3"
+            Handler(f, "LoadUserLists").Invoke(f, Nothing)
+            Assert.True(f.TreeList_Main.Enabled)
+            Assert.Equal(0, f.TreeList_Main.Nodes.Count)
+            Assert.True(File.Exists(Path.Combine(aplankas, "uzsakovai.dat")))
+        Finally
+            If Directory.Exists(aplankas) Then Directory.Delete(aplankas, True)
+            If Directory.Exists(docs) Then Directory.Delete(docs, True)
+        End Try
+    End Sub
 End Class

@@ -164,6 +164,7 @@ Partial Public Class frmMain
     Private Sub mnuKompleksas_isiminti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuKompleksas_isiminti.Click
         Dim List As DevExpress.XtraTreeList.TreeList = Sarasas.GetSelectedList()
         Sarasas.KCopy = List.Selection(0).Clone
+        Cutted = False
     End Sub
 
     Private Sub mnuKompleksas_iterpti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuKompleksas_iterpti.Click

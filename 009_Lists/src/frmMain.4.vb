@@ -161,7 +161,7 @@ Partial Public Class frmMain
                         strObjName = Mid(strsubDir, InStrRev(strsubDir, " -="), 9899)
                         ' The part of the folder name from " -=" onward is kept, so the moved
                         ' folders stay distinct under the one new code.
-                        FileIO.FileSystem.MoveDirectory(strsubDir, nodeS.Tag & "\" & objCode & " " & Split(strCode, " ")(1) & strObjName)
+                        FileIO.FileSystem.MoveDirectory(strsubDir, nodeS.Tag & "\" & objCode & " " & Mid(strCode, InStr(strCode, " ") + 1))
 
                         If strCode Like "* -=?a?" Then
                             strAfterDir = strCode
@@ -267,6 +267,7 @@ Partial Public Class frmMain
         Dim currList As DevExpress.XtraTreeList.TreeList = Sarasas.GetSelectedList()
         Sarasas.OCopy = currList.Selection(0).Clone
         Sarasas.KCopy = Nothing
+        Cutted = False
     End Sub
 
     Private Sub mnuObjektas_iterpti_Click(sender As System.Object, e As System.EventArgs) Handles mnuObjektas_iterpti.Click

@@ -177,6 +177,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub TreeList_Main_KeyDown(sender As Object, e As KeyEventArgs) Handles TreeList_Main.KeyDown
         If e.Control And e.KeyCode = Keys.C Then
+            Cutted = False
             With GetSelectedList
                 ' Copying a node at level 0, 1 or 2 leaves only the matching slot of KCopy, OCopy
                 ' and SCopy set, and paste picks its action from which slot that is. Any other
@@ -203,7 +204,7 @@ Partial Public Class frmMain
                 Select Case .Selection(0).Level
                     Case 0
                         ' Cutting fills the same slots as copying and also sets Cutted. Ctrl+C
-                        ' does not clear Cutted.
+                        ' clears it.
                         Cutted = True
                         KCopy = .Selection(0).Clone
                         OCopy = Nothing

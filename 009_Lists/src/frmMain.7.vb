@@ -98,6 +98,7 @@ Partial Public Class frmMain
         SCopy = LST.Selection(0).Clone
         OCopy = Nothing
         KCopy = Nothing
+        Cutted = False
     End Sub
 
     Private Sub mnuSamata_iterpti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamata_iterpti.Click

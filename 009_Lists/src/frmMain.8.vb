@@ -68,6 +68,7 @@ Partial Public Class frmMain
                     Dim r As IRange = .ActiveWorksheet.UsedRange
                     'Data iš(Old:DateFrom - DateTo)
                     r.Replace(OldDateFrom + " - " + OldDateTo, (frmAktas.MonthCalendar1.SelectionStart).ToShortDateString & " - " & (frmAktas.MonthCalendar1.SelectionEnd).ToShortDateString, LookAt.Part, SearchOrder.ByColumns, MatchCase:=False)
+                    r.Replace(frmAktas.TextBox1.Tag, frmAktas.TextBox1.Text, LookAt.Whole, SearchOrder.ByColumns, MatchCase:=False)  'Akto Nr.
                     .ActiveWorkbook.Save()  'Išsaugom šaltinį
                 Catch ex As Exception
                 Finally

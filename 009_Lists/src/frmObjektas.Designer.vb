@@ -62,7 +62,6 @@ Partial Class frmObjektas
         'Button1
         '
         resources.ApplyResources(Me.Button1, "Button1")
-        Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Button1.Name = "Button1"
         Me.Button1.UseVisualStyleBackColor = True
         '

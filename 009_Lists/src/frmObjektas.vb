@@ -98,7 +98,7 @@ Public Class frmObjektas
                 Exit Sub
             Else
                 ' A code equal to TextBox1.Tag skips the CheckCode lookup.
-                If TextBox1.Text = TextBox1.Tag Or Sarasas.CheckCode(Label1.Tag, TextBox1.Text, TextBox2.Text) Then
+                If TextBox1.Text = TextBox1.Tag Or Sarasas.CheckCode(Label1.Tag, TextBox1.Text, TextBox2.Text) = False Then
 
                     Me.DialogResult = DialogResult.OK
                     ' Only a manager not already in the list is appended to vadovai.dat.

@@ -94,6 +94,15 @@ Public Class frmUsers
             objWriter.WriteLine(User.Tipas)
             objWriter.WriteLine(User.Slaptazodis)
             objWriter.Close()
+            ' Naujam vartotojui - tušti sąrašai (lists.exe juos tik skaito): DOCS\<vardas>\ su TRASH ir TEMP, .dat sąrašai
+            If Not FileIO.FileSystem.FileExists(fn + "\Users\" + User.Vardas + "\lists.xml") Then
+                Dim docs As String = IO.Path.Combine(fn, "DOCS", User.Vardas) & IO.Path.DirectorySeparatorChar
+                FileIO.FileSystem.CreateDirectory(docs & "TRASH") : FileIO.FileSystem.CreateDirectory(docs & "TEMP")
+                Call <Lists><MainList Name="Sąrašas" Folder=<%= docs %>/><TrashList Name="Šiukšliadėžė" Folder=<%= docs & "TRASH" & IO.Path.DirectorySeparatorChar %>/></Lists>.Save(fn + "\Users\" + User.Vardas + "\lists.xml")
+                For Each sarasas In {"uzsakovai", "rangovai", "sutartys", "vadovai", "sudarytojai"}
+                    FileIO.FileSystem.WriteAllText(fn + "\Users\" + User.Vardas + "\" + sarasas + ".dat", "", True)
+                Next
+            End If
         Next
         Me.Close()
     End Sub

@@ -290,7 +290,7 @@ Public Class ListsTests
                                              rezultatai.Add(d.DialogResult)
                                              d.DialogResult = DialogResult.Cancel
                                          End Sub, Sub() Lists.Sarasas.Objektas_New(Mazgas(f, "K001")))
-        Assert.Equal({DialogResult.None, DialogResult.None}, rezultatai)
+        Assert.Equal({DialogResult.None, DialogResult.None}, rezultatai.ToArray())
     End Sub
 
     <Fact>

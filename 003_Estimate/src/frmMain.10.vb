@@ -232,7 +232,7 @@ Partial Public Class frmMain
         '******************************************************norma********************************************************
         '******************************************************kaina********************************************************
         mFilter = ""
-        If mMetNode.SelectSingleNode("Resursai/KoeficientaiSanaudoms_Kam").InnerText = 0 Then
+        If mMetNode.SelectSingleNode("Resursai/KoeficientaiKainai_Kam").InnerText = 1 Then
             If mMetNode.SelectSingleNode("Resursai/KoeficientaiKainai_Metodas").InnerText = 1 Then
                 mFilter = "*RC" & ws.Cells("cKoefKainai").Column + 1 & "*R[" & mLinija - ll + 1 & "]C" & ws.Cells("cKoefKainai").Column + 1 & _
                           "*RC" & ws.Cells("cSpecif").Column + 1 & "*RC" & ws.Cells("cSezon").Column + 1 & "*RC" & ws.Cells("cPavoj").Column + 1

@@ -327,7 +327,7 @@ Partial Public Class frmMain
             y1 = lastRowIndex
             A = Wks.Cells(lastRowIndex, Wks.Cells("cPozymis").Column).Text
             If A = vbNullString Then
-                y1 = firstRowIndex
+                y1 = lastRowIndex
             Else
                 If Val(A) < 100 Then
                     Do

@@ -80,9 +80,10 @@ Partial Public Class frmMain
         ' already in the sheet are used.
         If bCheck_NeperskaiciuotiRedaguotu.Tag = 0 Then ReloadResources(conn)
         WorkbookView1.GetLock()
-        ' Column AE holds the "unpriced" marks written by RecalcEstimateBySpecificLevel. It is
-        ' cleared before the run so old marks don't carry over, and again at the end.
-        WorkbookView1.ActiveWorksheet.Range("AE:AE").ClearContents()
+        ' Columns AE and AF hold the "priced" and "unpriced" marks written by
+        ' RecalcEstimateBySpecificLevel. They are cleared before the run so old marks don't carry
+        ' over, and again at the end.
+        WorkbookView1.ActiveWorksheet.Range("AE:AF").ClearContents()
         WorkbookView1.ReleaseLock()
 
         ' Walks the level list from the level chosen in bEdit_CostLevels to the end of the list.
@@ -127,7 +128,7 @@ Partial Public Class frmMain
         'atlaisvinam lentelę nuo parametrų
         If Len(ResourceCount) > 1 Then ResourceCount = Strings.Left(ResourceCount, 1)
         WorkbookView1.GetLock()
-        WorkbookView1.ActiveWorksheet.Range("AE:AE").ClearContents()
+        WorkbookView1.ActiveWorksheet.Range("AE:AF").ClearContents()
         WorkbookView1.ReleaseLock()
         conn.Close()
         Me.Cursor = Cursors.Default
@@ -279,7 +280,7 @@ Partial Public Class frmMain
                                     'nesurado įkainio
                                 Else
                                     fResult = True
-                                    ' Column 31 (AE) marks the row as unpriced at this level.
+                                    ' Column 31 (AF) marks the row as unpriced at this level.
                                     ' fResult makes the function return False, so the caller moves
                                     ' on to the next level.
                                     .Cells(i, 31).FormulaR1C1 = "x"

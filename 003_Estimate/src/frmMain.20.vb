@@ -286,7 +286,7 @@ Partial Public Class frmMain
 
                         fQS1 = ""
 
-                        If CDbl(xmlnode.SelectSingleNode("Resursai/KoeficientaiSanaudoms_Kam").InnerText) = 0 Then
+                        If CDbl(xmlnode.SelectSingleNode("Resursai/KoeficientaiKainai_Kam").InnerText) = 1 Then
 
                             If CDbl(xmlnode.SelectSingleNode("Resursai/KoeficientaiKainai_Metodas").InnerText) = 1 Then
                                 fQS1 = "*RC" & .Cells("cKoefKainai").Column + 1 & "*R[" & _rIV - r & "]C" & .Cells("cKoefKainai").Column + 1 & "*RC" & .Cells("cSpecif").Column + 1 & "*RC" & .Cells("cSezon").Column + 1 & "*RC" & .Cells("cPavoj").Column + 1

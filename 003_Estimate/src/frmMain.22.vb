@@ -416,7 +416,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub bRedo_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bRedo.ItemClick
-        MyRedo()
+        ' As in bUndo: the workbook's own command history first, then the saved copies.
+        If WorkbookView1.ActiveCommandManager.CanRedo Then WorkbookView1.ActiveCommandManager.Redo() Else MyRedo()
     End Sub
 
     Private Sub cmTipasDJ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmTipasDJ.Click

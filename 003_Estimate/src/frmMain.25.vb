@@ -31,11 +31,12 @@ Partial Public Class frmMain
             SheetMenu1.Capture = False
             Dim l_sData As String
             l_sData = ""
+            Dim pRow, nEil As Long
             WorkbookView1.GetLock()
             With WorkbookView1.ActiveWorksheet
                 Dim rngActive As SpreadsheetGear.IRange
                 rngActive = .WindowInfo.RangeSelection
-                Dim pRow As Long = rngActive.Row
+                pRow = rngActive.Row : nEil = .UsedRange.RowCount
                 ' Only rows below the header whose cPozymis cell is empty qualify.
                 If pRow > .Cells("cPozymis").Row Then
                     Dim sPoz As String = .Cells(pRow, .Cells("cPozymis").Column).Text
@@ -70,11 +71,21 @@ Partial Public Class frmMain
             pid.EnableRaisingEvents = True
             AddHandler pid.OutputDataReceived, AddressOf DataReceivedFromInsert
             pid.BeginOutputReadLine()
-            ' Waits with the lock held until the tool exits, while output lines reach
-            ' DataReceivedFromInsert on another thread.
-            Do Until pid.HasExited
-                System.Threading.Thread.Sleep(1000)
-            Loop
+            ' The lock is let go while the tool runs, so the lines reaching DataReceivedFromInsert
+            ' on another thread put the re-picked item in above the old one; WaitForExit returns
+            ' after the last of them. The old item, moved down by the rows put in, is then
+            ' removed as AUTOG removes it.
+            WorkbookView1.ReleaseLock()
+            pid.WaitForExit()
+            WorkbookView1.GetLock()
+            With WorkbookView1.ActiveWorksheet
+                If .UsedRange.RowCount > nEil Then
+                    pRow = pRow + .UsedRange.RowCount - nEil
+                    Do
+                        .Cells(pRow, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
+                    Loop While Val(.Cells(pRow, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(pRow, .Cells("cPozymis").Column).Text) < 100
+                End If
+            End With
         Catch ex As Exception
         Finally
             WorkbookView1.ReleaseLock()

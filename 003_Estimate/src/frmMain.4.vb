@@ -175,8 +175,9 @@ Partial Public Class frmMain
 
             'gaunam nuostata, ar rodyt outlinus
             If Not expandForm Then
-                ' Close does not leave this handler; every step below still runs.
-                Me.Close()
+                ' Close does not leave this handler by itself, so it is left here: the steps
+                ' below are for a window that stays open.
+                Me.Close() : Exit Sub
             Else
                 Try
                     If My.Settings.DisplayOutline Then

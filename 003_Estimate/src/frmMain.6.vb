@@ -285,22 +285,22 @@ Partial Public Class frmMain
                     ' is counted in only one of the item sums.
                     If Val(cText) < 20 Then
                         .Cells(c, .Cells("cDarbas").Column).FormulaR1C1 = "=RC[-1]"
-                        .Range("F" & c).NumberFormat = "#0,000"
+                        .Range("F" & c + 1).NumberFormat = "#0,000"
                         .Cells(c, .Cells("cMedziagos").Column).Formula = ""
                         .Cells(c, .Cells("cMechanizmai").Column).Formula = ""
                     ElseIf Val(cText) < 70 Then
                         .Cells(c, .Cells("cMedziagos").Column).FormulaR1C1 = "=RC[-2]"
-                        .Range("F" & c).NumberFormat = "#0,00"
+                        .Range("F" & c + 1).NumberFormat = "#0,00"
                         .Cells(c, .Cells("cDarbas").Column).Formula = ""
                         .Cells(c, .Cells("cMechanizmai").Column).Formula = ""
                     ElseIf Val(cText) < 90 Then
                         .Cells(c, .Cells("cMechanizmai").Column).FormulaR1C1 = "=RC[-3]"
-                        .Range("F" & c).NumberFormat = "#0,00"
+                        .Range("F" & c + 1).NumberFormat = "#0,00"
                         .Cells(c, .Cells("cDarbas").Column).Formula = ""
                         .Cells(c, .Cells("cMedziagos").Column).Formula = ""
                     ElseIf Val(cText) < 100 Then
                         .Cells(c, .Cells("cMedziagos").Column).FormulaR1C1 = "=RC[-2]"
-                        .Range("F" & c).NumberFormat = "#0,00"
+                        .Range("F" & c + 1).NumberFormat = "#0,00"
                         .Cells(c, .Cells("cDarbas").Column).Formula = ""
                         .Cells(c, .Cells("cMechanizmai").Column).Formula = ""
                     End If

@@ -259,7 +259,7 @@ Partial Public Class frmMain
                     End If
                 End If
                 d = ""
-                If e.SelectSingleNode("Resursai/KoeficientaiSanaudoms_Kam").InnerText = 0 Then
+                If e.SelectSingleNode("Resursai/KoeficientaiKainai_Kam").InnerText = 1 Then
                     If e.SelectSingleNode("Resursai/KoeficientaiKainai_Metodas").InnerText = 1 Then
                         d = "*RC" & (.Cells("cKoefKainai").Column + 1) & "*R[" & -i & "]C" & (.Cells("cKoefKainai").Column + 1) & "*RC" & (.Cells("cSpecif").Column + 1) & "*RC" & (.Cells("cSezon").Column + 1) & "*RC" & (.Cells("cPavoj").Column + 1)
                     Else

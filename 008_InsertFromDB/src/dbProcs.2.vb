@@ -196,7 +196,7 @@ Partial Module dbProcs
 
         comm = New SQLiteCommand
         comm = conn.CreateCommand
-        comm.CommandText = "SELECT * FROM Ikainiai WHERE (FragmentoKodas=@kodas)AND(PavadinimoKodas<>" & """" & "PAGRRES" & """" & ")"
+        comm.CommandText = "SELECT * FROM Ikainiai WHERE (FragmentoKodas=@kodas OR IkainioKodas=@kodas)AND(PavadinimoKodas<>" & """" & "PAGRRES" & """" & ")"
         comm.Parameters.AddWithValue("@kodas", fCode)
         comm.ExecuteNonQuery()
         Dim readere As SQLiteDataReader = comm.ExecuteReader

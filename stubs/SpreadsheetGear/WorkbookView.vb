@@ -54,6 +54,12 @@ Namespace SpreadsheetGear.Windows.Forms
             Next
             Areas.Add(r) : Snaps.Add(l) : Merges.Add(r.Regions.Select(Function(m) m.Copy).ToList)
         End Sub
+        ' The same areas as they are now, to go back to after this step is restored.
+        Friend Function Again() As ViewStep
+            Dim st As New ViewStep
+            Areas.ForEach(Sub(r) st.Take(r))
+            Return st
+        End Function
         Friend Sub Restore()
             For i As Integer = Areas.Count - 1 To 0 Step -1
                 Dim r As Rng = Areas(i)
@@ -75,9 +81,9 @@ Namespace SpreadsheetGear.Windows.Forms
         End Sub
     End Class
 
-    ' Undo of the view's own edits (typing, clearing, cutting and pasting).
+    ' Undo and redo of the view's own edits (typing, clearing, cutting and pasting).
     Public Class CommandManager
-        Friend ReadOnly Steps As New List(Of ViewStep)
+        Friend ReadOnly Steps As New List(Of ViewStep), Redos As New List(Of ViewStep)
         Friend View As WorkbookView
         Public ReadOnly Property CanUndo As Boolean
             Get
@@ -89,6 +95,20 @@ Namespace SpreadsheetGear.Windows.Forms
             If Not CanUndo Then Return
             Dim s As ViewStep = Steps(Steps.Count - 1)
             Steps.RemoveAt(Steps.Count - 1)
+            Redos.Add(s.Again)
+            View.Undone(s)
+        End Sub
+        Public ReadOnly Property CanRedo As Boolean
+            Get
+                Redos.RemoveAll(Function(s) Not View.Holds(s.Areas(0).B))
+                Return Redos.Count > 0
+            End Get
+        End Property
+        Public Sub Redo()
+            If Not CanRedo Then Return
+            Dim s As ViewStep = Redos(Redos.Count - 1)
+            Redos.RemoveAt(Redos.Count - 1)
+            Steps.Add(s.Again)
             View.Undone(s)
         End Sub
     End Class
@@ -735,7 +755,7 @@ Namespace SpreadsheetGear.Windows.Forms
         End Sub
 
         Private Sub Push(ByVal st As ViewStep)
-            Commands.Steps.Add(st)
+            Commands.Steps.Add(st) : Commands.Redos.Clear()
             If Commands.Steps.Count > 100 Then Commands.Steps.RemoveAt(0)
         End Sub
         Friend Sub Undone(ByVal st As ViewStep)

@@ -380,4 +380,109 @@ Public Class EstimateTests
         Assert.Equal(System.Drawing.Color.White.ToArgb, c.Interior.Color.ToArgb)
     End Sub
 
+    ''' <summary>Price coefficient K7 on two items selected down to the second item's row: both material sums double, and stay so after a methodology rebuild.</summary>
+    <Fact>
+    Public Sub Kainos_Koeficientas_Dviem_Ikainiams()
+        Atidaryti()
+        Ikainis()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 8
+        Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value = 1000
+        Ws.Cells(i + 6, Ws.Cells("cBazineKaina").Column).Value = 1000
+        Dim pries As Double = Suma(i + 2)
+        For Each k As DevExpress.XtraBars.BarEditItem In {Forma.bK1, Forma.bK2, Forma.bK3, Forma.bK4, Forma.bK5, Forma.bK6, Forma.bK8, Forma.bS9, Forma.bS10, Forma.bS11}
+            k.EditValue = Nothing
+        Next
+        Forma.RibbonControl.SelectedPage = Forma.pageKoeficientai
+        Ws.Range(i, 0, i + 4, 0).Select()
+        Forma.bK7.EditValue = "2"
+        Forma.BarButtonItem11.PerformClick()
+        Assert.Equal({2.0, 2.0}, {Math.Round(Suma(i + 2) / pries, 3), Math.Round(Suma(i + 6) / pries, 3)})
+        Forma.ChangeMetodics(1)
+        Assert.Equal({2.0, 2.0}, {Math.Round(Suma(i + 2) / pries, 3), Math.Round(Suma(i + 6) / pries, 3)})
+    End Sub
+
+    ''' <summary>AUTOG re-picks a variant item by its own code from the price database (N7-1-2 of fragment N7-1) in its place.</summary>
+    <Fact>
+    Public Sub Perrinkimas_Randa_Varianto_Ikaini()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i, Ws.Cells("cKodas").Column).Value = "N7-1-2"
+        Forma.BarButtonItem7.PerformClick()
+        Assert.Equal("Plytų sienų mūrijimas, sienos storis 38 cm", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal("N7-1-2", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
+        Assert.Equal(Suma(i), Suma(Eilute("4000-01")), 2)
+    End Sub
+
+    ''' <summary>estimate.exe started with |N fills the new estimate, saves and closes, leaving no undo copy behind.</summary>
+    <Fact>
+    Public Sub Naujas_Su_N_Nepalieka_Kopiju()
+        Dim f As String = Atidaryti()
+        Dim psi As New System.Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "estimate.exe") & """ " & f & "|N")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
+        Dim isvestis As String
+        Using p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+            Dim klaidos As Tasks.Task(Of String) = p.StandardError.ReadToEndAsync()
+            isvestis = p.StandardOutput.ReadToEnd() & klaidos.Result
+            Assert.True(p.WaitForExit(120000))
+        End Using
+        Assert.Empty(Directory.GetFiles(Path.GetDirectoryName(f), "samata.*.xls"))
+        Assert.DoesNotContain("ObjectDisposedException", isvestis)
+        Dim wb As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(f)
+        Assert.Equal("Stogo remontas", wb.ActiveWorksheet.Cells("Samata").Text)
+    End Sub
+
+    ''' <summary>Repricing by price levels leaves none of its marks in columns AE and AF, the priced rows' nor the unpriced ones'.</summary>
+    <Fact>
+    Public Sub Kainu_Lygis_Nepalieka_Zymiu()
+        Atidaryti()
+        IterptiIsDB()
+        ' The placeholder's price codes are in no level, so every level marks them unpriced.
+        Ikainis()
+        Forma.LoadKainuLygiai()
+        Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("[ST2401, NB]"))
+        Forma.bRefresh_KainuLygis.PerformClick()
+        Dim zymes As New List(Of String)
+        For r As Integer = Ws.Cells("cPozymis").Row + 1 To Eilute("4000-01")
+            zymes.Add(Ws.Cells(r, 30).Text & Ws.Cells(r, 31).Text)
+        Next
+        Assert.All(zymes, Sub(z) Assert.Equal("", z))
+    End Sub
+
+    ''' <summary>Pasted item rows: the labour row's price takes three decimals, the item row's price keeps its own format.</summary>
+    <Fact>
+    Public Sub Iklijuoto_Ikainio_Kainos_Formatas()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Dim c As Integer = Ws.Cells("cKaina").Column
+        Dim formatas As String = Ws.Cells(i, c).NumberFormat
+        Ws.Range(i, 0, i + 3, 0).EntireRow.Select()
+        Forma.bCopy.PerformClick()
+        Ws.Cells(Eilute("4000-01"), 0).Select()
+        Forma.bPaste.PerformClick()
+        Assert.Equal(formatas, Ws.Cells(i + 4, c).NumberFormat)
+        Assert.Equal("#0,000", Ws.Cells(i + 5, c).NumberFormat)
+    End Sub
+
+    ''' <summary>A value typed into a cell: "Atgal" takes it back and "Pirmyn" puts it in again.</summary>
+    <Fact>
+    Public Sub Irasyta_Reiksme_Atsaukiama_Ir_Grazinama()
+        Atidaryti()
+        Dim langas As SpreadsheetGear.IRange = Ws.Cells(Eilute("4000-05"), Ws.Cells("cPavadinimas").Column)
+        Dim pries As String = langas.Text
+        langas.Select()
+        Dim t As Type = GetType(SpreadsheetGear.Windows.Forms.WorkbookView)
+        t.GetMethod("BeginEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.WorkbookView1, {"Kita", True})
+        t.GetMethod("Commit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.WorkbookView1, {1, 0})
+        Assert.Equal("Kita", langas.Text)
+        Forma.bUndo.PerformClick()
+        Assert.Equal(pries, langas.Text)
+        Forma.bRedo.PerformClick()
+        Assert.Equal("Kita", langas.Text)
+    End Sub
+
 End Class

@@ -27,11 +27,11 @@ Public Class EstimateTests
         Dim root As String = Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName
         ' The programs run from the suite's root, where dblist.db3's relative DATABASES/ points.
         Directory.SetCurrentDirectory(root)
-        Dim K As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "01 Mokykla -=1ae")
-        Dim S As String = Path.Combine(K, "1 Korpusas -=1ae", "S1 Stogas -=1ae")
+        Dim K As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "01 Vilniaus mokykla -=1ae")
+        Dim S As String = Path.Combine(K, "1 Mokyklos korpusas -=1ae", "S1 Stogo remontas -=1ae")
         Directory.CreateDirectory(S)
         File.WriteAllText(Path.Combine(K, "properties.dat"), "UAB Užsakovas" & vbLf & "UAB Rangovas" & vbLf & "Sutartis Nr. 5" & vbLf & "Jonas Jonaitis" & vbLf & vbLf & "Vilniaus mokykla" & vbLf)
-        File.WriteAllText(Path.Combine(K, "1 Korpusas -=1ae", "properties.dat"), vbLf & vbLf & vbLf & "Mokyklos korpusas" & vbLf)
+        File.WriteAllText(Path.Combine(K, "1 Mokyklos korpusas -=1ae", "properties.dat"), vbLf & vbLf & vbLf & "Mokyklos korpusas" & vbLf)
         File.WriteAllText(Path.Combine(S, "properties.dat"), "Petras Petraitis" & vbLf & vbLf & "Stogo remontas" & vbLf)
         Dim f As String = Path.Combine(S, "samata.xls")
         File.Copy(Path.Combine(root, "Templates", "samata.Standartinė.xls"), f)

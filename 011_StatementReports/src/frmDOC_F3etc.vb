@@ -34,6 +34,7 @@ Public Class frmDOC_F3etc
         WorkbookView1.GetLock()
         Dim printDoc As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreatePrintDocument(WorkbookView1.ActiveWorkbook)
         Using (printDoc)
+            My.Forms.PrintPreview.Workbook_Document = WorkbookView1
             My.Forms.PrintPreview.Document = printDoc
             My.Forms.PrintPreview.ShowDialog(My.Forms.frmMain)
         End Using

@@ -48,8 +48,10 @@ Module GatherData
                 End If
                 If Dir(tPath & "\properties.dat") <> "" Then
                     Dim intfilenum As System.IO.StreamReader = FileIO.FileSystem.OpenTextFileReader(tPath & "\properties.dat")
-                    tsudarytojas = intfilenum.ReadLine
+                    intfilenum.ReadLine()
                     tvadovas = intfilenum.ReadLine
+                    tObjektinio_vert = intfilenum.ReadLine
+                    tsPath = intfilenum.ReadLine
                     intfilenum.Close()
                 End If
             End If

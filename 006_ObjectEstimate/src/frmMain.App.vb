@@ -5,7 +5,7 @@ Imports DevExpress.UserSkins
 
 ''' <summary>
 ''' Objektinės sąmatos langas (011 frmMain): "kelias|…|šablonas|N/O" sudaro ir išsaugo objektinę
-''' sąmatą (N – ir užveria), "…\objektine -=1ae\objektine.xls" ją sudaro iš naujo ir rodo.
+''' sąmatą (N – ir užveria), "…\objektine -=1ae\objektine.xls" ją atidaro.
 ''' optionsForm: 1 – forma su PVM, 2 – forma su įrengimais.
 ''' </summary>
 Partial Public Class frmMain
@@ -32,7 +32,19 @@ Partial Public Class frmMain
         RibbonPageGroup14.ItemLinks.Add(optionsForm, True)
 
         Dim cmdLine As String = Command()
-        If cmdLine <> "" Then
+        If InStr(cmdLine, "|") = 0 And InStr(UCase(cmdLine), "OBJEKTINE.XLS") > 0 Then
+            With WorkbookView1
+                .GetLock()
+                Try
+                    .ActiveWorkbookSet.Workbooks.Close()
+                    .ActiveWorkbookSet.Workbooks.Open(cmdLine)
+                Catch ex As Exception
+                    MsgBox("Klaida atidarant objektinę sąmatą: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                Finally
+                    .ReleaseLock()
+                End Try
+            End With
+        ElseIf cmdLine <> "" Then
             Try
                 GatherData.CreateNew(cmdLine)
             Catch ex As Exception

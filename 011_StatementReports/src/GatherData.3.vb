@@ -161,7 +161,7 @@ Partial Module GatherData
             wsh01.Cells(atld_eil, wsh01.Cells("cIrengimai").Column).FormulaR1C1 = Akt
             wsh01.Cells(atld_eil, wsh01.Cells("cIsViso").Column).FormulaR1C1 = Akt_1
             wsh01.Cells(atld_eil, wsh01.Cells("cIsVisoBePVM").Column).FormulaR1C1 = _Saskaita_Uz
-            wsh01.Cells(atld_eil, wsh01.Cells("cIrengimaiBePVM").Column).FormulaR1C1 = frmDOC.WB.ActiveWorksheet.Cells(_4000_14, frmDOC.WB.ActiveWorksheet.Cells("cMedziagos").Column).Value
+            wsh01.Cells(atld_eil, wsh01.Cells("cIrengimaiBePVM").Column).FormulaR1C1 = frmDOC.WB.ActiveWorksheet.Cells(_4000_14, frmDOC.WB.ActiveWorksheet.Cells("cMedziagos").Column).Value / _divider
             ' The cPozymis tags mark row kinds: "s" for the estimate, "a" for acts, "ts1" for
             ' completed and "ts2" for remaining.
             wsh01.Cells(atld_eil, wsh01.Cells("cPozymis").Column).FormulaR1C1 = "s"
@@ -264,7 +264,7 @@ Partial Module GatherData
                 wsh01.Cells(atld_eil, wsh01.Cells("cIrengimai").Column).FormulaR1C1 = Akt
                 wsh01.Cells(atld_eil, wsh01.Cells("cIsViso").Column).FormulaR1C1 = Akt_1
                 wsh01.Cells(atld_eil, wsh01.Cells("cIsVisoBePVM").Column).FormulaR1C1 = _Saskaita_Uz
-                wsh01.Cells(atld_eil, wsh01.Cells("cIrengimaiBePVM").Column).FormulaR1C1 = frmDOC.WB.ActiveWorksheet.Cells(_4000_14, frmDOC.WB.ActiveWorksheet.Cells("cMedziagos").Column).Value
+                wsh01.Cells(atld_eil, wsh01.Cells("cIrengimaiBePVM").Column).FormulaR1C1 = frmDOC.WB.ActiveWorksheet.Cells(_4000_14, frmDOC.WB.ActiveWorksheet.Cells("cMedziagos").Column).Value / _divider
                 wsh01.Cells(atld_eil, wsh01.Cells("cPozymis").Column).FormulaR1C1 = "a"
 
                 wsh01.Cells(atld_eil, 20).FormulaR1C1 = foundFile & "\" & "aktas.xls"

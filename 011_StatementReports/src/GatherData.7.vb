@@ -78,6 +78,7 @@ Partial Module GatherData
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cSTISL").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, 24).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cSMD").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsVisoBePVM").Column).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cIsViso").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsViso").Column).Text
+                    WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cIsVisoBePVM").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsVisoBePVM").Column).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cPozymis").Column).FormulaR1C1 = "to1"
                 End If
             End If

@@ -26,6 +26,25 @@ Public Class ObjectEstimateTests
         ws = Forma.WorkbookView1.ActiveWorksheet
         Assert.Equal(605.0, CDbl(ws.Cells(s1, ws.Cells("cIreng_PVM").Column).Value), 2)
         Assert.Equal("Įrengimai", ws.Cells("cIreng_PVM").Text)
+        ' Rebuilt from the object's properties.dat: line 1 is its section, not who made it.
+        Assert.Equal("Sudarė: ; Vadovas: Petras", ws.Cells(4, 2).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Issaugota_Objektine_Atidaroma_Ne_Sudaroma_Is_Naujo()
+        Dim O As String = Path.Combine(StatementReportsTests.Duomenys(), "1 Pagrindinis pastatas -=1ae")
+        Dim Forma As frmMain = ObjectEstimate.My.MyProject.Forms.frmMain
+        GatherData.CreateNew(O & "|Ona|Petras||Pagrindinis pastatas|Standartinė|O")
+        Forma.WorkbookView1.ActiveWorksheet.Cells(6, 2).Value = "Pastaba"
+        Forma.bSaveAs.PerformClick()
+        Dim xls As String = Path.Combine(O, "objektine -=1ae", "objektine.xls")
+        Dim pries As Byte() = File.ReadAllBytes(xls)
+        ' Started as Lists reopens it; a rebuild would save over the file within a few seconds.
+        Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "objectestimate.exe") & """ " & xls) With {.UseShellExecute = False})
+            Threading.Thread.Sleep(10000)
+            p.Kill()
+        End Using
+        Assert.Equal(pries, File.ReadAllBytes(xls))
     End Sub
 
 End Class

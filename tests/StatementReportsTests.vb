@@ -136,6 +136,7 @@ Public Class StatementReportsTests
             Dim ws = F3.WorkbookView1.ActiveWorksheet
             ' February acts with VAT: S1 A2 (1573,36) and S2 A1 (1392,11).
             Assert.Equal(2965.47, CDbl(ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Value), 2)
+            Assert.Equal(2965.47.ToString("#,##0.00"), ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Text)
             Assert.StartsWith("Du tūkstančiai devyni šimtai šešiasdešimt penki", ws.Cells("SumaZodziais").Text)
 
             GatherData.MakeUBU()
@@ -146,6 +147,8 @@ Public Class StatementReportsTests
             ws = F3.WorkbookView1.ActiveWorksheet
             ' Each object row takes its "Iš viso atlikta" totals ("to1").
             Assert.Equal("to1", ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cPozymis").Column).Text)
+            ' "Iš viso:" without VAT: all three acts, 1300,40 + 1300,30 + 1150,50.
+            Assert.Equal(3751.2, CDbl(ws.Cells(Eilute(ws, "", ws.Cells("cPavadinimas").Row + 1), ws.Cells("cIsVisoBePVM").Column).Value), 2)
 
             GatherData.Grista_F3()
             ws = F3.WorkbookView1.ActiveWorksheet
@@ -159,6 +162,53 @@ Public Class StatementReportsTests
             RemoveHandler F3.Shown, Uzverti
             RemoveHandler F3.Activated, Uzverti
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Suvestine_Tukstanciais_Ir_Irengimai()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        Forma.optionsNumberFormat.EditValue = CShort(3)
+        Try
+            GatherData.CreateNew(Duomenys())
+        Finally
+            Forma.optionsNumberFormat.EditValue = CShort(1)
+        End Try
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim s1 As Integer = Eilute(ws, "s")
+        While ws.Cells(s1, ws.Cells("cPavadinimas").Column).Text <> "Stogo darbai"
+            s1 = Eilute(ws, "s", s1 + 1)
+        End While
+        ' S1's equipment, 500 without VAT, in thousands as every other money column.
+        Assert.Equal(0.5, CDbl(ws.Cells(s1, ws.Cells("cIrengimaiBePVM").Column).Value), 4)
+    End Sub
+
+    <Fact>
+    Public Sub Forma_F3_Perziuroje_Pasukama_Ji_Pati()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(Duomenys())
+        Dim F3 = StatementReports.My.MyProject.Forms.frmDOC_F3etc
+        Dim PP = StatementReports.My.MyProject.Forms.PrintPreview
+        Dim atsakyta As New HashSet(Of Windows.Forms.Form)
+        ' Form Nr. 3 → "Spausdinti" → landscape in the preview.
+        Using t As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   If PP.Visible AndAlso atsakyta.Add(PP) Then
+                                       PP.BeginInvoke(New Action(Sub()
+                                                                     PP.RadioButton2.Checked = True
+                                                                     PP.Close()
+                                                                 End Sub))
+                                   ElseIf F3.Visible AndAlso atsakyta.Add(F3) Then
+                                       F3.BeginInvoke(New Action(Sub()
+                                                                     F3.bSpausdinti.PerformClick()
+                                                                     F3.Close()
+                                                                 End Sub))
+                                   End If
+                               End Sub
+            t.Start()
+            GatherData.MakeF3()
+        End Using
+        Assert.Equal(SpreadsheetGear.PageOrientation.Landscape, F3.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
+        Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, Forma.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
     End Sub
 
 End Class

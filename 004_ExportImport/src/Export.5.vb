@@ -34,7 +34,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("  <PriceListDate>2015-10-01</PriceListDate>")
                 mFailasProsama.WriteLine("  <DocDate>2016-03-25</DocDate>")
 
-                mFailasProsama.WriteLine("  <Object id=""" & GenerateID() & """ num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("  <Object id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("    <Name language=""lt"">" & .Cells("Objektas").text & "</Name>")
                 mFailasProsama.WriteLine("    <Name language=""en"">Object</Name>")
                 mFailasProsama.WriteLine("    <Code>O001</Code>")
@@ -67,7 +67,7 @@ Partial Module Export
                 ' comes out as one digit.
                 mFailasProsama.WriteLine("    <DocDate>" & Year(Now) & "-" & Month(Now) & "-" & Now.Day & "</DocDate>")
 
-                mFailasProsama.WriteLine("    <Estimate id=""" & GenerateID() & """ num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("    <Estimate id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("      <Name language=""lt"">" & .Cells("Samata").text & "</Name>")
                 mFailasProsama.WriteLine("      <Name language=""en"">Estimate</Name>")
                 mFailasProsama.WriteLine("      <Code>S001</Code>")
@@ -81,31 +81,31 @@ Partial Module Export
                 ' one is Default. The charge section closes them in reverse order. After each
                 ' close it writes the charges that belong to the next level out, so the order of
                 ' these writes fixes which subtotal each charge applies to.
-                mFailasProsama.WriteLine("      <Total Default=""false"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("      <Total Default=""false"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("        <Name language=""lt"">Iš viso</Name>")
                 mFailasProsama.WriteLine("        <Name language=""en"">Total</Name>")
 
-                mFailasProsama.WriteLine("        <Total Default=""false"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("        <Total Default=""false"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("          <Name language=""lt"">Iš viso (su netiesioginėmis išlaidomis)</Name>")
                 mFailasProsama.WriteLine("          <Name language=""en"">Total (including indirect costs)</Name>")
 
-                mFailasProsama.WriteLine("          <Total Default=""false"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("          <Total Default=""false"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("            <Name language=""lt"">Iš viso</Name>")
                 mFailasProsama.WriteLine("            <Name language=""en"">Total</Name>")
 
-                mFailasProsama.WriteLine("            <Total Default=""false"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("            <Total Default=""false"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("              <Name language=""lt"">Iš viso (tiesioginės išlaidos)</Name>")
                 mFailasProsama.WriteLine("              <Name language=""en"">Total (direct costs)</Name>")
 
-                mFailasProsama.WriteLine("              <Total Default=""false"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("              <Total Default=""false"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                <Name language=""lt"">Iš viso</Name>")
                 mFailasProsama.WriteLine("                <Name language=""en"">Total</Name>")
 
-                mFailasProsama.WriteLine("                <Total Default=""false"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("                <Total Default=""false"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                  <Name language=""lt"">Iš viso</Name>")
                 mFailasProsama.WriteLine("                  <Name language=""en"">Total</Name>")
 
-                mFailasProsama.WriteLine("                  <Total Default=""true"" id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("                  <Total Default=""true"" id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                    <Name language=""lt"">Iš viso</Name>")
                 mFailasProsama.WriteLine("                    <Name language=""en"">Total</Name>")
 
@@ -122,7 +122,7 @@ Partial Module Export
                 poz = .Cells(eilut_nr, .Cells("cPozymis").Column).text
                 Do While Val(poz) < 4000
                     If Val(poz) >= 1000 And Val(poz) < 2000 Then
-                        mFailasProsama.WriteLine("                    <Chapter id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                        mFailasProsama.WriteLine("                    <Chapter id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                         mFailasProsama.WriteLine("                    <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).offset(0, 0).Text & "</Name>")
                         mFailasProsama.WriteLine("                    <Quantity>1</Quantity>")
                         eilut_nr += 1
@@ -132,7 +132,7 @@ Partial Module Export
                         ' become jobs, and any other row is passed over.
                         Do While Val(poz) < 1000
                             If Trim(poz) = "" Then
-                                mFailasProsama.WriteLine("                    <Job id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                                mFailasProsama.WriteLine("                    <Job id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                                 mFailasProsama.WriteLine("                      <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).Text & "</Name>")
                                 ' Only the text before the first " (" is kept, so "A (B)" becomes
                                 ' "A". A code without " (" is written whole.
@@ -146,7 +146,7 @@ Partial Module Export
                                 ' Resources must sit in consecutive rows directly under their job.
                                 ' The first row whose marker is not 1 to 99 ends the job.
                                 Do While Val(poz) > 0 And Val(poz) < 100
-                                    mFailasProsama.WriteLine("                        <Resource id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                                    mFailasProsama.WriteLine("                        <Resource id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                                     mFailasProsama.WriteLine("                          <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).text & "</Name>")
                                     ' Resources marked below 20 keep only the last five characters
                                     ' of their code and get two factor blocks, K8 from cSpecif and
@@ -172,7 +172,7 @@ Partial Module Export
                                     ' Only the base price is multiplied by the rate. Price, norms
                                     ' and factors are written as the sheet holds them.
                                     mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value * Val_Kursas & "</BasePrice>")
-                                    mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKainosKoef").Column).value & "</PriceFactor>")
+                                    mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKoefKainai").Column).value & "</PriceFactor>")
                                     mFailasProsama.WriteLine("                          <ResourceType>" & .Cells(eilut_nr, .Cells("cPozymis").Column).text & "</ResourceType>")
                                     mFailasProsama.WriteLine("                          <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).Text & "</Unit>")
                                     mFailasProsama.WriteLine("                        </Resource>")
@@ -196,7 +196,7 @@ Partial Module Export
 
                         mFailasProsama.WriteLine("                    </Chapter>")
                     ElseIf Trim(poz) = "" Then
-                        mFailasProsama.WriteLine("                    <Job id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                        mFailasProsama.WriteLine("                    <Job id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                         mFailasProsama.WriteLine("                      <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).Text & "</Name>")
                         mFailasProsama.WriteLine("                      <Code>" & Split(.Cells(eilut_nr, .Cells("cKodas").Column).Text, " (")(0) & "</Code>")
                         mFailasProsama.WriteLine("                      <Price>" & .Cells(eilut_nr, .Cells("cKaina").Column).value & "</Price>")
@@ -207,7 +207,7 @@ Partial Module Export
                         poz = .Cells(eilut_nr, .Cells("cPozymis").Column).text
                         Do While Val(poz) > 0 And Val(poz) < 100
 
-                            mFailasProsama.WriteLine("                        <Resource id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                            mFailasProsama.WriteLine("                        <Resource id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                             mFailasProsama.WriteLine("                          <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).text & "</Name>")
                             If Val(poz) < 20 Then
                                 mFailasProsama.WriteLine("                          <Code>" & Right(.Cells(eilut_nr, .Cells("cKodas").Column).Text, 5) & "</Code>")
@@ -227,7 +227,7 @@ Partial Module Export
                             mFailasProsama.WriteLine("                          <BaseNorm>" & .Cells(eilut_nr, .Cells("cBazineNorma").Column).value & "</BaseNorm>")
                             mFailasProsama.WriteLine("                          <NormFactor>" & .Cells(eilut_nr, .Cells("cKoefNormai").Column).value & "</NormFactor>")
                             mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value * Val_Kursas & "</BasePrice>")
-                            mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKainosKoef").Column).value & "</PriceFactor>")
+                            mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKoefKainai").Column).value & "</PriceFactor>")
                             mFailasProsama.WriteLine("                          <ResourceType>" & .Cells(eilut_nr, .Cells("cPozymis").Column).text & "</ResourceType>")
                             mFailasProsama.WriteLine("                          <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).Text & "</Unit>")
                             mFailasProsama.WriteLine("                        </Resource>")
@@ -251,7 +251,7 @@ Partial Module Export
                 ' This closes the innermost Total, which holds the chapters and jobs. The three
                 ' charges that follow sit in the next Total out.
                 mFailasProsama.WriteLine("                  </Total>")
-                mFailasProsama.WriteLine("                  <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("                  <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                    <Name language=""lt"">Papildomų medžiagų vertė</Name>")
                 mFailasProsama.WriteLine("                    <Name language=""en"">Supplementary materials</Name>")
                 mFailasProsama.WriteLine("                    <ChargeTotal>0</ChargeTotal>")
@@ -274,7 +274,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("                    <IsFixed>false</IsFixed>")
                 mFailasProsama.WriteLine("                  </Charge>")
 
-                mFailasProsama.WriteLine("                  <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("                  <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                    <Name language=""lt"">Papildomų mechanizmų vertė</Name>")
                 mFailasProsama.WriteLine("                    <Name language=""en"">The value of additional machinery</Name>")
                 mFailasProsama.WriteLine("                    <ChargeTotal>0</ChargeTotal>")
@@ -293,7 +293,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("                    <IsFixed>false</IsFixed>")
                 mFailasProsama.WriteLine("                  </Charge>")
 
-                mFailasProsama.WriteLine("                  <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("                  <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                    <Name language=""lt"">Kiti darbo užmokesčio priskaitymai</Name>")
                 mFailasProsama.WriteLine("                    <Name language=""en"">Other wage</Name>")
                 mFailasProsama.WriteLine("                    <ChargeTotal>0</ChargeTotal>")
@@ -314,7 +314,7 @@ Partial Module Export
                 ' This closes the Total holding the three supplementary charges. Social insurance
                 ' is applied at the level above.
                 mFailasProsama.WriteLine("                </Total>")
-                mFailasProsama.WriteLine("                <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("                <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                  <Name language=""lt"">Soc. Draudimas</Name>")
                 mFailasProsama.WriteLine("                  <Name language=""en"">Social Insurance</Name>")
                 mFailasProsama.WriteLine("                  <ChargeTotal>0</ChargeTotal>")
@@ -333,7 +333,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("                  <IsFixed>false</IsFixed>")
                 mFailasProsama.WriteLine("                </Charge>")
                 mFailasProsama.WriteLine("              </Total>")
-                mFailasProsama.WriteLine("              <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("              <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("                <Name language=""lt"">Statybvietės išlaidos</Name>")
                 mFailasProsama.WriteLine("                <Name language=""en"">Site costs</Name>")
                 mFailasProsama.WriteLine("                <ChargeTotal>0</ChargeTotal>")
@@ -375,7 +375,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("                <IsFixed>false</IsFixed>")
                 mFailasProsama.WriteLine("              </Charge>")
                 mFailasProsama.WriteLine("            </Total>")
-                mFailasProsama.WriteLine("            <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("            <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("              <Name language=""lt"">Pridėtinės išlaidos</Name>")
                 mFailasProsama.WriteLine("              <Name language=""en"">Overheads</Name>")
                 mFailasProsama.WriteLine("              <ChargeTotal>0</ChargeTotal>")
@@ -394,7 +394,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("            </Charge>")
 
                 mFailasProsama.WriteLine("          </Total>")
-                mFailasProsama.WriteLine("          <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("          <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("            <Name language=""lt"">Pelnas</Name>")
                 mFailasProsama.WriteLine("            <Name language=""en"">Profit</Name>")
                 mFailasProsama.WriteLine("            <ChargeTotal>0</ChargeTotal>")
@@ -435,7 +435,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("            <IsFixed>false</IsFixed>")
                 mFailasProsama.WriteLine("          </Charge>")
                 mFailasProsama.WriteLine("        </Total>")
-                mFailasProsama.WriteLine("        <Charge id=" & GenerateID() & " num=" & GenerateEilNr() & ">")
+                mFailasProsama.WriteLine("        <Charge id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
                 mFailasProsama.WriteLine("          <Name language=""lt"">PVM</Name>")
                 mFailasProsama.WriteLine("          <Name language=""en"">VAT</Name>")
                 mFailasProsama.WriteLine("          <ChargeTotal>0</ChargeTotal>")
@@ -464,6 +464,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("          <IsFixed>false</IsFixed>")
                 mFailasProsama.WriteLine("        </Charge>")
                 mFailasProsama.WriteLine("      </Total>")
+                mFailasProsama.WriteLine("    </Estimate>")
                 mFailasProsama.WriteLine("  </Object>")
             End With
         End With

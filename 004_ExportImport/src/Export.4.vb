@@ -176,7 +176,7 @@ Partial Module Export
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 1).EntireRow.Insert(SpreadsheetGear.InsertShiftDirection.Down)
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 0).FormulaR1C1 = wks.Cells(From, wks.Cells("cEilNr").Column).Value
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 1).FormulaR1C1 = wks.Cells(From, wks.Cells("cPavadinimas").Column).Text
-                frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 2).FormulaR1C1 = wks.Cells(From, wks.Cells("cKodas").Column).Text
+                frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 2).Value = wks.Cells(From, wks.Cells("cKodas").Column).Text
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 3).FormulaR1C1 = wks.Cells(From, wks.Cells("cMatoVnt").Column).Text
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 7).Value = wks.Cells(From, wks.Cells("cKiekis").Column).Value
                 iStart = iEil
@@ -189,7 +189,7 @@ Partial Module Export
                     frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 1).EntireRow.Insert(SpreadsheetGear.InsertShiftDirection.Down)
 
                     frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 1).FormulaR1C1 = wks.Cells(From, wks.Cells("cPavadinimas").Column).Text
-                    frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 2).FormulaR1C1 = wks.Cells(From, wks.Cells("cKodas").Column).Text
+                    frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 2).Value = wks.Cells(From, wks.Cells("cKodas").Column).Text
                     frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 3).FormulaR1C1 = wks.Cells(From, wks.Cells("cMatoVnt").Column).Text
                     frmDOC.WorkbookView1.ActiveWorksheet.Cells(iEil, 4).FormulaR1C1 = wks.Cells(From, wks.Cells("cNorma").Column).Value
 

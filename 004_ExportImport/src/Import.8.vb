@@ -128,7 +128,7 @@ Partial Module Import
                                 ' 1 * 1000 + 2 = 300001002. At 70 and above, 488005 gives
                                 ' 200005000.
                                 If patikslis < 20 Then
-                                    pat_grupe = 300000000 + Val(Mid(pat_grupe, 2, Len(pat_grupe) - 2)) * 1000 + Val(Right(pat_grupe, 1))
+                                    pat_grupe = 300000000 + Val(Mid(pat_grupe, 2, Math.Max(Len(pat_grupe) - 2, 0))) * 1000 + Val(Right(pat_grupe, 1))
                                 ElseIf patikslis >= 70 Then
                                     pat_grupe = 200000000 + (Val(pat_grupe) - 488000) * 1000
                                 ElseIf patikslis < 90 Then

@@ -202,7 +202,7 @@ Partial Module Import
                 .Cells("C" & CStr(RowStart + i2i)).FormulaR1C1 = I3(1)
                 .Cells("B" & CStr(RowStart + i2i)).FormulaR1C1 = DeFixPavadinimasI(I3(0))
                 .Cells("D" & CStr(RowStart + i2i)).FormulaR1C1 = I3(2)
-                .Cells("L" & CStr(RowStart + i2i)).Value = I3(4)
+                .Cells("L" & CStr(RowStart + i2i)).FormulaR1C1 = I3(4)
                 .Cells("M" & CStr(RowStart + i2i)).Value = I3(5)
                 .Cells("N" & CStr(RowStart + i2i)).Value = I3(6)
                 .Cells("V" & CStr(RowStart + i2i)).Value = I3(13)

@@ -47,11 +47,11 @@ Partial Module Import
         Dim nRow As Long = -1
         Dim N2004row As Long = -1
         Try
-            nRow = oEstimate.FindRow(Pozymis, , 10)
+            nRow = oEstimate.FindRow(Pozymis, , 12)
             ' The search starts after the cell named cPozymis and matches whole values only. If no
             ' cell matches, Find returns Nothing, reading .Row throws, and the Catch reports it.
             N2004row = nEstimate.Cells.Find(Pozymis, nEstimate.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
-            ' Reached when the sheet has the marker but column 10 of the old grid does not. The
+            ' Reached when the sheet has the marker but column 12 of the old grid does not. The
             ' three cells are coloured red and commented, so the row stays visible as not
             ' imported.
             If nRow = -1 And N2004row > 0 Then  'blogas pozymis, nepavyko atrasti iskomo pozymio

@@ -28,10 +28,10 @@ Partial Module Export
         Dim SamataFilePrefix As String = "samata"
 
         If OriginPath <> "" Then
-            ' The file sits three folders deep: complex\object\estimate\samata.xls. Each code is
-            ' the first space-separated word of its folder name, e.g. "K001 Name\O002 Name\S003
-            ' Name" gives K001, O002 and S003.
-            If InStr(OriginPath, IO.Path.DirectorySeparatorChar & "samata.xls") > 0 Then
+            ' The estimate folder (as Lists passes it) or its samata.xls sits three folders deep:
+            ' complex\object\estimate. Each code is the first space-separated word of its folder
+            ' name, e.g. "K001 Name\O002 Name\S003 Name" gives K001, O002 and S003.
+            If InStr(OriginPath, IO.Path.DirectorySeparatorChar & "aktas.xls") = 0 Then
                 OriginPath = Replace(OriginPath, IO.Path.DirectorySeparatorChar & "samata.xls", "")
                 Dim a() As String = Split(OriginPath, IO.Path.DirectorySeparatorChar)
                 SamataKodas = Trim(Split(a(UBound(a)), " ")(0))

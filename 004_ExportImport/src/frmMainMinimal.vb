@@ -113,7 +113,7 @@ Public Class frmMainMinimal
                                 ' "C:\a\b\KDATA.INI" gives "C:\a\b".
                                 If UCase(rfile) = "KDATA.INI" Then
                                     realx = Microsoft.VisualBasic.Left(.FileName, Len(.FileName) - Len(rfile) - 1)
-                                    Import_SES2004_Kompleksas(realx, filter)
+                                    Import_SES2004_Kompleksas(realx, filter & "|" & objektas & "|" & samata)
                                     Application.Exit()
                                 ElseIf UCase(rfile) = "PROPERTIES.DAT" Then
                                     Dim newFolder As String = ""

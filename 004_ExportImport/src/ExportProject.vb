@@ -16,6 +16,7 @@ Module ExportProject
 
 
         AddTask(sTemplate, "1", "K16-44", "Kažkoks kelininkų darbas", "vnt", 1)
+        sTemplate = sTemplate.Replace("@@LastTaskDuration@@", "PT124H0M0S")
 
 
         sTemplate &= vbLf & vbCr & vbTab & "</Tasks>"

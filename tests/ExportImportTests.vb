@@ -17,7 +17,7 @@ Public Class ExportImportTests
         Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
         Thread.CurrentThread.CurrentUICulture = New CultureInfo("lt-LT")
         Aplankas = Path.Combine(Path.GetTempPath(), "ExportImportTests_" & Guid.NewGuid().ToString("N"))
-        Dim s As String = Path.Combine(Aplankas, "K001 Namas -=1ae", "O001 Statyba -=1ae", "S001 Pamatai -=1ae")
+        Dim s As String = Path.Combine(Aplankas, "K777 Namas -=1ae", "O055 Statyba -=1ae", "S009 Pamatai -=1ae")
         Directory.CreateDirectory(s)
         Samata = Path.Combine(s, "samata.xls")
         File.Copy(Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "DOCS", "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), Samata)
@@ -139,7 +139,7 @@ Public Class ExportImportTests
         Export.VariantsToExport = ""
         Export.Export_Universal(usf, Samata)
         Dim x = System.Xml.Linq.XDocument.Load(usf)
-        Assert.Equal("K001", x.Root.Element("Kodas").Value)
+        Assert.Equal("K777", x.Root.Element("Kodas").Value)
         Dim darbai = x.Descendants("Darbas").ToList()
         Assert.Equal(3, darbai.Count)
         Assert.Equal("E6-5", darbai(1).Element("Kodas").Value)
@@ -148,26 +148,36 @@ Public Class ExportImportTests
     <Fact>
     Public Sub ProSama_Eksportas_Ir_Importas()
         Atidaryta()
+        Dim suma As Double = Lapas.Cells("Total").Value, kursas As Double = Lapas.Cells("Valiuta_Kursas").Value
         Dim smt As String = Path.Combine(Aplankas, "samata.smt")
         Export.Export_Prosama(smt)
+        System.Xml.Linq.XDocument.Load(smt)
         Forma.dFileOpen.FileName = smt
         Import.Import_ProSama()
         Dim i As Integer = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
         Import.ImportSpecificEstimateFromList(i)
-        ' The sample leaves the resources' price coefficients blank, so they come back as K5…K7=0 after the code.
-        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai().Select(Function(k) Split(k, " (")(0)))
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
+        ' The file's BasePrice is the base price times the estimate's rate; the import takes it times 3,4528 over its own rate.
+        Assert.Equal(suma * kursas * kursas * 3.4528 / Lapas.Cells("Valiuta_Kursas").Value, CDbl(Lapas.Cells("Total").Value), 2)
     End Sub
 
     <Fact>
-    Public Sub Eksportas_I_Astera()
+    Public Sub Eksportas_I_Astera_Ir_Importas()
         Atidaryta()
+        Dim suma As Double = Lapas.Cells("Total").Value
         Dim astera As String = Path.Combine(Aplankas, "astera.xls")
         Export.Export_Astera(astera)
         Dim ws = SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(astera).ActiveWorksheet
         Assert.Equal("11", ws.Cells("C1").Text)
         Assert.Equal("E6-5", ws.Cells(13, 2).Text)
+        Assert.Equal("1-04", ws.Cells(14, 2).Text)
         Assert.Equal("Pamatai", ws.Cells("B8").Text)
         Assert.Equal(0.21, CDbl(ws.Cells(29, 9).Value), 3)
+        Forma.dFileOpen.FileName = astera
+        Import.xlsDocLoaded = False
+        Assert.Empty(Atsakant(Sub() Import.Import_Intelligent()))
+        ' The template's sum is in euro, which the import takes at 3,4528 over the estimate's rate.
+        Assert.Equal(suma * 3.4528 / Lapas.Cells("Valiuta_Kursas").Value, CDbl(Lapas.Cells("Total").Value), 2)
     End Sub
 
     <Fact>
@@ -202,6 +212,8 @@ Public Class ExportImportTests
         Import.Import_SES2004(smt, xls)
         Atidaryta(xls)
         Assert.Equal({"K6-1"}, Kodai())
+        ' Rates 560,16 with 2 % extra materials, 30 % social insurance and 21 % VAT.
+        Assert.Equal(695.86, CDbl(Lapas.Cells("Total").Value), 2)
     End Sub
 
     <Fact>
@@ -225,6 +237,8 @@ Public Class ExportImportTests
         Dim r As Integer = Lapas.Cells("cPavadinimas").Row
         Assert.Equal("Skyrius Sienos", Lapas.Cells(r + 1, 1).Text)
         Assert.Equal("E8-1", Lapas.Cells(r + 3, 2).Text)
+        Dim suma As Integer = Lapas.Cells("cSuma").Column
+        Assert.Equal(CDbl(Lapas.Cells(r + 3, suma).Value), CDbl(Lapas.Cells(Eilute("1000-01"), suma).Value), 2)
     End Sub
 
     <Fact>
@@ -263,7 +277,7 @@ Public Class ExportImportTests
     Public Sub ES_Eksportuoja_Pasirinkta_Varianta()
         ' As ES|<estimate folder> from Lists with a second variant beside it: the variant picked in
         ' frmSelectVariants (its first item) is the one written to the USF file.
-        Dim antras As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(Samata)), "S001 Pamatai -=2ue")
+        Dim antras As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(Samata)), "S009 Pamatai -=2ue")
         Directory.CreateDirectory(antras)
         File.Copy(Samata, Path.Combine(antras, "samata.xls"))
         Dim usf As String = Path.Combine(Aplankas, "samata.usf")
@@ -272,6 +286,8 @@ Public Class ExportImportTests
         Assert.Equal(2, variantai.Count)
         Dim x = System.Xml.Linq.XDocument.Load(usf)
         Assert.Equal(CStr(variantai(0)), x.Descendants("Variantas").Single().Value)
+        ' The codes come from the folder names Lists passes, not the defaults.
+        Assert.Equal({"K777", "O055", "S009"}, x.Descendants("Kodas").Take(3).Select(Function(k) k.Value))
         Assert.Equal(3, x.Descendants("Darbas").Count)
     End Sub
 
@@ -284,6 +300,7 @@ Public Class ExportImportTests
         Dim x = System.Xml.Linq.XDocument.Load(xml)
         Assert.Equal("Test", x.Root.Element(ns + "Name").Value)
         Assert.Single(x.Descendants(ns + "Task"))
+        Assert.DoesNotContain("@@", File.ReadAllText(xml))
     End Sub
 
     ''' <summary>The processes this test process started (read from /proc) that are still running.</summary>

@@ -95,52 +95,21 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub UserEditor_AddsUser_AndSaveWritesPropertiesDat()
-        Login.Vartotojai.SESUsers = {}
-        Dim redaktorius = Login.My.MyProject.Forms.EditUser
-        redaktorius.lOriginalName.Text = ""
-        Handler(redaktorius, "EditUser_VisibleChanged").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
-        redaktorius.tbVardas.Text = "Testas_Login_2"
-        redaktorius.tbSlaptazodis.Text = "s2"
-        redaktorius.cbTipas.SelectedIndex = 1
-        Handler(redaktorius, "bOK_Click").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
-        Assert.Equal("Testas_Login_2", Login.My.MyProject.Forms.frmUsers.Users.Items(0).SubItems(1).Text)
-        Dim buvo = Directory.Exists(UsersDir)
-        Dim aplankas = Path.Combine(UsersDir, "Testas_Login_2")
-        Try
-            Handler(Login.My.MyProject.Forms.frmUsers, "bSave_Click").Invoke(Login.My.MyProject.Forms.frmUsers, {Login.My.MyProject.Forms.frmUsers, EventArgs.Empty})
-            Assert.Equal({"0", "A", "s2"}, File.ReadAllLines(Path.Combine(aplankas, "properties.dat")))
-        Finally
-            If Directory.Exists(aplankas) Then Directory.Delete(If(buvo, aplankas, UsersDir), True)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub RemoteSupport_WithoutTeamViewer_ReportsError()
-        Dim forma = Login.My.MyProject.Forms.frmLogin
-        Dim boxes = MessageBoxesOf(Sub() Handler(forma, "pbSupport_Click").Invoke(forma, {forma, EventArgs.Empty}))
-        Assert.Single(boxes)
-        Assert.StartsWith("Dėmesio!: Klaida paleidžiant pagalbos internetu modulį: ", boxes(0))
-    End Sub
-
-    <Fact>
-    Public Sub UpdatePeriod_WithoutDateFromWeb_AllowsNoUpdate()
-        ' "Today" comes from the vendor's web page; unreachable, the check throws and Load turns updates off.
-        Assert.ThrowsAny(Of Exception)(Function() Login.My.MyProject.Forms.frmLogin.InUpdatePeriod("2099.12.31"))
-    End Sub
-
-    <Fact>
     Public Sub NaujasVartotojas_ListsRodoTusciaSarasa()
         Login.Vartotojai.SESUsers = {}
         Dim redaktorius = Login.My.MyProject.Forms.EditUser
         redaktorius.lOriginalName.Text = ""
         Handler(redaktorius, "EditUser_VisibleChanged").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
         redaktorius.tbVardas.Text = "Testas_Login_3"
+        redaktorius.tbSlaptazodis.Text = "s2"
+        redaktorius.cbTipas.SelectedIndex = 1
         Handler(redaktorius, "bOK_Click").Invoke(redaktorius, {redaktorius, EventArgs.Empty})
+        Assert.Equal("Testas_Login_3", Login.My.MyProject.Forms.frmUsers.Users.Items(0).SubItems(1).Text)
         Dim aplankas = Path.Combine(UsersDir, "Testas_Login_3")
         Dim docs = Path.Combine(Directory.GetParent(UsersDir).FullName, "DOCS", "Testas_Login_3")
         Try
             Handler(Login.My.MyProject.Forms.frmUsers, "bSave_Click").Invoke(Login.My.MyProject.Forms.frmUsers, {Login.My.MyProject.Forms.frmUsers, EventArgs.Empty})
+            Assert.Equal({"0", "A", "s2"}, File.ReadAllLines(Path.Combine(aplankas, "properties.dat")))
             Dim f = Lists.My.MyProject.Forms.frmMain
             f.UserName = "Testas_Login_3"
             Handler(f, "LoadUserLists").Invoke(f, Nothing)

@@ -126,6 +126,24 @@ Public Class DatabaseManagerTests
     End Sub
 
     <Fact>
+    Public Sub Job6_ItemAndResourceSentByEstimate_AreWrittenOnConnecting()
+        Dim db As String = SampleCopy("NB.db3")
+        For Each m As String In {"IN99-1}Bandomasis įkainis}m3|MAS01}Smėlis}m3}2,4}10}20}199999000}1|XR-1}Naujas resursas}t}0,5}3}25}XK-1}1,5", "R|XR-2}Kitas resursas}kg}1}2}70}XK-2}2"}
+            Dim f As New frmMain
+            GetType(frmMain).GetField("Zinute", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, m)
+            f.Show()
+            f.BarEditItem1.EditValue = db
+            Assert.Equal({If(m(0) = "R", "Resursas", "Įkainis") & " įrašytas į bazę."}, Answered(Sub() f.BarButtonItem24.PerformClick()))
+            Assert.Equal(If(m(0) = "R", "Resursai", "Rysiai"), f.WB.ActiveWorksheet.Name)
+            f.Dispose()
+        Next
+        Assert.Equal("Bandomasis įkainis|m3", Scalar(db, "", "SELECT Pavadinimas || '|' || MatoVienetuKodas FROM Ikainiai JOIN Pavadinimai USING (PavadinimoKodas) WHERE IkainioKodas='N99-1'"))
+        Assert.Equal("MAS01 2.4;XR-1 0.5", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Norma, ';') FROM Rysiai WHERE IkainioKodas='N99-1'"))
+        Assert.Equal("XR-1 25 XK-1 1.5;XR-2 70 XK-2 2.0", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Pozymis || ' ' || KainosKodas || ' ' || Koeficientas, ';') FROM Resursai WHERE ResursoKodas LIKE 'XR-%'"))
+        Assert.Equal(1L, Scalar(db, "", "SELECT count(*) FROM Resursai WHERE ResursoKodas='MAS01'"))
+    End Sub
+
+    <Fact>
     Public Sub Job5_Protect_AndClosing_EncryptTheDb3pWithItsDerivedPassword()
         Dim db As String = SampleCopy("NB.db3")
         Dim f As frmMain = Connected(db)

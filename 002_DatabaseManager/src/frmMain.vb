@@ -3,6 +3,8 @@ Imports System.Data.SQLite
 
 Public Class frmMain
     Private conn As New SQLiteConnection
+    'Sąmatos atsiųstas įkainis (I<kodas>}<pavadinimas>}<mato vnt.>|<resursas>|...) arba resursas (R|<resursas>)
+    Private Zinute As String = Command()
 
     Private Sub BarButtonItem24_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem24.ItemClick
         If conn.State = ConnectionState.Open Then conn.Close()
@@ -28,6 +30,39 @@ Public Class frmMain
             conn.Open()
             Me.Text = FilePath
 
+            'Atsiųstas įkainis ar resursas įrašomas į prijungtą bazę
+            If Strings.Left(Zinute, 1) = "I" Or Strings.Left(Zinute, 2) = "R|" Then
+                Dim Dalys() As String = Split(Zinute, "|")
+                Dim Ikainis() As String = Split(Mid(Dalys(0), 2), "}")
+                Dim sqlcmd As SQLiteCommand = conn.CreateCommand
+                If Dalys(0) <> "R" Then
+                    sqlcmd.CommandText = "INSERT INTO Pavadinimai (PavadinimoKodas, Pavadinimas) VALUES (@Kodas, @Pavadinimas); INSERT INTO Ikainiai (IkainioKodas, PavadinimoKodas, MatoVienetuKodas) VALUES (@Kodas, @Kodas, @MatoVnt)"
+                    sqlcmd.Parameters.AddWithValue("@Kodas", Ikainis(0))
+                    sqlcmd.Parameters.AddWithValue("@Pavadinimas", Ikainis(1))
+                    sqlcmd.Parameters.AddWithValue("@MatoVnt", Ikainis(2))
+                    sqlcmd.ExecuteNonQuery()
+                End If
+                'Resursas: kodas}pavadinimas}mato vnt.}norma}kaina}požymis}kainos kodas}koeficientas
+                For i As Integer = 1 To UBound(Dalys)
+                    Dim Resursas() As String = Split(Dalys(i), "}")
+                    sqlcmd = conn.CreateCommand
+                    sqlcmd.CommandText = "INSERT INTO Resursai (ResursoKodas, Pavadinimas, MatoVienetuKodas, Pozymis, KainosKodas, Koeficientas) SELECT @Kodas, @Pavadinimas, @MatoVnt, @Pozymis, @KainosKodas, @Koeficientas WHERE NOT EXISTS (SELECT * FROM Resursai WHERE ResursoKodas=@Kodas)"
+                    If Dalys(0) <> "R" Then sqlcmd.CommandText = sqlcmd.CommandText & "; INSERT INTO Rysiai (IkainioKodas, ResursoKodas, Norma) VALUES (@Ikainis, @Kodas, @Norma)"
+                    sqlcmd.Parameters.AddWithValue("@Ikainis", Ikainis(0))
+                    sqlcmd.Parameters.AddWithValue("@Kodas", Resursas(0))
+                    sqlcmd.Parameters.AddWithValue("@Pavadinimas", Resursas(1))
+                    sqlcmd.Parameters.AddWithValue("@MatoVnt", Resursas(2))
+                    sqlcmd.Parameters.AddWithValue("@Norma", Val(Replace(Resursas(3), ",", ".")))
+                    sqlcmd.Parameters.AddWithValue("@Pozymis", Val(Resursas(5)))
+                    sqlcmd.Parameters.AddWithValue("@KainosKodas", Resursas(6))
+                    sqlcmd.Parameters.AddWithValue("@Koeficientas", Val(Replace(Resursas(7), ",", ".")))
+                    sqlcmd.ExecuteNonQuery()
+                Next
+                sqlcmd.Dispose()
+                Zinute = ""
+                MsgBox(IIf(Dalys(0) = "R", "Resursas", "Įkainis") & " įrašytas į bazę.", MsgBoxStyle.Information, "Dėmesio!")
+                LoadTable(IIf(Dalys(0) = "R", "Resursai", "Rysiai"))
+            End If
 
         Catch ex As Exception
             MsgBox("Klaida kraunant bazę: " & ex.Message)

@@ -238,6 +238,16 @@ Public Class InsertFromDBTests
     End Sub
 
     <Fact>
+    Public Sub Job9_AutoPRepicksAnItemSentWithoutParameters()
+        Dim f As frmMain = Picker()
+        ' Picker has done what frmMain_Load does: the Show at the end must not run it on the test host's command line.
+        GetType(Form).GetEvent("Load").RemoveEventHandler(f, [Delegate].CreateDelegate(GetType(EventHandler), f, "frmMain_Load"))
+        ' As estimate sends it after /AUTOP for an item without a parameter field.
+        dbProcs.AutoChangeParams("EUR|1|N7-43")
+        Assert.Equal("N7-43-1", InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet.Cells("B2").Text)
+    End Sub
+
+    <Fact>
     Public Sub Job9_AutoPricesEachLineOfThePlannersFile()
         Dim exe As String = IO.Path.Combine(Application.StartupPath, "InsertFromDB.exe")
         Dim input As String = IO.Path.Combine(IO.Path.GetTempPath(), "FromAllPlan.dat")

@@ -306,9 +306,9 @@ Partial Module dbProcs
             End With
             .ReleaseLock()
         End With
-        ' Field 2 is the id, and field 3 has its outer characters stripped. The main form is shown
-        ' instead of writing results.
-        Call LoadFragmentas(tmp(2), Mid(tmp(3), 2, Len(tmp(3)) - 2))
+        ' Field 2 is the id, and field 3, which estimate sends only when the item has one, has its
+        ' outer characters stripped. The main form is shown instead of writing results.
+        Call LoadFragmentas(tmp(2), If(UBound(tmp) > 2, Mid(tmp(3), 2, Len(tmp(3)) - 2), ""))
         frmMain.Show()
     End Sub
 End Module

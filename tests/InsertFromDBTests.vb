@@ -24,6 +24,8 @@ Public Class InsertFromDBTests
         f.Params_Initialize()
         f.ButtonEdit1.Properties.Buttons(1).Tag = InsertFromDB.My.MySettings.Default.SearchFilter_state
         f.ButtonEdit1.Properties.Buttons(2).Tag = InsertFromDB.My.MySettings.Default.PilnasTurinys
+        ' Done above: showing the form must not run it again on the test host's command line.
+        GetType(Form).GetEvent("Load").RemoveEventHandler(f, [Delegate].CreateDelegate(GetType(EventHandler), f, "frmMain_Load"))
         Return f
     End Function
 
@@ -174,6 +176,23 @@ Public Class InsertFromDBTests
     End Sub
 
     <Fact>
+    Public Sub Job5_EnterInTheSearchBoxSearchesAndInsertsNothing()
+        Dim f As frmMain = Picker()
+        f.Show()
+        dbProcs.LoadFragmentas("N7-43")
+        Dim box As TextBox = f.ButtonEdit1.Controls(0).Controls.OfType(Of TextBox)().First()
+        box.Text = "blokel"
+        ' The Enter key as the message loop hands it to the focused box.
+        Dim m As Message = Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
+        Console.SetOut(sw)
+        box.PreProcessMessage(m)
+        Console.SetOut(old)
+        Assert.Equal("", sw.ToString())
+        Assert.Contains("N7-60 Pertvarų mūrijimas iš akytojo betono blokelių", Texts(f._DBTree.Nodes))
+    End Sub
+
+    <Fact>
     Public Sub Job6_InsertsAResourceAsR()
         Dim f As frmMain = Picker()
         InsertFromDB.My.MyProject.Forms.frmResursas.RadioGroup2.SelectedIndex = 1
@@ -240,8 +259,6 @@ Public Class InsertFromDBTests
     <Fact>
     Public Sub Job9_AutoPRepicksAnItemSentWithoutParameters()
         Dim f As frmMain = Picker()
-        ' Picker has done what frmMain_Load does: the Show at the end must not run it on the test host's command line.
-        GetType(Form).GetEvent("Load").RemoveEventHandler(f, [Delegate].CreateDelegate(GetType(EventHandler), f, "frmMain_Load"))
         ' As estimate sends it after /AUTOP for an item without a parameter field.
         dbProcs.AutoChangeParams("EUR|1|N7-43")
         Assert.Equal("N7-43-1", InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet.Cells("B2").Text)

@@ -860,6 +860,7 @@ Public Class frmMain
     Private Sub ButtonEdit1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ButtonEdit1.KeyDown
         If e.KeyCode = Keys.Enter Then
             SmartSearch(ButtonEdit1.Text)
+            e.Handled = True
         End If
     End Sub
 
@@ -886,6 +887,7 @@ Public Class frmMain
     Private Sub ButtonEdit2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ButtonEdit2.KeyDown
         If e.KeyCode = Keys.Enter Then
             SmartResourceSearch(ButtonEdit2.Text)
+            e.Handled = True
         End If
     End Sub
 

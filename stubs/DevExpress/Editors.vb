@@ -234,6 +234,18 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
+    ''' <summary>The editor's text box: Enter raises KeyDown first, and reaches the form's AcceptButton only when a handler leaves it unhandled.</summary>
+    Friend Class EnterBox
+        Inherits TextBox
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            If keyData <> Keys.Enter Then Return MyBase.ProcessDialogKey(keyData)
+            Dim e As New KeyEventArgs(keyData)
+            OnKeyDown(e)
+            If Not e.Handled Then MyBase.ProcessDialogKey(keyData)
+            Return True
+        End Function
+    End Class
+
     Public Class TextEdit
         Inherits BaseEdit
         Protected Friend Box As TextBox
@@ -249,7 +261,7 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
         Protected Overrides Function CreateInner() As Control
-            Box = New TextBox With {.BorderStyle = Windows.Forms.BorderStyle.FixedSingle}
+            Box = New EnterBox With {.BorderStyle = Windows.Forms.BorderStyle.FixedSingle}
             AddHandler Box.TextChanged, Sub() UserValue(Box.Text)
             Return Box
         End Function
@@ -351,6 +363,9 @@ Namespace DevExpress.XtraEditors
             _strip = host
             host.Controls.Add(MyBase.CreateInner())
             Box.Dock = DockStyle.Fill
+            AddHandler Box.KeyDown, Sub(s, e)
+                                        OnKeyDown(e) : Properties.RaiseKeyDown(Me, e)
+                                    End Sub
             Return host
         End Function
         Protected Overrides Sub ApplyProperties()

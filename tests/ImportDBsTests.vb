@@ -3,7 +3,7 @@ Imports System.Globalization
 Imports System.Threading
 
 ' ImportDBs (007): its jobs run through the program's own code. The import itself reads an Access .mdb,
-' which no tool on this machine can write, so it has no test here.
+' which no tool on this machine can write: its test answers for mdbtools with scripts giving their output.
 Public Class ImportDBsTests
 
     Public Sub New()
@@ -27,6 +27,29 @@ Public Class ImportDBsTests
             End Using
             Assert.Equal(35L, DatabaseManagerTests.Scalar(db & "p", f.TextEdit2.Text, "SELECT count(*) FROM Rysiai"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Job1_Import_ReadsEveryColumnOfTheSchema()
+        Dim dir As String = Path.GetDirectoryName(DatabaseManagerTests.SampleCopy("NB.db3"))
+        ' mdb-schema's and mdb-export's output for a table Rysiai with Access types written "Text (n) NOT NULL" and "Numeric (p, s)".
+        File.WriteAllText(Path.Combine(dir, "mdb-ver"), "#!/bin/sh" & vbLf)
+        File.WriteAllText(Path.Combine(dir, "mdb-schema"), "#!/bin/sh" & vbLf & "[ ""$2"" = Rysiai ] && printf 'CREATE TABLE [Rysiai]\n (\n\t[IkainioKodas]\t\t\tText (20) NOT NULL, \n\t[ResursoKodas]\t\t\tText (20), \n\t[Norma]\t\t\tNumeric (18, 0)\n);\n'; exit 0" & vbLf)
+        File.WriteAllText(Path.Combine(dir, "mdb-export"), "#!/bin/sh" & vbLf & "eval t=\${$#}; [ ""$t"" = Rysiai ] && printf 'IkainioKodas\037ResursoKodas\037Norma\036N1-1\037R1\0373\036'; exit 0" & vbLf)
+        For Each tool As String In Directory.GetFiles(dir, "mdb-*")
+            Process.Start("chmod", "+x " & tool).WaitForExit()
+        Next
+        File.WriteAllText(Path.Combine(dir, "NB.mdb"), "")
+        Dim pathVar As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & pathVar)
+        Using f As New ImportDBs.frmMain
+            f.Show()
+            f.ButtonEdit1.Text = Path.Combine(dir, "NB.mdb")
+            f.ButtonEdit2.Text = Path.Combine(dir, "NB2.db3")
+            f.SimpleButton1.PerformClick()
+        End Using
+        Environment.SetEnvironmentVariable("PATH", pathVar)
+        Assert.Equal("N1-1|R1|3.0", DatabaseManagerTests.Scalar(Path.Combine(dir, "NB2.db3"), "", "SELECT IkainioKodas || '|' || ResursoKodas || '|' || Norma FROM Rysiai"))
     End Sub
 
     <Fact>

@@ -50,7 +50,7 @@ Namespace Global.System.Data.OleDb
             dt.Columns.Add("DATA_TYPE", GetType(Integer))
             Dim n As Integer = 0
             For Each line As String In Split(MdbTool.Run("mdb-schema", "-T", tableName, DataSource, "access"), vbLf)
-                Dim m = Text.RegularExpressions.Regex.Match(line, "^\t\[(.+)\]\t+([^(,]+?)( \(\d+\))?(, )?$")
+                Dim m = Text.RegularExpressions.Regex.Match(line, "^\t\[(.+)\]\t+([^(,]+?)( \(\d+(, \d+)?\))?( NOT NULL)?(, )?$")
                 If m.Success Then
                     n += 1
                     dt.Rows.Add(tableName, m.Groups(1).Value, n, MdbTool.OleDbType(m.Groups(2).Value))

@@ -199,6 +199,8 @@ Public Class InsertFromDBTests
         dbProcs.LoadResursas("M1203")
         Dim lines As String() = Run(f, "SimpleButton1_Click")
         Assert.StartsWith("R|Keraminiai blokeliai 440x250x238|M1203|vnt.|=U2/1|20|M1203|1|", lines(0))
+        ' The resource's own record only, no empty one after it.
+        Assert.Single(lines(0).Split({"~"c}, StringSplitOptions.RemoveEmptyEntries))
     End Sub
 
     <Fact>

@@ -1083,8 +1083,10 @@ Public Class frmMain
         While n < workPage.UsedRange.RowCount
             If workPage.Cells(n, 10).Text = "" Then
                 ' Range is 1-based while Cells is 0-based, so "A" & n+1 is the same row as
-                ' Cells(n, ...). Hidden rows are skipped only when column K is empty.
-                If workPage.Range("A" & n + 1).EntireRow.Hidden = False Then
+                ' Cells(n, ...). Hidden rows, and rows blank in columns A to C (the formatted row 3
+                ' under a resource shown in row 2 is in the used range), are skipped only when
+                ' column K is empty.
+                If workPage.Range("A" & n + 1).EntireRow.Hidden = False And Trim(workPage.Cells(n, 0).Text & workPage.Cells(n, 1).Text & workPage.Cells(n, 2).Text) <> "" Then
                     InsertString = InsertString & _
                     workPage.Cells(n, 0).Formula & "|" & _
                     workPage.Cells(n, 1).Formula & "|" & _

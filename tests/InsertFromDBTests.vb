@@ -177,19 +177,21 @@ Public Class InsertFromDBTests
 
     <Fact>
     Public Sub Job5_EnterInTheSearchBoxSearchesAndInsertsNothing()
-        Dim f As frmMain = Picker()
-        f.Show()
-        dbProcs.LoadFragmentas("N7-43")
-        Dim box As TextBox = f.ButtonEdit1.Controls(0).Controls.OfType(Of TextBox)().First()
-        box.Text = "blokel"
-        ' The Enter key as the message loop hands it to the focused box.
-        Dim m As Message = Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
-        Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
-        Console.SetOut(sw)
-        box.PreProcessMessage(m)
-        Console.SetOut(old)
-        Assert.Equal("", sw.ToString())
-        Assert.Contains("N7-60 Pertvarų mūrijimas iš akytojo betono blokelių", Texts(f._DBTree.Nodes))
+        ' Shown for the keys, disposed after: closing the picker ends the process.
+        Using f As frmMain = Picker()
+            f.Show()
+            dbProcs.LoadFragmentas("N7-43")
+            Dim box As TextBox = f.ButtonEdit1.Controls(0).Controls.OfType(Of TextBox)().First()
+            box.Text = "blokel"
+            ' The Enter key as the message loop hands it to the focused box.
+            Dim m As Message = Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+            Dim sw As New IO.StringWriter, old As IO.TextWriter = Console.Out
+            Console.SetOut(sw)
+            box.PreProcessMessage(m)
+            Console.SetOut(old)
+            Assert.Equal("", sw.ToString())
+            Assert.Contains("N7-60 Pertvarų mūrijimas iš akytojo betono blokelių", Texts(f._DBTree.Nodes))
+        End Using
     End Sub
 
     <Fact>

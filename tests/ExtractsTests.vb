@@ -5,7 +5,7 @@ Imports Extracts
 
 Public Class ExtractsTests
 
-    ''' <summary>A copy of DOCS' sample complex; in S001 Pamatai two sections, a resource flagged 55 and two equal labour rows.</summary>
+    ''' <summary>A copy of DOCS' sample complex; in S001 Pamatai two named sections (the first with no materials), a resource flagged 55, two equal labour rows and 2 % additional materials.</summary>
     Friend Shared Function Duomenys(Optional ByVal dst As String = Nothing) As String
         Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
         Dim src As String = Path.Combine(Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName, "DOCS", "K001 Gyvenamasis namas Vilniuje -=1ae")
@@ -21,7 +21,8 @@ Public Class ExtractsTests
             Dim p As Integer = .Cells("cPozymis").Column, n As Integer = .Cells("cPavadinimas").Column
             .Cells(19, n).Value = "Darbininkas 3 kat."
             .Cells(20, p).Value = 55
-            For Each e As Object() In New Object()() {New Object() {21, "1000-01", ""}, New Object() {13, "1000", "Pamatai"}, New Object() {13, "1000-01", ""}, New Object() {10, "1000", "Žemės darbai"}}
+            .Cells(.Range("L23").Row, .Cells("cMedziagos").Column).Value = 0.02
+            For Each e As Object() In New Object()() {New Object() {21, "1000-01", "Iš viso už skyrių Pamatai"}, New Object() {13, "1000", "Pamatai"}, New Object() {13, "1000-01", "Iš viso už skyrių Žemės darbai"}, New Object() {10, "1000", "Žemės darbai"}}
                 .Cells(e(0), 0).EntireRow.Insert()
                 .Cells(e(0), p).Value = e(1) : .Cells(e(0), n).Value = e(2)
             Next
@@ -66,13 +67,14 @@ Public Class ExtractsTests
         Kviesti("ExtractMED", True)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim p As Integer = Eilute(ws, "Pamatai")
-        ' Sections in source order; inside "Pamatai" the rows sorted by sum, largest first.
-        Assert.Equal("1000-01", Langelis(ws, p - 1, "cPozymis").Text)
-        Assert.Equal({"Betonas C20/25", "Armatūra A-III", "Bituminė mastika", ""}, Enumerable.Range(p + 1, 4).Select(Function(r) Langelis(ws, r, "cPavadinimas").Text).ToArray)
+        ' Sections in source order, the empty one as heading and total; inside "Pamatai" the rows sorted by sum, largest first.
+        Assert.Equal({"Žemės darbai", "Iš viso už skyrių Žemės darbai"}, {Langelis(ws, p - 2, "cPavadinimas").Text, Langelis(ws, p - 1, "cPavadinimas").Text})
+        Assert.Equal({"Betonas C20/25", "Armatūra A-III", "Bituminė mastika", "Iš viso už skyrių Pamatai"}, Enumerable.Range(p + 1, 4).Select(Function(r) Langelis(ws, r, "cPavadinimas").Text).ToArray)
         Assert.Equal("21-0045", Langelis(ws, p + 1, "cKodas").Text)
         Assert.Equal(3114.06, CDbl(Langelis(ws, p + 1, "cSuma").Value), 2)
         Assert.Equal(4733.07, CDbl(Langelis(ws, p + 4, "cSuma").Value), 2)
         Assert.Equal(4733.07, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 2)
+        Assert.Equal(0.02, CDbl(Langelis(ws, Eilute(ws, "Papildomų medžiagų norma pagal sąmatą:"), "cSuma").Value), 6)
     End Sub
 
     <Fact>
@@ -96,9 +98,11 @@ Public Class ExtractsTests
 
     <Fact>
     Public Sub Pakeitimai_Samatos_Programai()
-        ' File mode (estimate.exe's copy, no EstimateToSave): the edits go to stdout.
+        ' File mode (estimate.exe's copy, no EstimateToSave), a new user's options as Load reads them: the edits go to stdout.
         Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
-        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Samata(Path.Combine(S, "samata.xls"), 0, 0, 0)
+        Extracts.My.MySettings.Default.Reset()
+        Forma.ExtractWhat = "" : Kviesti("frmMain_Load", Forma, EventArgs.Empty)
         Forma.EstimateToSave = ""
         Kviesti("ExtractMED", True)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
@@ -139,7 +143,7 @@ Public Class ExtractsTests
     Public Sub Darbo_Sanaudos_Ataskaitoms()
         Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
         Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
-        Kviesti("bDarboJegaAtask_ItemClick", Forma, Nothing)
+        Kviesti("ExtractDJa", True)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = Eilute(ws, "Betoniniai juostiniai pamatai")
         ' 35,5 m3 × 1,9 h = 67,45 h at 11,20 €/h.
@@ -158,6 +162,7 @@ Public Class ExtractsTests
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
         Assert.Equal({"Bituminė mastika", "Iš viso:"}, {Langelis(ws, r, "cPavadinimas").Text, Langelis(ws, r + 1, "cPavadinimas").Text})
+        Assert.DoesNotContain("@", ws.Cells("B2").Text & ws.Cells("B3").Text & ws.Cells("B4").Text)
     End Sub
 
     <Fact>
@@ -168,7 +173,7 @@ Public Class ExtractsTests
         Kviesti("ExtractMED", True)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Using d = Forma.CreatePrintDocument(Forma.WorkbookView1.ActiveWorkbook)
-            Assert.True(ws.Range(ws.PageSetup.PrintArea).Row + ws.Range(ws.PageSetup.PrintArea).RowCount > Eilute(ws, "Darbo užmokestis pagal sąmatą:"))
+            Assert.True(ws.Range(ws.PageSetup.PrintArea).Row + ws.Range(ws.PageSetup.PrintArea).RowCount > Eilute(ws, "Kitų darbo užmokesčio priskaitymų norma pagal sąmatą:"))
         End Using
     End Sub
 

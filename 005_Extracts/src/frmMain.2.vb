@@ -13,8 +13,8 @@ Partial Public Class frmMain
 
             ' The tab is saved as its page index in text form.
             .Ribbon_ActiveTab = CStr(Ribbon.SelectedPage.PageIndex)
-            ' Tag 0 stands for ticked, so each choice is saved as True only when its item is
-            ' ticked.
+            ' Tag 0 stands for unticked, so each choice is saved as True only when its item is
+            ' off (a new user's False for KainosSumos and Kodas shows prices and codes).
             .Skyriai = (checkSkyriai.Tag = 0)
             .KainosSumos = (checkKainosSumos.Tag = 0)
             .Kodas = (checkKodas.Tag = 0)
@@ -46,8 +46,8 @@ Partial Public Class frmMain
         Else
             Me.checkSkyriai.Tag = 1
         End If
-        ' Tag 0 means ticked, so 1 - Tag picks image 1 for a ticked item and image 0 for an
-        ' unticked one.
+        ' Tag 1 means ticked, so 1 - Tag picks image 0 (checkbox_yes) for a ticked item and
+        ' image 1 for an unticked one.
         Me.checkSkyriai.Glyph = Me.ImageCollectionCheck.Images(1 - CInt(Me.checkSkyriai.Tag))
 
         If My.Settings.KainosSumos = True Then

@@ -40,7 +40,7 @@ Partial Public Class frmMain
                 End With
 
                 ' An unknown or missing type builds the material extract.
-                Select Case ExtractWhat
+                Select Case IIf(tWhat = "", ExtractWhat, tWhat)
                     Case "MED"
                         ExtractMED(True)
                     Case "MECH"
@@ -49,6 +49,8 @@ Partial Public Class frmMain
                         ExtractDarbRed(True)
                     Case "IRENG"
                         ExtractIreng(True)
+                    Case "DJA"
+                        ExtractDJa(True)
                     Case Else
                         ExtractMED(True)
                 End Select
@@ -83,6 +85,8 @@ Partial Public Class frmMain
                     ExtractDarbRed(True)
                 ElseIf tWhat = "IRENG" Then
                     ExtractIreng(True)
+                ElseIf tWhat = "DJA" Then
+                    ExtractDJa(True)
                 End If
                 Try
                     ' The last path segment is cut after its first space and before " -=", so "3
@@ -136,6 +140,8 @@ Partial Public Class frmMain
                                     ExtractDarbRed(True)
                                 ElseIf tWhat = "IRENG" Then
                                     ExtractIreng(True)
+                                ElseIf tWhat = "DJA" Then
+                                    ExtractDJa(True)
                                 End If
                             Else
                                 If tWhat = "" Or tWhat = "MED" Then
@@ -146,6 +152,8 @@ Partial Public Class frmMain
                                     ExtractDarbRed(False)
                                 ElseIf tWhat = "IRENG" Then
                                     ExtractIreng(False)
+                                ElseIf tWhat = "DJA" Then
+                                    ExtractDJa(False)
                                 End If
                             End If
                             ' This is set only after a samata.xls was found, so folders without
@@ -155,7 +163,7 @@ Partial Public Class frmMain
                     Next
 
                     DocumentReady = False
-                    SumEquals()
+                    If tWhat <> "DJA" Then SumEquals()
                     bRusiuoti.PerformClick()
                     DocumentReady = True
                 End If
@@ -214,6 +222,8 @@ Partial Public Class frmMain
                                                 ExtractDarbRed(True)
                                             ElseIf tWhat = "IRENG" Then
                                                 ExtractIreng(True)
+                                            ElseIf tWhat = "DJA" Then
+                                                ExtractDJa(True)
                                             End If
                                         Else
                                             If tWhat = "" Or tWhat = "MED" Then
@@ -224,6 +234,8 @@ Partial Public Class frmMain
                                                 ExtractDarbRed(False)
                                             ElseIf tWhat = "IRENG" Then
                                                 ExtractIreng(False)
+                                            ElseIf tWhat = "DJA" Then
+                                                ExtractDJa(False)
                                             End If
                                         End If
                                         TempVar = False
@@ -234,7 +246,7 @@ Partial Public Class frmMain
                                 ' once at the end. DocumentReady is False for the whole time they
                                 ' run.
                                 DocumentReady = False
-                                SumEquals()
+                                If tWhat <> "DJA" Then SumEquals()
                                 bRusiuoti.PerformClick()
                                 DocumentReady = True
                             End If

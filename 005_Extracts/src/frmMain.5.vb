@@ -296,17 +296,27 @@ Partial Public Class frmMain
             ' The ePozymis value is passed as both bounds.
             CollectData(.ActiveWorksheet, ePozymis.EditValue, ePozymis.EditValue, checkSkyriai.Tag = 0, True)
         End With
+        Try
+            WorkbookView1.GetLock()
+            WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas, 0, 0, False)
+            WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", oPavadinimas, 0, 0, False)
+            WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", sPavadinimas, 0, 0, False)
+            WorkbookView1.ReleaseLock()
+        Catch exc As Exception
+
+        End Try
 
     End Sub
 
     ''' <summary>
-    ''' The labour and cost sheet does not go through MakeExtract. It opens its own template, fills
-    ''' it with CollectDataDJAtask, then replaces the placeholders itself.
+    ''' The labour and cost sheet: MakeExtract("DJA") calls this for each estimate; the first opens the
+    ''' template, and each fills it with CollectDataDJAtask.
     ''' </summary>
-    Private Sub bDarboJegaAtask_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bDarboJegaAtask.ItemClick
+    Private Sub ExtractDJa(Optional ByVal FromTemplate As Boolean = True)
         RibbonControl.ApplicationCaption = "Darbo sąnaudų ir darbo užmokesčio žiniaraštis"
 
         With WorkbookView1
+            If FromTemplate Then
             .GetLock()
             Try
                 .ActiveWorkbookSet.Workbooks.Close()
@@ -323,9 +333,14 @@ Partial Public Class frmMain
                 bMedziagos.Down = False
                 bDarboJegaRed.Down = False
             End Try
+            End If
 
             CollectDataDJAtask(.ActiveWorksheet, checkSkyriai.Tag = 0, True)
         End With
+    End Sub
+
+    Private Sub bDarboJegaAtask_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bDarboJegaAtask.ItemClick
+        MakeExtract("DJA")
 
         Try
             WorkbookView1.GetLock()

@@ -28,10 +28,10 @@ Partial Public Class frmMain
                     ''pagal razdelius
                     If Val(tfd) >= 1000 And Val(tfd) < 2000 Then
                         ' A 1000–1999 value without "-" opens a section and one with "-" closes
-                        ' it, so the rows between are sorted on their own.
+                        ' it, so the rows between, if any, are sorted on their own.
                         If (InStr(tfd, "-") = 0) Then
                             start = i
-                        Else
+                        ElseIf i > start + 1 Then
                             SetSorting4COL(start + 1, i - 1, 1, 2, 3, 4)
                         End If
                     End If

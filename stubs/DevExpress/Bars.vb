@@ -563,12 +563,18 @@ Namespace DevExpress.XtraBars
             Dim item = _link.Item
             Dim showText = Not _noText AndAlso (_large OrElse (item.RibbonStyle And RibbonItemStyles.SmallWithText) <> 0 OrElse item.RibbonStyle = RibbonItemStyles.Default OrElse _static)
             Dim img = If(_large, If(item.LargeImage(), item.SmallImage()), item.SmallImage())
+            ' Checked: down, or showing the image keyed "…checkbox_yes…" (a tick the blank art can't show).
+            Dim down = item.IsDown OrElse (TypeOf item.SmallImage()?.Tag Is String AndAlso CStr(item.SmallImage().Tag).Contains("checkbox_yes"))
+            ' A blank placeholder glyph shows nothing, so the caption is shown in its place.
+            If img IsNot Nothing AndAlso IsBlank(img) Then img = Nothing
             If img Is Nothing AndAlso Not showText Then showText = True
             Text = If(showText, item.Caption.Replace("&", "&&"), "") & If(HasArrow() OrElse TypeOf item Is BarSubItem, " ▾", "")
             Image = img
             Enabled = item.Enabled OrElse _static
             Visible = item.Shown
-            BackColor = If(item.IsDown, SystemColors.ControlDark, Color.Transparent)
+            BackColor = If(down, SystemColors.ControlDark, Color.Transparent)
+            FlatAppearance.BorderSize = If(down, 1, 0)
+            FlatAppearance.BorderColor = SystemColors.ControlDarkDark
             If item.ItemAppearance.Normal.Font IsNot Nothing AndAlso item.ItemAppearance.Normal.Options.UseFont Then Font = item.ItemAppearance.Normal.Font
             If Not item.ItemAppearance.Normal.ForeColor.IsEmpty Then ForeColor = item.ItemAppearance.Normal.ForeColor
             If _tip Is Nothing Then _tip = New ToolTip
@@ -588,6 +594,20 @@ Namespace DevExpress.XtraBars
                 Size = New Size(Math.Max(22, w + 4), 22)
             End If
         End Sub
+        Private Shared ReadOnly _blank As New Runtime.CompilerServices.ConditionalWeakTable(Of Image, Object)
+        ''' <summary>True when every pixel of the image is fully transparent (the placeholder art).</summary>
+        Private Shared Function IsBlank(img As Image) As Boolean
+            Return CBool(_blank.GetValue(img, Function(i)
+                                                   Dim b = TryCast(i, Bitmap)
+                                                   If b Is Nothing Then Return False
+                                                   For y = 0 To b.Height - 1
+                                                       For x = 0 To b.Width - 1
+                                                           If b.GetPixel(x, y).A <> 0 Then Return False
+                                                       Next
+                                                   Next
+                                                   Return True
+                                               End Function))
+        End Function
         Protected Overrides Sub OnClick(e As EventArgs)
             MyBase.OnClick(e)
             If _static Then Return

@@ -213,6 +213,7 @@ Namespace DevExpress.Utils
                 Keys.Add("")
             End While
             Keys(index) = name
+            If index < Count AndAlso MyBase.Item(index) IsNot Nothing Then MyBase.Item(index).Tag = name
         End Sub
         Public Overloads Sub Add(img As Image, Optional key As String = "")
             MyBase.Add(img)

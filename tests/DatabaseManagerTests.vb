@@ -22,28 +22,6 @@ Public Class DatabaseManagerTests
         Return dst
     End Function
 
-    ' Runs a job, closing each message box it shows (their texts are returned) and answering a file
-    ' dialog with fileAnswer.
-    Friend Shared Function Answered(ByVal job As Action, Optional ByVal fileAnswer As String = "") As List(Of String)
-        Dim texts As New List(Of String)
-        Using t As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each m As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If m.GetType().Name = "MessageBoxForm" Then
-                                           texts.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
-                                           m.Close()
-                                       ElseIf fileAnswer <> "" AndAlso m.GetType().Name = "DialogForm" Then
-                                           m.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileAnswer
-                                           m.Controls.OfType(Of Button).First(Function(b) b.Text = m.Text).PerformClick()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            job()
-        End Using
-        Return texts
-    End Function
-
     ' The manager shown and connected to db, as after typing the path and pressing "Prisijungti".
     Private Shared Function Connected(ByVal db As String) As frmMain
         Dim f As New frmMain
@@ -92,7 +70,7 @@ Public Class DatabaseManagerTests
         Using f As frmMain = Connected(db)
             f.BarButtonItem7.PerformClick()
             f.WB.ActiveWorksheet.Cells(2, 2).Value = "2,5"
-            Assert.Equal({"Lentelė išsaugota."}, Answered(Sub() f.BarButtonItem25.PerformClick()))
+            Assert.Equal({"Lentelė išsaugota."}, Atsakant(Sub() f.BarButtonItem25.PerformClick()))
         End Using
         Assert.Equal(2.5, Scalar(db, "", "SELECT Norma FROM Rysiai WHERE IkainioKodas='N2-12' AND ResursoKodas='MAS01'"))
         Assert.Equal(35L, Scalar(db, "", "SELECT count(*) FROM Rysiai"))
@@ -121,7 +99,7 @@ Public Class DatabaseManagerTests
             Assert.Equal("*", ws().Cells(2, 9).Text)
             Assert.Equal(1, Enumerable.Range(2, ws().UsedRange.RowCount - 2).Count(Function(r) ws().Cells(r, 9).Text = "*"))
             ' A check leaves nothing open that would stop the save after it.
-            Assert.Equal({"Lentelė išsaugota."}, Answered(Sub() f.BarButtonItem25.PerformClick()))
+            Assert.Equal({"Lentelė išsaugota."}, Atsakant(Sub() f.BarButtonItem25.PerformClick()))
         End Using
     End Sub
 
@@ -133,7 +111,7 @@ Public Class DatabaseManagerTests
             GetType(frmMain).GetField("Zinute", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, m)
             f.Show()
             f.BarEditItem1.EditValue = db
-            Assert.Equal({If(m(0) = "R", "Resursas", "Įkainis") & " įrašytas į bazę."}, Answered(Sub() f.BarButtonItem24.PerformClick()))
+            Assert.Equal({If(m(0) = "R", "Resursas", "Įkainis") & " įrašytas į bazę."}, Atsakant(Sub() f.BarButtonItem24.PerformClick()))
             Assert.Equal(If(m(0) = "R", "Resursai", "Rysiai"), f.WB.ActiveWorksheet.Name)
             f.Dispose()
         Next
@@ -149,7 +127,7 @@ Public Class DatabaseManagerTests
         Dim f As frmMain = Connected(db)
         f.BarButtonItem28.PerformClick()
         Assert.Equal(db & "p", f.BarEditItem1.EditValue)
-        Assert.Equal({"Bazė automatiškai apsaugota"}, Answered(Sub() f.Close()))
+        Assert.Equal({"Bazė automatiškai apsaugota"}, Atsakant(Sub() f.Close()))
         Dim pwd As String = f.GetPassForDB(db & "p")
         Assert.Equal(35L, Scalar(db & "p", pwd, "SELECT count(*) FROM Rysiai"))
         Assert.ThrowsAny(Of SQLiteException)(Function() Scalar(db & "p", "", "SELECT count(*) FROM Rysiai"))

@@ -49,29 +49,12 @@ Public Class ExportImportTests
         End With
     End Sub
 
-    ''' <summary>Runs a job, closing its message boxes (their texts are returned), answering a file
-    ''' dialog with failas and pressing OK on the program's own dialogs.</summary>
+    ''' <summary>Runs a job as Langai.Atsakant does, pressing OK on the program's own dialogs.</summary>
     Private Shared Function Atsakant(ByVal darbas As Action, Optional ByVal failas As String = "") As List(Of String)
-        Dim tekstai As New List(Of String)
-        Using t As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each m As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If m.GetType().Name = "MessageBoxForm" Then
-                                           tekstai.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
-                                           m.Close()
-                                       ElseIf failas <> "" AndAlso m.GetType().Name = "DialogForm" Then
-                                           m.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = failas
-                                           m.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                                       ElseIf TypeOf m Is frmSistela OrElse TypeOf m Is frmSelectVariants Then
+        Return Langai.Atsakant(darbas, Sub(m)
                                            If TypeOf m Is frmSelectVariants Then CType(m, frmSelectVariants).ListBoxControl1.SetSelected(0, True)
-                                           m.AcceptButton.PerformClick()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            darbas()
-        End Using
-        Return tekstai
+                                           If TypeOf m Is frmSistela OrElse TypeOf m Is frmSelectVariants Then m.AcceptButton.PerformClick()
+                                       End Sub, failas)
     End Function
 
     ''' <summary>The codes of the rates (rows with an empty cPozymis) of the estimate in frmSPG.</summary>

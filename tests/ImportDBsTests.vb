@@ -58,7 +58,7 @@ Public Class ImportDBsTests
         File.WriteAllText(xls, "")
         Using f As New ImportDBs.frmMain
             f.Show()
-            Assert.Equal({xls}, DatabaseManagerTests.Answered(Sub() f.SimpleButton2.PerformClick(), xls))
+            Assert.Equal({xls}, Atsakant(Sub() f.SimpleButton2.PerformClick(), failas:=xls))
         End Using
     End Sub
 

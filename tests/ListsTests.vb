@@ -61,26 +61,11 @@ Public Class ListsTests
         Return n
     End Function
 
-    ''' <summary>Runs the job; when a dialog of type T shows, fills it with its OK pressed. Message boxes are closed and returned.</summary>
+    ''' <summary>Runs the job as Langai.Atsakant does; a dialog of type T that shows is handed to uzpildyti.</summary>
     Private Shared Function SuDialogu(Of T As Form)(uzpildyti As Action(Of T), darbas As Action) As List(Of String)
-        Dim pranesimai As New List(Of String)
-        Dim atlikta As Boolean = False
-        Using laikmatis As New System.Windows.Forms.Timer With {.Interval = 200}
-            AddHandler laikmatis.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                               If f.GetType().Name = "MessageBoxForm" Then
-                                                   pranesimai.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                                   f.Close()
-                                               ElseIf Not atlikta AndAlso TypeOf f Is T AndAlso f.Visible Then
-                                                   atlikta = True
-                                                   uzpildyti(DirectCast(f, T))
-                                               End If
-                                           Next
-                                       End Sub
-            laikmatis.Start()
-            darbas()
-        End Using
-        Return pranesimai
+        Return Atsakant(darbas, Sub(f)
+                                    If TypeOf f Is T Then uzpildyti(DirectCast(f, T))
+                                End Sub)
     End Function
 
     Private Shared Function Knyga(kelias As String) As SpreadsheetGear.IWorksheet

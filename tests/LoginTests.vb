@@ -16,24 +16,6 @@ Public Class LoginTests
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance)
     End Function
 
-    ''' <summary>Runs the action and returns the caption and text of each message box it opens, closing them.</summary>
-    Private Shared Function MessageBoxesOf(action As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Using t As New System.Windows.Forms.Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f.GetType().Name = "MessageBoxForm" Then
-                                           texts.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                           f.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            action()
-        End Using
-        Return texts
-    End Function
-
     Private Shared ReadOnly Property UsersDir As String
         Get
             Return Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "Users")
@@ -53,7 +35,7 @@ Public Class LoginTests
         Dim failas = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "licence.dat")
         File.Delete(failas)
         ' The board id comes through COM WMI, which Mono lacks: Login says so in a message box.
-        Dim boxes = MessageBoxesOf(Sub() Login.My.MyProject.Forms.info.GenerateLicenceData())
+        Dim boxes = Atsakant(Sub() Login.My.MyProject.Forms.info.GenerateLicenceData())
         Assert.Contains(boxes, Function(b) b.Contains("Klaida gaunant Motininės plokštės ID"))
         Dim turinys = File.ReadAllText(failas)
         File.Delete(failas)

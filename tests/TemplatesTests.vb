@@ -24,21 +24,11 @@ Public Class TemplatesTests
         GetType(frmMain).GetMethod(vardas, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Forma, {Forma, Nothing})
     End Sub
 
-    ''' <summary>Runs the job; when a dialog of type T shows, hands it to <paramref name="atsakyti"/>.</summary>
+    ''' <summary>Runs the job as Langai.Atsakant does; a dialog of type T that shows is handed to atsakyti.</summary>
     Private Shared Sub SuDialogu(Of T As Form)(ByVal atsakyti As Action(Of T), ByVal darbas As Action)
-        Dim atlikta As Boolean = False
-        Using laikmatis As New System.Windows.Forms.Timer With {.Interval = 200}
-            AddHandler laikmatis.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                               If Not atlikta AndAlso TypeOf f Is T AndAlso f.Visible Then
-                                                   atlikta = True
-                                                   atsakyti(DirectCast(f, T))
-                                               End If
-                                           Next
-                                       End Sub
-            laikmatis.Start()
-            darbas()
-        End Using
+        Atsakant(darbas, Sub(f)
+                             If TypeOf f Is T Then atsakyti(DirectCast(f, T))
+                         End Sub)
     End Sub
 
     <Fact>

@@ -1,0 +1,34 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>The one timer with which the test classes answer what a program shows, as a user would.</summary>
+Friend Module Langai
+
+    ''' <summary>Runs a job: each message box it shows is closed and its text returned, a file dialog is
+    ''' answered with failas, and each other window that shows is handed once to atsakymas (posted to the
+    ''' window, so that a dialog it opens in turn is answered too); windows already shown are left alone.</summary>
+    Friend Function Atsakant(ByVal darbas As Action, Optional ByVal atsakymas As Action(Of Form) = Nothing, Optional ByVal failas As String = "") As List(Of String)
+        Dim tekstai As New List(Of String)
+        Dim atsakyti As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Visible))
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   atsakyti.RemoveWhere(Function(m) Not m.Visible)
+                                   For Each m As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If m.GetType().Name = "MessageBoxForm" Then
+                                           tekstai.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m)))
+                                           m.Close()
+                                       ElseIf failas <> "" AndAlso m.GetType().Name = "DialogForm" Then
+                                           m.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = failas
+                                           m.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                                       ElseIf atsakymas IsNot Nothing AndAlso m.Visible AndAlso atsakyti.Add(m) Then
+                                           m.BeginInvoke(New Action(Sub() atsakymas(m)))
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            darbas()
+        End Using
+        Return tekstai
+    End Function
+
+End Module

@@ -532,7 +532,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub BarButtonItem2_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem2.ItemClick
-        frmMetodikos.Show()
+        frmMetodikos.LoadMetodikos()
+        frmMetodikos.ShowDialog()
+        LoadMetodikosGallery()
     End Sub
 
     Private Sub bMetodika_FiksKaina_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)

@@ -444,16 +444,17 @@ Partial Public Class frmMetodikos
         Dim ExistingNode As Xml.XmlNode = frmMain.Metodikos.SelectSingleNode("//Metodika[@Name=""" & BaseForm & """]")
 
         ' frmFormEdit is shown only to edit the name, so its label and image list are hidden for
-        ' this use.
+        ' this use and shown again after it (the print-form rename shares the dialog).
         frmFormEdit.TextBox1.Text = ExistingNode.Attributes("Name").Value
         frmFormEdit.Label2.Visible = False
         frmFormEdit.ImageListBoxControl1.Visible = False
 
         If frmFormEdit.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            ' Only the Name attribute changes. The new name is not checked for duplicates or
-            ' emptiness, and ListBox1 is left as it was.
+            ' Only the Name attribute changes, in the document and in ListBox1. The new name is not
+            ' checked for duplicates or emptiness.
             ExistingNode.Attributes("Name").Value = frmFormEdit.TextBox1.Text
+            ListBox1.Items(ListBox1.Items.IndexOf(BaseForm)) = frmFormEdit.TextBox1.Text
 
             Dim apppath As String = ""
 
@@ -470,6 +471,8 @@ Partial Public Class frmMetodikos
             End If
 
         End If
+        frmFormEdit.Label2.Visible = True
+        frmFormEdit.ImageListBoxControl1.Visible = True
 
     End Sub
 

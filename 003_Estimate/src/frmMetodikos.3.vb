@@ -498,10 +498,9 @@ Partial Public Class frmMetodikos
 
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
-        ' A selected item is required here. When SelectedIndex is -1, Items(-1) throws
-        ' ArgumentOutOfRangeException, and SelectedIndexChanged can fire with -1 when the
-        ' selection is cleared.
-        LoadMetodikos_Attributes(CStr(ListBox1.Items(ListBox1.SelectedIndex)))
+        ' The list fires this with SelectedIndex -1 when the selected item is removed (a delete):
+        ' SelectedItem is then Nothing, no methodology matches "" and the controls stay as they are.
+        LoadMetodikos_Attributes(CStr(ListBox1.SelectedItem))
     End Sub
 
     Private Sub SimpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton1.Click

@@ -44,6 +44,7 @@ Public Class PrintPreview
         End Get
         Set(ByVal value As System.Drawing.Printing.PrintDocument)
             PrintPreviewControl1.Document = value
+            PrintPreviewControl1.InvalidatePreview()
             AddHandler value.BeginPrint, AddressOf PrintDocument_BeginPrint
             AddHandler value.EndPrint, AddressOf PrintDocument_EndPrint
             AddHandler value.PrintPage, AddressOf PrintDocument_PrintPage

@@ -764,9 +764,11 @@ Namespace SpreadsheetGear
             B.Changed()
         End Sub
         ' Finds the value of the changing cell that makes this cell's value the goal (secant steps,
-        ' then bisection over a bracket when they stall).
+        ' then bisection over a bracket when they stall); when none is found it returns False and, as the
+        ' library does, leaves the changing cell with the value it had before.
         Public Function GoalSeek(ByVal goal As Double, ByVal changingCell As IRange) As Boolean Implements IRange.GoalSeek
             Dim ch As Rng = CType(changingCell, Rng)
+            Dim pradinis As Object = ch.Value
             Dim f As Func(Of Double, Double) = Function(x)
                                                    ch.Value = x
                                                    Dim v As Object = Me.Value
@@ -790,13 +792,15 @@ Namespace SpreadsheetGear
                 If Not Double.IsNaN(flo) AndAlso Not Double.IsNaN(fhi) AndAlso Math.Sign(flo) <> Math.Sign(fhi) Then Exit For
                 lo -= (hi - lo) : hi += (hi - lo) : flo = f(lo) : fhi = f(hi)
             Next
-            If Double.IsNaN(flo) OrElse Double.IsNaN(fhi) OrElse Math.Sign(flo) = Math.Sign(fhi) Then Return False
+            If Double.IsNaN(flo) OrElse Double.IsNaN(fhi) OrElse Math.Sign(flo) = Math.Sign(fhi) Then ch.Value = pradinis : Return False
             For i As Integer = 1 To 200
                 Dim m As Double = (lo + hi) / 2, fm As Double = f(m)
                 If Math.Abs(fm) < 0.000001 Then Return True
                 If Math.Sign(fm) = Math.Sign(flo) Then lo = m : flo = fm Else hi = m : fhi = fm
             Next
-            Return Math.Abs(f((lo + hi) / 2)) < 0.0001
+            If Math.Abs(f((lo + hi) / 2)) < 0.0001 Then Return True
+            ch.Value = pradinis
+            Return False
         End Function
 
         Public Sub [Select]() Implements IRange.Select

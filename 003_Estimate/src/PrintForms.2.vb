@@ -44,7 +44,8 @@ Partial Module PrintForms
         ' Five presets in a fixed order: "Pilna plati", "Pilna siaura", "Be resursų",
         ' "Konkursinė" and the act form "F2"; Picture is the image index in the forms gallery. Column and Row values are 1 to show and 0 to hide. For example, "Pilna
         ' siaura" differs from "Pilna plati" only by hiding the Darbas, Medžiagos and Mechanzimai
-        ' columns. Flag elements hold the strings TRUE or FALSE.
+        ' columns. SwapCostAndQuality holds TRUE or FALSE; the other flags hold a check state, 1 or 0,
+        ' as SaveForms writes and LoadForm_Attributes reads them.
         root = <PrintForms>
                    <PrintForm Name="Pilna plati" Picture="1">
                        <Template>samata.tpl</Template>
@@ -75,12 +76,12 @@ Partial Module PrintForms
                        <WithIndice_value>55</WithIndice_value>
                        <Calculations>1</Calculations>
                        <SwapCostAndQuality>TRUE</SwapCostAndQuality>
-                       <UnboldTasks>FALSE</UnboldTasks>
-                       <UnboldSections>FALSE</UnboldSections>
-                       <DoNotPrintZeroValuedRows>TRUE</DoNotPrintZeroValuedRows>
-                       <DoNotPrintEmptySectios>TRUE</DoNotPrintEmptySectios>
-                       <PrintBaseCosts>FALSE</PrintBaseCosts>
-                       <PrintBaseNorms>FALSE</PrintBaseNorms>
+                       <UnboldTasks>0</UnboldTasks>
+                       <UnboldSections>0</UnboldSections>
+                       <DoNotPrintZeroValuedRows>1</DoNotPrintZeroValuedRows>
+                       <DoNotPrintEmptySectios>1</DoNotPrintEmptySectios>
+                       <PrintBaseCosts>0</PrintBaseCosts>
+                       <PrintBaseNorms>0</PrintBaseNorms>
                    </PrintForm>
                    <PrintForm Name="Pilna siaura" Picture="0">
                        <Template>samata.tpl</Template>
@@ -111,12 +112,12 @@ Partial Module PrintForms
                        <WithIndice_value>55</WithIndice_value>
                        <Calculations>1</Calculations>
                        <SwapCostAndQuality>TRUE</SwapCostAndQuality>
-                       <UnboldTasks>FALSE</UnboldTasks>
-                       <UnboldSections>FALSE</UnboldSections>
-                       <DoNotPrintZeroValuedRows>TRUE</DoNotPrintZeroValuedRows>
-                       <DoNotPrintEmptySectios>TRUE</DoNotPrintEmptySectios>
-                       <PrintBaseCosts>FALSE</PrintBaseCosts>
-                       <PrintBaseNorms>FALSE</PrintBaseNorms>
+                       <UnboldTasks>0</UnboldTasks>
+                       <UnboldSections>0</UnboldSections>
+                       <DoNotPrintZeroValuedRows>1</DoNotPrintZeroValuedRows>
+                       <DoNotPrintEmptySectios>1</DoNotPrintEmptySectios>
+                       <PrintBaseCosts>0</PrintBaseCosts>
+                       <PrintBaseNorms>0</PrintBaseNorms>
                    </PrintForm>
                    <PrintForm Name="Be resursų" Picture="2">
                        <Template>samataBR.tpl</Template>
@@ -147,12 +148,12 @@ Partial Module PrintForms
                        <WithIndice_value>55</WithIndice_value>
                        <Calculations>1</Calculations>
                        <SwapCostAndQuality>FALSE</SwapCostAndQuality>
-                       <UnboldTasks>TRUE</UnboldTasks>
-                       <UnboldSections>TRUE</UnboldSections>
-                       <DoNotPrintZeroValuedRows>TRUE</DoNotPrintZeroValuedRows>
-                       <DoNotPrintEmptySectios>TRUE</DoNotPrintEmptySectios>
-                       <PrintBaseCosts>FALSE</PrintBaseCosts>
-                       <PrintBaseNorms>FALSE</PrintBaseNorms>
+                       <UnboldTasks>1</UnboldTasks>
+                       <UnboldSections>1</UnboldSections>
+                       <DoNotPrintZeroValuedRows>1</DoNotPrintZeroValuedRows>
+                       <DoNotPrintEmptySectios>1</DoNotPrintEmptySectios>
+                       <PrintBaseCosts>0</PrintBaseCosts>
+                       <PrintBaseNorms>0</PrintBaseNorms>
                    </PrintForm>
                    <PrintForm Name="Konkursinė" Picture="3">
                        <Template>samataK.tpl</Template>
@@ -183,12 +184,12 @@ Partial Module PrintForms
                        <WithIndice_value>55</WithIndice_value>
                        <Calculations>1</Calculations>
                        <SwapCostAndQuality>FALSE</SwapCostAndQuality>
-                       <UnboldTasks>TRUE</UnboldTasks>
-                       <UnboldSections>TRUE</UnboldSections>
-                       <DoNotPrintZeroValuedRows>TRUE</DoNotPrintZeroValuedRows>
-                       <DoNotPrintEmptySectios>TRUE</DoNotPrintEmptySectios>
-                       <PrintBaseCosts>FALSE</PrintBaseCosts>
-                       <PrintBaseNorms>FALSE</PrintBaseNorms>
+                       <UnboldTasks>1</UnboldTasks>
+                       <UnboldSections>1</UnboldSections>
+                       <DoNotPrintZeroValuedRows>1</DoNotPrintZeroValuedRows>
+                       <DoNotPrintEmptySectios>1</DoNotPrintEmptySectios>
+                       <PrintBaseCosts>0</PrintBaseCosts>
+                       <PrintBaseNorms>0</PrintBaseNorms>
                    </PrintForm>
                    <PrintForm Name="F2" Picture="2">
                        <Template>AktoF2</Template>
@@ -219,12 +220,12 @@ Partial Module PrintForms
                        <WithIndice_value>55</WithIndice_value>
                        <Calculations>1</Calculations>
                        <SwapCostAndQuality>FALSE</SwapCostAndQuality>
-                       <UnboldTasks>TRUE</UnboldTasks>
-                       <UnboldSections>TRUE</UnboldSections>
-                       <DoNotPrintZeroValuedRows>TRUE</DoNotPrintZeroValuedRows>
-                       <DoNotPrintEmptySectios>TRUE</DoNotPrintEmptySectios>
-                       <PrintBaseCosts>FALSE</PrintBaseCosts>
-                       <PrintBaseNorms>FALSE</PrintBaseNorms>
+                       <UnboldTasks>1</UnboldTasks>
+                       <UnboldSections>1</UnboldSections>
+                       <DoNotPrintZeroValuedRows>1</DoNotPrintZeroValuedRows>
+                       <DoNotPrintEmptySectios>1</DoNotPrintEmptySectios>
+                       <PrintBaseCosts>0</PrintBaseCosts>
+                       <PrintBaseNorms>0</PrintBaseNorms>
                    </PrintForm>
                </PrintForms>
 

@@ -536,6 +536,10 @@ Partial Public Class frmMain
         frmMetodikos.LoadMetodikos()
         frmMetodikos.ShowDialog()
         LoadMetodikosGallery()
+        Try
+            Me.lMetodikos.Gallery.GetItemByCaption(ActiveMetodic).Checked = True
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub bMetodika_FiksKaina_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs)

@@ -444,6 +444,38 @@ Public Class EstimateTests
         Assert.Equal(Suma(i), Suma(Eilute("4000-01")), 2)
     End Sub
 
+    ''' <summary>AUTOP re-picks the item in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one.</summary>
+    <Fact>
+    Public Sub Perrinkimas_Su_Parametrais_Pakeicia_Ikaini()
+        Atidaryti()
+        IterptiIsDB()
+        Dim i As Integer = Eilute("4000-01") - 6
+        Ws.Cells(i, 0).Select()
+        Dim xdotool As Func(Of String, String) = Function(a)
+                                                     Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", a) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                                         Return p.StandardOutput.ReadToEnd()
+                                                     End Using
+                                                 End Function
+        Dim spaudejas As New Thread(Sub()
+                                        Dim g As String() = xdotool("search --sync --onlyvisible --name ""ir resursai i"" getwindowgeometry --shell").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                                        Dim v As Func(Of String, Integer) = Function(k) CInt(g.First(Function(l) l.StartsWith(k & "=")).Split("="c)(1))
+                                        Thread.Sleep(2000)
+                                        xdotool("mousemove " & (v("X") + v("WIDTH") - 106) & " " & (v("Y") + v("HEIGHT") - 28) & " click 1")
+                                    End Sub)
+        spaudejas.Start()
+        GetType(frmMain).GetMethod("ToolStripMenuItem3_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma, {Nothing, EventArgs.Empty})
+        spaudejas.Join()
+        ' Lines that arrive after the handler returns would still be put in.
+        Thread.Sleep(3000)
+        Windows.Forms.Application.DoEvents()
+        Dim kodai As New List(Of String)
+        For r As Integer = Ws.Cells("cPozymis").Row + 1 To Eilute("4000-01")
+            kodai.Add(Ws.Cells(r, Ws.Cells("cKodas").Column).Text)
+        Next
+        Assert.Single(kodai, Function(k) k.StartsWith("N7-43"))
+        Assert.Equal(Suma(kodai.FindIndex(Function(k) k.StartsWith("N7-43")) + Ws.Cells("cPozymis").Row + 1), Suma(Eilute("4000-01")), 2)
+    End Sub
+
     ''' <summary>estimate.exe started with |N fills the new estimate, saves and closes, leaving no undo copy behind.</summary>
     <Fact>
     Public Sub Naujas_Su_N_Nepalieka_Kopiju()

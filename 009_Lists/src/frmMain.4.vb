@@ -158,7 +158,6 @@ Partial Public Class frmMain
 
                     For Each strsubDir In myDirs
                         strCode = Mid(strsubDir, InStrRev(strsubDir, IO.Path.DirectorySeparatorChar) + 1, 999)
-                        strObjName = Mid(strsubDir, InStrRev(strsubDir, " -="), 9899)
                         ' The part of the folder name from " -=" onward is kept, so the moved
                         ' folders stay distinct under the one new code.
                         FileIO.FileSystem.MoveDirectory(strsubDir, nodeS.Tag & "\" & objCode & " " & Mid(strCode, InStr(strCode, " ") + 1))

@@ -92,10 +92,13 @@ Namespace SpreadsheetGear.Windows.Forms
             End Get
         End Property
         Public Sub Undo()
-            If Not CanUndo Then Return
-            Dim s As ViewStep = Steps(Steps.Count - 1)
-            Steps.RemoveAt(Steps.Count - 1)
-            Redos.Add(s.Again)
+            If CanUndo Then Turn(Steps, Redos)
+        End Sub
+        ' Restores the last step of one list and keeps the areas as they were on the other.
+        Private Sub Turn(ByVal from As List(Of ViewStep), ByVal onto As List(Of ViewStep))
+            Dim s As ViewStep = from(from.Count - 1)
+            from.RemoveAt(from.Count - 1)
+            onto.Add(s.Again)
             View.Undone(s)
         End Sub
         Public ReadOnly Property CanRedo As Boolean
@@ -105,11 +108,7 @@ Namespace SpreadsheetGear.Windows.Forms
             End Get
         End Property
         Public Sub Redo()
-            If Not CanRedo Then Return
-            Dim s As ViewStep = Redos(Redos.Count - 1)
-            Redos.RemoveAt(Redos.Count - 1)
-            Steps.Add(s.Again)
-            View.Undone(s)
+            If CanRedo Then Turn(Redos, Steps)
         End Sub
     End Class
 

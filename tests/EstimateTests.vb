@@ -396,17 +396,7 @@ Public Class EstimateTests
     <Fact>
     Public Sub Pavadinimu_Sinchronizavimas_Klausia()
         Dim f As String = Atidaryti()
-        Dim klausta As Boolean = False
-        Using t As New System.Windows.Forms.Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each m As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
-                                       If m.GetType().Name = "MessageBoxForm" Then klausta = True : m.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            Forma.CheckForChangedNames(f)
-        End Using
-        Assert.True(klausta)
+        Assert.NotEmpty(Atsakant(Sub() Forma.CheckForChangedNames(f)))
     End Sub
 
     ''' <summary>Price coefficient K7 on two items selected down to the second item's row: both material sums double, and stay so after a methodology rebuild.</summary>

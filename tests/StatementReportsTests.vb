@@ -188,25 +188,11 @@ Public Class StatementReportsTests
         GatherData.CreateNew(Duomenys())
         Dim F3 = StatementReports.My.MyProject.Forms.frmDOC_F3etc
         Dim PP = StatementReports.My.MyProject.Forms.PrintPreview
-        Dim atsakyta As New HashSet(Of Windows.Forms.Form)
         ' Form Nr. 3 → "Spausdinti" → landscape in the preview.
-        Using t As New Windows.Forms.Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   If PP.Visible AndAlso atsakyta.Add(PP) Then
-                                       PP.BeginInvoke(New Action(Sub()
-                                                                     PP.RadioButton2.Checked = True
-                                                                     PP.Close()
-                                                                 End Sub))
-                                   ElseIf F3.Visible AndAlso atsakyta.Add(F3) Then
-                                       F3.BeginInvoke(New Action(Sub()
-                                                                     F3.bSpausdinti.PerformClick()
-                                                                     F3.Close()
-                                                                 End Sub))
-                                   End If
-                               End Sub
-            t.Start()
-            GatherData.MakeF3()
-        End Using
+        Atsakant(Sub() GatherData.MakeF3(), Sub(m)
+                                                If m Is PP Then PP.RadioButton2.Checked = True : PP.Close()
+                                                If m Is F3 Then F3.bSpausdinti.PerformClick() : F3.Close()
+                                            End Sub)
         Assert.Equal(SpreadsheetGear.PageOrientation.Landscape, F3.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
         Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, Forma.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
     End Sub

@@ -131,7 +131,7 @@ Public Class ExportImportTests
     <Fact>
     Public Sub ProSama_Eksportas_Ir_Importas()
         Atidaryta()
-        Dim suma As Double = Lapas.Cells("Total").Value, kursas As Double = Lapas.Cells("Valiuta_Kursas").Value
+        Dim suma As Double = Lapas.Cells("Total").Value
         Dim smt As String = Path.Combine(Aplankas, "samata.smt")
         Export.Export_Prosama(smt)
         System.Xml.Linq.XDocument.Load(smt)
@@ -140,8 +140,8 @@ Public Class ExportImportTests
         Dim i As Integer = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
         Import.ImportSpecificEstimateFromList(i)
         Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
-        ' The file's BasePrice is the base price times the estimate's rate; the import takes it times 3,4528 over its own rate.
-        Assert.Equal(suma * kursas * kursas * 3.4528 / Lapas.Cells("Valiuta_Kursas").Value, CDbl(Lapas.Cells("Total").Value), 2)
+        ' The file's BasePrice is in the estimate's currency: the round trip gives back the same total.
+        Assert.Equal(suma, CDbl(Lapas.Cells("Total").Value), 2)
     End Sub
 
     <Fact>

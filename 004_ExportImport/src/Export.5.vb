@@ -23,9 +23,9 @@ Partial Module Export
             .GetLock()
 
             With .ActiveWorksheet()
-                ' The exchange rate is read once and multiplies every resource BasePrice. For
-                ' example, a base price of 10 with a rate of 2 is written as 20. No other price or
-                ' rate in the file is converted.
+                ' The exchange rate is read once and divides every resource BasePrice into the
+                ' estimate's currency. For example, a base price of 20 with a rate of 2 is written
+                ' as 10. No other price or rate in the file is converted.
                 Val_Kursas = .Cells("Valiuta_Kursas").value
 
                 mFailasProsama.WriteLine("  <Name language=""lt"">" & .Cells("Kompleksas").text & "</Name>")
@@ -169,9 +169,9 @@ Partial Module Export
                                     End If
                                     mFailasProsama.WriteLine("                          <BaseNorm>" & .Cells(eilut_nr, .Cells("cBazineNorma").Column).value & "</BaseNorm>")
                                     mFailasProsama.WriteLine("                          <NormFactor>" & .Cells(eilut_nr, .Cells("cKoefNormai").Column).value & "</NormFactor>")
-                                    ' Only the base price is multiplied by the rate. Price, norms
+                                    ' Only the base price is divided by the rate. Price, norms
                                     ' and factors are written as the sheet holds them.
-                                    mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value * Val_Kursas & "</BasePrice>")
+                                    mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value / Val_Kursas & "</BasePrice>")
                                     mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKoefKainai").Column).value & "</PriceFactor>")
                                     mFailasProsama.WriteLine("                          <ResourceType>" & .Cells(eilut_nr, .Cells("cPozymis").Column).text & "</ResourceType>")
                                     mFailasProsama.WriteLine("                          <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).Text & "</Unit>")
@@ -226,7 +226,7 @@ Partial Module Export
                             End If
                             mFailasProsama.WriteLine("                          <BaseNorm>" & .Cells(eilut_nr, .Cells("cBazineNorma").Column).value & "</BaseNorm>")
                             mFailasProsama.WriteLine("                          <NormFactor>" & .Cells(eilut_nr, .Cells("cKoefNormai").Column).value & "</NormFactor>")
-                            mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value * Val_Kursas & "</BasePrice>")
+                            mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value / Val_Kursas & "</BasePrice>")
                             mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKoefKainai").Column).value & "</PriceFactor>")
                             mFailasProsama.WriteLine("                          <ResourceType>" & .Cells(eilut_nr, .Cells("cPozymis").Column).text & "</ResourceType>")
                             mFailasProsama.WriteLine("                          <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).Text & "</Unit>")

@@ -237,9 +237,9 @@ Public Class ExportImportTests
         File.WriteAllText(Path.Combine(s, "sdata.ini"), "Pavadinimas=Stogas" & vbCrLf, cp)
         File.Copy(Path.Combine(Duomenys, "samata2004.smt"), Path.Combine(s, "samata.smt"))
         Import.Import_SES2004_Kompleksas(k, Aplankas & Path.DirectorySeparatorChar)
-        Dim kompleksas As String = Path.Combine(Aplankas, "0007 Mokykla -=01ae")
+        Dim kompleksas As String = Path.Combine(Aplankas, "0007 Mokykla -=1ae")
         Assert.Equal("Savivaldybė", File.ReadAllLines(Path.Combine(kompleksas, "properties.dat"))(0))
-        Atidaryta(Path.Combine(kompleksas, "0003 Sporto salė -=01ae", "0012 Stogas -=02ae", "samata.xls"))
+        Atidaryta(Path.Combine(kompleksas, "0003 Sporto salė -=1ae", "0012 Stogas -=2ae", "samata.xls"))
         Assert.Equal({"K6-1"}, Kodai())
     End Sub
 

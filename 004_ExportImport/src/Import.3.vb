@@ -159,7 +159,7 @@ Partial Module Import
         Dim tVadovas As String = ""
         Dim tSutartis As String = ""
         Dim tPastabos As String = ""
-        ' A folder named "0012.A05" gives number "0012". Below, it gives suffix " -=05ae"; any
+        ' A folder named "0012.A05" gives number "0012". Below, it gives suffix " -=5ae"; any
         ' letter other than A after the dot gives "ue" instead. The name must contain a dot, or
         ' Split(...)(1) throws outside the Try.
         Dim tKompleksoNr As String = Split(tOldkompleksoSuv, ".", )(0)
@@ -209,9 +209,9 @@ Partial Module Import
         Else
             Dim suvestineSuffix As String = ""
             If Left(Split(UCase(tOldkompleksoSuv), ".")(1), 1) = "A" Then
-                suvestineSuffix = " -=" & Mid(Split(UCase(tOldkompleksoSuv), ".")(1), 2, 999) & "ae"
+                suvestineSuffix = " -=" & Val(Mid(Split(UCase(tOldkompleksoSuv), ".")(1), 2, 999)) & "ae"
             Else
-                suvestineSuffix = " -=" & Mid(Split(UCase(tOldkompleksoSuv), ".")(1), 2, 999) & "ue"
+                suvestineSuffix = " -=" & Val(Mid(Split(UCase(tOldkompleksoSuv), ".")(1), 2, 999)) & "ue"
             End If
             Dim tKatalCode As String = ""
 
@@ -300,9 +300,9 @@ Partial Module Import
         Else
             Dim suvestineSuffix As String = ""
             If Left(Split(UCase(tOldObjektoSuv), ".")(1), 1) = "A" Then
-                suvestineSuffix = " -=" & Mid(Split(UCase(tOldObjektoSuv), ".")(1), 2, 999) & "ae"
+                suvestineSuffix = " -=" & Val(Mid(Split(UCase(tOldObjektoSuv), ".")(1), 2, 999)) & "ae"
             Else
-                suvestineSuffix = " -=" & Mid(Split(UCase(tOldObjektoSuv), ".")(1), 2, 999) & "ue"
+                suvestineSuffix = " -=" & Val(Mid(Split(UCase(tOldObjektoSuv), ".")(1), 2, 999)) & "ue"
             End If
 
             Dim tKatalCode As String = ""

@@ -74,13 +74,13 @@ Partial Module Import
             pavadinimas = FixPavadinimas(pavadinimas)
             Dim tp As String = ""
             ' The part after the first dot sets the suffix: a leading "A" gives "ae", anything
-            ' else "ue", and that first character is dropped, e.g. "12.A3" gives " -=3ae". sF must
+            ' else "ue", and that first character is dropped, e.g. "12.A03" gives " -=3ae". sF must
             ' contain a dot or this line raises outside the Try.
             If (Left(Split(UCase(sF), ".")(1), 1) = "A") Then
-                tp = " -=" & Mid(Split(UCase(sF), ".")(1), 2, 999) & "ae"
+                tp = " -=" & Val(Mid(Split(UCase(sF), ".")(1), 2, 999)) & "ae"
 
             Else
-                tp = " -=" & Mid(Split(UCase(sF), ".")(1), 2, 999) & "ue"
+                tp = " -=" & Val(Mid(Split(UCase(sF), ".")(1), 2, 999)) & "ue"
 
             End If
 

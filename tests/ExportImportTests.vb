@@ -171,6 +171,7 @@ Public Class ExportImportTests
         Assert.Contains("Sąmata: Pamatai", Forma.ListBox1.Items.Cast(Of String))
         Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
         Assert.Equal(0.21, CDbl(Lapas.Cells(Eilute("4000-16"), Lapas.Cells("cDarbas").Column).Value), 3)
+        Assert.Null(Lapas.Cells.Find("@", Nothing, SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Part))
     End Sub
 
     <Fact>
@@ -195,6 +196,8 @@ Public Class ExportImportTests
         Import.Import_SES2004(smt, xls)
         Atidaryta(xls)
         Assert.Equal({"K6-1"}, Kodai())
+        ' The header keeps no placeholder.
+        Assert.Null(Lapas.Cells.Find("@", Nothing, SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Part))
         ' Rates 560,16 with 2 % extra materials, 30 % social insurance and 21 % VAT.
         Assert.Equal(695.86, CDbl(Lapas.Cells("Total").Value), 2)
     End Sub

@@ -272,6 +272,12 @@ Partial Module Import
                     S_Sheet.Cells.Replace("@SamatosKodas", st3, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
                     S_Sheet.Cells.Replace("@KainuLygis", st4, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
                     S_Sheet.Cells.Replace("@Sudarytojas", " ", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+                    S_Sheet.Cells.Replace("@KompleksoKodas", " ", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+                    S_Sheet.Cells.Replace("@ObjektoKodas", " ", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+                    S_Sheet.Cells.Replace("@Uzsakovas", "...", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+                    S_Sheet.Cells.Replace("@Rangovas", "...", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+                    S_Sheet.Cells.Replace("@Sutartis", "...", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+                    S_Sheet.Cells.Replace("@Vadovas", "...", SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
                 Catch ex As Exception
 
                 End Try

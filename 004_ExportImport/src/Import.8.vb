@@ -191,6 +191,7 @@ Partial Module Import
                     frmSPG.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Uzsakovas", "...", SpreadsheetGear.LookAt.Part, SpreadsheetGear.SearchOrder.ByRows, False)
                     frmSPG.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Rangovas", "...", SpreadsheetGear.LookAt.Part, SpreadsheetGear.SearchOrder.ByRows, False)
                     frmSPG.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Sutartis", "...", SpreadsheetGear.LookAt.Part, SpreadsheetGear.SearchOrder.ByRows, False)
+                    frmSPG.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Vadovas", "...", SpreadsheetGear.LookAt.Part, SpreadsheetGear.SearchOrder.ByRows, False)
 
                     'Importuojam  sąmatos sumą
                     While .Cells(rw, 13).Text <> "Pabaiga"

@@ -196,7 +196,8 @@ Public Class ExportImportTests
         Import.Import_SES2004(smt, xls)
         Atidaryta(xls)
         Assert.Equal({"K6-1"}, Kodai())
-        ' The header keeps no placeholder.
+        ' The labourer's code stays as typed, not a date; the header keeps no placeholder.
+        Assert.Equal("1-03", Lapas.Cells(Lapas.Cells.Find("K6-1", Nothing).Row + 1, Lapas.Cells("cKodas").Column).Text)
         Assert.Null(Lapas.Cells.Find("@", Nothing, SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Part))
         ' Rates 560,16 with 2 % extra materials, 30 % social insurance and 21 % VAT.
         Assert.Equal(695.86, CDbl(Lapas.Cells("Total").Value), 2)

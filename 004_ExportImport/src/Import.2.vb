@@ -86,7 +86,7 @@ Partial Module Import
                                 ' each work is numbered one higher than the previous work.
                                 .Cells(l_eil_g, 0).FormulaR1C1 = "=OFFSET(R1C;MATCH(1E+25;R1C:OFFSET(RC;-1;0))-1;0)+1"
                                 .Cells(l_eil_g, 1).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 2)
-                                .Cells(l_eil_g, 2).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 3)
+                                .Cells(l_eil_g, 2).Value = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 3)
                                 .Cells(l_eil_g, 3).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 4)
                                 .Cells(l_eil_g, 6).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 7)
                                 .Cells(l_eil_g, 7).FormulaR1C1 = "=RC[1]+RC[2]+RC[3]"
@@ -104,7 +104,7 @@ Partial Module Import
                             With S_Sheet
                                 .Cells(l_eil_g, 0).EntireRow.Insert(SpreadsheetGear.InsertShiftDirection.Down)
                                 .Cells(l_eil_g, 1).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 2)
-                                .Cells(l_eil_g, 2).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 3)
+                                .Cells(l_eil_g, 2).Value = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 3)
                                 .Cells(l_eil_g, 3).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 4)
                                 ' The offset M_File - l_eil_g points back to the work row. With
                                 ' the work at index 10 and this resource at 13, R[-3] is read.

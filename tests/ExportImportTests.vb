@@ -204,6 +204,22 @@ Public Class ExportImportTests
     End Sub
 
     <Fact>
+    Public Sub Aktas_Is_Saraso_Eksportuojamas_I_USF()
+        ' As Lists' "Naujas aktas pagal sąmatą" (estimate.exe it starts is ended), then EX|<aktas.xls>|USF.
+        Dim s = New DevExpress.XtraTreeList.TreeList().AppendNode(New Object() {"S009 Pamatai"}, Nothing, Path.GetDirectoryName(Samata) & "|S009|0")
+        Dim pries = Vaikai().Select(Function(p) p.Id).ToList()
+        Langai.Atsakant(Sub() Lists.Sarasas.Aktas_New(s, True), Sub(f) If TypeOf f Is Lists.frmAktas Then CType(f, Lists.frmAktas).Button1.PerformClick())
+        For Each p In Vaikai().Where(Function(v) Not pries.Contains(v.Id))
+            p.Kill()
+        Next
+        Dim aktas As String = Directory.GetFiles(Path.GetDirectoryName(Samata), "aktas.xls", SearchOption.AllDirectories).Single()
+        Atidaryta(aktas)
+        Dim usf As String = Path.Combine(Aplankas, "aktas.usf")
+        Export.Export_Universal(usf, aktas)
+        Assert.Equal(3, System.Xml.Linq.XDocument.Load(usf).Descendants("Darbas").Count)
+    End Sub
+
+    <Fact>
     Public Sub Eksportas_I_MS_Project()
         Atidaryta()
         Dim mpp As String = Path.Combine(Aplankas, "samata.mpp")

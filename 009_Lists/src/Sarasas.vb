@@ -446,8 +446,10 @@ Module Sarasas
                                         .Range(.Cells("cSamatinisKiekis").Offset(1, 0).Address & ":" & .Cells("cSamatinisKiekis").Offset(1 + LastVal, 0).Address).Insert(InsertShiftDirection.Right)
                                     End Try
                                     ' Total is redefined on the SAMATA sheet as the cSuma cell
-                                    ' LastVal rows below its header.
+                                    ' LastVal rows below its header, Netto as the cSuma cell of
+                                    ' the pasted "4000-01" row.
                                     .Names.Add("Total", "=SAMATA!" & .Cells("cSuma").Offset(LastVal, 0).Address)
+                                    .Names.Add("Netto", "=SAMATA!" & .Cells(.Cells("cPozymis").EntireColumn.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole).Row, .Cells("cSuma").Column).Address)
                                     ' The estimate quantities are frozen as plain values in
                                     ' cSamatinisKiekis. They then stay unchanged when cKiekis is
                                     ' reset below.

@@ -192,4 +192,21 @@ Public Class ExtractsTests
         Assert.Equal("Iš viso:", Langelis(ws, r + 1, "cPavadinimas").Text)
     End Sub
 
+    <Fact>
+    Public Sub Irengimai_Objektams_Be_Skyriu()
+        ' As MakeExtract("IRENG") walks a complex with "Skyriai" off: O001 has no equipment, O002 the boiler; SumEquals after each object.
+        Dim K As String = Duomenys()
+        Samata(Path.Combine(K, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractIreng", True)
+        Kviesti("SumEquals")
+        Samata(Path.Combine(K, "O002 Vidaus inžinerinės sistemos -=1ae", "S001 Šildymas -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractIreng", False)
+        Kviesti("SumEquals")
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Assert.Equal("Eil. Nr.", ws.Cells("cEilNr").Text)
+        Dim r As Integer = Eilute(ws, "Dujinis katilas 24 kW")
+        Assert.Equal(1650.0, CDbl(Langelis(ws, r, "cSuma").Value), 2)
+        Assert.Equal(1650.0, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 2)
+    End Sub
+
 End Class

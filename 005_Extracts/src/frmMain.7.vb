@@ -377,7 +377,7 @@ Partial Public Class frmMain
                 key3 = New SpreadsheetGear.SortKey(SortColumn3, SpreadsheetGear.SortOrder.Ascending, SpreadsheetGear.SortDataOption.TextAsNumbers)
                 key4 = New SpreadsheetGear.SortKey(SortColumn4, SpreadsheetGear.SortOrder.Ascending, SpreadsheetGear.SortDataOption.TextAsNumbers)
 
-                ' Here the first row of the range is treated as a header and stays in place.
+                ' The second argument is matchCase, so every row of the range is sorted, the first too.
                 .Sort(SpreadsheetGear.SortOrientation.Rows, True, key1, key2, key3, key4)
 
             End With

@@ -16,7 +16,7 @@ Partial Public Class frmMain
             ' With Tag 0 the whole range is sorted at once. Otherwise each section is sorted on
             ' its own, so rows from different sections are never merged.
             If Me.checkSkyriai.Tag = 0 Then 'ar atskyrinėt pagal funk ir dažn ziūrejimas
-                SetSorting4COL(.Cells("cPozymis").Row + 1, lLR, 1, 2, 3, 4)
+                If lLR > .Cells("cPozymis").Row Then SetSorting4COL(.Cells("cPozymis").Row + 1, lLR, 1, 2, 3, 4)
             Else
 
 

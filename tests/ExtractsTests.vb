@@ -209,4 +209,26 @@ Public Class ExtractsTests
         Assert.Equal(1650.0, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 2)
     End Sub
 
+    <Fact>
+    Public Sub Pakeitimai_Samatos_Programai_Be_Kainu_Ir_Kodu()
+        ' Prices and codes hidden: the line for estimate.exe carries the row's own code and price.
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 0, 0)
+        Forma.EstimateToSave = ""
+        Kviesti("ExtractMED", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Betonas C20/25")
+        Langelis(ws, r, "cKiekis").Value = 40
+        Forma.DocumentReady = True
+        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {Langelis(ws, r, "cKiekis")}, Nothing))
+        Dim isvestis As New StringWriter, senas As TextWriter = Console.Out
+        Console.SetOut(isvestis)
+        Try
+            Kviesti("bISamata_ItemClick", Forma, Nothing)
+        Finally
+            Console.SetOut(senas)
+        End Try
+        Assert.Contains("R|Betonas C20/25|21-0045|m3|86|40|Betonas C20/25|21-0045|m3|86|36,21|21", isvestis.ToString)
+    End Sub
+
 End Class

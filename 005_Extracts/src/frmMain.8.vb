@@ -101,9 +101,9 @@ Partial Public Class frmMain
                         ' pipe-separated line: new name, code, unit, price and quantity, then the
                         ' five old values, then cPozymis.
                         sqliteentry = "R|" & fixpav(.Cells(i, .Cells("cPavadinimas").Column).Formula) & "|"
-                        sqliteentry &= .Cells(i, .Cells("cKodas").Column).Formula & "|"
+                        sqliteentry &= .Cells(i, .Cells(IIf(checkKodas.Tag = 0, "cKodas_old", "cKodas")).Column).Formula & "|"
                         sqliteentry &= .Cells(i, .Cells("cMatoVnt").Column).Formula & "|"
-                        sqliteentry &= .Cells(i, .Cells("cKaina").Column).Formula & "|"
+                        sqliteentry &= .Cells(i, .Cells(IIf(checkKainosSumos.Tag = 0, "cKaina_old", "cKaina")).Column).Formula & "|"
                         sqliteentry &= .Cells(i, .Cells("cKiekis").Column).Formula & "|"
                         sqliteentry &= fixpav(.Cells(i, .Cells("cPavadinimas_old").Column).Formula) & "|"
                         sqliteentry &= .Cells(i, .Cells("cKodas_old").Column).Formula & "|"
@@ -283,12 +283,12 @@ Partial Public Class frmMain
                         Math.Round(MyCDbl(.Cells(i, .Cells("cKaina").Column).Value), 7) = Math.Round(MyCDbl(Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKaina_old").Column).Text), 7) And _
                         .Cells(i, .Cells("cPozymis").Column).Text = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cPozymis").Column).Text Then
 
-                        .Cells(i, .Cells("cKodas").Column).Value = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column).Text
+                        .Cells(i, .Cells("cKodas").Column).Value = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells(IIf(checkKodas.Tag = 0, "cKodas_old", "cKodas")).Column).Text
                         .Cells(i, .Cells("cPavadinimas").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cPavadinimas").Column).Text
                         .Cells(i, .Cells("cMatoVnt").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cMatoVnt").Column).Text
                         ' The base price is scaled by the price change: base 50, old price 20, new
                         ' price 24 gives 50 * (24 / 20) = 60.
-                        .Cells(i, .Cells("cBazineKaina").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKainaBazine_old").Column).Value * (Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKaina").Column).Value / Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKaina_old").Column).Value) 'remove old K and add new
+                        .Cells(i, .Cells("cBazineKaina").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKainaBazine_old").Column).Value * (Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells(IIf(checkKainosSumos.Tag = 0, "cKaina_old", "cKaina")).Column).Value / Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKaina_old").Column).Value) 'remove old K and add new
                         .Cells(i, .Cells("cKodas").Column).EntireRow.Font.Color = System.Drawing.Color.Red
 
                     End If
@@ -319,12 +319,12 @@ Partial Public Class frmMain
                                     'summary kiekis  and summuma issikraipo
 
 
-                                    .Cells(j, .Cells("cKodas").Column).Value = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKodas").Column).Text
+                                    .Cells(j, .Cells("cKodas").Column).Value = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells(IIf(checkKodas.Tag = 0, "cKodas_old", "cKodas")).Column).Text
                                     .Cells(j, .Cells("cPavadinimas").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cPavadinimas").Column).Text
                                     .Cells(j, .Cells("cMatoVnt").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cMatoVnt").Column).Text
                                     ' This branch writes the new price itself, while the
                                     ' whole-estimate branch rescales cBazineKaina instead.
-                                    .Cells(j, .Cells("cKaina").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells("cKaina").Column).Text
+                                    .Cells(j, .Cells("cKaina").Column).FormulaR1C1 = Me.WorkbookView1.ActiveWorksheet.Cells(reseil, Me.WorkbookView1.ActiveWorksheet.Cells(IIf(checkKainosSumos.Tag = 0, "cKaina_old", "cKaina")).Column).Text
                                     ' Changed rows are turned red so they can be found in the
                                     ' saved estimate.
                                     .Cells(j, .Cells("cKodas").Column).EntireRow.Font.Color = System.Drawing.Color.Red

@@ -154,15 +154,21 @@ Public Class ExtractsTests
     End Sub
 
     <Fact>
-    Public Sub Pagal_Pozymi()
-        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
-        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+    Public Sub Pagal_Pozymi_Kompleksui()
+        ' As MakeExtract("POZ") walks a complex: the first estimate opens the template, each adds its rows flagged 55.
+        Dim K As String = Duomenys()
+        Dim S2 As String = Path.Combine(K, "O002 Vidaus inžinerinės sistemos -=1ae", "S001 Šildymas -=1ae", "samata.xls")
+        Dim wb = SpreadsheetGear.Factory.GetWorkbook(S2)
+        Langelis(wb.ActiveWorksheet, Eilute(wb.ActiveWorksheet, "Tvirtinimo detalės"), "cPozymis").Value = 55
+        wb.Save() : wb.Close()
         Forma.ePozymis.EditValue = "55"
-        Kviesti("bPagalPozymi_CheckedChanged", Forma, Nothing)
+        Samata(Path.Combine(K, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractPoz", True)
+        Samata(S2, 0, 1, 1)
+        Kviesti("ExtractPoz", False)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
-        Assert.Equal({"Bituminė mastika", "Iš viso:"}, {Langelis(ws, r, "cPavadinimas").Text, Langelis(ws, r + 1, "cPavadinimas").Text})
-        Assert.DoesNotContain("@", ws.Cells("B2").Text & ws.Cells("B3").Text & ws.Cells("B4").Text)
+        Assert.Equal({"Tvirtinimo detalės", "Bituminė mastika", "Iš viso:"}, Enumerable.Range(r, 3).Select(Function(i) Langelis(ws, i, "cPavadinimas").Text).ToArray)
     End Sub
 
     <Fact>

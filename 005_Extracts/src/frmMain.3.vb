@@ -51,6 +51,8 @@ Partial Public Class frmMain
                         ExtractIreng(True)
                     Case "DJA"
                         ExtractDJa(True)
+                    Case "POZ"
+                        ExtractPoz(True)
                     Case Else
                         ExtractMED(True)
                 End Select
@@ -87,6 +89,8 @@ Partial Public Class frmMain
                     ExtractIreng(True)
                 ElseIf tWhat = "DJA" Then
                     ExtractDJa(True)
+                ElseIf tWhat = "POZ" Then
+                    ExtractPoz(True)
                 End If
                 Try
                     ' The last path segment is cut after its first space and before " -=", so "3
@@ -142,6 +146,8 @@ Partial Public Class frmMain
                                     ExtractIreng(True)
                                 ElseIf tWhat = "DJA" Then
                                     ExtractDJa(True)
+                                ElseIf tWhat = "POZ" Then
+                                    ExtractPoz(True)
                                 End If
                             Else
                                 If tWhat = "" Or tWhat = "MED" Then
@@ -154,6 +160,8 @@ Partial Public Class frmMain
                                     ExtractIreng(False)
                                 ElseIf tWhat = "DJA" Then
                                     ExtractDJa(False)
+                                ElseIf tWhat = "POZ" Then
+                                    ExtractPoz(False)
                                 End If
                             End If
                             ' This is set only after a samata.xls was found, so folders without
@@ -224,6 +232,8 @@ Partial Public Class frmMain
                                                 ExtractIreng(True)
                                             ElseIf tWhat = "DJA" Then
                                                 ExtractDJa(True)
+                                            ElseIf tWhat = "POZ" Then
+                                                ExtractPoz(True)
                                             End If
                                         Else
                                             If tWhat = "" Or tWhat = "MED" Then
@@ -236,6 +246,8 @@ Partial Public Class frmMain
                                                 ExtractIreng(False)
                                             ElseIf tWhat = "DJA" Then
                                                 ExtractDJa(False)
+                                            ElseIf tWhat = "POZ" Then
+                                                ExtractPoz(False)
                                             End If
                                         End If
                                         TempVar = False

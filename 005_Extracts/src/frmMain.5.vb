@@ -269,13 +269,14 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' The flagged-resource sheet reuses the materials template. Only the caption and the bounds
-    ''' passed to CollectData differ.
+    ''' passed to CollectData differ; MakeExtract("POZ") calls this for each estimate.
     ''' </summary>
-    Private Sub bPagalPozymi_CheckedChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bPagalPozymi.ItemClick
+    Private Sub ExtractPoz(Optional ByVal FromTemplate As Boolean = True)
 
         RibbonControl.ApplicationCaption = "Resursų su spec. požymiu poreikio žiniaraštis"
 
         With WorkbookView1
+            If FromTemplate Then
             .GetLock()
             Try
                 .ActiveWorkbookSet.Workbooks.Close()
@@ -292,10 +293,15 @@ Partial Public Class frmMain
                 bDarboJegaAtask.Down = False
                 bDarboJegaRed.Down = False
             End Try
+            End If
 
             ' The ePozymis value is passed as both bounds.
             CollectData(.ActiveWorksheet, ePozymis.EditValue, ePozymis.EditValue, checkSkyriai.Tag = 0, True)
         End With
+    End Sub
+
+    Private Sub bPagalPozymi_CheckedChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bPagalPozymi.ItemClick
+        MakeExtract("POZ")
         Try
             WorkbookView1.GetLock()
             WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas, 0, 0, False)

@@ -143,7 +143,9 @@ Public Class ExtractsTests
     Public Sub Darbo_Sanaudos_Ataskaitoms()
         Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
         Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Forma.bDarboJegaAtask.Down = False ' as a second click on the pressed button leaves it
         Kviesti("ExtractDJa", True)
+        Assert.True(Forma.bDarboJegaAtask.Down)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = Eilute(ws, "Betoniniai juostiniai pamatai")
         ' 35,5 m3 × 1,9 h = 67,45 h at 11,20 €/h.

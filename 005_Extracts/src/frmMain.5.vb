@@ -338,6 +338,7 @@ Partial Public Class frmMain
                 bPagalPozymi.Down = False
                 bMedziagos.Down = False
                 bDarboJegaRed.Down = False
+                bDarboJegaAtask.Down = True
             End Try
             End If
 

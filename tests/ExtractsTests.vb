@@ -143,7 +143,9 @@ Public Class ExtractsTests
     Public Sub Darbo_Sanaudos_Ataskaitoms()
         Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
         Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+        Forma.bDarboJegaAtask.Down = False ' as a second click on the pressed button leaves it
         Kviesti("ExtractDJa", True)
+        Assert.True(Forma.bDarboJegaAtask.Down)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = Eilute(ws, "Betoniniai juostiniai pamatai")
         ' 35,5 m3 × 1,9 h = 67,45 h at 11,20 €/h.
@@ -154,15 +156,21 @@ Public Class ExtractsTests
     End Sub
 
     <Fact>
-    Public Sub Pagal_Pozymi()
-        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
-        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
+    Public Sub Pagal_Pozymi_Kompleksui()
+        ' As MakeExtract("POZ") walks a complex: the first estimate opens the template, each adds its rows flagged 55.
+        Dim K As String = Duomenys()
+        Dim S2 As String = Path.Combine(K, "O002 Vidaus inžinerinės sistemos -=1ae", "S001 Šildymas -=1ae", "samata.xls")
+        Dim wb = SpreadsheetGear.Factory.GetWorkbook(S2)
+        Langelis(wb.ActiveWorksheet, Eilute(wb.ActiveWorksheet, "Tvirtinimo detalės"), "cPozymis").Value = 55
+        wb.Save() : wb.Close()
         Forma.ePozymis.EditValue = "55"
-        Kviesti("bPagalPozymi_CheckedChanged", Forma, Nothing)
+        Samata(Path.Combine(K, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractPoz", True)
+        Samata(S2, 0, 1, 1)
+        Kviesti("ExtractPoz", False)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
-        Assert.Equal({"Bituminė mastika", "Iš viso:"}, {Langelis(ws, r, "cPavadinimas").Text, Langelis(ws, r + 1, "cPavadinimas").Text})
-        Assert.DoesNotContain("@", ws.Cells("B2").Text & ws.Cells("B3").Text & ws.Cells("B4").Text)
+        Assert.Equal({"Tvirtinimo detalės", "Bituminė mastika", "Iš viso:"}, Enumerable.Range(r, 3).Select(Function(i) Langelis(ws, i, "cPavadinimas").Text).ToArray)
     End Sub
 
     <Fact>
@@ -190,6 +198,45 @@ Public Class ExtractsTests
         Kviesti("bInsertRow_ItemClick", Forma, Nothing)
         Assert.True(Langelis(ws, r + 1, "cPavadinimas").Font.Bold)
         Assert.Equal("Iš viso:", Langelis(ws, r + 1, "cPavadinimas").Text)
+    End Sub
+
+    <Fact>
+    Public Sub Irengimai_Objektams_Be_Skyriu()
+        ' As MakeExtract("IRENG") walks a complex with "Skyriai" off: O001 has no equipment, O002 the boiler; SumEquals after each object.
+        Dim K As String = Duomenys()
+        Samata(Path.Combine(K, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractIreng", True)
+        Kviesti("SumEquals")
+        Samata(Path.Combine(K, "O002 Vidaus inžinerinės sistemos -=1ae", "S001 Šildymas -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractIreng", False)
+        Kviesti("SumEquals")
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Assert.Equal("Eil. Nr.", ws.Cells("cEilNr").Text)
+        Dim r As Integer = Eilute(ws, "Dujinis katilas 24 kW")
+        Assert.Equal(1650.0, CDbl(Langelis(ws, r, "cSuma").Value), 2)
+        Assert.Equal(1650.0, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 2)
+    End Sub
+
+    <Fact>
+    Public Sub Pakeitimai_Samatos_Programai_Be_Kainu_Ir_Kodu()
+        ' Prices and codes hidden: the line for estimate.exe carries the row's own code and price.
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Samata(Path.Combine(S, "samata.xls"), 0, 0, 0)
+        Forma.EstimateToSave = ""
+        Kviesti("ExtractMED", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Dim r As Integer = Eilute(ws, "Betonas C20/25")
+        Langelis(ws, r, "cKiekis").Value = 40
+        Forma.DocumentReady = True
+        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {Langelis(ws, r, "cKiekis")}, Nothing))
+        Dim isvestis As New StringWriter, senas As TextWriter = Console.Out
+        Console.SetOut(isvestis)
+        Try
+            Kviesti("bISamata_ItemClick", Forma, Nothing)
+        Finally
+            Console.SetOut(senas)
+        End Try
+        Assert.Contains("R|Betonas C20/25|21-0045|m3|86|40|Betonas C20/25|21-0045|m3|86|36,21|21", isvestis.ToString)
     End Sub
 
 End Class

@@ -219,7 +219,7 @@ Partial Public Class frmMain
             End If
             If strObjNot <> "" Then .TextBox2.Text = strObjNot
 
-            .Label1.Tag = Split(currList.Selection(0).Tag, "|")(0)
+            .Label1.Tag = Split(currList.Selection(0).ParentNode.Tag, "|")(0)
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Names over 50 characters show in the tree as the first 50 plus "...". The full
                 ' name is saved as the fourth line of properties.dat.

@@ -60,9 +60,10 @@ Partial Public Class frmMain
         Dim fileArray As ReadOnlyCollection(Of String)
         Dim pathSave As String
         If InStr(tag, "|") > 0 Then tag = Split(tag, "|")(0)
-        ' The list's tag supplies the second-to-last backslash part. With a trailing backslash
-        ' that is the last folder: "C:\A\B\" gives "B".
-        samataPattern &= Split(tag, IO.Path.DirectorySeparatorChar)(UBound(Split(tag, IO.Path.DirectorySeparatorChar)) - 1)
+        ' The list's tag supplies the first word of its second-to-last backslash part, as
+        ' estimate.exe's CodeStamp names the backup. With a trailing backslash that is the last
+        ' folder: "C:\A\B C\" gives "B".
+        samataPattern &= Split(Split(tag, IO.Path.DirectorySeparatorChar)(UBound(Split(tag, IO.Path.DirectorySeparatorChar)) - 1), " ")(0)
         tag = selectedList.Selection(0).Tag
         If InStr(tag, "|") > 0 Then tag = Split(tag, "|")(0)
         Dim dirs As String() = Split(tag, IO.Path.DirectorySeparatorChar)

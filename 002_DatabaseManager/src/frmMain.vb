@@ -36,13 +36,14 @@ Public Class frmMain
                 Dim Ikainis() As String = Split(Mid(Dalys(0), 2), "}")
                 Dim sqlcmd As SQLiteCommand = conn.CreateCommand
                 If Dalys(0) <> "R" Then
-                    sqlcmd.CommandText = "INSERT INTO Pavadinimai (PavadinimoKodas, Pavadinimas) VALUES (@Kodas, @Pavadinimas); INSERT INTO Ikainiai (IkainioKodas, PavadinimoKodas, MatoVienetuKodas) VALUES (@Kodas, @Kodas, @MatoVnt)"
+                    sqlcmd.CommandText = "DELETE FROM Pavadinimai WHERE PavadinimoKodas=@Kodas; DELETE FROM Rysiai WHERE IkainioKodas=@Kodas; INSERT INTO Pavadinimai (PavadinimoKodas, Pavadinimas) VALUES (@Kodas, @Pavadinimas); UPDATE Ikainiai SET PavadinimoKodas=@Kodas, MatoVienetuKodas=@MatoVnt WHERE IkainioKodas=@Kodas; INSERT INTO Ikainiai (IkainioKodas, PavadinimoKodas, MatoVienetuKodas) SELECT @Kodas, @Kodas, @MatoVnt WHERE changes()=0"
                     sqlcmd.Parameters.AddWithValue("@Kodas", Ikainis(0))
                     sqlcmd.Parameters.AddWithValue("@Pavadinimas", Ikainis(1))
                     sqlcmd.Parameters.AddWithValue("@MatoVnt", Ikainis(2))
                     sqlcmd.ExecuteNonQuery()
                 End If
                 'Resursas: kodas}pavadinimas}mato vnt.}norma}kaina}požymis}kainos kodas}koeficientas
+                Dim Irasyta As Integer
                 For i As Integer = 1 To UBound(Dalys)
                     Dim Resursas() As String = Split(Dalys(i), "}")
                     sqlcmd = conn.CreateCommand
@@ -56,11 +57,11 @@ Public Class frmMain
                     sqlcmd.Parameters.AddWithValue("@Pozymis", Val(Resursas(5)))
                     sqlcmd.Parameters.AddWithValue("@KainosKodas", Resursas(6))
                     sqlcmd.Parameters.AddWithValue("@Koeficientas", Val(Replace(Resursas(7), ",", ".")))
-                    sqlcmd.ExecuteNonQuery()
+                    Irasyta = sqlcmd.ExecuteNonQuery()
                 Next
                 sqlcmd.Dispose()
                 Zinute = ""
-                MsgBox(IIf(Dalys(0) = "R", "Resursas", "Įkainis") & " įrašytas į bazę.", MsgBoxStyle.Information, "Dėmesio!")
+                MsgBox(IIf(Dalys(0) = "R" And Irasyta = 0, "Resursas su tokiu kodu jau yra bazėje, neįrašytas.", IIf(Dalys(0) = "R", "Resursas", "Įkainis") & " įrašytas į bazę."), MsgBoxStyle.Information, "Dėmesio!")
                 LoadTable(IIf(Dalys(0) = "R", "Resursai", "Rysiai"))
             End If
 

@@ -39,7 +39,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         ' Columns of restrictions(2), in table order: TABLE_NAME, COLUMN_NAME, ORDINAL_POSITION and the OLE DB
-        ' type code DATA_TYPE of its Access type.
+        ' type code DATA_TYPE of its Access type; no rows for a table the file lacks (mdb-tables lists its tables).
         Public Function GetOleDbSchemaTable(ByVal schema As Guid, ByVal restrictions As Object()) As DataTable
             If State <> ConnectionState.Open Then Throw New InvalidOperationException("The connection is closed.")
             Dim tableName As String = CStr(restrictions(2))
@@ -48,6 +48,7 @@ Namespace Global.System.Data.OleDb
             dt.Columns.Add("COLUMN_NAME", GetType(String))
             dt.Columns.Add("ORDINAL_POSITION", GetType(Long))
             dt.Columns.Add("DATA_TYPE", GetType(Integer))
+            If Array.IndexOf(Split(MdbTool.Run("mdb-tables", "-1", DataSource), vbLf), tableName) < 0 Then Return dt
             Dim n As Integer = 0
             For Each line As String In Split(MdbTool.Run("mdb-schema", "-T", tableName, DataSource, "access"), vbLf)
                 Dim m = Text.RegularExpressions.Regex.Match(line, "^\t\[(.+)\]\t+([^(,]+?)( \(\d+(, \d+)?\))?( NOT NULL)?(, )?$")

@@ -122,6 +122,23 @@ Public Class DatabaseManagerTests
     End Sub
 
     <Fact>
+    Public Sub Job7_ItemAndResourceAlreadyInTheDb_ItemStandsOnceAsSent()
+        Dim db As String = SampleCopy("NB.db3")
+        Dim pranesimai As New List(Of String)
+        For Each m As String In {"IN2-12}Grunto kasimas}m3|MAS01}Mašinistai}žm.h}3}40}2}MAS01}1", "R|MAS01}Mašinistai}žm.h}1}40}2}MAS01}1"}
+            Dim f As New frmMain
+            GetType(frmMain).GetField("Zinute", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, m)
+            f.Show()
+            f.BarEditItem1.EditValue = db
+            pranesimai.AddRange(Atsakant(Sub() f.BarButtonItem24.PerformClick()))
+            f.Dispose()
+        Next
+        Assert.Equal({"Įkainis įrašytas į bazę.", "Resursas su tokiu kodu jau yra bazėje, neįrašytas."}, pranesimai.ToArray())
+        Assert.Equal("N2-12 Grunto kasimas m3", Scalar(db, "", "SELECT group_concat(FragmentoKodas || ' ' || Pavadinimas || ' ' || MatoVienetuKodas, ';') FROM Ikainiai JOIN Pavadinimai USING (PavadinimoKodas) WHERE IkainioKodas='N2-12'"))
+        Assert.Equal("MAS01 3.0", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Norma, ';') FROM Rysiai WHERE IkainioKodas='N2-12'"))
+    End Sub
+
+    <Fact>
     Public Sub Job5_Protect_AndClosing_EncryptTheDb3pWithItsDerivedPassword()
         Dim db As String = SampleCopy("NB.db3")
         Dim f As frmMain = Connected(db)

@@ -32,10 +32,12 @@ Public Class ImportDBsTests
     <Fact>
     Public Sub Job1_Import_ReadsEveryColumnOfTheSchema()
         Dim dir As String = Path.GetDirectoryName(DatabaseManagerTests.SampleCopy("NB.db3"))
-        ' mdb-schema's and mdb-export's output for a table Rysiai with Access types written "Text (n) NOT NULL" and "Numeric (p, s)".
+        ' mdbtools' output for a file holding only a table Rysiai with Access types written "Text (n) NOT NULL" and
+        ' "Numeric (p, s)"; mdb-schema and mdb-export fail on any other table, as mdbtools does.
         File.WriteAllText(Path.Combine(dir, "mdb-ver"), "#!/bin/sh" & vbLf)
-        File.WriteAllText(Path.Combine(dir, "mdb-schema"), "#!/bin/sh" & vbLf & "[ ""$2"" = Rysiai ] && printf 'CREATE TABLE [Rysiai]\n (\n\t[IkainioKodas]\t\t\tText (20) NOT NULL, \n\t[ResursoKodas]\t\t\tText (20), \n\t[Norma]\t\t\tNumeric (18, 0)\n);\n'; exit 0" & vbLf)
-        File.WriteAllText(Path.Combine(dir, "mdb-export"), "#!/bin/sh" & vbLf & "eval t=\${$#}; [ ""$t"" = Rysiai ] && printf 'IkainioKodas\037ResursoKodas\037Norma\036N1-1\037R1\0373\036'; exit 0" & vbLf)
+        File.WriteAllText(Path.Combine(dir, "mdb-tables"), "#!/bin/sh" & vbLf & "printf 'Rysiai\n'" & vbLf)
+        File.WriteAllText(Path.Combine(dir, "mdb-schema"), "#!/bin/sh" & vbLf & "[ ""$2"" = Rysiai ] && printf 'CREATE TABLE [Rysiai]\n (\n\t[IkainioKodas]\t\t\tText (20) NOT NULL, \n\t[ResursoKodas]\t\t\tText (20), \n\t[Norma]\t\t\tNumeric (18, 0)\n);\n' && exit 0; exit 1" & vbLf)
+        File.WriteAllText(Path.Combine(dir, "mdb-export"), "#!/bin/sh" & vbLf & "eval t=\${$#}; [ ""$t"" = Rysiai ] && printf 'IkainioKodas\037ResursoKodas\037Norma\036N1-1\037R1\0373\036' && exit 0; exit 1" & vbLf)
         For Each tool As String In Directory.GetFiles(dir, "mdb-*")
             Process.Start("chmod", "+x " & tool).WaitForExit()
         Next

@@ -241,22 +241,15 @@ Public Class ListsTests
 
     <Fact>
     Public Sub Aktas_Redaguotas_NumerisIrLaikotarpisKnygoje()
-        Dim a = Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "A003 2026-12-01-2026-12-31 -=1ae")
-        Directory.CreateDirectory(a)
-        File.WriteAllLines(Path.Combine(a, "properties.dat"), {"Petras Petraitis", "", ""})
-        File.Copy(Path.Combine(Directory.GetParent(Application.StartupPath).FullName, "Templates", "aktas.Standartinė.xls"), Path.Combine(a, "aktas.xls"))
-        ' estimate.exe fills the new act's header as Lists starts it (|N).
-        Dim ws = Knyga(Path.Combine(a, "aktas.xls"))
-        Estimate.My.MyProject.Forms.frmMain.ReplaceEtas(Path.Combine(a, "aktas.xls"), ws)
-        ws.Workbook.Save()
+        Dim a = Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "A001 2024-03-01-2024-03-31 -=1ae")
         Dim f = Pagrindinis()
-        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O001", "S001", "A003")
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O001", "S001", "A001")
         SuDialogu(Of Lists.frmAktas)(Sub(d)
                                          d.TextBox1.Text = "A013"
                                          d.MonthCalendar1.SetSelectionRange(New Date(2026, 12, 9), New Date(2026, 12, 9))
                                          d.Button1.PerformClick()
                                      End Sub, Sub() Paspausti(f, "mnuAktas_Redaguoti_Click"))
-        ws = Knyga(Path.Combine(Path.GetDirectoryName(a), "A013 2026-12-09-2026-12-09 -=1ae", "aktas.xls"))
+        Dim ws = Knyga(Path.Combine(Path.GetDirectoryName(a), "A013 2026-12-09-2026-12-09 -=1ae", "aktas.xls"))
         Assert.Equal("2026-12-09 - 2026-12-09", ws.Cells("J8").Text)
         Assert.Equal("A013", ws.Cells("J9").Text)
     End Sub
@@ -276,6 +269,38 @@ Public Class ListsTests
                                              d.DialogResult = DialogResult.Cancel
                                          End Sub, Sub() Lists.Sarasas.Objektas_New(Mazgas(f, "K001")))
         Assert.Equal({DialogResult.None, DialogResult.None}, rezultatai.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Objektas_RedaguotasIKitoObjektoKodaNepriimamas()
+        Dim f = Pagrindinis()
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O002")
+        SuDialogu(Of Lists.frmObjektas)(Sub(d)
+                                             d.TextBox1.Text = "O001"
+                                             d.Button1.PerformClick()
+                                             If d.DialogResult = DialogResult.None Then d.DialogResult = DialogResult.Cancel
+                                         End Sub, Sub() Paspausti(f, "mnuObjektas_Redaguoti_Click"))
+        Assert.Single(Directory.GetDirectories(Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae"), "O001 *"))
+    End Sub
+
+    <Fact>
+    Public Sub Samata_AnkstesneVersija_VartotojuiSuTarpuVarde()
+        Dim saknis2 = Path.Combine(Saknis, "Ruta Vaitkute")
+        Directory.CreateDirectory(saknis2)
+        Directory.Move(Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae"), Path.Combine(saknis2, "K001 Gyvenamasis namas Vilniuje -=1ae"))
+        Dim xml = Path.Combine(VartotojoAplankas, "lists.xml")
+        File.WriteAllText(xml, File.ReadAllText(xml).Replace("""" & Saknis & "/""", """" & saknis2 & "/"""))
+        ' The backup as estimate.exe names it on saving the estimate.
+        Dim samata = Path.Combine(saknis2, "K001 Gyvenamasis namas Vilniuje -=1ae", "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls")
+        Dim kopija = Path.Combine(Application.StartupPath, "Backup", Estimate.My.MyProject.Forms.frmMain.CodeStamp(samata) & "20261215120000_S.xls")
+        Directory.CreateDirectory(Path.GetDirectoryName(kopija))
+        File.Copy(samata, kopija)
+        Dim f = Pagrindinis()
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001", "O001", "S001")
+        Paspausti(f, "mnuSamata_RestorePrevious_Click")
+        File.Delete(kopija)
+        Assert.Equal({kopija}, Lists.My.MyProject.Forms.frmPreviousVersions.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(i.SubItems.Count - 1).Text))
+        Lists.My.MyProject.Forms.frmPreviousVersions.Close()
     End Sub
 
     <Fact>

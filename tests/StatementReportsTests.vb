@@ -178,8 +178,18 @@ Public Class StatementReportsTests
         While ws.Cells(s1, ws.Cells("cPavadinimas").Column).Text <> "Stogo darbai"
             s1 = Eilute(ws, "s", s1 + 1)
         End While
-        ' S1's equipment, 500 without VAT, in thousands as every other money column.
+        ' S1's equipment, 500 without VAT, in thousands as every other money column, and shown so.
         Assert.Equal(0.5, CDbl(ws.Cells(s1, ws.Cells("cIrengimaiBePVM").Column).Value), 4)
+        Assert.Equal(0.5.ToString("0.000"), ws.Cells(s1, ws.Cells("cIrengimaiBePVM").Column).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Samatos_Suvestine_Formatuota()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(Path.Combine(Duomenys(), "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae") & "|1|0")
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        ' One estimate's summary shows its sums with cents as the complex's: 4001 without VAT.
+        Assert.Equal(4001.0.ToString("0.00"), ws.Cells(Eilute(ws, "s"), ws.Cells("cIsVisoBePVM").Column).Text)
     End Sub
 
     <Fact>

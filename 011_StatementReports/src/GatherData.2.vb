@@ -99,7 +99,7 @@ Partial Module GatherData
             With .Range(.Cells(.Cells("cVykdytojas").Row + 1, .Cells("cVykdytojas").Column).Address & ":" & .Cells(atld_eil, .Cells("cVykdytojas").Column).Address)
                 .HorizontalAlignment = SpreadsheetGear.HAlign.Right
             End With
-            With .Range(.Cells(.Cells("cVykdytojas").Row + 1, .Cells("cDarbas").Column).Address & ":" & .Cells(atld_eil, .Cells("cIsViso").Column).Address)
+            With .Range(.Cells(.Cells("cVykdytojas").Row + 1, .Cells("cDarbas").Column).Address & ":" & .Cells(atld_eil, .Cells("cIrengimaiBePVM").Column).Address)
                 .NumberFormat = _NumberFormat
             End With
 

@@ -256,6 +256,7 @@ Partial Module GatherData
                 i006 = 0
                 i007 = 0
                 Gather_Samata(.Workbook.ActiveWorksheet, tPath, tValiuta, tSkirstomMax, i001, i006, tDalinti, tApvalinti)
+                .Range(.Cells(.Cells("cVykdytojas").Row + 1, .Cells("cDarbas").Column).Address & ":" & .Cells(i001, .Cells("cIrengimaiBePVM").Column).Address).NumberFormat = tTormFormatas
 
                 .Cells(i001 + 1, .Cells("cPozymis").Column).FormulaR1C1 = "end"
 

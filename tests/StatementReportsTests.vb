@@ -149,6 +149,9 @@ Public Class StatementReportsTests
             Assert.Equal("to1", ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cPozymis").Column).Text)
             ' "Iš viso:" without VAT: all three acts, 1300,40 + 1300,30 + 1150,50.
             Assert.Equal(3751.2, CDbl(ws.Cells(Eilute(ws, "", ws.Cells("cPavadinimas").Row + 1), ws.Cells("cIsVisoBePVM").Column).Value), 2)
+            ' Their equipment: S1's acts, 242 + 121 with VAT, 200 + 100 without.
+            Assert.Equal(363.0, CDbl(ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cIrengimai").Column).Value), 2)
+            Assert.Equal(300.0, CDbl(ws.Cells(Eilute(ws, "", ws.Cells("cPavadinimas").Row + 1), ws.Cells("cIrengimaiBePVM").Column).Value), 2)
 
             GatherData.Grista_F3()
             ws = F3.WorkbookView1.ActiveWorksheet

@@ -77,8 +77,10 @@ Partial Module GatherData
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cMechanizmai").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, 23).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cSTISL").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, 24).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cSMD").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsVisoBePVM").Column).Text
+                    WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cIrengimai").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIrengimai").Column).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cIsViso").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsViso").Column).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cIsVisoBePVM").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIsVisoBePVM").Column).Text
+                    WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cIrengimaiBePVM").Column).FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells(xlRowMain, frmMain.WorkbookView1.ActiveWorksheet.Cells("cIrengimaiBePVM").Column).Text
                     WorkbookViewFunctions2.ActiveWorksheet.Cells(xlRowOverall, WorkbookViewFunctions2.ActiveWorksheet.Cells("cPozymis").Column).FormulaR1C1 = "to1"
                 End If
             End If

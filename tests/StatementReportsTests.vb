@@ -138,6 +138,11 @@ Public Class StatementReportsTests
             Assert.Equal(2965.47, CDbl(ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Value), 2)
             Assert.Equal(2965.47.ToString("#,##0.00"), ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Text)
             Assert.StartsWith("Du tūkstančiai devyni šimtai šešiasdešimt penki", ws.Cells("SumaZodziais").Text)
+            ' Equipment of the February acts without VAT: S1 A2's 100; the estimate rows show money, not the header's bold.
+            Assert.Equal(100.0, CDbl(ws.Cells(ws.Cells("IsVisoPriesPVM").Row, ws.Cells("cIrengimai").Column).Value), 2)
+            Dim samata As SpreadsheetGear.IRange = ws.Cells(ws.Cells("cDarbai").Row + 2, ws.Cells("cSamatineVerte").Column)
+            Assert.Equal(CDbl(samata.Value).ToString("#,##0.00"), samata.Text)
+            Assert.False(samata.Font.Bold)
 
             GatherData.MakeUBU()
             ws = F3.WorkbookView1.ActiveWorksheet

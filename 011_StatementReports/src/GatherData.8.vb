@@ -164,12 +164,12 @@ Partial Module GatherData
 
     ''' <summary>
     ''' Forma Nr. 3 iš suvestinės (Grista_F3 dvynys): kiekvienai sąmatai samatinė vertė, nuo statybos
-    ''' pradžios (ts1), nuo metų pradžios ir už ataskaitinį laikotarpį (aktai nuo BarEditItem4);
+    ''' pradžios (ts1), nuo metų pradžios ir už ataskaitinį laikotarpį (aktai nuo BarEditItem4) bei jo įrengimai;
     ''' sumos be PVM, PVM ir su PVM, suma žodžiais. Šablonas AktoF3s/AktoF3p pagal BarEditItem8.
     ''' </summary>
     Public Sub MakeF3()
         Dim tSablonas As String = "AktoF3" & If(frmMain.BarEditItem8.EditValue = 1, "s", "p") & ".Standartinė.xls"
-        Dim Viso(3) As Double, VisoSuPVM(3) As Double
+        Dim Viso(4) As Double, VisoSuPVM(4) As Double
         With frmDOC_F3etc.WorkbookView1
             .GetLock()
             frmMain.WorkbookView1.GetLock()
@@ -188,11 +188,13 @@ Partial Module GatherData
                         lPradzia += 1
                         .ActiveWorksheet.Cells(lPradzia, 1).EntireRow.Insert()
                         .ActiveWorksheet.Cells(lPradzia, .ActiveWorksheet.Cells("cDarbai").Column).FormulaR1C1 = If(tPozymis = "s", "   ", "") & ws.Cells(lKadaPrad, ws.Cells("cPavadinimas").Column).Text
+                        .ActiveWorksheet.Range(lPradzia, .ActiveWorksheet.Cells("cEilNr").Column, lPradzia, .ActiveWorksheet.Cells("cIrengimai").Column).Font.Bold = False
+                        .ActiveWorksheet.Range(lPradzia, .ActiveWorksheet.Cells("cSamatineVerte").Column, lPradzia, .ActiveWorksheet.Cells("cIrengimai").Column).NumberFormat = .ActiveWorksheet.Cells(.ActiveWorksheet.Cells("IsVisoPriesPVM").Row, .ActiveWorksheet.Cells("cSamatineVerte").Column).NumberFormat
                     End If
                     If tPozymis = "s" Then
                         lDabR += 1
                         .ActiveWorksheet.Cells(lPradzia, .ActiveWorksheet.Cells("cEilNr").Column).FormulaR1C1 = lDabR
-                        Dim Sumos(3) As Double, SumosSuPVM(3) As Double
+                        Dim Sumos(4) As Double, SumosSuPVM(4) As Double
                         Sumos(0) = MyCDbl(ws.Cells(lKadaPrad, ws.Cells("cIsVisoBePVM").Column).Value)
                         SumosSuPVM(0) = MyCDbl(ws.Cells(lKadaPrad, ws.Cells("cIsViso").Column).Value)
                         Dim lAktas As Long = lKadaPrad + 1
@@ -208,6 +210,8 @@ Partial Module GatherData
                                 If dPradzia >= Ataskaitinis Then
                                     Sumos(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Value)
                                     SumosSuPVM(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Value)
+                                    Sumos(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimaiBePVM").Column).Value)
+                                    SumosSuPVM(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimai").Column).Value)
                                 End If
                             End If
                             lAktas += 1
@@ -215,8 +219,8 @@ Partial Module GatherData
                         Loop
                         Sumos(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Value)
                         SumosSuPVM(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Value)
-                        Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte"}
-                        For i As Integer = 0 To 3
+                        Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte", "cIrengimai"}
+                        For i As Integer = 0 To 4
                             .ActiveWorksheet.Cells(lPradzia, .ActiveWorksheet.Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(Sumos(i), 2)
                             Viso(i) += Sumos(i)
                             VisoSuPVM(i) += SumosSuPVM(i)
@@ -227,8 +231,8 @@ Partial Module GatherData
                 Loop
 
                 With .ActiveWorksheet
-                    Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte"}
-                    For i As Integer = 0 To 3
+                    Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte", "cIrengimai"}
+                    For i As Integer = 0 To 4
                         .Cells(.Cells("IsVisoPriesPVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(Viso(i), 2)
                         .Cells(.Cells("PVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(VisoSuPVM(i) - Viso(i), 2)
                         .Cells(.Cells("IsVisoSuPVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(VisoSuPVM(i), 2)

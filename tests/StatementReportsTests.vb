@@ -201,6 +201,33 @@ Public Class StatementReportsTests
     End Sub
 
     <Fact>
+    Public Sub Sumu_Pasirinkimu_Uzrasai_Matomi()
+        GatherData.CreateNew(Duomenys())
+        ' The ribbon lays its groups out once it has its window, as on the shown form.
+        Dim langas As IntPtr = Forma.RibbonControl.Handle
+        Dim uzrasai As New List(Of String), radijai As New List(Of System.Windows.Forms.RadioButton)
+        For Each i As DevExpress.XtraEditors.Controls.RadioGroupItem In Forma.RepositoryItemRadioGroup3.Items
+            uzrasai.Add(i.Description)
+        Next
+        Dim rasti As Action(Of System.Windows.Forms.Control) = Nothing
+        rasti = Sub(c)
+                    If TypeOf c Is System.Windows.Forms.RadioButton AndAlso uzrasai.Contains(c.Text) Then radijai.Add(CType(c, System.Windows.Forms.RadioButton))
+                    For Each k As System.Windows.Forms.Control In c.Controls
+                        rasti(k)
+                    Next
+                End Sub
+        rasti(Forma)
+        Assert.Equal(3, radijai.Count)
+        ' "Sumos": each choice ("EUR, ct", "EUR", "tūkst. EUR") draws its caption beside its circle.
+        For Each rb In radijai
+            Using b As New System.Drawing.Bitmap(rb.Width, rb.Height)
+                rb.DrawToBitmap(b, rb.ClientRectangle)
+                Assert.True(Enumerable.Range(20, rb.Width - 20).Any(Function(x) Enumerable.Range(0, rb.Height).Any(Function(y) b.GetPixel(x, y).GetBrightness() < 0.4)), rb.Text)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Forma_F3_Perziuroje_Pasukama_Ji_Pati()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         GatherData.CreateNew(Duomenys())

@@ -883,7 +883,7 @@ Namespace DevExpress.XtraEditors
             Next
             For i = 0 To items.Count - 1
                 Dim k = i
-                Dim rb As New RadioButton With {.Text = items(i).Description, .Enabled = items(i).Enabled AndAlso Not Properties.ReadOnly, .Dock = DockStyle.Fill, .AutoCheck = False, .Checked = (i = _index)}
+                Dim rb As New RadioButton With {.Text = items(i).Description, .Enabled = items(i).Enabled AndAlso Not Properties.ReadOnly, .Dock = DockStyle.Fill, .Margin = Padding.Empty, .AutoCheck = False, .Checked = (i = _index)}
                 AddHandler rb.Click, Sub() SelectedIndex = k
                 Hook(rb)
                 _panel.Controls.Add(rb, i Mod cols, i \ cols)

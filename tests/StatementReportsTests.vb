@@ -228,6 +228,25 @@ Public Class StatementReportsTests
     End Sub
 
     <Fact>
+    Public Sub Perziuroje_Remeliai_Ties_Tekstu()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(Duomenys())
+        Dim PP = StatementReports.My.MyProject.Forms.PrintPreview
+        Dim lapas As System.Drawing.Bitmap = Nothing
+        ' "Spausdinti" → the preview's page, rendered as its preview control renders it.
+        Atsakant(Sub() Forma.BarButtonItem1.PerformClick(), Sub(m)
+                                                               Dim pc As New System.Drawing.Printing.PreviewPrintController
+                                                               PP.Document.PrintController = pc
+                                                               PP.Document.Print()
+                                                               lapas = CType(pc.GetPreviewPageInfo()(0).Image, System.Drawing.Bitmap)
+                                                               PP.Close()
+                                                           End Sub)
+        ' The last rows' grey borders end under their "Liko atlikti:", as on the printed page.
+        Dim apacia = Function(riba As Single) Enumerable.Range(0, lapas.Height).Last(Function(y) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < riba))
+        Assert.InRange(apacia(0.95F) - apacia(0.3F), 0, 10)
+    End Sub
+
+    <Fact>
     Public Sub Forma_F3_Perziuroje_Pasukama_Ji_Pati()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         GatherData.CreateNew(Duomenys())

@@ -130,12 +130,13 @@ Namespace SpreadsheetGear.Drawing.Printing
             If At < Pages.Count Then e.PageSettings.Landscape = Pages(At).Landscape
         End Sub
 
-        ' Drawn in points: the printer surface of Mono places text in points whatever the page unit.
+        ' Drawn in points: the printer surface of Mono places text in points whatever the page unit;
+        ' the preview's page is a bitmap of 1/100 inch pixels, where text is placed in pixels.
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
             If At >= Pages.Count Then e.HasMorePages = False : Return
             Dim p As Sheet = Pages(At), ws As Ws = p.W, g As Graphics = e.Graphics
-            g.PageUnit = GraphicsUnit.Point
+            If PrintController.IsPreview Then g.ScaleTransform(100 / 72.0F, 100 / 72.0F) Else g.PageUnit = GraphicsUnit.Point
             Dim q As Single = 0.72F, ox As Single = 0, oy As Single = 0
             If Not PrintController.IsPreview Then ox = -e.PageSettings.HardMarginX * q : oy = -e.PageSettings.HardMarginY * q
             Dim rows As New ViewAxis, cols As New ViewAxis

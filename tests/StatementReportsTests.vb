@@ -138,6 +138,11 @@ Public Class StatementReportsTests
             Assert.Equal(2965.47, CDbl(ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Value), 2)
             Assert.Equal(2965.47.ToString("#,##0.00"), ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cAtliktuDarbuVerte").Column).Text)
             Assert.StartsWith("Du tūkstančiai devyni šimtai šešiasdešimt penki", ws.Cells("SumaZodziais").Text)
+            ' Equipment of the February acts without VAT: S1 A2's 100; the estimate rows show money, not the header's bold.
+            Assert.Equal(100.0, CDbl(ws.Cells(ws.Cells("IsVisoPriesPVM").Row, ws.Cells("cIrengimai").Column).Value), 2)
+            Dim samata As SpreadsheetGear.IRange = ws.Cells(ws.Cells("cDarbai").Row + 2, ws.Cells("cSamatineVerte").Column)
+            Assert.Equal(CDbl(samata.Value).ToString("#,##0.00"), samata.Text)
+            Assert.False(samata.Font.Bold)
 
             GatherData.MakeUBU()
             ws = F3.WorkbookView1.ActiveWorksheet
@@ -149,6 +154,9 @@ Public Class StatementReportsTests
             Assert.Equal("to1", ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cPozymis").Column).Text)
             ' "Iš viso:" without VAT: all three acts, 1300,40 + 1300,30 + 1150,50.
             Assert.Equal(3751.2, CDbl(ws.Cells(Eilute(ws, "", ws.Cells("cPavadinimas").Row + 1), ws.Cells("cIsVisoBePVM").Column).Value), 2)
+            ' Their equipment: S1's acts, 242 + 121 with VAT, 200 + 100 without.
+            Assert.Equal(363.0, CDbl(ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cIrengimai").Column).Value), 2)
+            Assert.Equal(300.0, CDbl(ws.Cells(Eilute(ws, "", ws.Cells("cPavadinimas").Row + 1), ws.Cells("cIrengimaiBePVM").Column).Value), 2)
 
             GatherData.Grista_F3()
             ws = F3.WorkbookView1.ActiveWorksheet
@@ -178,8 +186,64 @@ Public Class StatementReportsTests
         While ws.Cells(s1, ws.Cells("cPavadinimas").Column).Text <> "Stogo darbai"
             s1 = Eilute(ws, "s", s1 + 1)
         End While
-        ' S1's equipment, 500 without VAT, in thousands as every other money column.
+        ' S1's equipment, 500 without VAT, in thousands as every other money column, and shown so.
         Assert.Equal(0.5, CDbl(ws.Cells(s1, ws.Cells("cIrengimaiBePVM").Column).Value), 4)
+        Assert.Equal(0.5.ToString("0.000"), ws.Cells(s1, ws.Cells("cIrengimaiBePVM").Column).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Samatos_Suvestine_Formatuota()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(Path.Combine(Duomenys(), "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae") & "|1|0")
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        ' One estimate's summary shows its sums with cents as the complex's: 4001 without VAT.
+        Assert.Equal(4001.0.ToString("0.00"), ws.Cells(Eilute(ws, "s"), ws.Cells("cIsVisoBePVM").Column).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Sumu_Pasirinkimu_Uzrasai_Matomi()
+        GatherData.CreateNew(Duomenys())
+        ' The ribbon lays its groups out once it has its window, as on the shown form.
+        Dim langas As IntPtr = Forma.RibbonControl.Handle
+        Dim uzrasai As New List(Of String), radijai As New List(Of System.Windows.Forms.RadioButton)
+        For Each i As DevExpress.XtraEditors.Controls.RadioGroupItem In Forma.RepositoryItemRadioGroup3.Items
+            uzrasai.Add(i.Description)
+        Next
+        Dim rasti As Action(Of System.Windows.Forms.Control) = Nothing
+        rasti = Sub(c)
+                    If TypeOf c Is System.Windows.Forms.RadioButton AndAlso uzrasai.Contains(c.Text) Then radijai.Add(CType(c, System.Windows.Forms.RadioButton))
+                    For Each k As System.Windows.Forms.Control In c.Controls
+                        rasti(k)
+                    Next
+                End Sub
+        rasti(Forma)
+        Assert.Equal(3, radijai.Count)
+        ' "Sumos": each choice ("EUR, ct", "EUR", "tūkst. EUR") draws its caption beside its circle.
+        For Each rb In radijai
+            Using b As New System.Drawing.Bitmap(rb.Width, rb.Height)
+                rb.DrawToBitmap(b, rb.ClientRectangle)
+                Assert.True(Enumerable.Range(20, rb.Width - 20).Any(Function(x) Enumerable.Range(0, rb.Height).Any(Function(y) b.GetPixel(x, y).GetBrightness() < 0.4)), rb.Text)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Perziuroje_Remeliai_Ties_Tekstu()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(Duomenys())
+        Dim PP = StatementReports.My.MyProject.Forms.PrintPreview
+        Dim lapas As System.Drawing.Bitmap = Nothing
+        ' "Spausdinti" → the preview's page, rendered as its preview control renders it.
+        Atsakant(Sub() Forma.BarButtonItem1.PerformClick(), Sub(m)
+                                                               Dim pc As New System.Drawing.Printing.PreviewPrintController
+                                                               PP.Document.PrintController = pc
+                                                               PP.Document.Print()
+                                                               lapas = CType(pc.GetPreviewPageInfo()(0).Image, System.Drawing.Bitmap)
+                                                               PP.Close()
+                                                           End Sub)
+        ' The last rows' grey borders end under their "Liko atlikti:", as on the printed page.
+        Dim apacia = Function(riba As Single) Enumerable.Range(0, lapas.Height).Last(Function(y) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < riba))
+        Assert.InRange(apacia(0.95F) - apacia(0.3F), 0, 10)
     End Sub
 
     <Fact>

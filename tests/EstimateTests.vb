@@ -199,6 +199,15 @@ Public Class EstimateTests
         Assert.Equal(Suma(i), Suma(r), 2)
     End Sub
 
+    ''' <summary>"Perskaičiuoti" on a new estimate with an item from the database: the totals keep the item's sum.</summary>
+    <Fact>
+    Public Sub Perskaiciavimas_Naujoje_Samatoje()
+        Atidaryti()
+        IterptiIsDB()
+        Atsakant(Sub() Forma.BarButtonItem15.PerformClick(), Sub(m) CType(m, myInputMessageBox).SimpleButton1.PerformClick())
+        Assert.Equal(102.9, Suma(Eilute("4000-01")), 2)
+    End Sub
+
     <Fact>
     Public Sub Valiuta_Is_Banko_Kursu()
         Atidaryti()
@@ -359,10 +368,10 @@ Public Class EstimateTests
         Ikainis()
         Ikainis()
         Dim i As Integer = Eilute("4000-01") - 8
-        ' The picker's answer file: one entry per position row in order, the template's blank row first.
+        ' The picker's answer file: one entry per position row in order.
         Dim f As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N") & ".txt")
         Dim d As String = "|vnt|1|1|1~Darbo jėga|110010000|žm.val|=U3*O3*O2*P3*Q3*R3|1|399999000|1|1|1|1|1|1|1|1~"
-        File.WriteAllLines(f, {"Nothing", "Naujas A|NA" & d, ".", "Naujas B|NB" & d, "."})
+        File.WriteAllLines(f, {"Naujas A|NA" & d, ".", "Naujas B|NB" & d, "."})
         Forma.ReSetPositions(f)
         File.Delete(f)
         Assert.Equal("Naujas A", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)

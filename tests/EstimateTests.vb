@@ -154,10 +154,12 @@ Public Class EstimateTests
         Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
         Ws.Range(i, 0, i + 3, 0).EntireRow.Select()
         Forma.bCopy.PerformClick()
+        ' Pasted at a blank row put in above the totals, which stays blank below the pasted rows.
         Ws.Cells(Eilute("4000-01"), 0).Select()
+        Forma.bInsertRow.PerformClick()
         Forma.bPaste.PerformClick()
         Dim r As Integer = Eilute("4000-01")
-        Assert.Equal(i + 8, r)
+        Assert.Equal(i + 9, r)
         Assert.Equal("Įkainio ruošinys", Ws.Cells(i + 4, Ws.Cells("cPavadinimas").Column).Text)
         Assert.True(Ws.Cells(i + 4, Ws.Cells("cSuma").Column).HasFormula)
         Assert.Equal(2 * Suma(i), Suma(r), 1)

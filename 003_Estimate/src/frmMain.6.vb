@@ -239,13 +239,14 @@ Partial Public Class frmMain
 
             cc = RowTo
             cText = .Cells(cc, .Cells("cPozymis").Column).Text
-            ' Walk down past resource rows so the last item in the block keeps all of its
-            ' resources, even those below the pasted rows.
+            ' As a zero-based index RowTo is the row after the block. Walk down past resource
+            ' rows so the last item in the block keeps all of its resources, even those below the
+            ' pasted rows; the row the walk stops on is not the block's.
             Do While Val(cText) > 0 And Val(cText) < 100
                 cc = cc + 1
                 cText = .Cells(cc, .Cells("cPozymis").Column).Text
             Loop
-            RowTo = cc
+            RowTo = cc - 1
 
             Dim IkainioPoz As Long = 0
             For c = RowFrom To RowTo

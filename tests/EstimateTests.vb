@@ -179,13 +179,17 @@ Public Class EstimateTests
         Assert.Equal(Suma(s + 1), Suma(Eilute("4000-01")), 2)
     End Sub
 
-    ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row.</summary>
-    Private Shared Sub IterptiIsDB()
-        Ws.Cells(Eilute("4000-01"), 0).Select()
+    ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row, with its companion PRN7-43 after it when asked.</summary>
+    Private Shared Sub IterptiIsDB(Optional ByVal suPR As Boolean = False)
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
         Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
-        Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({linija})
-        Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
+        ' The picker's second line for N7-43: the companion, its quantity that of the item six rows up.
+        Dim pr As String = "I|Pagrindiniai resursai: Skiedinio maišyklė, 80 l, Inventoriniai pastoliai|PRN7-43|m3|=R[-6]C|1|1|{Q=1;STOR=38;ARMUOTI=1}~Skiedinio maišyklė, 80 l|E0301|maš.h|=U9*O9*O8*P9*Q9*R9/Valiuta_Kursas|72|E0301|1|1|1|1|1|1|0,02|11,39424~Inventoriniai pastoliai|I0101|m2|=U10*O10*O8*P10*Q10*R10/Valiuta_Kursas|90|I0101|1|1|1|1|1|1|1,5|3,038464~"
+        For Each l As String In If(suPR, {linija, pr}, {linija})
+            Ws.Cells(Eilute("4000-01"), 0).Select()
+            Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({l})
+            Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
+        Next
     End Sub
 
     <Fact>
@@ -353,15 +357,19 @@ Public Class EstimateTests
         Assert.Equal(pries, Suma(i + 1), 2)
     End Sub
 
+    ''' <summary>The scaffolding (90) of companion PRN7-43 of an item of quantity 10, a placeholder item after them, goes to the section "Įrengimai" with its quantity 15 and the totals stay.</summary>
     <Fact>
     Public Sub Irengimai_Perkeliami_I_Skyriu()
         Atidaryti()
+        IterptiIsDB(True)
         Ikainis()
-        Dim i As Integer = Eilute("4000-01") - 4
-        Ws.Cells(i + 2, Ws.Cells("cPozymis").Column).Value = 90
+        Ws.Cells(Eilute("4000-01") - 13, Ws.Cells("cKiekis").Column).Value = 10
+        Dim viso As Double = Suma(Eilute("4000-15"))
         Forma.bSeparateEquipment.PerformClick()
         Assert.True(Eilute("90") > Eilute("1100"))
         Assert.True(Eilute("1100-01") < Eilute("4000-01"))
+        Assert.Equal(Of Object)(15.0, Ws.Cells(Eilute("90"), Ws.Cells("cKiekis").Column).Value)
+        Assert.Equal(viso, Suma(Eilute("4000-15")), 2)
     End Sub
 
     <Fact>

@@ -174,7 +174,9 @@ skipPozButton:
                     WorkbookView1.ActiveWorksheet.Cells(lastEqRow - 1, 1).EntireRow.Insert()
                     ActiveSheet.Cells(lastMatRow, 1).EntireRow.Copy(ActiveSheet.Cells(lastEqRow - 1, 1).EntireRow)
                     ' The copied data row takes the name, code and unit of the equipment row
-                    ' beneath it.
+                    ' beneath it, and its quantity as a value, as a formula pointing up from the
+                    ' data row would point elsewhere from the copy.
+                    ActiveSheet.Cells(lastEqRow - 1, ActiveSheet.Cells("cKiekis").Column).FormulaR1C1 = ActiveSheet.Cells(lastMatRow, ActiveSheet.Cells("cKiekis").Column).Value
                     ActiveSheet.Cells(lastEqRow - 1, ActiveSheet.Cells("cPavadinimas").Column).FormulaR1C1 = ActiveSheet.Cells(lastEqRow, ActiveSheet.Cells("cPavadinimas").Column).Text
                     ActiveSheet.Cells(lastEqRow - 1, ActiveSheet.Cells("cKodas").Column).FormulaR1C1 = ActiveSheet.Cells(lastEqRow, ActiveSheet.Cells("cKodas").Column).Text
                     ActiveSheet.Cells(lastEqRow - 1, ActiveSheet.Cells("cMatoVnt").Column).FormulaR1C1 = ActiveSheet.Cells(lastEqRow, ActiveSheet.Cells("cMatoVnt").Column).Text

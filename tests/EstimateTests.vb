@@ -440,25 +440,35 @@ Public Class EstimateTests
         Assert.Equal({2.0, 2.0}, {Math.Round(Suma(i + 2) / pries, 3), Math.Round(Suma(i + 6) / pries, 3)})
     End Sub
 
-    ''' <summary>AUTOG re-picks a variant item by its own code from the price database (N7-1-2 of fragment N7-1) in its place.</summary>
+    ''' <summary>The codes of the rows from below the header to the end row.</summary>
+    Private Shared Function Kodai() As List(Of String)
+        Dim l As New List(Of String)
+        For r As Integer = Ws.Cells("cPozymis").Row + 1 To Eilute("4000-01")
+            l.Add(Ws.Cells(r, Ws.Cells("cKodas").Column).Text)
+        Next
+        Return l
+    End Function
+
+    ''' <summary>AUTOG re-picks a variant item by its own code from the price database (N7-43-1 of fragment N7-43) in its place; the old item's companion PRN7-43 goes with it.</summary>
     <Fact>
     Public Sub Perrinkimas_Randa_Varianto_Ikaini()
         Atidaryti()
-        Ikainis()
-        Dim i As Integer = Eilute("4000-01") - 4
-        Ws.Cells(i, Ws.Cells("cKodas").Column).Value = "N7-1-2"
+        IterptiIsDB(True)
+        Dim i As Integer = Eilute("4000-01") - 9
+        Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Value = "Senas"
         Forma.BarButtonItem7.PerformClick()
-        Assert.Equal("Plytų sienų mūrijimas, sienos storis 38 cm", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
-        Assert.Equal("N7-1-2", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
-        Assert.Equal(Suma(i), Suma(Eilute("4000-01")), 2)
+        Assert.Equal("Keraminių blokelių sienos", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal("N7-43-1", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
+        Assert.DoesNotContain("PRN7-43", Kodai())
+        Assert.Equal(Of Object)(Suma(i), Ws.Cells(Eilute("4000-01"), Ws.Cells("cSuma").Column).Value)
     End Sub
 
-    ''' <summary>AUTOP re-picks the item in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one.</summary>
+    ''' <summary>AUTOP re-picks the variant item N7-43-1 in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one and its companion PRN7-43.</summary>
     <Fact>
     Public Sub Perrinkimas_Su_Parametrais_Pakeicia_Ikaini()
         Atidaryti()
-        IterptiIsDB()
-        Dim i As Integer = Eilute("4000-01") - 6
+        IterptiIsDB(True)
+        Dim i As Integer = Eilute("4000-01") - 9
         Ws.Cells(i, 0).Select()
         Dim xdotool As Func(Of String, String) = Function(a)
                                                      Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", a) With {.UseShellExecute = False, .RedirectStandardOutput = True})
@@ -477,12 +487,9 @@ Public Class EstimateTests
         ' Lines that arrive after the handler returns would still be put in.
         Thread.Sleep(3000)
         Windows.Forms.Application.DoEvents()
-        Dim kodai As New List(Of String)
-        For r As Integer = Ws.Cells("cPozymis").Row + 1 To Eilute("4000-01")
-            kodai.Add(Ws.Cells(r, Ws.Cells("cKodas").Column).Text)
-        Next
-        Assert.Single(kodai, Function(k) k.StartsWith("N7-43"))
-        Assert.Equal(Suma(kodai.FindIndex(Function(k) k.StartsWith("N7-43")) + Ws.Cells("cPozymis").Row + 1), Suma(Eilute("4000-01")), 2)
+        Assert.Single(Kodai(), Function(k) k.StartsWith("N7-43"))
+        Assert.DoesNotContain("PRN7-43", Kodai())
+        Assert.Equal(Of Object)(Suma(Kodai().FindIndex(Function(k) k.StartsWith("N7-43")) + Ws.Cells("cPozymis").Row + 1), Ws.Cells(Eilute("4000-01"), Ws.Cells("cSuma").Column).Value)
     End Sub
 
     ''' <summary>estimate.exe started with |N fills the new estimate, saves and closes, leaving no undo copy behind.</summary>

@@ -52,9 +52,10 @@ Partial Public Class frmMain
                         .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
                     Loop
                     If .Cells(r, .Cells("cPozymis").Column).Text = "" Then
-                        ' A header right below, whose cKodas is "PR" followed by the removed code,
-                        ' is removed along with its lines.
-                        If .Cells(r, .Cells("cKodas").Column).Text = "PR" & cKodas Then
+                        ' A header right below, whose cKodas is "PR" followed by the removed code or,
+                        ' for a variant such as N7-43-1, by its fragment's code N7-43, is removed
+                        ' along with its lines.
+                        If ("PR" & cKodas & "-").StartsWith(.Cells(r, .Cells("cKodas").Column).Text & "-") Then
                             .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
                             Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
                                 .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)

@@ -154,10 +154,12 @@ Public Class EstimateTests
         Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
         Ws.Range(i, 0, i + 3, 0).EntireRow.Select()
         Forma.bCopy.PerformClick()
+        ' Pasted at a blank row put in above the totals, which stays blank below the pasted rows.
         Ws.Cells(Eilute("4000-01"), 0).Select()
+        Forma.bInsertRow.PerformClick()
         Forma.bPaste.PerformClick()
         Dim r As Integer = Eilute("4000-01")
-        Assert.Equal(i + 8, r)
+        Assert.Equal(i + 9, r)
         Assert.Equal("Įkainio ruošinys", Ws.Cells(i + 4, Ws.Cells("cPavadinimas").Column).Text)
         Assert.True(Ws.Cells(i + 4, Ws.Cells("cSuma").Column).HasFormula)
         Assert.Equal(2 * Suma(i), Suma(r), 1)
@@ -177,13 +179,17 @@ Public Class EstimateTests
         Assert.Equal(Suma(s + 1), Suma(Eilute("4000-01")), 2)
     End Sub
 
-    ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row.</summary>
-    Private Shared Sub IterptiIsDB()
-        Ws.Cells(Eilute("4000-01"), 0).Select()
+    ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row, with its companion PRN7-43 after it when asked.</summary>
+    Private Shared Sub IterptiIsDB(Optional ByVal suPR As Boolean = False)
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
         Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
-        Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({linija})
-        Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
+        ' The picker's second line for N7-43: the companion, its quantity that of the item six rows up.
+        Dim pr As String = "I|Pagrindiniai resursai: Skiedinio maišyklė, 80 l, Inventoriniai pastoliai|PRN7-43|m3|=R[-6]C|1|1|{Q=1;STOR=38;ARMUOTI=1}~Skiedinio maišyklė, 80 l|E0301|maš.h|=U9*O9*O8*P9*Q9*R9/Valiuta_Kursas|72|E0301|1|1|1|1|1|1|0,02|11,39424~Inventoriniai pastoliai|I0101|m2|=U10*O10*O8*P10*Q10*R10/Valiuta_Kursas|90|I0101|1|1|1|1|1|1|1,5|3,038464~"
+        For Each l As String In If(suPR, {linija, pr}, {linija})
+            Ws.Cells(Eilute("4000-01"), 0).Select()
+            Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({l})
+            Forma.DataReceivedFromInsert(Nothing, CType(args, System.Diagnostics.DataReceivedEventArgs))
+        Next
     End Sub
 
     <Fact>
@@ -197,6 +203,15 @@ Public Class EstimateTests
         ' 3,1 x 10,1 + 25 x 2,2 + 0,1 x 98 + 3 x 1,1 + 1 x 3,5 = 102,9
         Assert.Equal(102.9, Suma(i), 2)
         Assert.Equal(Suma(i), Suma(r), 2)
+    End Sub
+
+    ''' <summary>"Perskaičiuoti" on a new estimate with an item from the database: the totals keep the item's sum.</summary>
+    <Fact>
+    Public Sub Perskaiciavimas_Naujoje_Samatoje()
+        Atidaryti()
+        IterptiIsDB()
+        Atsakant(Sub() Forma.BarButtonItem15.PerformClick(), Sub(m) CType(m, myInputMessageBox).SimpleButton1.PerformClick())
+        Assert.Equal(102.9, Suma(Eilute("4000-01")), 2)
     End Sub
 
     <Fact>
@@ -342,15 +357,19 @@ Public Class EstimateTests
         Assert.Equal(pries, Suma(i + 1), 2)
     End Sub
 
+    ''' <summary>The scaffolding (90) of companion PRN7-43 of an item of quantity 10, a placeholder item after them, goes to the section "Įrengimai" with its quantity 15 and the totals stay.</summary>
     <Fact>
     Public Sub Irengimai_Perkeliami_I_Skyriu()
         Atidaryti()
+        IterptiIsDB(True)
         Ikainis()
-        Dim i As Integer = Eilute("4000-01") - 4
-        Ws.Cells(i + 2, Ws.Cells("cPozymis").Column).Value = 90
+        Ws.Cells(Eilute("4000-01") - 13, Ws.Cells("cKiekis").Column).Value = 10
+        Dim viso As Double = Suma(Eilute("4000-15"))
         Forma.bSeparateEquipment.PerformClick()
         Assert.True(Eilute("90") > Eilute("1100"))
         Assert.True(Eilute("1100-01") < Eilute("4000-01"))
+        Assert.Equal(Of Object)(15.0, Ws.Cells(Eilute("90"), Ws.Cells("cKiekis").Column).Value)
+        Assert.Equal(viso, Suma(Eilute("4000-15")), 2)
     End Sub
 
     <Fact>
@@ -359,10 +378,10 @@ Public Class EstimateTests
         Ikainis()
         Ikainis()
         Dim i As Integer = Eilute("4000-01") - 8
-        ' The picker's answer file: one entry per position row in order, the template's blank row first.
+        ' The picker's answer file: one entry per position row in order.
         Dim f As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N") & ".txt")
         Dim d As String = "|vnt|1|1|1~Darbo jėga|110010000|žm.val|=U3*O3*O2*P3*Q3*R3|1|399999000|1|1|1|1|1|1|1|1~"
-        File.WriteAllLines(f, {"Nothing", "Naujas A|NA" & d, ".", "Naujas B|NB" & d, "."})
+        File.WriteAllLines(f, {"Naujas A|NA" & d, ".", "Naujas B|NB" & d, "."})
         Forma.ReSetPositions(f)
         File.Delete(f)
         Assert.Equal("Naujas A", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
@@ -421,25 +440,35 @@ Public Class EstimateTests
         Assert.Equal({2.0, 2.0}, {Math.Round(Suma(i + 2) / pries, 3), Math.Round(Suma(i + 6) / pries, 3)})
     End Sub
 
-    ''' <summary>AUTOG re-picks a variant item by its own code from the price database (N7-1-2 of fragment N7-1) in its place.</summary>
+    ''' <summary>The codes of the rows from below the header to the end row.</summary>
+    Private Shared Function Kodai() As List(Of String)
+        Dim l As New List(Of String)
+        For r As Integer = Ws.Cells("cPozymis").Row + 1 To Eilute("4000-01")
+            l.Add(Ws.Cells(r, Ws.Cells("cKodas").Column).Text)
+        Next
+        Return l
+    End Function
+
+    ''' <summary>AUTOG re-picks a variant item by its own code from the price database (N7-43-1 of fragment N7-43) in its place; the old item's companion PRN7-43 goes with it.</summary>
     <Fact>
     Public Sub Perrinkimas_Randa_Varianto_Ikaini()
         Atidaryti()
-        Ikainis()
-        Dim i As Integer = Eilute("4000-01") - 4
-        Ws.Cells(i, Ws.Cells("cKodas").Column).Value = "N7-1-2"
+        IterptiIsDB(True)
+        Dim i As Integer = Eilute("4000-01") - 9
+        Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Value = "Senas"
         Forma.BarButtonItem7.PerformClick()
-        Assert.Equal("Plytų sienų mūrijimas, sienos storis 38 cm", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
-        Assert.Equal("N7-1-2", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
-        Assert.Equal(Suma(i), Suma(Eilute("4000-01")), 2)
+        Assert.Equal("Keraminių blokelių sienos", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal("N7-43-1", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
+        Assert.DoesNotContain("PRN7-43", Kodai())
+        Assert.Equal(Of Object)(Suma(i), Ws.Cells(Eilute("4000-01"), Ws.Cells("cSuma").Column).Value)
     End Sub
 
-    ''' <summary>AUTOP re-picks the item in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one.</summary>
+    ''' <summary>AUTOP re-picks the variant item N7-43-1 in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one and its companion PRN7-43.</summary>
     <Fact>
     Public Sub Perrinkimas_Su_Parametrais_Pakeicia_Ikaini()
         Atidaryti()
-        IterptiIsDB()
-        Dim i As Integer = Eilute("4000-01") - 6
+        IterptiIsDB(True)
+        Dim i As Integer = Eilute("4000-01") - 9
         Ws.Cells(i, 0).Select()
         Dim xdotool As Func(Of String, String) = Function(a)
                                                      Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", a) With {.UseShellExecute = False, .RedirectStandardOutput = True})
@@ -458,12 +487,9 @@ Public Class EstimateTests
         ' Lines that arrive after the handler returns would still be put in.
         Thread.Sleep(3000)
         Windows.Forms.Application.DoEvents()
-        Dim kodai As New List(Of String)
-        For r As Integer = Ws.Cells("cPozymis").Row + 1 To Eilute("4000-01")
-            kodai.Add(Ws.Cells(r, Ws.Cells("cKodas").Column).Text)
-        Next
-        Assert.Single(kodai, Function(k) k.StartsWith("N7-43"))
-        Assert.Equal(Suma(kodai.FindIndex(Function(k) k.StartsWith("N7-43")) + Ws.Cells("cPozymis").Row + 1), Suma(Eilute("4000-01")), 2)
+        Assert.Single(Kodai(), Function(k) k.StartsWith("N7-43"))
+        Assert.DoesNotContain("PRN7-43", Kodai())
+        Assert.Equal(Of Object)(Suma(Kodai().FindIndex(Function(k) k.StartsWith("N7-43")) + Ws.Cells("cPozymis").Row + 1), Ws.Cells(Eilute("4000-01"), Ws.Cells("cSuma").Column).Value)
     End Sub
 
     ''' <summary>estimate.exe started with |N fills the new estimate, saves and closes, leaving no undo copy behind.</summary>

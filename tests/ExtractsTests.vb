@@ -164,10 +164,12 @@ Public Class ExtractsTests
         Langelis(wb.ActiveWorksheet, Eilute(wb.ActiveWorksheet, "Tvirtinimo detalės"), "cPozymis").Value = 55
         wb.Save() : wb.Close()
         Forma.ePozymis.EditValue = "55"
+        Forma.bPagalPozymi.Down = False ' as a second click on the pressed button leaves it
         Samata(Path.Combine(K, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
         Kviesti("ExtractPoz", True)
         Samata(S2, 0, 1, 1)
         Kviesti("ExtractPoz", False)
+        Assert.True(Forma.bPagalPozymi.Down)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
         Assert.Equal({"Tvirtinimo detalės", "Bituminė mastika", "Iš viso:"}, Enumerable.Range(r, 3).Select(Function(i) Langelis(ws, i, "cPavadinimas").Text).ToArray)

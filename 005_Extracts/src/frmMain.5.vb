@@ -292,6 +292,7 @@ Partial Public Class frmMain
                 bMedziagos.Down = False
                 bDarboJegaAtask.Down = False
                 bDarboJegaRed.Down = False
+                bPagalPozymi.Down = True
             End Try
             End If
 

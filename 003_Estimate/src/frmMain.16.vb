@@ -33,6 +33,7 @@ Partial Public Class frmMain
         Do While R1 <= R2
 
             If sht.Cells.Item(R1, sht.Cells("cPozymis").Column).Text = "" Then
+                tR1 = R1
 
                 If IsNumeric(bK4.EditValue) Then sht.Cells.Item(R1, sht.Cells("cKoefNormai").Column).FormulaR1C1 = MyCDbl(bK4.EditValue)
                 If IsNumeric(bK8.EditValue) Then sht.Cells.Item(R1, sht.Cells("cKoefKainai").Column).FormulaR1C1 = MyCDbl(bK8.EditValue)

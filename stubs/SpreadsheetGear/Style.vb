@@ -148,8 +148,12 @@ Namespace SpreadsheetGear
                 Return best
             End If
             Dim p As HSSFPalette = CType(b.X, HSSFWorkbook).GetCustomPalette
-            Dim hc As NPOI.HSSF.Util.HSSFColor = p.FindColor(c.R, c.G, c.B)
-            If hc Is Nothing Then hc = p.FindSimilarColor(c.R, c.G, c.B)
+            Dim hc As NPOI.HSSF.Util.HSSFColor = Nothing, dmin As Integer = Integer.MaxValue
+            For i As Short = 8 To 63
+                Dim t() As Byte = p.GetColor(i).RGB
+                Dim d As Integer = (CInt(t(0)) - c.R) ^ 2 + (CInt(t(1)) - c.G) ^ 2 + (CInt(t(2)) - c.B) ^ 2
+                If d < dmin Then dmin = d : hc = p.GetColor(i)
+            Next
             Return hc.Indexed
         End Function
         Friend Function FromIndex(ByVal b As Wb, ByVal idx As Short) As System.Drawing.Color

@@ -75,6 +75,7 @@ Partial Public Class frmMain
         isOutput = False
         expandForm = False
         Dim TAD As String = ""
+        Dim pavadinimaiPakeisti As Boolean
 
         ' Command line format is "path|flags". "|DEMO" is stripped first so it is not taken as the
         ' flags part. Flags of up to two characters: O keeps the form open, N rewrites and saves
@@ -156,6 +157,7 @@ Partial Public Class frmMain
                     ' patikrinti, ar brėžiniuose buvo išmestas kas nors.
                     Try
                         CheckForChangedNames(FileName)
+                        pavadinimaiPakeisti = .ActiveWorkbook.IsModified
                     Catch ex As Exception
 
                     End Try
@@ -262,9 +264,9 @@ Partial Public Class frmMain
             Try
                 With Me.WorkbookView1
                     .GetLock()
-                    ' The file opens as unmodified even if the name sync above changed cells. The
+                    ' The file opens as unmodified unless the name sync above changed cells. The
                     ' fragment inserts below come after this, so they do count as changes.
-                    .ActiveWorkbook.IsModified = False
+                    .ActiveWorkbook.IsModified = pavadinimaiPakeisti
                     .ReleaseLock()
                 End With
 

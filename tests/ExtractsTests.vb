@@ -105,11 +105,17 @@ Public Class ExtractsTests
         Forma.ExtractWhat = "" : Kviesti("frmMain_Load", Forma, EventArgs.Empty)
         Forma.EstimateToSave = ""
         Kviesti("ExtractMED", True)
+        Assert.Equal({"MoveToTop", "NoSections", "R|Betonas C25/30|21-0045|m3|86|36,21|Betonas C20/25|21-0045|m3|86|36,21|21", "TheEnd"},
+                     Pakeista("cPavadinimas", "Betonas C25/30").Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
+    ''' <summary>Concrete's cell typed over in the extract, then "Pakeitimai į sąmatą": what is printed for estimate.exe.</summary>
+    Private Function Pakeista(ByVal stulpelis As String, ByVal reiksme As Object) As String
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = Eilute(ws, "Betonas C20/25")
-        Langelis(ws, r, "cPavadinimas").Value = "Betonas C25/30"
+        Langelis(ws, r, stulpelis).Value = reiksme
         Forma.DocumentReady = True
-        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {Langelis(ws, r, "cPavadinimas")}, Nothing))
+        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {Langelis(ws, r, stulpelis)}, Nothing))
         Dim isvestis As New StringWriter, senas As TextWriter = Console.Out
         Console.SetOut(isvestis)
         Try
@@ -117,9 +123,8 @@ Public Class ExtractsTests
         Finally
             Console.SetOut(senas)
         End Try
-        Assert.Equal({"MoveToTop", "NoSections", "R|Betonas C25/30|21-0045|m3|86|36,21|Betonas C20/25|21-0045|m3|86|36,21|21", "TheEnd"},
-                     isvestis.ToString.Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries))
-    End Sub
+        Return isvestis.ToString
+    End Function
 
     <Fact>
     Public Sub Darbo_Jega_Kompleksui()
@@ -226,19 +231,7 @@ Public Class ExtractsTests
         Samata(Path.Combine(S, "samata.xls"), 0, 0, 0)
         Forma.EstimateToSave = ""
         Kviesti("ExtractMED", True)
-        Dim ws = Forma.WorkbookView1.ActiveWorksheet
-        Dim r As Integer = Eilute(ws, "Betonas C20/25")
-        Langelis(ws, r, "cKiekis").Value = 40
-        Forma.DocumentReady = True
-        Kviesti("WorkbookView1_RangeChanged", Forma, Activator.CreateInstance(GetType(SpreadsheetGear.Windows.Forms.RangeChangedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {Langelis(ws, r, "cKiekis")}, Nothing))
-        Dim isvestis As New StringWriter, senas As TextWriter = Console.Out
-        Console.SetOut(isvestis)
-        Try
-            Kviesti("bISamata_ItemClick", Forma, Nothing)
-        Finally
-            Console.SetOut(senas)
-        End Try
-        Assert.Contains("R|Betonas C20/25|21-0045|m3|86|40|Betonas C20/25|21-0045|m3|86|36,21|21", isvestis.ToString)
+        Assert.Contains("R|Betonas C20/25|21-0045|m3|86|40|Betonas C20/25|21-0045|m3|86|36,21|21", Pakeista("cKiekis", 40))
     End Sub
 
 End Class

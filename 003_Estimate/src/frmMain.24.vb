@@ -9,6 +9,12 @@ Imports System.Data.SQLite
 Partial Public Class frmMain
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm
 
+    ''' <summary>Whether a header code is an item's companion: "PR" followed by the item's code or, for a
+    ''' variant such as N7-43-1, by its fragment's code N7-43.</summary>
+    Private Function Palydovas(ByVal antraste As String, ByVal kodas As String) As Boolean
+        Return ("PR" & kodas & "-").StartsWith(antraste & "-")
+    End Function
+
     Public Sub ReSetPositions(ByVal dFile As String)
         Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(dFile)
         Dim dLine As String = ""
@@ -52,10 +58,9 @@ Partial Public Class frmMain
                         .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
                     Loop
                     If .Cells(r, .Cells("cPozymis").Column).Text = "" Then
-                        ' A header right below, whose cKodas is "PR" followed by the removed code or,
-                        ' for a variant such as N7-43-1, by its fragment's code N7-43, is removed
-                        ' along with its lines.
-                        If ("PR" & cKodas & "-").StartsWith(.Cells(r, .Cells("cKodas").Column).Text & "-") Then
+                        ' A header right below that is the removed item's companion is removed along
+                        ' with its lines.
+                        If Palydovas(.Cells(r, .Cells("cKodas").Column).Text, cKodas) Then
                             .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
                             Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
                                 .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)

@@ -137,24 +137,22 @@ Namespace SpreadsheetGear
 
     ' Colours: System.Drawing.Color to NPOI (a palette index for .xls, RGB for .xlsx) and back.
     Friend Module Colors
+        ' The nearest colour by RGB distance: of the standard palette for .xlsx, of the workbook's own for .xls.
         Friend Function ToIndex(ByVal b As Wb, ByVal c As System.Drawing.Color) As Short
+            Dim spalvos As IEnumerable(Of (Index As Short, RGB As Byte()))
             If b.IsX Then
-                Dim best As Short = 8, dist As Integer = Integer.MaxValue
-                For Each kv As KeyValuePair(Of Integer, NPOI.HSSF.Util.HSSFColor) In NPOI.HSSF.Util.HSSFColor.GetIndexHash
-                    Dim t() As Byte = kv.Value.RGB
-                    Dim d As Integer = (CInt(t(0)) - c.R) ^ 2 + (CInt(t(1)) - c.G) ^ 2 + (CInt(t(2)) - c.B) ^ 2
-                    If d < dist AndAlso kv.Key < 64 Then dist = d : best = CShort(kv.Key)
-                Next
-                Return best
+                spalvos = NPOI.HSSF.Util.HSSFColor.GetIndexHash.Where(Function(kv) kv.Key < 64).Select(Function(kv) (CShort(kv.Key), kv.Value.RGB))
+            Else
+                Dim p As HSSFPalette = CType(b.X, HSSFWorkbook).GetCustomPalette
+                spalvos = Enumerable.Range(8, 56).Select(Function(i) (CShort(i), p.GetColor(CShort(i)).RGB))
             End If
-            Dim p As HSSFPalette = CType(b.X, HSSFWorkbook).GetCustomPalette
-            Dim hc As NPOI.HSSF.Util.HSSFColor = Nothing, dmin As Integer = Integer.MaxValue
-            For i As Short = 8 To 63
-                Dim t() As Byte = p.GetColor(i).RGB
+            Dim best As Short = 8, dist As Integer = Integer.MaxValue
+            For Each hc In spalvos
+                Dim t() As Byte = hc.RGB
                 Dim d As Integer = (CInt(t(0)) - c.R) ^ 2 + (CInt(t(1)) - c.G) ^ 2 + (CInt(t(2)) - c.B) ^ 2
-                If d < dmin Then dmin = d : hc = p.GetColor(i)
+                If d < dist Then dist = d : best = hc.Index
             Next
-            Return hc.Indexed
+            Return best
         End Function
         Friend Function FromIndex(ByVal b As Wb, ByVal idx As Short) As System.Drawing.Color
             Dim hc As NPOI.HSSF.Util.HSSFColor = Nothing

@@ -87,10 +87,14 @@ Namespace SpreadsheetGear.Windows.Forms
         Friend View As WorkbookView
         Public ReadOnly Property CanUndo As Boolean
             Get
-                Steps.RemoveAll(Function(s) Not View.Holds(s.Areas(0).B))
-                Return Steps.Count > 0
+                Return Live(Steps)
             End Get
         End Property
+        ' Drops the steps whose sheet the view no longer holds; True while one is left.
+        Private Function Live(ByVal l As List(Of ViewStep)) As Boolean
+            l.RemoveAll(Function(s) Not View.Holds(s.Areas(0).B))
+            Return l.Count > 0
+        End Function
         Public Sub Undo()
             If CanUndo Then Turn(Steps, Redos)
         End Sub
@@ -103,8 +107,7 @@ Namespace SpreadsheetGear.Windows.Forms
         End Sub
         Public ReadOnly Property CanRedo As Boolean
             Get
-                Redos.RemoveAll(Function(s) Not View.Holds(s.Areas(0).B))
-                Return Redos.Count > 0
+                Return Live(Redos)
             End Get
         End Property
         Public Sub Redo()

@@ -9,10 +9,28 @@ Imports System.Data.SQLite
 Partial Public Class frmMain
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm
 
-    ''' <summary>Whether a header code is an item's companion: "PR" followed by the item's code or, for a
-    ''' variant such as N7-43-1, by its fragment's code N7-43.</summary>
-    Private Function Palydovas(ByVal antraste As String, ByVal kodas As String) As Boolean
-        Return ("PR" & kodas & "-").StartsWith(antraste & "-")
+    ''' <summary>Deletes the item at row r with its lines and, right below, its companion header with its lines;
+    ''' True when there was a companion.</summary>
+    Private Function SalintiIkaini(ByVal ws As IWorksheet, ByVal r As Long) As Boolean
+        With ws
+            Dim cKodas As String = .Cells(r, .Cells("cKodas").Column).Text
+            .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
+            Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
+                .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
+            Loop
+            If .Cells(r, .Cells("cPozymis").Column).Text = "" Then
+                ' The companion's cKodas is "PR" followed by the removed code or, for a variant
+                ' such as N7-43-1, by its fragment's code N7-43.
+                If ("PR" & cKodas & "-").StartsWith(.Cells(r, .Cells("cKodas").Column).Text & "-") Then
+                    .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
+                    Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
+                        .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
+                    Loop
+                    Return True
+                End If
+            End If
+        End With
+        Return False
     End Function
 
     Public Sub ReSetPositions(ByVal dFile As String)
@@ -35,7 +53,6 @@ Partial Public Class frmMain
             End If
 
             Dim ResultCoefficients As String
-            Dim cKodas As String
 
             ' Every row reached passes this test, so the loop ends only at "4000-01".
             Do While r > .Cells("cPozymis").Row
@@ -49,25 +66,10 @@ Partial Public Class frmMain
                         If nednr Then dLine = sr.ReadLine
                         GoTo NextRow
                     End If
-                    cKodas = .Cells(r, .Cells("cKodas").Column).Text
                     ' Read before the rows are deleted, because the header that holds them is gone
                     ' once the new lines are inserted.
                     ResultCoefficients = GetCoefficientString(.Workbook.ActiveWorksheet, r)
-                    .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
-                    Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
-                        .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
-                    Loop
-                    If .Cells(r, .Cells("cPozymis").Column).Text = "" Then
-                        ' A header right below that is the removed item's companion is removed along
-                        ' with its lines.
-                        If Palydovas(.Cells(r, .Cells("cKodas").Column).Text, cKodas) Then
-                            .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
-                            Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
-                                .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
-                            Loop
-                            nednr = True
-                        End If
-                    End If
+                    If SalintiIkaini(WorkbookView1.ActiveWorksheet, r) Then nednr = True
                     ' The new lines go in where the old position stood.
                     .Cells(r, 1).Select()
                     GoTo skip

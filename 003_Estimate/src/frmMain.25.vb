@@ -81,11 +81,7 @@ Partial Public Class frmMain
             With WorkbookView1.ActiveWorksheet
                 If .UsedRange.RowCount > nEil Then
                     pRow = pRow + .UsedRange.RowCount - nEil
-                    ' Its companion header right below goes with it, as in AUTOG.
-                    Dim sKodas As String = .Cells(pRow, .Cells("cKodas").Column).Text
-                    Do
-                        .Cells(pRow, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
-                    Loop While (Val(.Cells(pRow, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(pRow, .Cells("cPozymis").Column).Text) < 100) Or (.Cells(pRow, .Cells("cPozymis").Column).Text = "" And Palydovas(.Cells(pRow, .Cells("cKodas").Column).Text, sKodas))
+                    SalintiIkaini(WorkbookView1.ActiveWorksheet, pRow)
                 End If
             End With
         Catch ex As Exception

@@ -545,7 +545,8 @@ Public Class EstimateTests
         Assert.Equal("#0,000", Ws.Cells(i + 5, c).NumberFormat)
     End Sub
 
-    ''' <summary>A value typed into a cell: "Atgal" takes it back and "Pirmyn" puts it in again.</summary>
+    ''' <summary>A value typed into a cell: "Atgal" takes it back and "Pirmyn" puts it in again; after a row
+    ''' inserted above it, "Atgal" takes the row out and leaves the typed value in its cell.</summary>
     <Fact>
     Public Sub Irasyta_Reiksme_Atsaukiama_Ir_Grazinama()
         Atidaryti()
@@ -560,6 +561,13 @@ Public Class EstimateTests
         Assert.Equal(pries, langas.Text)
         Forma.bRedo.PerformClick()
         Assert.Equal("Kita", langas.Text)
+        Dim r As Integer = langas.Row, c As Integer = langas.Column
+        Dim toliau As String = Ws.Cells(r + 1, c).Text
+        langas.Select()
+        Forma.bInsertRow.PerformClick()
+        Forma.bUndo.PerformClick()
+        Assert.Equal("Kita", Ws.Cells(r, c).Text)
+        Assert.Equal(toliau, Ws.Cells(r + 1, c).Text)
     End Sub
 
 End Class

@@ -443,7 +443,7 @@ Namespace SpreadsheetGear
             Else
                 Shifter.ShiftBand(W, False, C1, ColumnCount, R1, R2)
             End If
-            B.Changed()
+            B.Changed() : Ws.Moves += 1 : W.Moved = Ws.Moves
         End Sub
         Public Sub Delete() Implements IRange.Delete
             Delete(If(IsEntireColumns AndAlso Not IsEntireRows, DeleteShiftDirection.Left, If(Not IsEntireRows AndAlso RowCount > ColumnCount, DeleteShiftDirection.Left, DeleteShiftDirection.Up)))
@@ -458,7 +458,7 @@ Namespace SpreadsheetGear
             Else
                 Shifter.ShiftBand(W, False, C1, -ColumnCount, R1, R2)
             End If
-            B.Changed()
+            B.Changed() : Ws.Moves += 1 : W.Moved = Ws.Moves
         End Sub
         Public Sub Clear() Implements IRange.Clear
             UnMerge()

@@ -488,6 +488,9 @@ Namespace SpreadsheetGear
         Friend ReadOnly B As Wb
         Friend S As NP.ISheet
         Friend ReadOnly Win As WindowInfoImpl
+        ' The count of row and column moves on all sheets, and its value at this sheet's last move.
+        Friend Shared Moves As Integer
+        Friend Moved As Integer
 
         Friend Sub New(ByVal b As Wb, ByVal s As NP.ISheet)
             Me.B = b : Me.S = s : Win = New WindowInfoImpl(Me)

@@ -47,6 +47,7 @@ Namespace SpreadsheetGear.Windows.Forms
     ' One user command of the view, kept for undo: the cells of the areas it changed as they were.
     Friend Class ViewStep
         Friend ReadOnly Areas As New List(Of Rng), Snaps As New List(Of List(Of Shifter.Snap)), Merges As New List(Of List(Of CellRangeAddress))
+        Friend ReadOnly At As Integer = Ws.Moves
         Friend Sub Take(ByVal r As Rng)
             Dim l As New List(Of Shifter.Snap)
             For Each c As NP.ICell In r.CellList(False)
@@ -90,9 +91,10 @@ Namespace SpreadsheetGear.Windows.Forms
                 Return Live(Steps)
             End Get
         End Property
-        ' Drops the steps whose sheet the view no longer holds; True while one is left.
+        ' Drops the steps whose sheet the view no longer holds or whose rows or columns moved since
+        ' (their cells are elsewhere now); True while one is left.
         Private Function Live(ByVal l As List(Of ViewStep)) As Boolean
-            l.RemoveAll(Function(s) Not View.Holds(s.Areas(0).B))
+            l.RemoveAll(Function(s) Not View.Holds(s.Areas(0).B) OrElse s.Areas.Any(Function(r) r.W.Moved > s.At))
             Return l.Count > 0
         End Function
         Public Sub Undo()

@@ -182,9 +182,9 @@ Public Class EstimateTests
     ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row, with its companion PRN7-43 after it when asked.</summary>
     Private Shared Sub IterptiIsDB(Optional ByVal suPR As Boolean = False)
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
-        Dim linija As String = "I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
+        Dim linija As String = "I|Sienų mūrijimas iš keraminių blokelių|N7-43|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
         ' The picker's second line for N7-43: the companion, its quantity that of the item six rows up.
-        Dim pr As String = "I|Pagrindiniai resursai: Skiedinio maišyklė, 80 l, Inventoriniai pastoliai|PRN7-43|m3|=R[-6]C|1|1|{Q=1;STOR=38;ARMUOTI=1}~Skiedinio maišyklė, 80 l|E0301|maš.h|=U9*O9*O8*P9*Q9*R9/Valiuta_Kursas|72|E0301|1|1|1|1|1|1|0,02|11,39424~Inventoriniai pastoliai|I0101|m2|=U10*O10*O8*P10*Q10*R10/Valiuta_Kursas|90|I0101|1|1|1|1|1|1|1,5|3,038464~"
+        Dim pr As String = "I|Pagrindiniai resursai: Skiedinio maišyklė, 80 l, Inventoriniai pastoliai|PRN7-43|m3|=R[-6]C|1,52|1|{Q=1;STOR=38;ARMUOTI=1}~Skiedinio maišyklė, 80 l|E0301|maš.h|=U9*O9*O8*P9*Q9*R9/Valiuta_Kursas|72|E0301|1|1|1|1|1|1|0,02|11,39424~Inventoriniai pastoliai|I0101|m2|=U10*O10*O8*P10*Q10*R10/Valiuta_Kursas|90|I0101|1|1|1|1|1|1|1,5|3,038464~"
         For Each l As String In If(suPR, {linija, pr}, {linija})
             Ws.Cells(Eilute("4000-01"), 0).Select()
             Dim args As Object = GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({l})
@@ -198,7 +198,7 @@ Public Class EstimateTests
         IterptiIsDB()
         Dim r As Integer = Eilute("4000-01")
         Dim i As Integer = r - 6
-        Assert.Equal("N7-43-1", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
+        Assert.Equal("N7-43", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
         ' The default methodology rounds norms, prices and sums to one decimal:
         ' 3,1 x 10,1 + 25 x 2,2 + 0,1 x 98 + 3 x 1,1 + 1 x 3,5 = 102,9
         Assert.Equal(102.9, Suma(i), 2)
@@ -357,7 +357,7 @@ Public Class EstimateTests
         Assert.Equal(pries, Suma(i + 1), 2)
     End Sub
 
-    ''' <summary>The scaffolding (90) of companion PRN7-43 of an item of quantity 10, a placeholder item after them, goes to the section "Įrengimai" with its quantity 15 and the totals stay.</summary>
+    ''' <summary>The scaffolding (90) of companion PRN7-43 of an item of quantity 10, a placeholder item after them, goes to the section "Įrengimai" with its quantity 1,5 x 1,52 x 10 = 22,8 and the totals stay.</summary>
     <Fact>
     Public Sub Irengimai_Perkeliami_I_Skyriu()
         Atidaryti()
@@ -368,7 +368,7 @@ Public Class EstimateTests
         Forma.bSeparateEquipment.PerformClick()
         Assert.True(Eilute("90") > Eilute("1100"))
         Assert.True(Eilute("1100-01") < Eilute("4000-01"))
-        Assert.Equal(Of Object)(15.0, Ws.Cells(Eilute("90"), Ws.Cells("cKiekis").Column).Value)
+        Assert.Equal(22.8, CDbl(Ws.Cells(Eilute("90"), Ws.Cells("cKiekis").Column).Value), 6)
         Assert.Equal(viso, Suma(Eilute("4000-15")), 2)
     End Sub
 
@@ -449,26 +449,31 @@ Public Class EstimateTests
         Return l
     End Function
 
-    ''' <summary>AUTOG re-picks a variant item by its own code from the price database (N7-43-1 of fragment N7-43) in its place; the old item's companion PRN7-43 goes with it.</summary>
+    ''' <summary>AUTOG re-picks item N7-43 (38 cm, with armature) by its own code and parameters from the price database in its place: unchanged prices give back the same item, norms and companion PRN7-43, and the item after them stays.</summary>
     <Fact>
-    Public Sub Perrinkimas_Randa_Varianto_Ikaini()
+    Public Sub Perrinkimas_Grazina_Ta_Pati_Ikaini_Su_Palydovu()
         Atidaryti()
         IterptiIsDB(True)
-        Dim i As Integer = Eilute("4000-01") - 9
+        Ikainis()
+        Ws.Cells(Eilute("4000-01") - 3, Ws.Cells("cBazineKaina").Column).Value = 10
+        Dim i As Integer = Eilute("4000-01") - 13
+        Dim kodaiPries As List(Of String) = Kodai()
+        Dim viso As Double = Suma(Eilute("4000-01"))
         Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Value = "Senas"
         Forma.BarButtonItem7.PerformClick()
-        Assert.Equal("Keraminių blokelių sienos", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
-        Assert.Equal("N7-43-1", Ws.Cells(i, Ws.Cells("cKodas").Column).Text)
-        Assert.DoesNotContain("PRN7-43", Kodai())
-        Assert.Equal(Of Object)(Suma(i), Ws.Cells(Eilute("4000-01"), Ws.Cells("cSuma").Column).Value)
+        Assert.Equal("Sienų mūrijimas iš keraminių blokelių", Ws.Cells(i, Ws.Cells("cPavadinimas").Column).Text)
+        Assert.Equal(kodaiPries, Kodai())
+        Assert.Equal(viso, Suma(Eilute("4000-01")), 2)
     End Sub
 
-    ''' <summary>AUTOP re-picks the variant item N7-43-1 in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one and its companion PRN7-43.</summary>
+    ''' <summary>AUTOP re-picks item N7-43 in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one and its companion PRN7-43: unchanged, the same item, norms and companion come back.</summary>
     <Fact>
     Public Sub Perrinkimas_Su_Parametrais_Pakeicia_Ikaini()
         Atidaryti()
         IterptiIsDB(True)
         Dim i As Integer = Eilute("4000-01") - 9
+        Dim kodaiPries As List(Of String) = Kodai()
+        Dim viso As Double = Suma(Eilute("4000-01"))
         Ws.Cells(i, 0).Select()
         Dim xdotool As Func(Of String, String) = Function(a)
                                                      Using p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", a) With {.UseShellExecute = False, .RedirectStandardOutput = True})
@@ -487,9 +492,8 @@ Public Class EstimateTests
         ' Lines that arrive after the handler returns would still be put in.
         Thread.Sleep(3000)
         Windows.Forms.Application.DoEvents()
-        Assert.Single(Kodai(), Function(k) k.StartsWith("N7-43"))
-        Assert.DoesNotContain("PRN7-43", Kodai())
-        Assert.Equal(Of Object)(Suma(Kodai().FindIndex(Function(k) k.StartsWith("N7-43")) + Ws.Cells("cPozymis").Row + 1), Ws.Cells(Eilute("4000-01"), Ws.Cells("cSuma").Column).Value)
+        Assert.Equal(kodaiPries, Kodai())
+        Assert.Equal(viso, Suma(Eilute("4000-01")), 2)
     End Sub
 
     ''' <summary>estimate.exe started with |N fills the new estimate, saves and closes, leaving no undo copy behind.</summary>

@@ -104,7 +104,7 @@ Public Class InsertFromDBTests
         Dim f As frmMain = Picker()
         dbProcs.LoadFragmentas("N7-43")
         Dim ws As SpreadsheetGear.IWorksheet = InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet
-        Assert.Equal("N7-43-1", ws.Cells("B2").Text)
+        Assert.Equal("N7-43", ws.Cells("B2").Text)
         Assert.Equal(38.0, ws.Cells("T" & Row("M1203")).Value)
         Assert.Equal(3, InsertFromDB.My.MyProject.Forms.Koeficientai.CheckedListBox1.Items.Count)
         Assert.Equal(3, InsertFromDB.My.MyProject.Forms.frmDarbuSudetis.lDarbuSudetis.Items.Count)
@@ -156,7 +156,7 @@ Public Class InsertFromDBTests
         dbProcs.LoadFragmentas("N7-43")
         Dim lines As String() = Run(f, "Button1_Click_1")
         Assert.Equal(2, lines.Length)
-        Assert.StartsWith("I|Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=25;ARMUOTI=0}~", lines(0))
+        Assert.StartsWith("I|Sienų mūrijimas iš keraminių blokelių|N7-43|m3|1|1|1|{Q=1;STOR=25;ARMUOTI=0}~", lines(0))
         Assert.Contains("|M1203|vnt.|", lines(0))
         Assert.StartsWith("I|Pagrindiniai resursai: ", lines(1))
     End Sub
@@ -172,7 +172,7 @@ Public Class InsertFromDBTests
         Assert.Equal("N7-43 Sienų mūrijimas iš keraminių blokelių", found(0))
         Assert.Equal("F DATABASES/NB.db3", f._DBTree.Nodes(0).Tag)
         dbProcs.LoadFragmentas("N7-4*")
-        Assert.Equal({"N7-43", "N7-43-1", "N7-43", "N7-43-1"}, Texts(f._DBTree.Nodes).ConvertAll(Function(s) s.Split(" "c)(0)))
+        Assert.Equal({"N7-43", "N7-43"}, Texts(f._DBTree.Nodes).ConvertAll(Function(s) s.Split(" "c)(0)))
     End Sub
 
     <Fact>
@@ -245,19 +245,26 @@ Public Class InsertFromDBTests
     Public Sub Job9_AutoGeneralWritesTheRecordsEstimateReadsBack()
         Dim exe As String = IO.Path.Combine(Application.StartupPath, "InsertFromDB.exe")
         Dim input As String = IO.Path.Combine(IO.Path.GetTempPath(), "datatoautogeneral.txt")
-        IO.File.WriteAllLines(input, {"EUR|3,4528", "N7-43|{STOR=38;ARMUOTI=1}", "N0-0"})
         Dim result As String = IO.Path.Combine(Application.StartupPath, "datafromautogeneral.txt")
-        IO.File.Delete(result)
-        Dim psi As New ProcessStartInfo("mono", """" & exe & """ ""EUR|3,4528/AUTOG" & input & """")
-        psi.UseShellExecute = False
-        psi.WorkingDirectory = Root
-        Using p As Process = Process.Start(psi)
-            Assert.True(p.WaitForExit(120000))
-        End Using
-        Dim lines As String() = IO.File.ReadAllLines(result)
-        Assert.StartsWith("Keraminių blokelių sienos|N7-43-1|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~", lines(0))
+        Dim atsakymas As Func(Of String, String()) = Function(eilute)
+                                                         IO.File.WriteAllLines(input, {"EUR|3,4528", eilute, "N0-0"})
+                                                         IO.File.Delete(result)
+                                                         Dim psi As New ProcessStartInfo("mono", """" & exe & """ ""EUR|3,4528/AUTOG" & input & """")
+                                                         psi.UseShellExecute = False
+                                                         psi.WorkingDirectory = Root
+                                                         Using p As Process = Process.Start(psi)
+                                                             Assert.True(p.WaitForExit(120000))
+                                                         End Using
+                                                         Return IO.File.ReadAllLines(result)
+                                                     End Function
+        Dim lines As String() = atsakymas("N7-43|{Q=12,8;STOR=38;ARMUOTI=1}")
+        Assert.StartsWith("Sienų mūrijimas iš keraminių blokelių|N7-43|m3|12,8|1|1|{Q=12,8;STOR=38;ARMUOTI=1}~", lines(0))
         Assert.Contains("|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|", lines(0))
+        Assert.Contains("|PRN7-43|m3|=R[-6]C|1,52|1|{Q=12,8;STOR=38;ARMUOTI=1}~", lines(1))
         Assert.Equal({".", "Nothing"}, {lines(2), lines(3)})
+        ' The item sent back as estimate sends it, by its own code with the parameters it came with, comes back the same.
+        Dim laukai As String() = lines(0).Split("|"c)
+        Assert.Equal(lines, atsakymas(laukai(1) & "|" & laukai(6).Split("~"c)(0)))
     End Sub
 
     <Fact>
@@ -265,7 +272,7 @@ Public Class InsertFromDBTests
         Dim f As frmMain = Picker()
         ' As estimate sends it after /AUTOP for an item without a parameter field.
         dbProcs.AutoChangeParams("EUR|1|N7-43")
-        Assert.Equal("N7-43-1", InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet.Cells("B2").Text)
+        Assert.Equal("N7-43", InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet.Cells("B2").Text)
     End Sub
 
     <Fact>

@@ -19,9 +19,8 @@ Partial Public Class frmMain
                 .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
             Loop
             If .Cells(r, .Cells("cPozymis").Column).Text = "" Then
-                ' The companion's cKodas is "PR" followed by the removed code or, for a variant
-                ' such as N7-43-1, by its fragment's code N7-43.
-                If ("PR" & cKodas & "-").StartsWith(.Cells(r, .Cells("cKodas").Column).Text & "-") Then
+                ' The companion's cKodas is "PR" followed by the removed code.
+                If .Cells(r, .Cells("cKodas").Column).Text = "PR" & cKodas Then
                     .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
                     Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
                         .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
@@ -36,7 +35,6 @@ Partial Public Class frmMain
     Public Sub ReSetPositions(ByVal dFile As String)
         Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(dFile)
         Dim dLine As String = ""
-        Dim nednr As Boolean = False
 
         WorkbookView1.GetLock()
 
@@ -60,16 +58,16 @@ Partial Public Class frmMain
                 If s = "4000-01" Then Exit Do
                 If s = "" Then
                     ' Each position header takes one line of the file; "Nothing" leaves that
-                    ' position as it is.
+                    ' position as it is. A removed companion's line is taken by the companion put
+                    ' back in its place.
                     dLine = sr.ReadLine
                     If dLine = "Nothing" Then
-                        If nednr Then dLine = sr.ReadLine
                         GoTo NextRow
                     End If
                     ' Read before the rows are deleted, because the header that holds them is gone
                     ' once the new lines are inserted.
                     ResultCoefficients = GetCoefficientString(.Workbook.ActiveWorksheet, r)
-                    If SalintiIkaini(WorkbookView1.ActiveWorksheet, r) Then nednr = True
+                    SalintiIkaini(WorkbookView1.ActiveWorksheet, r)
                     ' The new lines go in where the old position stood.
                     .Cells(r, 1).Select()
                     GoTo skip

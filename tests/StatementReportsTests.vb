@@ -241,9 +241,20 @@ Public Class StatementReportsTests
                                                                lapas = CType(pc.GetPreviewPageInfo()(0).Image, System.Drawing.Bitmap)
                                                                PP.Close()
                                                            End Sub)
-        ' The last rows' grey borders end under their "Liko atlikti:", as on the printed page.
-        Dim apacia = Function(riba As Single) Enumerable.Range(0, lapas.Height).Last(Function(y) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < riba))
-        Assert.InRange(apacia(0.95F) - apacia(0.3F), 0, 10)
+        ' Border lines: pixel rows with a long grey run. The last row's text ("Liko atlikti:" and its sums)
+        ' lies between its upper and lower border, as on screen, not crossed by the lower one.
+        Dim linija = Function(y As Integer)
+                         Dim ilgis As Integer = 0
+                         For x As Integer = 0 To lapas.Width - 1
+                             ilgis = If(lapas.GetPixel(x, y).GetBrightness() < 0.95F, ilgis + 1, 0)
+                             If ilgis >= 100 Then Return True
+                         Next
+                         Return False
+                     End Function
+        Dim linijos As List(Of Integer) = Enumerable.Range(0, lapas.Height).Where(linija).ToList()
+        Dim apacia As Integer = linijos.Last, virsus As Integer = linijos.Last(Function(y) y < apacia - 1)
+        Dim tekstas As List(Of Integer) = Enumerable.Range(virsus + 1, apacia + 5 - virsus).Where(Function(y) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3)).ToList()
+        Assert.InRange(tekstas.Last, virsus + 1, apacia - 1)
     End Sub
 
     <Fact>

@@ -131,7 +131,8 @@ Namespace SpreadsheetGear.Drawing.Printing
         End Sub
 
         ' Drawn in points: the printer surface of Mono places text in points whatever the page unit;
-        ' the preview's page is a bitmap of 1/100 inch pixels, where text is placed in pixels.
+        ' the preview's page is a bitmap of 1/100 inch pixels, where text is placed in pixels. On both
+        ' a font is laid out in its screen pixels taken as points, so fonts are drawn at 3/4 size.
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
             If At >= Pages.Count Then e.HasMorePages = False : Return
@@ -147,7 +148,7 @@ Namespace SpreadsheetGear.Drawing.Printing
             For Each c As Integer In p.Cols
                 cols.Add(c, x, ColPt(ws, c) * p.Zoom) : x += ColPt(ws, c) * p.Zoom
             Next
-            ViewPaint.Paint(g, ws, rows, cols, p.Zoom, 0.75F * p.Zoom, ws.S.IsPrintGridlines, False)
+            ViewPaint.Paint(g, ws, rows, cols, 0.75F * p.Zoom, 0.75F * p.Zoom, ws.S.IsPrintGridlines, False)
             Dim hf As New Dictionary(Of String, String) From {{"P", p.Number.ToString}, {"N", p.Count.ToString}, {"A", ws.Name}, {"F", ws.B.Name},
                 {"Z", IO.Path.GetDirectoryName(ws.B.FullName) & IO.Path.DirectorySeparatorChar}, {"D", Now.ToString("d", ws.B.Culture)}, {"T", Now.ToString("t", ws.B.Culture)}}
             Dim ps As IPageSetup = ws.PageSetup
@@ -197,7 +198,7 @@ Namespace SpreadsheetGear.Drawing.Printing
                     i = j + 1
                 End If
             End While
-            Using f As New Font(name, Math.Max(1, size), st, GraphicsUnit.Point)
+            Using f As New Font(name, Math.Max(1, size) * 0.75F, st, GraphicsUnit.Point)
                 g.DrawString(sb.ToString, f, Brushes.Black, rc, sf)
             End Using
         End Sub

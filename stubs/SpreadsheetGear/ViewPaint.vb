@@ -36,13 +36,9 @@ Namespace SpreadsheetGear
     End Class
 
     Friend Module ViewPaint
-        ' Measures text in points for the printer surface, whose own measures are whole points.
-        Private ReadOnly Meter As Graphics = MakeMeter()
-        Private Function MakeMeter() As Graphics
-            Dim m As Graphics = Graphics.FromImage(New Bitmap(1, 1))
-            m.PageUnit = GraphicsUnit.Point
-            Return m
-        End Function
+        ' Measures text for the printer surface, whose own measures are whole points: in a font's
+        ' pixels, the units Mono lays text out in there.
+        Private ReadOnly Meter As Graphics = Graphics.FromImage(New Bitmap(1, 1))
 
         ' Column width and row height in points (0 when hidden); a character is 7 pixels wide.
         Friend Function ColPt(ByVal ws As Ws, ByVal c As Integer) As Single

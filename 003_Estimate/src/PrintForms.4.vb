@@ -202,7 +202,7 @@ Partial Module PrintForms
 
                     ElseIf (Val(kam) >= 1000 And Val(kam) < 3000) And CType(PrintForms_parameters.Rows2, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked Then
                         'salyga ar irasyti eilute
-                        If InStr(kam, "-") > 0 AndAlso CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value = 0) Then
+                        If InStr(kam, "-") > 0 AndAlso CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked AndAlso (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value = 0) Then
                             ' A dashed marker with a zero sum, when ZeroSums item 1 is checked, is
                             ' not copied. Instead it deletes the row last recorded for its band:
                             ' PozEil for 1000–1999, PozEil3 for 2000–2999. The delete shifts the

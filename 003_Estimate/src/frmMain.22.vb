@@ -141,7 +141,7 @@ Partial Public Class frmMain
                     m = m & "|" & .Cells(currentrow, .Cells("cKodas").Column).Text & _
                             "}" & .Cells(currentrow, .Cells("cPavadinimas").Column).Text & _
                             "}" & .Cells(currentrow, .Cells("cMatoVnt").Column).Text & _
-                            "}" & .Cells(currentrow, .Cells("cNorma").Column).Text & _
+                            "}" & .Cells(currentrow, .Cells("cNorma").Column).Value & _
                             "}" & .Cells(currentrow, .Cells("cKaina").Column).Text & _
                             "}" & .Cells(currentrow, .Cells("cPozymis").Column).Text & _
                             "}" & .Cells(currentrow, .Cells("cKainosKodas").Column).Text & _

@@ -58,7 +58,7 @@ Partial Module dbProcs
                     .Cells("P" & iRow).Value = 1
                     .Cells("Q" & iRow).Value = 1
                     .Cells("R" & iRow).Value = 1
-                    .Cells("B" & iRow).FormulaR1C1 = DataReader.Item(1)
+                    .Cells("B" & iRow).Value = DataReader.Item(1)
                     LoadIkainioResursas(conn, DataReader.Item(1))
                 End With
             End With

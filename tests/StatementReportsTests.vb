@@ -228,6 +228,25 @@ Public Class StatementReportsTests
     End Sub
 
     <Fact>
+    Public Sub Tuscia_Data_Nerodoma_Siandiena_Parenkama()
+        ' The first start: no period saved, "Nuo" gets the settings' empty date.
+        Forma.BarEditItem2.EditValue = New Date()
+        Dim langas As IntPtr = Forma.RibbonControl.Handle
+        Dim rasti As Func(Of System.Windows.Forms.Control, System.Windows.Forms.Control) = Nothing
+        rasti = Function(c) If(TypeOf c Is DevExpress.XtraEditors.DateEdit AndAlso CType(c, DevExpress.XtraEditors.DateEdit).Properties Is Forma.RepositoryItemDateEdit1, c,
+                               c.Controls.Cast(Of System.Windows.Forms.Control)().Select(rasti).FirstOrDefault(Function(k) k IsNot Nothing))
+        Dim d = rasti(Forma).Controls.OfType(Of System.Windows.Forms.DateTimePicker)().First()
+        langas = d.Handle   ' the picker shows its text once it has its window
+        Assert.Equal("", d.Text.Trim())
+        ' The user opens its calendar, which stands on today, and closes it there: today is the date.
+        Dim spausti As Action = Sub() d.GetType().GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, d.Width - 5, d.Height \ 2, 0)})
+        spausti()
+        spausti()
+        Assert.Equal(Date.Today, Forma.BarEditItem2.EditValue)
+        Assert.Equal(Date.Today.ToShortDateString(), d.Text)
+    End Sub
+
+    <Fact>
     Public Sub Perziuroje_Remeliai_Ties_Tekstu()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         GatherData.CreateNew(Duomenys())

@@ -688,18 +688,27 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
         Protected Overrides Function CreateInner() As Control
-            _picker = New DateTimePicker With {.Format = DateTimePickerFormat.Short}
+            _picker = New DateTimePicker With {.Format = DateTimePickerFormat.Custom, .CustomFormat = " "}
             AddHandler _picker.ValueChanged, Sub() UserValue(_picker.Value.Date)
+            ' Mono raises no CloseUp: the date the calendar opens on (today, when empty) is taken as it opens, so it too can be picked.
+            AddHandler _picker.DropDown, Sub() UserValue(_picker.Value.Date)
             Return _picker
         End Function
+        Protected Overrides Sub OnEditValueChanged()
+            ValueToInner()
+            MyBase.OnEditValueChanged()
+        End Sub
         Protected Overrides Sub ApplyProperties()
             If _picker IsNot Nothing Then _picker.Enabled = Not Properties.ReadOnly
         End Sub
         Protected Overrides Function AutoHeightValue() As Integer
             Return If(_picker Is Nothing, 0, _picker.PreferredHeight + 2)
         End Function
+        ''' <summary>Shows the date, or nothing while EditValue holds none the picker can (Nothing, the empty Date.MinValue).</summary>
         Protected Overrides Sub ValueToInner()
-            If TypeOf EditValue Is Date AndAlso CDate(EditValue) >= _picker.MinDate AndAlso CDate(EditValue) <= _picker.MaxDate Then _picker.Value = CDate(EditValue)
+            Dim yra = TypeOf EditValue Is Date AndAlso CDate(EditValue) >= _picker.MinDate AndAlso CDate(EditValue) <= _picker.MaxDate
+            If yra Then _picker.Value = CDate(EditValue)
+            _picker.Format = If(yra, DateTimePickerFormat.Short, DateTimePickerFormat.Custom)
         End Sub
         Public Property DateTime As Date
             Get

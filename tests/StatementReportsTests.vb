@@ -166,6 +166,9 @@ Public Class StatementReportsTests
             End While
             ' S1 without VAT since the start: 1300,40 + 1300,30.
             Assert.Equal(2600.7, CDbl(ws.Cells(r, ws.Cells("cNuoStatybosPradzios").Column).Value), 2)
+            ' The totals show money as the rows do: the estimates with VAT, 2662,97 + 5568,42 + 4841,21, and their VAT.
+            Assert.Equal(13072.6.ToString("0.00"), ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cSamatineVerte").Column).Text)
+            Assert.Equal(2268.8.ToString("0.00"), ws.Cells(ws.Cells("PVM").Row, ws.Cells("cSamatineVerte").Column).Text)
         Finally
             RemoveHandler F3.Shown, Uzverti
             RemoveHandler F3.Activated, Uzverti

@@ -155,6 +155,8 @@ Public Class ExportImportTests
         Assert.Equal("E6-5", ws.Cells(13, 2).Text)
         Assert.Equal("1-04", ws.Cells(14, 2).Text)
         Assert.Equal("Pamatai", ws.Cells("B8").Text)
+        ' The header's "Suma:" carries the estimate's sum.
+        Assert.Equal(suma, CDbl(ws.Cells("val").Value), 2)
         Assert.Equal(0.21, CDbl(ws.Cells(29, 9).Value), 3)
         Forma.dFileOpen.FileName = astera
         Import.xlsDocLoaded = False

@@ -357,6 +357,7 @@ Partial Module Export
         frmDOC.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", wks.Cells("Objektas").Cells(0, 0).Text, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
         frmDOC.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", wks.Cells("Samata").Cells(0, 0).Text, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
         frmDOC.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@KainuLygis", wks.Cells("KainuLygis").Cells(0, 0).Text, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, False)
+        frmDOC.WorkbookView1.ActiveWorksheet.Cells("val").Value = wks.Cells("SumaAntrasteje").Value
 
         ' Saved in the Excel 97-2003 format over the copy made from the template.
         frmDOC.WorkbookView1.ActiveWorkbook.SaveAs(FileName, SpreadsheetGear.FileFormat.Excel8)

@@ -166,6 +166,9 @@ Public Class StatementReportsTests
             End While
             ' S1 without VAT since the start: 1300,40 + 1300,30.
             Assert.Equal(2600.7, CDbl(ws.Cells(r, ws.Cells("cNuoStatybosPradzios").Column).Value), 2)
+            ' The totals show money as the rows do: the estimates with VAT, 2662,97 + 5568,42 + 4841,21, and their VAT.
+            Assert.Equal(13072.6.ToString("0.00"), ws.Cells(ws.Cells("IsVisoSuPVM").Row, ws.Cells("cSamatineVerte").Column).Text)
+            Assert.Equal(2268.8.ToString("0.00"), ws.Cells(ws.Cells("PVM").Row, ws.Cells("cSamatineVerte").Column).Text)
         Finally
             RemoveHandler F3.Shown, Uzverti
             RemoveHandler F3.Activated, Uzverti
@@ -225,6 +228,25 @@ Public Class StatementReportsTests
                 Assert.True(Enumerable.Range(20, rb.Width - 20).Any(Function(x) Enumerable.Range(0, rb.Height).Any(Function(y) b.GetPixel(x, y).GetBrightness() < 0.4)), rb.Text)
             End Using
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Tuscia_Data_Nerodoma_Siandiena_Parenkama()
+        ' The first start: no period saved, "Nuo" gets the settings' empty date.
+        Forma.BarEditItem2.EditValue = New Date()
+        Dim langas As IntPtr = Forma.RibbonControl.Handle
+        Dim rasti As Func(Of System.Windows.Forms.Control, System.Windows.Forms.Control) = Nothing
+        rasti = Function(c) If(TypeOf c Is DevExpress.XtraEditors.DateEdit AndAlso CType(c, DevExpress.XtraEditors.DateEdit).Properties Is Forma.RepositoryItemDateEdit1, c,
+                               c.Controls.Cast(Of System.Windows.Forms.Control)().Select(rasti).FirstOrDefault(Function(k) k IsNot Nothing))
+        Dim d = rasti(Forma).Controls.OfType(Of System.Windows.Forms.DateTimePicker)().First()
+        langas = d.Handle   ' the picker shows its text once it has its window
+        Assert.Equal("", d.Text.Trim())
+        ' The user opens its calendar, which stands on today, and closes it there: today is the date.
+        Dim spausti As Action = Sub() d.GetType().GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, d.Width - 5, d.Height \ 2, 0)})
+        spausti()
+        spausti()
+        Assert.Equal(Date.Today, Forma.BarEditItem2.EditValue)
+        Assert.Equal(Date.Today.ToShortDateString(), d.Text)
     End Sub
 
     <Fact>

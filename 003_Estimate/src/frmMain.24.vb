@@ -9,9 +9,8 @@ Imports System.Data.SQLite
 Partial Public Class frmMain
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm
 
-    ''' <summary>Deletes the item at row r with its lines and, right below, its companion header with its lines;
-    ''' True when there was a companion.</summary>
-    Private Function SalintiIkaini(ByVal ws As IWorksheet, ByVal r As Long) As Boolean
+    ''' <summary>Deletes the item at row r with its lines and, right below, its companion header with its lines.</summary>
+    Private Sub SalintiIkaini(ByVal ws As IWorksheet, ByVal r As Long)
         With ws
             Dim cKodas As String = .Cells(r, .Cells("cKodas").Column).Text
             .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
@@ -25,12 +24,10 @@ Partial Public Class frmMain
                     Do While Val(.Cells(r, .Cells("cPozymis").Column).Text) > 0 And Val(.Cells(r, .Cells("cPozymis").Column).Text) < 100
                         .Cells(r, 1).EntireRow.Delete(SpreadsheetGear.DeleteShiftDirection.Up)
                     Loop
-                    Return True
                 End If
             End If
         End With
-        Return False
-    End Function
+    End Sub
 
     Public Sub ReSetPositions(ByVal dFile As String)
         Dim sr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(dFile)

@@ -234,7 +234,7 @@ Partial Module GatherData
                     Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte", "cIrengimai"}
                     For i As Integer = 0 To 4
                         .Cells(.Cells("IsVisoPriesPVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(Viso(i), 2)
-                        .Cells(.Cells("PVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(VisoSuPVM(i) - Viso(i), 2)
+                        .Cells(.Cells("PVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(Math.Round(VisoSuPVM(i), 2) - Math.Round(Viso(i), 2), 2)
                         .Cells(.Cells("IsVisoSuPVM").Row, .Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(VisoSuPVM(i), 2)
                     Next
                     Try

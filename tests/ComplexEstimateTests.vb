@@ -23,6 +23,9 @@ Public Class ComplexEstimateTests
         Assert.Equal(10409.63, CDbl(ws.Cells(o1, ws.Cells("cSuma").Column).Value), 2)
         Assert.Equal(2662.97, CDbl(ws.Cells(o2, ws.Cells("cSuma").Column).Value), 2)
         Assert.Equal(2662.97, CDbl(ws.Cells("cTotal3").Offset(0, ws.Cells("cSuma").Column).Value), 2)
+        ' The total rows show their sums as the rows above them: equipment 605,00, and 605,00 + 363,00 in all.
+        Assert.Equal("605,00", ws.Cells("cTotal2").Offset(0, ws.Cells("cIrengimai").Column).Text)
+        Assert.Equal("968,00", ws.Cells("cTotal9").Offset(1, ws.Cells("cIrengimai").Column).Text)
     End Sub
 
 End Class

@@ -19,6 +19,8 @@ Public Class ObjectEstimateTests
         Assert.Equal(4841.21, CDbl(ws.Cells(s1, ws.Cells("cViso").Column).Value), 2)
         Assert.Equal(840.21, CDbl(ws.Cells(s1, ws.Cells("cIreng_PVM").Column).Value), 2)
         Assert.Equal("PVM", ws.Cells("cIreng_PVM").Text)
+        ' The "Iš viso" row shows its sums as the rows above it: D 1400,00 + 1840,00.
+        Assert.Equal("3240,00", ws.Cells(ws.Cells("cTotal").Row, ws.Cells("cDarbas").Column).Text)
 
         ' "Forma su įrengimais": equipment 500 with VAT.
         Forma.optionsForm.EditValue = CShort(2)
@@ -28,6 +30,12 @@ Public Class ObjectEstimateTests
         Assert.Equal("Įrengimai", ws.Cells("cIreng_PVM").Text)
         ' Rebuilt from the object's properties.dat: line 1 is its section, not who made it.
         Assert.Equal("Sudarė: ; Vadovas: Petras", ws.Cells(4, 2).Text)
+        ' In thousands: 1,400 + 1,840.
+        Forma.optionsNumberFormat.EditValue = CShort(3)
+        GatherData.CreateNew(Path.Combine(O, "objektine -=1ae", "objektine.xls"))
+        Forma.optionsNumberFormat.EditValue = CShort(1)
+        ws = Forma.WorkbookView1.ActiveWorksheet
+        Assert.Equal("3,240", ws.Cells(ws.Cells("cTotal").Row, ws.Cells("cDarbas").Column).Text)
     End Sub
 
     <Fact>

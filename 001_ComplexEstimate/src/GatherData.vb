@@ -316,6 +316,7 @@ RunPrints:
                 With ws.Range(ws.Cells(bSubCount, ws.Cells("cEilNr").Column).Address & ":" & ws.Cells(bSubCount, ws.Cells("cKaina").Column).Address)
                     .Borders(SpreadsheetGear.BordersIndex.EdgeBottom).Color = Color.Gray
                 End With
+                ws.Range(ws.Cells(ws.Cells("cTotal1").Row, ws.Cells("cSMD").Column).Address & ":" & ws.Cells(ws.Cells("cTotal9").Row + 1, ws.Cells("cSuma").Column).Address).NumberFormat = skaidriuTipas
 
                 ' Placeholders are replaced by partial match anywhere in the used range.
                 ' @KainuLygis becomes empty when no estimate was read.

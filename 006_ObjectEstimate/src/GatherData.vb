@@ -249,6 +249,7 @@ skip_loop:
             With osheet.Range(osheet.Cells(para, osheet.Cells("cEilNr").Column).Address & ":" & osheet.Cells(para, osheet.Cells("cViso").Column).Address)
                 .Borders(BordersIndex.EdgeBottom).Color = Color.Black
             End With
+            osheet.Range(osheet.Cells(osheet.Cells("cTotal").Row, osheet.Cells("cDarbas").Column).Address & ":" & osheet.Cells(osheet.Cells("cTotal").Row, osheet.Cells("cViso").Column).Address).NumberFormat = nrFormat
             ' TextAsNumbers sorts code "10" after "9". cEilNr numbers move with their rows, so
             ' they keep folder enumeration order.
             Dim sort1 As New SortKey(osheet.Cells("cKodas").Column, SortOrder.Ascending, SortDataOption.TextAsNumbers)

@@ -466,6 +466,35 @@ Public Class EstimateTests
         Assert.Equal(viso, Suma(Eilute("4000-01")), 2)
     End Sub
 
+    ''' <summary>AUTOG after the picker's "Pagrindiniai resursai" changed ("Tik resursai", then "Įkainiu su resursais", written in the
+    ''' user.config Mono keeps for InsertFromDB.exe, put back after): N7-43 inserted with its companion PRN7-43, N7-43 inserted
+    ''' without one and the placeholder item each get their own entry, both N7-43 with the companion as the setting gives it.</summary>
+    <Fact>
+    Public Sub Perrinkimas_Po_Palydovo_Nustatymo_Pakeitimo()
+        Atidaryti()
+        IterptiIsDB(True)
+        IterptiIsDB()
+        Ikainis()
+        Dim pries As List(Of String) = Kodai()
+        Dim i As Integer = pries.IndexOf("N7-43")
+        Dim h As Byte() = Security.Cryptography.SHA1.Create().ComputeHash(Text.Encoding.UTF8.GetBytes("file://" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InsertFromDB.exe")))
+        Dim f As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "InsertFromDB", "InsertFromDB.exe_Url_" & BitConverter.ToString(h).Replace("-", "").ToLower(), "user.config")
+        Dim buvo As String = If(File.Exists(f), File.ReadAllText(f), Nothing)
+        Dim n743 As String() = {"N7-43", "D0035", "M1203", "M1102", "M1301", "KT001"}
+        Try
+            Directory.CreateDirectory(Path.GetDirectoryName(f))
+            For Each busena As Integer In {1, 0}
+                File.WriteAllText(f, "<?xml version=""1.0"" encoding=""utf-8""?><configuration><configSections><sectionGroup name=""userSettings"" type=""System.Configuration.UserSettingsGroup, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089""><section name=""InsertFromDB.My.MySettings"" type=""System.Configuration.ClientSettingsSection, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"" requirePermission=""false"" /></sectionGroup></configSections>" &
+                                  "<userSettings><InsertFromDB.My.MySettings><setting name=""Pagrindiniai_resursai_state"" serializeAs=""String""><value>" & busena & "</value></setting></InsertFromDB.My.MySettings></userSettings></configuration>")
+                Forma.BarButtonItem7.PerformClick()
+                Dim su As String() = n743.Concat(If(busena = 1, {"E0301", "I0101"}, {"PRN7-43", "E0301", "I0101"})).ToArray()
+                Assert.Equal(pries.Take(i).Concat(su).Concat(su).Concat(pries.Skip(i + 15)), Kodai())
+            Next
+        Finally
+            If buvo Is Nothing Then File.Delete(f) Else File.WriteAllText(f, buvo)
+        End Try
+    End Sub
+
     ''' <summary>AUTOP re-picks item N7-43 in InsertFromDB.exe, its "Įterpti" pressed as the user would (xdotool), in place of the old one and its companion PRN7-43: unchanged, the same item, norms and companion come back.</summary>
     <Fact>
     Public Sub Perrinkimas_Su_Parametrais_Pakeicia_Ikaini()

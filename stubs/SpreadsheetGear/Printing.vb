@@ -37,8 +37,9 @@ Namespace SpreadsheetGear.Drawing.Printing
             With PrinterSettings
                 If .PrintRange = PrintRange.SomePages Then Pages = Pages.Where(Function(p) p.Number >= .FromPage AndAlso p.Number <= .ToPage).ToList
             End With
-            ' Mono takes the orientation of the whole job from the default page settings.
-            If Pages.Count > 0 Then DefaultPageSettings.Landscape = Pages(0).Landscape
+            ' Mono makes the whole job's pages from the default page settings, and hands their Landscape on to
+            ' CUPS, which turns the pages after the first once more: the paper is given as the first page lies.
+            If Pages.Count > 0 Then DefaultPageSettings.Landscape = False : DefaultPageSettings.PaperSize = New PaperSize(DefaultPageSettings.PaperSize.PaperName, CInt(Pages(0).Width), CInt(Pages(0).Height))
         End Sub
 
         ' Splits the area into pages: down the rows, then across the columns (or across first).
@@ -52,7 +53,7 @@ Namespace SpreadsheetGear.Drawing.Printing
                 If sz.Width > 0 AndAlso sz.Height > 0 Then pw = sz.Width : ph = sz.Height
             Catch ex As Exception
             End Try
-            If land Then pw += ph : ph = pw - ph : pw -= ph
+            If land <> (pw > ph) Then pw += ph : ph = pw - ph : pw -= ph
             Dim k As Single = 100.0F / 72
             Dim left As Single = CSng(ps.LeftMargin) * k, top As Single = CSng(ps.TopMargin) * k
             Dim aw As Single = pw - left - CSng(ps.RightMargin) * k, ah As Single = ph - top - CSng(ps.BottomMargin) * k
@@ -125,9 +126,10 @@ Namespace SpreadsheetGear.Drawing.Printing
             AddHandler Application.Idle, back
         End Sub
 
+        ' Mono's preview makes each page's image from its paper, whatever Landscape says: the paper lies as the page.
         Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
             MyBase.OnQueryPageSettings(e)
-            If At < Pages.Count Then e.PageSettings.Landscape = Pages(At).Landscape
+            If At < Pages.Count Then e.PageSettings.PaperSize = New PaperSize(e.PageSettings.PaperSize.PaperName, CInt(Pages(At).Width), CInt(Pages(At).Height))
         End Sub
 
         ' Drawn in points: the printer surface of Mono places text in points whatever the page unit;

@@ -263,8 +263,9 @@ Public Class StatementReportsTests
                                                                lapas = CType(pc.GetPreviewPageInfo()(0).Image, System.Drawing.Bitmap)
                                                                PP.Close()
                                                            End Sub)
-        ' Border lines: pixel rows with a long grey run. The last row's text ("Liko atlikti:" and its sums)
-        ' lies between its upper and lower border, as on screen, not crossed by the lower one.
+        ' Border lines: pixel rows with a long grey run. Each row's text (the last one's "Liko atlikti:" and its
+        ' sums, above a double border, too) lies between its upper and lower border, clear of both, as on screen
+        ' and on the printed page.
         Dim linija = Function(y As Integer)
                          Dim ilgis As Integer = 0
                          For x As Integer = 0 To lapas.Width - 1
@@ -274,9 +275,13 @@ Public Class StatementReportsTests
                          Return False
                      End Function
         Dim linijos As List(Of Integer) = Enumerable.Range(0, lapas.Height).Where(linija).ToList()
-        Dim apacia As Integer = linijos.Last, virsus As Integer = linijos.Last(Function(y) y < apacia - 1)
-        Dim tekstas As List(Of Integer) = Enumerable.Range(virsus + 1, apacia + 5 - virsus).Where(Function(y) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3)).ToList()
-        Assert.InRange(tekstas.Last, virsus + 1, apacia - 1)
+        ' A pixel row of text: a few dark pixels (the tip of a descender, as of "g", alone is none).
+        Dim tekstas = Function(y As Integer) Enumerable.Range(0, lapas.Width).Count(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3) >= 3
+        For i As Integer = 1 To linijos.Count - 1
+            Dim virsus As Integer = linijos(i - 1), apacia As Integer = linijos(i)
+            If apacia - virsus <= 2 Then Continue For
+            Assert.False(tekstas(virsus + 1) OrElse tekstas(apacia - 1), "eilutė " & virsus & "-" & apacia)
+        Next
     End Sub
 
     <Fact>

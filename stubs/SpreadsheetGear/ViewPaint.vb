@@ -118,8 +118,12 @@ Namespace SpreadsheetGear
                 For Each c As NP.ICell In cells
                     DrawText(g, ws, rg, c, rows, cols, merges, fonts, fz, lw, clip)
                 Next
+                ' The printer page draws a border line from its place down (right) a point wide, the preview's
+                ' bitmap about its place: the preview's borders are moved half a line down and right.
                 For Each c As NP.ICell In cells
-                    DrawBorders(g, b, c, CellRect(rows, cols, c.RowIndex, c.ColumnIndex), lw)
+                    Dim rc As RectangleF = CellRect(rows, cols, c.RowIndex, c.ColumnIndex)
+                    If Not clip AndAlso g.PageUnit <> GraphicsUnit.Point Then rc.Offset(lw / 2, lw / 2)
+                    DrawBorders(g, b, c, rc, lw)
                 Next
             Finally
                 For Each f As Font In fonts.Values
@@ -191,8 +195,10 @@ Namespace SpreadsheetGear
                 End If
                 If Not st.WrapText Then
                     lay.Width += 20000 : lay.X -= If(sf.Alignment = StringAlignment.Near, 0, If(sf.Alignment = StringAlignment.Center, 10000, 20000))
-                    Dim h As Single = f.GetHeight(mg)
-                    lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h) / 2, box.Bottom - h))
+                    ' On the preview's bitmap a line's baseline lies its ascent rounded up to a whole font pixel
+                    ' below the line's top, on the printer page its ascent: the preview's line is raised by the difference.
+                    Dim h As Single = f.GetHeight(mg), a As Single = h * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetLineSpacing(f.Style)
+                    lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h) / 2, box.Bottom - h)) - If(clip OrElse g.PageUnit = GraphicsUnit.Point, 0, CSng(Math.Ceiling(a) - a))
                     lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
                 End If
                 If clip Then g.SetClip(box, CombineMode.Intersect)

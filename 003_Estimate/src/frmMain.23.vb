@@ -367,15 +367,14 @@ skipPozButton:
             Dim row As Long = ActiveSheet.Cells("cPozymis").Row + 1
             If row > 0 Then
                 Dim pozymis As String = ""
-                Dim kodas As String = ""
                 While row > ActiveSheet.Cells("cPozymis").Row
                     Dim catName As String
                     pozymis = ActiveSheet.Cells(row, ActiveSheet.Cells("cPozymis").Column).Text
                     ' The scan ends only at the "4000-01" row.
                     If pozymis = "4000-01" Then Exit While
-                    ' A companion header, "PR" followed by the code of the header above it, is not sent:
-                    ' its item's entry gives it back as the picker's setting has it.
-                    If pozymis = "" And ActiveSheet.Cells(row, ActiveSheet.Cells("cKodas").Column).Text <> "PR" & kodas Then
+                    ' A companion header (code "PR…", as InsertFromDB tells it) is not sent: its item's entry
+                    ' gives it back as the picker's setting has it.
+                    If pozymis = "" And Strings.Left(ActiveSheet.Cells(row, ActiveSheet.Cells("cKodas").Column).Text, 2) <> "PR" Then
                         catName = ActiveSheet.Cells(row, ActiveSheet.Cells("cKodas").Column).Text
                         ' Only the text before the first space of the code is sent. The price code
                         ' is appended after "|" when present.
@@ -383,7 +382,6 @@ skipPozButton:
                         If ActiveSheet.Cells(row, ActiveSheet.Cells("cKainosKodas").Column).Text <> "" Then catName = catName & "|" & ActiveSheet.Cells(row, ActiveSheet.Cells("cKainosKodas").Column).Text
                         sw.WriteLine(catName)
                     End If
-                    If pozymis = "" Then kodas = ActiveSheet.Cells(row, ActiveSheet.Cells("cKodas").Column).Text
                     row = row + 1
                 End While
             End If

@@ -48,16 +48,15 @@ Partial Public Class frmMain
             End If
 
             Dim ResultCoefficients As String
-            Dim kodas As String = ""
 
             ' Every row reached passes this test, so the loop ends only at "4000-01".
             Do While r > .Cells("cPozymis").Row
                 s = .Cells(r, .Cells("cPozymis").Column).Text
                 If s = "4000-01" Then Exit Do
-                If s = "" And .Cells(r, .Cells("cKodas").Column).Text <> "PR" & kodas Then
+                If s = "" And Strings.Left(.Cells(r, .Cells("cKodas").Column).Text, 2) <> "PR" Then
                     ' Each position header takes one line of the file; "Nothing" leaves that
-                    ' position as it is. A companion ("PR" followed by the code of the header above
-                    ' it) takes none: the sender leaves it out, and its item's entry gives it as the
+                    ' position as it is. A companion (code "PR…", as InsertFromDB tells it) takes
+                    ' none: the sender leaves it out, and its item's entry gives it as the
                     ' picker's setting has it.
                     dLine = sr.ReadLine
                     If dLine = "Nothing" Then
@@ -81,7 +80,6 @@ skip:
                     If dLine <> "." Then GoTo ATVIRKSCIAI
                 End If
 NextRow:
-                If s = "" Then kodas = .Cells(r, .Cells("cKodas").Column).Text
                 r = r + 1
             Loop
 

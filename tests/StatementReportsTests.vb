@@ -178,9 +178,9 @@ Public Class StatementReportsTests
     <Fact>
     Public Sub Forma_F3_Irengimu_PVM_Sueina()
         Dim K As String = Duomenys()
-        ' S1 A2's equipment 611,50: with VAT 739,915, its VAT 128,415.
+        ' S1 A2's equipment 214,50: with VAT 259,545, its VAT 45,045.
         Dim wb = SpreadsheetGear.Factory.GetWorkbook(Path.Combine(K, "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae", "A2 2024-02-01-2024-02-29 -=1ae", "aktas.xls"))
-        wb.ActiveWorksheet.Cells("J22").Value = 611.5
+        wb.ActiveWorksheet.Cells("J22").Value = 214.5
         wb.Save() : wb.Close()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         GatherData.CreateNew(K)
@@ -188,8 +188,9 @@ Public Class StatementReportsTests
         Atsakant(Sub() GatherData.MakeF3(), Sub(m) If m Is F3 Then F3.Close())
         Dim ws = F3.WorkbookView1.ActiveWorksheet
         Dim Irengimai = Function(eilute As String) CDbl(ws.Cells(ws.Cells(eilute).Row, ws.Cells("cIrengimai").Column).Value)
-        ' The equipment column's rows add up as shown: 611,50 + 128,42 = 739,92.
-        Assert.Equal(611.5, Irengimai("IsVisoPriesPVM"), 2)
+        ' The equipment column shows the summary's 259,55 (not 259,545 rounded half to even) and adds up as shown: 214,50 + 45,05 = 259,55.
+        Assert.Equal(214.5, Irengimai("IsVisoPriesPVM"), 2)
+        Assert.Equal(259.55, Irengimai("IsVisoSuPVM"), 2)
         Assert.Equal(Irengimai("IsVisoSuPVM"), Irengimai("IsVisoPriesPVM") + Irengimai("PVM"), 2)
     End Sub
 

@@ -195,8 +195,8 @@ Partial Module GatherData
                         lDabR += 1
                         .ActiveWorksheet.Cells(lPradzia, .ActiveWorksheet.Cells("cEilNr").Column).FormulaR1C1 = lDabR
                         Dim Sumos(4) As Double, SumosSuPVM(4) As Double
-                        Sumos(0) = MyCDbl(ws.Cells(lKadaPrad, ws.Cells("cIsVisoBePVM").Column).Value)
-                        SumosSuPVM(0) = MyCDbl(ws.Cells(lKadaPrad, ws.Cells("cIsViso").Column).Value)
+                        Sumos(0) = MyCDbl(ws.Cells(lKadaPrad, ws.Cells("cIsVisoBePVM").Column).Text)
+                        SumosSuPVM(0) = MyCDbl(ws.Cells(lKadaPrad, ws.Cells("cIsViso").Column).Text)
                         Dim lAktas As Long = lKadaPrad + 1
                         Dim tAktoPozymis As String = ws.Cells(lAktas, ws.Cells("cPozymis").Column).Text
                         Do Until tAktoPozymis = "ts1"
@@ -204,21 +204,21 @@ Partial Module GatherData
                                 Dim tPav As String = ws.Cells(lAktas, ws.Cells("cPavadinimas").Column).Text
                                 Dim dPradzia As Date = CDate(Left(tPav, Len(tPav) \ 2))
                                 If dPradzia >= MetuPradzia Then
-                                    Sumos(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Value)
-                                    SumosSuPVM(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Value)
+                                    Sumos(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
+                                    SumosSuPVM(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
                                 End If
                                 If dPradzia >= Ataskaitinis Then
-                                    Sumos(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Value)
-                                    SumosSuPVM(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Value)
-                                    Sumos(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimaiBePVM").Column).Value)
-                                    SumosSuPVM(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimai").Column).Value)
+                                    Sumos(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
+                                    SumosSuPVM(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
+                                    Sumos(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimaiBePVM").Column).Text)
+                                    SumosSuPVM(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimai").Column).Text)
                                 End If
                             End If
                             lAktas += 1
                             tAktoPozymis = ws.Cells(lAktas, ws.Cells("cPozymis").Column).Text
                         Loop
-                        Sumos(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Value)
-                        SumosSuPVM(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Value)
+                        Sumos(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
+                        SumosSuPVM(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
                         Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte", "cIrengimai"}
                         For i As Integer = 0 To 4
                             .ActiveWorksheet.Cells(lPradzia, .ActiveWorksheet.Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(Sumos(i), 2)

@@ -52,10 +52,13 @@ Namespace SpreadsheetGear
             Return row.HeightInPoints
         End Function
 
-        Friend Function FontOf(ByVal b As Wb, ByVal f As NP.IFont, ByVal fz As Single) As Font
+        ' whole (a page, printed or previewed): the size is cut down to whole font pixels (3/4 point), as a
+        ' scaled page's fractional sizes were laid out wider on the printer than on the preview.
+        Friend Function FontOf(ByVal b As Wb, ByVal f As NP.IFont, ByVal fz As Single, Optional ByVal whole As Boolean = False) As Font
             Dim st As FontStyle = If(f.IsBold, FontStyle.Bold, 0) Or If(f.IsItalic, FontStyle.Italic, 0) Or
                 If(f.Underline <> NP.FontUnderlineType.None, FontStyle.Underline, 0) Or If(f.IsStrikeout, FontStyle.Strikeout, 0)
-            Return New Font(f.FontName, CSng(Math.Max(1, f.FontHeightInPoints) * fz), CType(st, FontStyle), GraphicsUnit.Point)
+            Dim z As Single = CSng(Math.Max(1, f.FontHeightInPoints) * fz)
+            Return New Font(f.FontName, If(whole, CSng(Math.Floor(z / 0.75 + 0.001) * 0.75), z), CType(st, FontStyle), GraphicsUnit.Point)
         End Function
         Friend Function FontColor(ByVal b As Wb, ByVal f As NP.IFont) As Color
             Dim xf As NPOI.XSSF.UserModel.XSSFFont = TryCast(f, NPOI.XSSF.UserModel.XSSFFont)
@@ -156,7 +159,7 @@ Namespace SpreadsheetGear
             If rc.Width <= 0 OrElse rc.Height <= 0 Then Return
             Dim nf As NP.IFont = st.GetFont(ws.B.X), mg As Graphics = If(clip, g, Meter)
             Dim f As Font = Nothing
-            If Not fonts.TryGetValue(nf.Index, f) Then f = FontOf(ws.B, nf, fz) : fonts(nf.Index) = f
+            If Not fonts.TryGetValue(nf.Index, f) Then f = FontOf(ws.B, nf, fz, Not clip) : fonts(nf.Index) = f
             Dim kind As NP.CellType = If(c.CellType = NP.CellType.Formula, c.CachedFormulaResultType, c.CellType)
             Dim ha As NP.HorizontalAlignment = st.Alignment
             If ha = NP.HorizontalAlignment.General Then ha = If(kind = NP.CellType.Numeric, NP.HorizontalAlignment.Right, If(kind = NP.CellType.Boolean OrElse kind = NP.CellType.Error, NP.HorizontalAlignment.Center, NP.HorizontalAlignment.Left))
@@ -178,7 +181,7 @@ Namespace SpreadsheetGear
                         box.Width += cols.Size(j) : j += 1
                     End While
                 End If
-                ' One line is laid out in a wide, tall enough rectangle (the printer surface draws no
+                ' Each line is laid out in a wide, tall enough rectangle (the printer surface draws no
                 ' text with NoWrap), then clipped to the box or cut to fit it.
                 Dim lay As RectangleF = box, old As Region = If(clip, g.Clip, Nothing)
                 If Not st.WrapText AndAlso mg.MeasureString(t, f, PointF.Empty, sf).Width > box.Width Then
@@ -193,17 +196,34 @@ Namespace SpreadsheetGear
                         t = t.Substring(0, lo)
                     End If
                 End If
-                If Not st.WrapText Then
-                    lay.Width += 20000 : lay.X -= If(sf.Alignment = StringAlignment.Near, 0, If(sf.Alignment = StringAlignment.Center, 10000, 20000))
-                    ' On the preview's bitmap a line's baseline lies its ascent rounded up to a whole font pixel
-                    ' below the line's top, on the printer page its ascent: the preview's line is raised by the difference.
-                    Dim h As Single = f.GetHeight(mg), a As Single = h * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetLineSpacing(f.Style)
-                    lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h) / 2, box.Bottom - h)) - If(clip OrElse g.PageUnit = GraphicsUnit.Point, 0, CSng(Math.Ceiling(a) - a))
-                    lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
-                End If
+                ' Wrapped text is broken into lines here as the meter measures them (a word wider than the box
+                ' by its letters), so that the page breaks it as the preview does; the lines the box holds are drawn.
+                Dim lines As New List(Of String)
+                If Not st.WrapText Then lines.Add(t)
+                For Each p As String In If(st.WrapText, t.Split(ChrW(10)), New String() {})
+                    Dim cur As String = ""
+                    For Each w As String In p.Split(" "c)
+                        If cur <> "" AndAlso mg.MeasureString(cur & " " & w, f, PointF.Empty, sf).Width > box.Width Then lines.Add(cur) : cur = w Else cur = If(cur = "", w, cur & " " & w)
+                        While cur.Length > 1 AndAlso mg.MeasureString(cur, f, PointF.Empty, sf).Width > box.Width
+                            Dim n As Integer = cur.Length - 1
+                            While n > 1 AndAlso mg.MeasureString(cur.Substring(0, n), f, PointF.Empty, sf).Width > box.Width : n -= 1 : End While
+                            lines.Add(cur.Substring(0, n)) : cur = cur.Substring(n)
+                        End While
+                    Next
+                    lines.Add(cur)
+                Next
+                lay.Width += 20000 : lay.X -= If(sf.Alignment = StringAlignment.Near, 0, If(sf.Alignment = StringAlignment.Center, 10000, 20000))
+                ' On the preview's bitmap a line's baseline lies its ascent rounded up to a whole font pixel
+                ' below the line's top, on the printer page its ascent: the preview's line is raised by the difference.
+                Dim h As Single = f.GetHeight(mg), a As Single = h * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetLineSpacing(f.Style)
+                Dim k As Integer = Math.Max(1, Math.Min(lines.Count, CInt(Math.Floor(box.Height / h))))
+                lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h * k) / 2, box.Bottom - h * k)) - If(clip OrElse g.PageUnit = GraphicsUnit.Point, 0, CSng(Math.Ceiling(a) - a))
+                lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
                 If clip Then g.SetClip(box, CombineMode.Intersect)
                 Using br As New SolidBrush(FontColor(ws.B, nf))
-                    g.DrawString(t, f, br, lay, sf)
+                    For Each s As String In lines.Take(k)
+                        g.DrawString(s, f, br, lay, sf) : lay.Y += h
+                    Next
                 End Using
                 If clip Then g.Clip = old
             End Using

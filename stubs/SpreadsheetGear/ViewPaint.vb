@@ -36,9 +36,13 @@ Namespace SpreadsheetGear
     End Class
 
     Friend Module ViewPaint
-        ' Measures text for the printer surface, whose own measures are whole points: in a font's
-        ' pixels, the units Mono lays text out in there.
-        Private ReadOnly Meter As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        ' Measure text for the printer surface, whose own measures are whole points: in a font's
+        ' pixels, the units Mono lays text out in there; and as the preview's bitmap (100/72 pixels to a
+        ' point) lays it out, at other pixel sizes. A page takes the wider, so that text fits on both.
+        Private ReadOnly Meter As Graphics = Graphics.FromImage(New Bitmap(1, 1)), Previewed As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Sub New()
+            Previewed.ScaleTransform(100 / 72.0F, 100 / 72.0F)
+        End Sub
 
         ' Column width and row height in points (0 when hidden); a character is 7 pixels wide.
         Friend Function ColPt(ByVal ws As Ws, ByVal c As Integer) As Single
@@ -168,11 +172,12 @@ Namespace SpreadsheetGear
                 sf.Trimming = StringTrimming.None
                 sf.Alignment = If(ha = NP.HorizontalAlignment.Center OrElse ha = NP.HorizontalAlignment.CenterSelection, StringAlignment.Center, If(ha = NP.HorizontalAlignment.Right, StringAlignment.Far, StringAlignment.Near))
                 sf.LineAlignment = If(st.VerticalAlignment = NP.VerticalAlignment.Top, StringAlignment.Near, If(st.VerticalAlignment = NP.VerticalAlignment.Center, StringAlignment.Center, StringAlignment.Far))
+                Dim wd = Function(x As String) If(clip, g.MeasureString(x, f, PointF.Empty, sf).Width, Math.Max(Meter.MeasureString(x, f, PointF.Empty, sf).Width, Previewed.MeasureString(x, f, PointF.Empty, sf).Width))
                 Dim pad As Single = 2 * lw, ind As Single = st.Indention * 9 * lw
                 Dim box As New RectangleF(rc.X + pad + If(sf.Alignment = StringAlignment.Near, ind, 0), rc.Y + lw, rc.Width - 2 * pad - ind, rc.Height - lw)
                 ' Text that does not fit runs on over the empty cells to its right.
                 If Not st.WrapText AndAlso m Is Nothing AndAlso sf.Alignment = StringAlignment.Near AndAlso kind = NP.CellType.String Then
-                    Dim need As Single = mg.MeasureString(t, f, PointF.Empty, sf).Width
+                    Dim need As Single = wd(t)
                     Dim j As Integer = cols.Find(c.ColumnIndex) + 1
                     While need > box.Width AndAlso j < cols.Idx.Count
                         Dim n As NP.ICell = ws.GetCell(c.RowIndex, cols.Idx(j), False)
@@ -184,29 +189,29 @@ Namespace SpreadsheetGear
                 ' Each line is laid out in a wide, tall enough rectangle (the printer surface draws no
                 ' text with NoWrap), then clipped to the box or cut to fit it.
                 Dim lay As RectangleF = box, old As Region = If(clip, g.Clip, Nothing)
-                If Not st.WrapText AndAlso mg.MeasureString(t, f, PointF.Empty, sf).Width > box.Width Then
+                If Not st.WrapText AndAlso wd(t) > box.Width Then
                     If kind = NP.CellType.Numeric Then
-                        t = New String("#"c, Math.Max(1, CInt(Math.Floor(box.Width / mg.MeasureString("#", f, PointF.Empty, sf).Width))))
+                        t = New String("#"c, Math.Max(1, CInt(Math.Floor(box.Width / wd("#")))))
                     ElseIf Not clip Then
                         Dim lo As Integer = 0, hi As Integer = t.Length
                         While lo < hi
                             Dim mid As Integer = (lo + hi + 1) \ 2
-                            If mg.MeasureString(t.Substring(0, mid), f, PointF.Empty, sf).Width <= box.Width Then lo = mid Else hi = mid - 1
+                            If wd(t.Substring(0, mid)) <= box.Width Then lo = mid Else hi = mid - 1
                         End While
                         t = t.Substring(0, lo)
                     End If
                 End If
-                ' Wrapped text is broken into lines here as the meter measures them (a word wider than the box
+                ' Wrapped text is broken into lines here as the meters measure them (a word wider than the box
                 ' by its letters), so that the page breaks it as the preview does; the lines the box holds are drawn.
                 Dim lines As New List(Of String)
                 If Not st.WrapText Then lines.Add(t)
                 For Each p As String In If(st.WrapText, t.Split(ChrW(10)), New String() {})
                     Dim cur As String = ""
                     For Each w As String In p.Split(" "c)
-                        If cur <> "" AndAlso mg.MeasureString(cur & " " & w, f, PointF.Empty, sf).Width > box.Width Then lines.Add(cur) : cur = w Else cur = If(cur = "", w, cur & " " & w)
-                        While cur.Length > 1 AndAlso mg.MeasureString(cur, f, PointF.Empty, sf).Width > box.Width
+                        If cur <> "" AndAlso wd(cur & " " & w) > box.Width Then lines.Add(cur) : cur = w Else cur = If(cur = "", w, cur & " " & w)
+                        While cur.Length > 1 AndAlso wd(cur) > box.Width
                             Dim n As Integer = cur.Length - 1
-                            While n > 1 AndAlso mg.MeasureString(cur.Substring(0, n), f, PointF.Empty, sf).Width > box.Width : n -= 1 : End While
+                            While n > 1 AndAlso wd(cur.Substring(0, n)) > box.Width : n -= 1 : End While
                             lines.Add(cur.Substring(0, n)) : cur = cur.Substring(n)
                         End While
                     Next

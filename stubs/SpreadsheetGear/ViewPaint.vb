@@ -36,9 +36,13 @@ Namespace SpreadsheetGear
     End Class
 
     Friend Module ViewPaint
-        ' Measures text for the printer surface, whose own measures are whole points: in a font's
-        ' pixels, the units Mono lays text out in there.
-        Private ReadOnly Meter As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        ' Measure text for the printer surface, whose own measures are whole points: in a font's
+        ' pixels, the units Mono lays text out in there; and as the preview's bitmap (100/72 pixels to a
+        ' point) lays it out, at other pixel sizes. A page takes the wider, so that text fits on both.
+        Private ReadOnly Meter As Graphics = Graphics.FromImage(New Bitmap(1, 1)), Previewed As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Sub New()
+            Previewed.ScaleTransform(100 / 72.0F, 100 / 72.0F)
+        End Sub
 
         ' Column width and row height in points (0 when hidden); a character is 7 pixels wide.
         Friend Function ColPt(ByVal ws As Ws, ByVal c As Integer) As Single
@@ -52,10 +56,13 @@ Namespace SpreadsheetGear
             Return row.HeightInPoints
         End Function
 
-        Friend Function FontOf(ByVal b As Wb, ByVal f As NP.IFont, ByVal fz As Single) As Font
+        ' whole (a page, printed or previewed): the size is cut down to whole font pixels (3/4 point), as a
+        ' scaled page's fractional sizes were laid out wider on the printer than on the preview.
+        Friend Function FontOf(ByVal b As Wb, ByVal f As NP.IFont, ByVal fz As Single, Optional ByVal whole As Boolean = False) As Font
             Dim st As FontStyle = If(f.IsBold, FontStyle.Bold, 0) Or If(f.IsItalic, FontStyle.Italic, 0) Or
                 If(f.Underline <> NP.FontUnderlineType.None, FontStyle.Underline, 0) Or If(f.IsStrikeout, FontStyle.Strikeout, 0)
-            Return New Font(f.FontName, CSng(Math.Max(1, f.FontHeightInPoints) * fz), CType(st, FontStyle), GraphicsUnit.Point)
+            Dim z As Single = CSng(Math.Max(1, f.FontHeightInPoints) * fz)
+            Return New Font(f.FontName, If(whole, CSng(Math.Floor(z / 0.75 + 0.001) * 0.75), z), CType(st, FontStyle), GraphicsUnit.Point)
         End Function
         Friend Function FontColor(ByVal b As Wb, ByVal f As NP.IFont) As Color
             Dim xf As NPOI.XSSF.UserModel.XSSFFont = TryCast(f, NPOI.XSSF.UserModel.XSSFFont)
@@ -156,7 +163,7 @@ Namespace SpreadsheetGear
             If rc.Width <= 0 OrElse rc.Height <= 0 Then Return
             Dim nf As NP.IFont = st.GetFont(ws.B.X), mg As Graphics = If(clip, g, Meter)
             Dim f As Font = Nothing
-            If Not fonts.TryGetValue(nf.Index, f) Then f = FontOf(ws.B, nf, fz) : fonts(nf.Index) = f
+            If Not fonts.TryGetValue(nf.Index, f) Then f = FontOf(ws.B, nf, fz, Not clip) : fonts(nf.Index) = f
             Dim kind As NP.CellType = If(c.CellType = NP.CellType.Formula, c.CachedFormulaResultType, c.CellType)
             Dim ha As NP.HorizontalAlignment = st.Alignment
             If ha = NP.HorizontalAlignment.General Then ha = If(kind = NP.CellType.Numeric, NP.HorizontalAlignment.Right, If(kind = NP.CellType.Boolean OrElse kind = NP.CellType.Error, NP.HorizontalAlignment.Center, NP.HorizontalAlignment.Left))
@@ -165,11 +172,12 @@ Namespace SpreadsheetGear
                 sf.Trimming = StringTrimming.None
                 sf.Alignment = If(ha = NP.HorizontalAlignment.Center OrElse ha = NP.HorizontalAlignment.CenterSelection, StringAlignment.Center, If(ha = NP.HorizontalAlignment.Right, StringAlignment.Far, StringAlignment.Near))
                 sf.LineAlignment = If(st.VerticalAlignment = NP.VerticalAlignment.Top, StringAlignment.Near, If(st.VerticalAlignment = NP.VerticalAlignment.Center, StringAlignment.Center, StringAlignment.Far))
+                Dim wd = Function(x As String) If(clip, g.MeasureString(x, f, PointF.Empty, sf).Width, Math.Max(Meter.MeasureString(x, f, PointF.Empty, sf).Width, Previewed.MeasureString(x, f, PointF.Empty, sf).Width))
                 Dim pad As Single = 2 * lw, ind As Single = st.Indention * 9 * lw
                 Dim box As New RectangleF(rc.X + pad + If(sf.Alignment = StringAlignment.Near, ind, 0), rc.Y + lw, rc.Width - 2 * pad - ind, rc.Height - lw)
                 ' Text that does not fit runs on over the empty cells to its right.
                 If Not st.WrapText AndAlso m Is Nothing AndAlso sf.Alignment = StringAlignment.Near AndAlso kind = NP.CellType.String Then
-                    Dim need As Single = mg.MeasureString(t, f, PointF.Empty, sf).Width
+                    Dim need As Single = wd(t)
                     Dim j As Integer = cols.Find(c.ColumnIndex) + 1
                     While need > box.Width AndAlso j < cols.Idx.Count
                         Dim n As NP.ICell = ws.GetCell(c.RowIndex, cols.Idx(j), False)
@@ -178,32 +186,49 @@ Namespace SpreadsheetGear
                         box.Width += cols.Size(j) : j += 1
                     End While
                 End If
-                ' One line is laid out in a wide, tall enough rectangle (the printer surface draws no
+                ' Each line is laid out in a wide, tall enough rectangle (the printer surface draws no
                 ' text with NoWrap), then clipped to the box or cut to fit it.
                 Dim lay As RectangleF = box, old As Region = If(clip, g.Clip, Nothing)
-                If Not st.WrapText AndAlso mg.MeasureString(t, f, PointF.Empty, sf).Width > box.Width Then
+                If Not st.WrapText AndAlso wd(t) > box.Width Then
                     If kind = NP.CellType.Numeric Then
-                        t = New String("#"c, Math.Max(1, CInt(Math.Floor(box.Width / mg.MeasureString("#", f, PointF.Empty, sf).Width))))
+                        t = New String("#"c, Math.Max(1, CInt(Math.Floor(box.Width / wd("#")))))
                     ElseIf Not clip Then
                         Dim lo As Integer = 0, hi As Integer = t.Length
                         While lo < hi
                             Dim mid As Integer = (lo + hi + 1) \ 2
-                            If mg.MeasureString(t.Substring(0, mid), f, PointF.Empty, sf).Width <= box.Width Then lo = mid Else hi = mid - 1
+                            If wd(t.Substring(0, mid)) <= box.Width Then lo = mid Else hi = mid - 1
                         End While
                         t = t.Substring(0, lo)
                     End If
                 End If
-                If Not st.WrapText Then
-                    lay.Width += 20000 : lay.X -= If(sf.Alignment = StringAlignment.Near, 0, If(sf.Alignment = StringAlignment.Center, 10000, 20000))
-                    ' On the preview's bitmap a line's baseline lies its ascent rounded up to a whole font pixel
-                    ' below the line's top, on the printer page its ascent: the preview's line is raised by the difference.
-                    Dim h As Single = f.GetHeight(mg), a As Single = h * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetLineSpacing(f.Style)
-                    lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h) / 2, box.Bottom - h)) - If(clip OrElse g.PageUnit = GraphicsUnit.Point, 0, CSng(Math.Ceiling(a) - a))
-                    lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
-                End If
+                ' Wrapped text is broken into lines here as the meters measure them (a word wider than the box
+                ' by its letters), so that the page breaks it as the preview does; the lines the box holds are drawn.
+                Dim lines As New List(Of String)
+                If Not st.WrapText Then lines.Add(t)
+                For Each p As String In If(st.WrapText, t.Split(ChrW(10)), New String() {})
+                    Dim cur As String = ""
+                    For Each w As String In p.Split(" "c)
+                        If cur <> "" AndAlso wd(cur & " " & w) > box.Width Then lines.Add(cur) : cur = w Else cur = If(cur = "", w, cur & " " & w)
+                        While cur.Length > 1 AndAlso wd(cur) > box.Width
+                            Dim n As Integer = cur.Length - 1
+                            While n > 1 AndAlso wd(cur.Substring(0, n)) > box.Width : n -= 1 : End While
+                            lines.Add(cur.Substring(0, n)) : cur = cur.Substring(n)
+                        End While
+                    Next
+                    lines.Add(cur)
+                Next
+                lay.Width += 20000 : lay.X -= If(sf.Alignment = StringAlignment.Near, 0, If(sf.Alignment = StringAlignment.Center, 10000, 20000))
+                ' On the preview's bitmap a line's baseline lies its ascent rounded up to a whole font pixel
+                ' below the line's top, on the printer page its ascent: the preview's line is raised by the difference.
+                Dim h As Single = f.GetHeight(mg), a As Single = h * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetLineSpacing(f.Style)
+                Dim k As Integer = Math.Max(1, Math.Min(lines.Count, CInt(Math.Floor(box.Height / h))))
+                lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h * k) / 2, box.Bottom - h * k)) - If(clip OrElse g.PageUnit = GraphicsUnit.Point, 0, CSng(Math.Ceiling(a) - a))
+                lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
                 If clip Then g.SetClip(box, CombineMode.Intersect)
                 Using br As New SolidBrush(FontColor(ws.B, nf))
-                    g.DrawString(t, f, br, lay, sf)
+                    For Each s As String In lines.Take(k)
+                        g.DrawString(s, f, br, lay, sf) : lay.Y += h
+                    Next
                 End Using
                 If clip Then g.Clip = old
             End Using

@@ -223,10 +223,12 @@ Namespace SpreadsheetGear
                 Dim h As Single = f.GetHeight(mg), a As Single = h * f.FontFamily.GetCellAscent(f.Style) / f.FontFamily.GetLineSpacing(f.Style)
                 Dim k As Integer = Math.Max(1, Math.Min(lines.Count, CInt(Math.Floor(box.Height / h))))
                 lay.Y = If(sf.LineAlignment = StringAlignment.Near, box.Y, If(sf.LineAlignment = StringAlignment.Center, box.Y + (box.Height - h * k) / 2, box.Bottom - h * k)) - If(clip OrElse g.PageUnit = GraphicsUnit.Point, 0, CSng(Math.Ceiling(a) - a))
+                ' Of more lines than the box holds, a bottom-aligned cell shows its last, a centred one its middle.
+                Dim sk As Integer = If(sf.LineAlignment = StringAlignment.Near, 0, (lines.Count - k) \ If(sf.LineAlignment = StringAlignment.Center, 2, 1))
                 lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
                 If clip Then g.SetClip(box, CombineMode.Intersect)
                 Using br As New SolidBrush(FontColor(ws.B, nf))
-                    For Each s As String In lines.Take(k)
+                    For Each s As String In lines.Skip(sk).Take(k)
                         g.DrawString(s, f, br, lay, sf) : lay.Y += h
                     Next
                 End Using

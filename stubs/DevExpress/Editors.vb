@@ -620,6 +620,11 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Function CreateInner() As Control
             _num = New NumericUpDown With {.Minimum = -1000000000000D, .Maximum = 1000000000000D}
             AddHandler _num.ValueChanged, Sub() UserValue(Clamp(_num.Value))
+            ' Mono takes typed text into Value only on Return: a box left with typed text takes it too.
+            AddHandler _num.Leave, Sub()
+                                       Dim v As Decimal
+                                       If Decimal.TryParse(_num.Text, v) Then _num.Value = v
+                                   End Sub
             Return _num
         End Function
         Private Function Clamp(v As Decimal) As Decimal

@@ -646,4 +646,40 @@ Public Class EstimateTests
         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tekstas, "/MediaBox").Count)
     End Sub
 
+    ''' <summary>Act form F3 on the sample act renamed to this month as Lists names a new act ("<code> <start>-<end>"):
+    ''' "Nuo metų pradžios" holds this year's act, its value before VAT.</summary>
+    <Fact>
+    Public Sub AktoF3_Nuo_Metu_Pradzios_Sis_Aktas()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Dim src As String = Path.Combine(Directory.GetParent(Windows.Forms.Application.StartupPath).FullName, "DOCS", "K001 Gyvenamasis namas Vilniuje -=1ae")
+        Dim k As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "K001 Gyvenamasis namas Vilniuje -=1ae")
+        For Each f As String In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
+            Directory.CreateDirectory(Path.GetDirectoryName(k & f.Substring(src.Length)))
+            File.Copy(f, k & f.Substring(src.Length))
+        Next
+        Dim s As String = Path.Combine(k, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Dim pradzia As New Date(Now.Year, Now.Month, 1)
+        Dim a As String = Path.Combine(s, "A001 " & pradzia.ToShortDateString & "-" & pradzia.AddMonths(1).AddDays(-1).ToShortDateString & " -=1ae")
+        Directory.Move(Path.Combine(s, "A001 2024-03-01-2024-03-31 -=1ae"), a)
+        With Forma.WorkbookView1
+            .GetLock()
+            .ActiveWorkbookSet.Workbooks.Close()
+            .ActiveWorkbookSet.Workbooks.Open(Path.Combine(a, "aktas.xls"))
+            .ReleaseLock()
+        End With
+        Dim verte, nuoMetu As Double
+        Forma.bF3_Plati.Tag = 1
+        Atsakant(Sub() Forma.bF3.PerformClick(),
+                 Sub(m)
+                     If Not TypeOf m Is frmDOC Then Return
+                     With CType(m, frmDOC).WorkbookView1.ActiveWorksheet
+                         verte = CDbl(.Cells(.Cells("IsVisoPriesPVM").Row, .Cells("cAtliktuDarbuVerte").Column).Value)
+                         nuoMetu = CDbl(.Cells(.Cells("IsVisoPriesPVM").Row, .Cells("cNuoMetuPradzios").Column).Value)
+                     End With
+                     m.Close()
+                 End Sub)
+        Assert.Equal(2991.605, verte, 6)
+        Assert.Equal(verte, nuoMetu, 6)
+    End Sub
+
 End Class

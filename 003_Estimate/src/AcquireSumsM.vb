@@ -77,8 +77,8 @@ Module AcquireSumsM
                 S = Mid(S, InStr(S, " ") + 1, 999)
                 S = Left(S, InStr(S, " -=") - 1)
 
-                ' The year sits after the first dash and before the dot: "03-2024.04" gives 2024.
-                PradzData = CInt(Split(Split(S, "-")(1), ".")(0))
+                ' The year is the end date's, the second half of "<start>-<end>", as Lists reads it.
+                PradzData = Year(CDate(Mid(S, (Len(S) + 1) \ 2 + 1, 999)))
 
                 XSheet = x2D.ActiveWorksheet
                 EilDe = XSheet.Range( _

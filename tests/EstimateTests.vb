@@ -682,4 +682,28 @@ Public Class EstimateTests
         Assert.Equal(verte, nuoMetu, 6)
     End Sub
 
+    ''' <summary>The print forms "Pilna siaura", "Be resursų" and "Konkursinė" in the preview: the contractor of the complex's
+    ''' properties.dat stands in a column the form shows.</summary>
+    <Fact>
+    Public Sub Rangovas_Matomas_Spausdinimo_Formose()
+        Atidaryti()
+        Ikainis()
+        Ws.Cells(Eilute("4000-01") - 3, Ws.Cells("cBazineKaina").Column).Value = 10
+        PrintForms.LoadFormsGallery()
+        Estimate.My.MyProject.Forms.frmCheckErrors.Result_ErrorsFound = False
+        Dim matomas As New List(Of String)
+        For Each pavadinimas As String In {"Pilna siaura", "Be resursų", "Konkursinė"}
+            Atsakant(Sub() Forma.galleryForms.Gallery.GetType().GetMethod("Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.galleryForms.Gallery, {Forma.galleryForms.Gallery.GetItemByCaption(pavadinimas)}),
+                     Sub(m)
+                         If Not TypeOf m Is PrintPreview Then Return
+                         With CType(m, PrintPreview).Workbook_Document.ActiveWorksheet
+                             Dim c As SpreadsheetGear.IRange = .UsedRange.Find("UAB Rangovas", Nothing, SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, False)
+                             matomas.Add(pavadinimas & If(c IsNot Nothing AndAlso Not c.EntireColumn.Hidden, " rodo", " nerodo"))
+                         End With
+                         m.Close()
+                     End Sub)
+        Next
+        Assert.Equal({"Pilna siaura rodo", "Be resursų rodo", "Konkursinė rodo"}, matomas)
+    End Sub
+
 End Class

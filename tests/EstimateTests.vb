@@ -603,4 +603,107 @@ Public Class EstimateTests
         Assert.Equal(toliau, Ws.Cells(r + 1, c).Text)
     End Sub
 
+    ''' <summary>"Pilna siaura" in the preview on two pages (top and bottom margins 6); "Tik nuo" 1 "iki" 2, the 2 typed
+    ''' into its box and the box left for "Spausdinti" as a click leaves it: both pages reach the PDF printer.</summary>
+    <Fact>
+    Public Sub Irasytas_Puslapis_Paimamas_Palikus_Langeli()
+        Atidaryti()
+        For k As Integer = 1 To 4
+            Ikainis()
+            Ws.Cells(Eilute("4000-01") - 3, Ws.Cells("cBazineKaina").Column).Value = 10
+        Next
+        PrintForms.LoadFormsGallery()
+        Estimate.My.MyProject.Forms.frmCheckErrors.Result_ErrorsFound = False
+        Dim katalogas As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), nuo As Date = Now.AddSeconds(-1)
+        Dim puslapiai As String = ""
+        Atsakant(Sub() Forma.galleryForms.Gallery.GetType().GetMethod("Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.galleryForms.Gallery, {Forma.galleryForms.Gallery.GetItemByCaption("Pilna siaura")}),
+                 Sub(m)
+                     If Not TypeOf m Is PrintPreview Then Return
+                     With CType(m, PrintPreview)
+                         .SpinEdit11.Value = 6
+                         .SpinEdit10.Value = 6
+                         .PrintPreviewControl1.Refresh()
+                         puslapiai = .LabelControl1.Text
+                         .RadioButton5.Checked = True
+                         Dim iki As Windows.Forms.Control = .SpinEdit8.Controls(0)
+                         iki.Focus()
+                         iki.Controls.OfType(Of Windows.Forms.TextBox)().First().Text = "2"
+                         .SimpleButton1.Focus()
+                         .SimpleButton1.PerformClick()
+                         .Close()
+                     End With
+                 End Sub)
+        Assert.Equal("iš 2", puslapiai)
+        ' CUPS-PDF writes the job into ~/PDF; the file is whole once it ends with %%EOF.
+        Dim tekstas As String = "", pdf As String = Nothing
+        For i As Integer = 1 To 600
+            pdf = If(Directory.Exists(katalogas), Directory.GetFiles(katalogas, "*.pdf").FirstOrDefault(Function(x) File.GetLastWriteTime(x) >= nuo), Nothing)
+            If pdf IsNot Nothing Then tekstas = Text.Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(pdf))
+            If tekstas.TrimEnd().EndsWith("%%EOF") Then Exit For
+            Thread.Sleep(100)
+        Next
+        If pdf IsNot Nothing Then File.Delete(pdf)
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tekstas, "/MediaBox").Count)
+    End Sub
+
+    ''' <summary>Act form F3 on the sample act renamed to this month as Lists names a new act ("<code> <start>-<end>"):
+    ''' "Nuo metų pradžios" holds this year's act, its value before VAT.</summary>
+    <Fact>
+    Public Sub AktoF3_Nuo_Metu_Pradzios_Sis_Aktas()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("lt-LT")
+        Dim src As String = Path.Combine(Directory.GetParent(Windows.Forms.Application.StartupPath).FullName, "DOCS", "K001 Gyvenamasis namas Vilniuje -=1ae")
+        Dim k As String = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "K001 Gyvenamasis namas Vilniuje -=1ae")
+        For Each f As String In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
+            Directory.CreateDirectory(Path.GetDirectoryName(k & f.Substring(src.Length)))
+            File.Copy(f, k & f.Substring(src.Length))
+        Next
+        Dim s As String = Path.Combine(k, "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
+        Dim pradzia As New Date(Now.Year, Now.Month, 1)
+        Dim a As String = Path.Combine(s, "A001 " & pradzia.ToShortDateString & "-" & pradzia.AddMonths(1).AddDays(-1).ToShortDateString & " -=1ae")
+        Directory.Move(Path.Combine(s, "A001 2024-03-01-2024-03-31 -=1ae"), a)
+        With Forma.WorkbookView1
+            .GetLock()
+            .ActiveWorkbookSet.Workbooks.Close()
+            .ActiveWorkbookSet.Workbooks.Open(Path.Combine(a, "aktas.xls"))
+            .ReleaseLock()
+        End With
+        Dim verte, nuoMetu As Double
+        Forma.bF3_Plati.Tag = 1
+        Atsakant(Sub() Forma.bF3.PerformClick(),
+                 Sub(m)
+                     If Not TypeOf m Is frmDOC Then Return
+                     With CType(m, frmDOC).WorkbookView1.ActiveWorksheet
+                         verte = CDbl(.Cells(.Cells("IsVisoPriesPVM").Row, .Cells("cAtliktuDarbuVerte").Column).Value)
+                         nuoMetu = CDbl(.Cells(.Cells("IsVisoPriesPVM").Row, .Cells("cNuoMetuPradzios").Column).Value)
+                     End With
+                     m.Close()
+                 End Sub)
+        Assert.Equal(2991.605, verte, 6)
+        Assert.Equal(verte, nuoMetu, 6)
+    End Sub
+
+    ''' <summary>The print forms "Pilna siaura", "Be resursų" and "Konkursinė" in the preview: the contractor of the complex's
+    ''' properties.dat stands in a column the form shows.</summary>
+    <Fact>
+    Public Sub Rangovas_Matomas_Spausdinimo_Formose()
+        Atidaryti()
+        Ikainis()
+        Ws.Cells(Eilute("4000-01") - 3, Ws.Cells("cBazineKaina").Column).Value = 10
+        PrintForms.LoadFormsGallery()
+        Estimate.My.MyProject.Forms.frmCheckErrors.Result_ErrorsFound = False
+        Dim matomas As New List(Of String)
+        For Each pavadinimas As String In {"Pilna siaura", "Be resursų", "Konkursinė"}
+            Atsakant(Sub() Forma.galleryForms.Gallery.GetType().GetMethod("Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.galleryForms.Gallery, {Forma.galleryForms.Gallery.GetItemByCaption(pavadinimas)}),
+                     Sub(m)
+                         If Not TypeOf m Is PrintPreview Then Return
+                         With CType(m, PrintPreview).Workbook_Document.ActiveWorksheet
+                             Dim c As SpreadsheetGear.IRange = .UsedRange.Find("UAB Rangovas", Nothing, SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, False)
+                             matomas.Add(pavadinimas & If(c IsNot Nothing AndAlso Not c.EntireColumn.Hidden, " rodo", " nerodo"))
+                         End With
+                         m.Close()
+                     End Sub)
+        Next
+        Assert.Equal({"Pilna siaura rodo", "Be resursų rodo", "Konkursinė rodo"}, matomas)
+    End Sub
+
 End Class

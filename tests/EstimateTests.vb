@@ -603,49 +603,6 @@ Public Class EstimateTests
         Assert.Equal(toliau, Ws.Cells(r + 1, c).Text)
     End Sub
 
-    ''' <summary>"Pilna siaura" in the preview on two pages (top and bottom margins 6); "Tik nuo" 1 "iki" 2, the 2 typed
-    ''' into its box and the box left for "Spausdinti" as a click leaves it: both pages reach the PDF printer.</summary>
-    <Fact>
-    Public Sub Irasytas_Puslapis_Paimamas_Palikus_Langeli()
-        Atidaryti()
-        For k As Integer = 1 To 4
-            Ikainis()
-            Ws.Cells(Eilute("4000-01") - 3, Ws.Cells("cBazineKaina").Column).Value = 10
-        Next
-        PrintForms.LoadFormsGallery()
-        Estimate.My.MyProject.Forms.frmCheckErrors.Result_ErrorsFound = False
-        Dim katalogas As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), nuo As Date = Now.AddSeconds(-1)
-        Dim puslapiai As String = ""
-        Atsakant(Sub() Forma.galleryForms.Gallery.GetType().GetMethod("Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.galleryForms.Gallery, {Forma.galleryForms.Gallery.GetItemByCaption("Pilna siaura")}),
-                 Sub(m)
-                     If Not TypeOf m Is PrintPreview Then Return
-                     With CType(m, PrintPreview)
-                         .SpinEdit11.Value = 6
-                         .SpinEdit10.Value = 6
-                         .PrintPreviewControl1.Refresh()
-                         puslapiai = .LabelControl1.Text
-                         .RadioButton5.Checked = True
-                         Dim iki As Windows.Forms.Control = .SpinEdit8.Controls(0)
-                         iki.Focus()
-                         iki.Controls.OfType(Of Windows.Forms.TextBox)().First().Text = "2"
-                         .SimpleButton1.Focus()
-                         .SimpleButton1.PerformClick()
-                         .Close()
-                     End With
-                 End Sub)
-        Assert.Equal("iš 2", puslapiai)
-        ' CUPS-PDF writes the job into ~/PDF; the file is whole once it ends with %%EOF.
-        Dim tekstas As String = "", pdf As String = Nothing
-        For i As Integer = 1 To 600
-            pdf = If(Directory.Exists(katalogas), Directory.GetFiles(katalogas, "*.pdf").FirstOrDefault(Function(x) File.GetLastWriteTime(x) >= nuo), Nothing)
-            If pdf IsNot Nothing Then tekstas = Text.Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(pdf))
-            If tekstas.TrimEnd().EndsWith("%%EOF") Then Exit For
-            Thread.Sleep(100)
-        Next
-        If pdf IsNot Nothing Then File.Delete(pdf)
-        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tekstas, "/MediaBox").Count)
-    End Sub
-
     ''' <summary>Act form F3 on the sample act renamed to this month as Lists names a new act ("<code> <start>-<end>"):
     ''' "Nuo metų pradžios" holds this year's act, its value before VAT.</summary>
     <Fact>

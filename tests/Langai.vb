@@ -31,4 +31,29 @@ Friend Module Langai
         Return tekstai
     End Function
 
+    ''' <summary>The text of the PDF that the CUPS-PDF printer writes into ~/PDF for a job sent since nuo, once it is
+    ''' whole (ends with %%EOF); kelias is its path, for the caller to remove.</summary>
+    Friend Function Spausdinta(ByVal nuo As Date, Optional ByRef kelias As String = Nothing) As String
+        Dim katalogas As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), tekstas As String = ""
+        For i As Integer = 1 To 600
+            kelias = If(IO.Directory.Exists(katalogas), IO.Directory.GetFiles(katalogas, "*.pdf").FirstOrDefault(Function(x) IO.File.GetLastWriteTime(x) >= nuo), Nothing)
+            If kelias IsNot Nothing Then tekstas = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(kelias))
+            If tekstas.TrimEnd().EndsWith("%%EOF") Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return tekstas
+    End Function
+
+    ''' <summary>A page's border lines: the pixel rows with a run of 100 grey pixels.</summary>
+    Friend Function Linijos(ByVal lapas As Drawing.Bitmap) As List(Of Integer)
+        Return Enumerable.Range(0, lapas.Height).Where(Function(y)
+                                                           Dim ilgis As Integer = 0
+                                                           For x As Integer = 0 To lapas.Width - 1
+                                                               ilgis = If(lapas.GetPixel(x, y).GetBrightness() < 0.95F, ilgis + 1, 0)
+                                                               If ilgis >= 100 Then Return True
+                                                           Next
+                                                           Return False
+                                                       End Function).ToList()
+    End Function
+
 End Module

@@ -285,15 +285,7 @@ Public Class StatementReportsTests
         ' Border lines: pixel rows with a long grey run. Each row's text (the last one's "Liko atlikti:" and its
         ' sums, above a double border, too) lies between its upper and lower border, clear of both, as on screen
         ' and on the printed page.
-        Dim linija = Function(y As Integer)
-                         Dim ilgis As Integer = 0
-                         For x As Integer = 0 To lapas.Width - 1
-                             ilgis = If(lapas.GetPixel(x, y).GetBrightness() < 0.95F, ilgis + 1, 0)
-                             If ilgis >= 100 Then Return True
-                         Next
-                         Return False
-                     End Function
-        Dim linijos As List(Of Integer) = Enumerable.Range(0, lapas.Height).Where(linija).ToList()
+        Dim linijos As List(Of Integer) = Langai.Linijos(lapas)
         ' A pixel row of text: a few dark pixels (the tip of a descender, as of "g", alone is none).
         Dim tekstas = Function(y As Integer) Enumerable.Range(0, lapas.Width).Count(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3) >= 3
         For i As Integer = 1 To linijos.Count - 1

@@ -44,6 +44,14 @@ Friend Module Langai
         Return tekstas
     End Function
 
+    ''' <summary>A print document's first page as its preview draws it.</summary>
+    Friend Function Perziura(ByVal dokumentas As Drawing.Printing.PrintDocument) As Drawing.Bitmap
+        Dim pc As New Drawing.Printing.PreviewPrintController
+        dokumentas.PrintController = pc
+        dokumentas.Print()
+        Return CType(pc.GetPreviewPageInfo()(0).Image, Drawing.Bitmap)
+    End Function
+
     ''' <summary>A page's border lines: the pixel rows with a run of 100 grey pixels.</summary>
     Friend Function Linijos(ByVal lapas As Drawing.Bitmap) As List(Of Integer)
         Return Enumerable.Range(0, lapas.Height).Where(Function(y)

@@ -276,10 +276,7 @@ Public Class StatementReportsTests
         Dim lapas As System.Drawing.Bitmap = Nothing
         ' "Spausdinti" → the preview's page, rendered as its preview control renders it.
         Atsakant(Sub() Forma.BarButtonItem1.PerformClick(), Sub(m)
-                                                               Dim pc As New System.Drawing.Printing.PreviewPrintController
-                                                               PP.Document.PrintController = pc
-                                                               PP.Document.Print()
-                                                               lapas = CType(pc.GetPreviewPageInfo()(0).Image, System.Drawing.Bitmap)
+                                                               lapas = Perziura(PP.Document)
                                                                PP.Close()
                                                            End Sub)
         ' Border lines: pixel rows with a long grey run. Each row's text (the last one's "Liko atlikti:" and its

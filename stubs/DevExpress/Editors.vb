@@ -619,7 +619,11 @@ Namespace DevExpress.XtraEditors
         End Property
         Protected Overrides Function CreateInner() As Control
             _num = New NumericUpDown With {.Minimum = -1000000000000D, .Maximum = 1000000000000D}
-            AddHandler _num.ValueChanged, Sub() UserValue(Clamp(_num.Value))
+            ' A number past the range is taken clamped, and the box shows the clamped one.
+            AddHandler _num.ValueChanged, Sub()
+                                              UserValue(Clamp(_num.Value))
+                                              If _num.Value <> Value Then ValueToInner()
+                                          End Sub
             ' Mono takes typed text into Value only on Return: a box left with typed text takes it too.
             AddHandler _num.Leave, Sub()
                                        Dim v As Decimal

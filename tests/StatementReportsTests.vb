@@ -195,6 +195,26 @@ Public Class StatementReportsTests
     End Sub
 
     <Fact>
+    Public Sub Forma_F3_Nuo_Metu_Pradzios_Lygu_Nuo_Statybos_Pradzios()
+        Dim K As String = Duomenys()
+        ' S1's two acts, each with equipment 100,006: the summary shows 1200,41 + 1300,31 without VAT over "Iš viso atlikta" 2500,71.
+        For Each a In {"A1 2024-01-01-2024-01-31 -=1ae", "A2 2024-02-01-2024-02-29 -=1ae"}
+            Dim wb = SpreadsheetGear.Factory.GetWorkbook(Path.Combine(K, "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae", a, "aktas.xls"))
+            wb.ActiveWorksheet.Cells("J22").Value = 100.006
+            wb.Save() : wb.Close()
+        Next
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(K)
+        Dim F3 = StatementReports.My.MyProject.Forms.frmDOC_F3etc
+        Atsakant(Sub() GatherData.MakeF3(), Sub(m) If m Is F3 Then F3.Close())
+        Dim ws = F3.WorkbookView1.ActiveWorksheet
+        ' Every act falls in 2024: "Nuo metų pradžios" is "Nuo statybos pradžios" in every row, the totals and their VAT too.
+        For r As Integer = ws.Cells("cDarbai").Row + 1 To ws.Cells("IsVisoSuPVM").Row
+            Assert.Equal(ws.Cells(r, ws.Cells("cNuoStatybosPradzios").Column).Text, ws.Cells(r, ws.Cells("cNuoMetuPradzios").Column).Text)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Suvestine_Tukstanciais_Ir_Irengimai()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         Forma.optionsNumberFormat.EditValue = CShort(3)

@@ -164,7 +164,7 @@ Partial Module GatherData
 
     ''' <summary>
     ''' Forma Nr. 3 iš suvestinės (Grista_F3 dvynys): kiekvienai sąmatai samatinė vertė, nuo statybos
-    ''' pradžios (ts1), nuo metų pradžios ir už ataskaitinį laikotarpį (aktai nuo BarEditItem4) bei jo įrengimai;
+    ''' pradžios (visi jos aktai), nuo metų pradžios ir už ataskaitinį laikotarpį (aktai nuo BarEditItem4) bei jo įrengimai;
     ''' sumos be PVM, PVM ir su PVM, suma žodžiais. Šablonas AktoF3s/AktoF3p pagal BarEditItem8.
     ''' </summary>
     Public Sub MakeF3()
@@ -203,6 +203,8 @@ Partial Module GatherData
                             If tAktoPozymis = "a" Then
                                 Dim tPav As String = ws.Cells(lAktas, ws.Cells("cPavadinimas").Column).Text
                                 Dim dPradzia As Date = CDate(Left(tPav, Len(tPav) \ 2))
+                                Sumos(1) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
+                                SumosSuPVM(1) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
                                 If dPradzia >= MetuPradzia Then
                                     Sumos(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
                                     SumosSuPVM(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
@@ -217,8 +219,6 @@ Partial Module GatherData
                             lAktas += 1
                             tAktoPozymis = ws.Cells(lAktas, ws.Cells("cPozymis").Column).Text
                         Loop
-                        Sumos(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
-                        SumosSuPVM(1) = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
                         Dim Stulpeliai() As String = {"cSamatineVerte", "cNuoStatybosPradzios", "cNuoMetuPradzios", "cAtliktuDarbuVerte", "cIrengimai"}
                         For i As Integer = 0 To 4
                             .ActiveWorksheet.Cells(lPradzia, .ActiveWorksheet.Cells(Stulpeliai(i)).Column).FormulaR1C1 = Math.Round(Sumos(i), 2)

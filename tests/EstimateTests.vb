@@ -639,8 +639,8 @@ Public Class EstimateTests
         Assert.Equal(verte, nuoMetu, 6)
     End Sub
 
-    ''' <summary>The print forms "Pilna siaura", "Be resursų" and "Konkursinė" in the preview: the contractor of the complex's
-    ''' properties.dat stands in a column the form shows.</summary>
+    ''' <summary>The print forms "Pilna siaura", "Be resursų", "Konkursinė" and the act form "F2" in the preview: the contractor
+    ''' of the complex's properties.dat stands in a column the form shows.</summary>
     <Fact>
     Public Sub Rangovas_Matomas_Spausdinimo_Formose()
         Atidaryti()
@@ -649,7 +649,7 @@ Public Class EstimateTests
         PrintForms.LoadFormsGallery()
         Estimate.My.MyProject.Forms.frmCheckErrors.Result_ErrorsFound = False
         Dim matomas As New List(Of String)
-        For Each pavadinimas As String In {"Pilna siaura", "Be resursų", "Konkursinė"}
+        For Each pavadinimas As String In {"Pilna siaura", "Be resursų", "Konkursinė", "F2"}
             Atsakant(Sub() Forma.galleryForms.Gallery.GetType().GetMethod("Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forma.galleryForms.Gallery, {Forma.galleryForms.Gallery.GetItemByCaption(pavadinimas)}),
                      Sub(m)
                          If Not TypeOf m Is PrintPreview Then Return
@@ -660,7 +660,7 @@ Public Class EstimateTests
                          m.Close()
                      End Sub)
         Next
-        Assert.Equal({"Pilna siaura rodo", "Be resursų rodo", "Konkursinė rodo"}, matomas)
+        Assert.Equal({"Pilna siaura rodo", "Be resursų rodo", "Konkursinė rodo", "F2 rodo"}, matomas)
     End Sub
 
 End Class

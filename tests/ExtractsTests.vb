@@ -234,4 +234,28 @@ Public Class ExtractsTests
         Assert.Contains("R|Betonas C20/25|21-0045|m3|86|40|Betonas C20/25|21-0045|m3|86|36,21|21", Pakeista("cKiekis", 40))
     End Sub
 
+    ''' <summary>The materials extract's preview page: the wrapped header "Mato vnt." shows both its lines (in a header row
+    ''' one line high the bottom-aligned cell showed "vnt." alone).</summary>
+    <Fact>
+    Public Sub Medziagu_Antraste_Visa_Perziuroje()
+        Samata(Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
+        Kviesti("ExtractMED", True)
+        Dim lapas As Drawing.Bitmap = Nothing
+        Atsakant(Sub() Kviesti("bSpausdinti_ItemClick", Forma, Nothing),
+                 Sub(m)
+                     lapas = Perziura(CType(m, PrintPreview).Document)
+                     m.Close()
+                 End Sub)
+        ' The text lines above the header row's lower border (the first border line under the title's), up to the empty rows.
+        Dim tamsu = Function(y As Integer) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.5)
+        Dim linijos As List(Of Integer) = Langai.Linijos(lapas)
+        Dim y0 As Integer = linijos.First(Function(y) y > linijos(0) + 2) - 1, eilutes As Integer = 0, tuscia As Integer = 0
+        While tuscia < 8
+            If tamsu(y0) AndAlso Not tamsu(y0 + 1) Then eilutes += 1
+            tuscia = If(tamsu(y0), 0, tuscia + 1)
+            y0 -= 1
+        End While
+        Assert.Equal(2, eilutes)
+    End Sub
+
 End Class

@@ -273,10 +273,13 @@ Public Class StatementReportsTests
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         GatherData.CreateNew(Duomenys())
         Dim PP = StatementReports.My.MyProject.Forms.PrintPreview
-        Dim lapas As System.Drawing.Bitmap = Nothing
-        ' "Spausdinti" → the preview's page, rendered as its preview control renders it.
+        Dim lapas As System.Drawing.Bitmap = Nothing, nuo As Date = Now.AddSeconds(-1)
+        ' "Spausdinti" → the preview's page, rendered as its preview control renders it; then, idle as between a
+        ' user's clicks, printed to the PDF printer.
         Atsakant(Sub() Forma.BarButtonItem1.PerformClick(), Sub(m)
                                                                lapas = Perziura(PP.Document)
+                                                               Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
+                                                               PP.SimpleButton1.PerformClick()
                                                                PP.Close()
                                                            End Sub)
         ' Border lines: pixel rows with a long grey run. Each row's text (the last one's "Liko atlikti:" and its
@@ -290,6 +293,25 @@ Public Class StatementReportsTests
             If apacia - virsus <= 2 Then Continue For
             Assert.False(tekstas(virsus + 1) OrElse tekstas(apacia - 1), "eilutė " & virsus & "-" & apacia)
         Next
+        ' The printed page keeps the words' spaces (a font cut to 3,75 points printed "Už s ak ov as :"); at 200 dpi
+        ' through Ghostscript each row's text is clear of its borders too: the pixel rows next to them hold less than
+        ' a quarter of the dark pixels of its fullest one (tips of descenders and commas, which reach into a border).
+        Dim pdf As String = Nothing, png As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Spausdinta(nuo, pdf)
+        Dim pt = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.Contains("Užsakovas: UAB Užsakovas; Rangovas: UAB Rangovas", pt.StandardOutput.ReadToEnd())
+        Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=png16m -r200 -sOutputFile=" & png & " """ & pdf & """") With {.UseShellExecute = False}).WaitForExit()
+        File.Delete(pdf)
+        lapas = New System.Drawing.Bitmap(png)
+        linijos = Langai.Linijos(lapas)
+        Dim tamsu = Function(y As Integer) Enumerable.Range(0, lapas.Width).Count(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3)
+        For i As Integer = 1 To linijos.Count - 1
+            Dim virsus As Integer = linijos(i - 1), apacia As Integer = linijos(i)
+            If apacia - virsus <= 2 Then Continue For
+            Dim pilna As Integer = Enumerable.Range(virsus + 1, apacia - virsus - 1).Max(tamsu)
+            Assert.False(4 * tamsu(virsus + 1) > pilna OrElse 4 * tamsu(apacia - 1) > pilna, "puslapis: eilutė " & virsus & "-" & apacia)
+        Next
+        lapas.Dispose() : File.Delete(png)
     End Sub
 
     <Fact>

@@ -227,11 +227,16 @@ Namespace SpreadsheetGear
                 Dim sk As Integer = If(sf.LineAlignment = StringAlignment.Near, 0, (lines.Count - k) \ If(sf.LineAlignment = StringAlignment.Center, 2, 1))
                 lay.Height = h * 1.5F : sf.LineAlignment = StringAlignment.Near
                 If clip Then g.SetClip(box, CombineMode.Intersect)
-                Using br As New SolidBrush(FontColor(ws.B, nf))
+                ' The printer page lays a line out in whole points, at a small size its letters wider and its spaces down
+                ' to nothing, its baseline lower: there the line is drawn at ten times the size on a tenth of the scale.
+                Dim tz As Single = If(clip OrElse g.PageUnit <> GraphicsUnit.Point, 1, 10), gs As GraphicsState = g.Save()
+                g.ScaleTransform(1 / tz, 1 / tz)
+                Using br As New SolidBrush(FontColor(ws.B, nf)), fd As New Font(f.FontFamily, f.Size * tz, f.Style, f.Unit)
                     For Each s As String In lines.Skip(sk).Take(k)
-                        g.DrawString(s, f, br, lay, sf) : lay.Y += h
+                        g.DrawString(s, fd, br, New RectangleF(lay.X * tz, lay.Y * tz, lay.Width * tz, lay.Height * tz), sf) : lay.Y += h
                     Next
                 End Using
+                g.Restore(gs)
                 If clip Then g.Clip = old
             End Using
         End Sub

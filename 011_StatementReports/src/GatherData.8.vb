@@ -203,15 +203,17 @@ Partial Module GatherData
                             If tAktoPozymis = "a" Then
                                 Dim tPav As String = ws.Cells(lAktas, ws.Cells("cPavadinimas").Column).Text
                                 Dim dPradzia As Date = CDate(Left(tPav, Len(tPav) \ 2))
-                                Sumos(1) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
-                                SumosSuPVM(1) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
+                                Dim BePVM As Double = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
+                                Dim SuPVM As Double = MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
+                                Sumos(1) += BePVM
+                                SumosSuPVM(1) += SuPVM
                                 If dPradzia >= MetuPradzia Then
-                                    Sumos(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
-                                    SumosSuPVM(2) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
+                                    Sumos(2) += BePVM
+                                    SumosSuPVM(2) += SuPVM
                                 End If
                                 If dPradzia >= Ataskaitinis Then
-                                    Sumos(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsVisoBePVM").Column).Text)
-                                    SumosSuPVM(3) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIsViso").Column).Text)
+                                    Sumos(3) += BePVM
+                                    SumosSuPVM(3) += SuPVM
                                     Sumos(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimaiBePVM").Column).Text)
                                     SumosSuPVM(4) += MyCDbl(ws.Cells(lAktas, ws.Cells("cIrengimai").Column).Text)
                                 End If

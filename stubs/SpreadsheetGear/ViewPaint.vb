@@ -231,11 +231,13 @@ Namespace SpreadsheetGear
                 ' to nothing, its baseline lower: there the line is drawn at ten times the size on a tenth of the scale.
                 Dim tz As Single = If(clip OrElse g.PageUnit <> GraphicsUnit.Point, 1, 10), gs As GraphicsState = g.Save()
                 g.ScaleTransform(1 / tz, 1 / tz)
-                Using br As New SolidBrush(FontColor(ws.B, nf)), fd As New Font(f.FontFamily, f.Size * tz, f.Style, f.Unit)
+                Dim fd As Font = If(tz = 1, f, New Font(f.FontFamily, f.Size * tz, f.Style, f.Unit))
+                Using br As New SolidBrush(FontColor(ws.B, nf))
                     For Each s As String In lines.Skip(sk).Take(k)
                         g.DrawString(s, fd, br, New RectangleF(lay.X * tz, lay.Y * tz, lay.Width * tz, lay.Height * tz), sf) : lay.Y += h
                     Next
                 End Using
+                If fd IsNot f Then fd.Dispose()
                 g.Restore(gs)
                 If clip Then g.Clip = old
             End Using

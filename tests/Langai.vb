@@ -44,6 +44,17 @@ Friend Module Langai
         Return tekstas
     End Function
 
+    ''' <summary>A printed PDF's page rendered at dpi by Ghostscript (CUPS-PDF's own converter); the PDF is removed.</summary>
+    Friend Function Atvaizdas(ByVal pdf As String, ByVal dpi As Integer) As Drawing.Bitmap
+        Dim png As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=png16m -r" & dpi & " -sOutputFile=" & png & " """ & pdf & """") With {.UseShellExecute = False}).WaitForExit()
+        IO.File.Delete(pdf)
+        Using b As New Drawing.Bitmap(png)
+            Atvaizdas = New Drawing.Bitmap(b)
+        End Using
+        IO.File.Delete(png)
+    End Function
+
     ''' <summary>A print document's first page as its preview draws it.</summary>
     Friend Function Perziura(ByVal dokumentas As Drawing.Printing.PrintDocument) As Drawing.Bitmap
         Dim pc As New Drawing.Printing.PreviewPrintController

@@ -316,13 +316,11 @@ Public Class StatementReportsTests
         ' The printed page keeps the words' spaces (a font cut to 3,75 points printed "Už s ak ov as :"); at 200 dpi
         ' through Ghostscript each row's text is clear of its borders too: the pixel rows next to them hold less than
         ' a quarter of the dark pixels of its fullest one (tips of descenders and commas, which reach into a border).
-        Dim pdf As String = Nothing, png As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Dim pdf As String = Nothing
         Spausdinta(nuo, pdf)
         Dim pt = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Assert.Contains("Užsakovas: UAB Užsakovas; Rangovas: UAB Rangovas", pt.StandardOutput.ReadToEnd())
-        Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=png16m -r200 -sOutputFile=" & png & " """ & pdf & """") With {.UseShellExecute = False}).WaitForExit()
-        File.Delete(pdf)
-        lapas = New System.Drawing.Bitmap(png)
+        lapas = Atvaizdas(pdf, 200)
         linijos = Langai.Linijos(lapas)
         Dim tamsu = Function(y As Integer) Enumerable.Range(0, lapas.Width).Count(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3)
         For i As Integer = 1 To linijos.Count - 1
@@ -331,7 +329,7 @@ Public Class StatementReportsTests
             Dim pilna As Integer = Enumerable.Range(virsus + 1, apacia - virsus - 1).Max(tamsu)
             Assert.False(4 * tamsu(virsus + 1) > pilna OrElse 4 * tamsu(apacia - 1) > pilna, "puslapis: eilutė " & virsus & "-" & apacia)
         Next
-        lapas.Dispose() : File.Delete(png)
+        lapas.Dispose()
     End Sub
 
     <Fact>

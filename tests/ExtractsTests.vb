@@ -235,17 +235,26 @@ Public Class ExtractsTests
     End Sub
 
     ''' <summary>The materials extract's preview page: the wrapped header "Mato vnt." shows both its lines (in a header row
-    ''' one line high the bottom-aligned cell showed "vnt." alone).</summary>
+    ''' one line high the bottom-aligned cell showed "vnt." alone). The mechanisms extract previewed next shows its own page,
+    ''' not the materials one.</summary>
     <Fact>
     Public Sub Medziagu_Antraste_Visa_Perziuroje()
         Samata(Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls"), 0, 1, 1)
-        Kviesti("ExtractMED", True)
-        Dim lapas As Drawing.Bitmap = Nothing
-        Atsakant(Sub() Kviesti("bSpausdinti_ItemClick", Forma, Nothing),
-                 Sub(m)
-                     lapas = Perziura(CType(m, PrintPreview).Document)
-                     m.Close()
-                 End Sub)
+        Dim lapas As Drawing.Bitmap = Nothing, vaizdai As New List(Of Drawing.Bitmap)
+        For Each israska As String In {"ExtractMED", "ExtractMECH"}
+            Kviesti(israska, True)
+            Atsakant(Sub() Kviesti("bSpausdinti_ItemClick", Forma, Nothing),
+                     Sub(m)
+                         With CType(m, PrintPreview).PrintPreviewControl1
+                             vaizdai.Add(New Drawing.Bitmap(.Width, .Height))
+                             .DrawToBitmap(vaizdai.Last, New Drawing.Rectangle(0, 0, .Width, .Height))
+                             If lapas Is Nothing Then lapas = Perziura(.Document)
+                         End With
+                         m.Close()
+                     End Sub)
+        Next
+        Dim w As Integer = vaizdai(0).Width
+        Assert.True(Enumerable.Range(0, w * vaizdai(0).Height).Any(Function(i) vaizdai(0).GetPixel(i Mod w, i \ w) <> vaizdai(1).GetPixel(i Mod w, i \ w)), "rodo ankstesnę išranką")
         ' The text lines above the header row's lower border (the first border line under the title's), up to the empty rows.
         Dim tamsu = Function(y As Integer) Enumerable.Range(0, lapas.Width).Any(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.5)
         Dim linijos As List(Of Integer) = Langai.Linijos(lapas)

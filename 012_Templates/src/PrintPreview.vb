@@ -11,6 +11,7 @@ Public Class PrintPreview
         End Get
         Set(ByVal value As PrintDocument)
             PrintPreviewControl1.Document = value
+            PrintPreviewControl1.InvalidatePreview()
             ' The preview control renders by running the print loop, so these handlers also fire
             ' during preview, and pagecount ends up holding the total page count.
             AddHandler value.BeginPrint, AddressOf PrintDocument_BeginPrint

@@ -93,6 +93,26 @@ Public Class StatementReportsTests
         Assert.Equal(30.0, CDbl(ws.Cells(item, galas - 2).Value), 3)   ' likutis
     End Sub
 
+    ''' <summary>A row whose quantity follows another row by formula, as a companion row its item's, comes out as that row's remaining and executed quantity.</summary>
+    <Fact>
+    Public Sub Likutine_Ispildomoji_Eilute_Pagal_Formule()
+        Dim S1 As String = Path.Combine(Duomenys(), "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae")
+        ' E11-2 takes E11-1's quantity, four rows up, in the estimate (100) and in its acts (40 and 30).
+        For Each f In {"samata.xls", Path.Combine("A1 2024-01-01-2024-01-31 -=1ae", "aktas.xls"), Path.Combine("A2 2024-02-01-2024-02-29 -=1ae", "aktas.xls")}
+            Dim wb = SpreadsheetGear.Factory.GetWorkbook(Path.Combine(S1, f))
+            wb.ActiveWorksheet.Cells("G15").FormulaR1C1 = "=R[-4]C"
+            wb.Save() : wb.Close()
+        Next
+        For Each rusis In {"Likutinė", "Išpildomoji"}
+            GatherData.Create_Likutine_Ispildomoji(S1, rusis)
+            Dim ws = Forma.WorkbookView1.ActiveWorksheet
+            Dim item As Integer = ws.Cells("cPozymis").Row + 1
+            Dim kiekis = Function(r As Integer) CDbl(ws.Cells(r, ws.Cells("cKiekis").Column).Value)
+            Assert.Equal(If(rusis = "Likutinė", 30.0, 70.0), kiekis(item), 3)
+            Assert.Equal(kiekis(item), kiekis(item + 4), 3)
+        Next
+    End Sub
+
     <Fact>
     Public Sub Grista_Sankaupinis_Rodo_Zurnala()
         Dim S1 As String = Path.Combine(Duomenys(), "1 Pagrindinis pastatas -=1ae", "S1 Stogas -=1ae")

@@ -66,6 +66,7 @@ Partial Module GatherData
         Dim tFailas As String = tRusis & " samata.xls"
         Dim Kiekiai As New Dictionary(Of Long, Double)
         Dim Sumos As New Dictionary(Of Long, Double)
+        Dim Nauji As New Dictionary(Of Long, Double)
         With frmMain.WorkbookView1
             .GetLock()
             Try
@@ -79,14 +80,17 @@ Partial Module GatherData
                         If psw = "" And .Cells(eil, .Cells("cPavadinimas").Column).Text <> "" Then
                             Dim Atlikta As Double = If(Kiekiai.ContainsKey(eil), Kiekiai(eil), 0)
                             If tRusis = "Likutinė" Then
-                                .Cells(eil, .Cells("cKiekis").Column).FormulaR1C1 = MyCDbl(.Cells(eil, .Cells("cKiekis").Column).Value) - Atlikta
+                                Nauji(eil) = MyCDbl(.Cells(eil, .Cells("cKiekis").Column).Value) - Atlikta
                             Else
-                                .Cells(eil, .Cells("cKiekis").Column).FormulaR1C1 = Atlikta
+                                Nauji(eil) = Atlikta
                             End If
                         End If
                         eil += 1
                         psw = .Cells(eil, .Cells("cPozymis").Column).Text
                     End While
+                    For Each Naujas As KeyValuePair(Of Long, Double) In Nauji
+                        .Cells(Naujas.Key, .Cells("cKiekis").Column).FormulaR1C1 = Naujas.Value
+                    Next
                 End With
                 .ActiveWorkbook.SaveAs(tPath & "\" & tFailas, FileFormat.Excel8)
             Catch ex As Exception

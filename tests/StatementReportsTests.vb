@@ -333,6 +333,27 @@ Public Class StatementReportsTests
     End Sub
 
     <Fact>
+    Public Sub Suvestines_Antrastes_Visos_Spausdinant()
+        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
+        GatherData.CreateNew(Duomenys())
+        Dim PP = StatementReports.My.MyProject.Forms.PrintPreview, pdf As String = Nothing, nuo As Date = Now.AddSeconds(-1)
+        Atsakant(Sub() Forma.BarButtonItem1.PerformClick(), Sub(m)
+                                                               Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
+                                                               PP.SimpleButton1.PerformClick()
+                                                               PP.Close()
+                                                           End Sub)
+        Spausdinta(nuo, pdf)
+        Dim pt = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim tekstas As String = pt.StandardOutput.ReadToEnd()
+        File.Delete(pdf)
+        ' The table's header on the printed page shows each heading whole, as in the preview ("Eil. N", "Darbo užmok", "Mechanizma", "Iš viso be PV" were cut).
+        For Each antraste As String In {"Eil." & vbLf & "Nr.", "užmokestis", "Mechanizmai", "Iš viso be"}
+            Assert.Contains(antraste, tekstas)
+        Next
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tekstas, "PVM").Count)
+    End Sub
+
+    <Fact>
     Public Sub Forma_F3_Perziuroje_Pasukama_Ji_Pati()
         Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
         GatherData.CreateNew(Duomenys())

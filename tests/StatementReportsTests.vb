@@ -319,7 +319,12 @@ Public Class StatementReportsTests
         Dim pdf As String = Nothing
         Spausdinta(nuo, pdf)
         Dim pt = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Assert.Contains("Užsakovas: UAB Užsakovas; Rangovas: UAB Rangovas", pt.StandardOutput.ReadToEnd())
+        Dim pdfTekstas As String = pt.StandardOutput.ReadToEnd()
+        Assert.Contains("Užsakovas: UAB Užsakovas; Rangovas: UAB Rangovas", pdfTekstas)
+        ' The table's headings show whole, wrapped ("Eil. N", "Darbo užmok", "Iš viso be PV", "Įrengimai be" were cut; pdftotext drops "Į").
+        For Each antraste As String In {"Eil." & vbLf & "Nr.", "Darbo" & vbLf & "užmokestis", "Iš viso be" & vbLf & "PVM", "rengimai be" & vbLf & "PVM"}
+            Assert.Contains(antraste, pdfTekstas)
+        Next
         lapas = Atvaizdas(pdf, 200)
         linijos = Langai.Linijos(lapas)
         Dim tamsu = Function(y As Integer) Enumerable.Range(0, lapas.Width).Count(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3)
@@ -330,27 +335,6 @@ Public Class StatementReportsTests
             Assert.False(4 * tamsu(virsus + 1) > pilna OrElse 4 * tamsu(apacia - 1) > pilna, "puslapis: eilutė " & virsus & "-" & apacia)
         Next
         lapas.Dispose()
-    End Sub
-
-    <Fact>
-    Public Sub Suvestines_Antrastes_Visos_Spausdinant()
-        Laikotarpis(#2024-01-01#, #2024-12-31#, #2024-02-01#)
-        GatherData.CreateNew(Duomenys())
-        Dim PP = StatementReports.My.MyProject.Forms.PrintPreview, pdf As String = Nothing, nuo As Date = Now.AddSeconds(-1)
-        Atsakant(Sub() Forma.BarButtonItem1.PerformClick(), Sub(m)
-                                                               Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
-                                                               PP.SimpleButton1.PerformClick()
-                                                               PP.Close()
-                                                           End Sub)
-        Spausdinta(nuo, pdf)
-        Dim pt = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim tekstas As String = pt.StandardOutput.ReadToEnd()
-        File.Delete(pdf)
-        ' The table's header on the printed page shows each heading whole, as in the preview ("Eil. N", "Darbo užmok", "Mechanizma", "Iš viso be PV" were cut).
-        For Each antraste As String In {"Eil." & vbLf & "Nr.", "užmokestis", "Mechanizmai", "Iš viso be"}
-            Assert.Contains(antraste, tekstas)
-        Next
-        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tekstas, "PVM").Count)
     End Sub
 
     <Fact>

@@ -339,7 +339,12 @@ Public Class StatementReportsTests
         Dim pdf As String = Nothing
         Spausdinta(nuo, pdf)
         Dim pt = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Assert.Contains("Užsakovas: UAB Užsakovas; Rangovas: UAB Rangovas", pt.StandardOutput.ReadToEnd())
+        Dim pdfTekstas As String = pt.StandardOutput.ReadToEnd()
+        Assert.Contains("Užsakovas: UAB Užsakovas; Rangovas: UAB Rangovas", pdfTekstas)
+        ' The table's headings show whole, wrapped ("Eil. N", "Darbo užmok", "Iš viso be PV", "Įrengimai be" were cut; pdftotext drops "Į").
+        For Each antraste As String In {"Eil." & vbLf & "Nr.", "Darbo" & vbLf & "užmokestis", "Iš viso be" & vbLf & "PVM", "rengimai be" & vbLf & "PVM"}
+            Assert.Contains(antraste, pdfTekstas)
+        Next
         lapas = Atvaizdas(pdf, 200)
         linijos = Langai.Linijos(lapas)
         Dim tamsu = Function(y As Integer) Enumerable.Range(0, lapas.Width).Count(Function(x) lapas.GetPixel(x, y).GetBrightness() < 0.3)

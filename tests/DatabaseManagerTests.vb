@@ -72,7 +72,7 @@ Public Class DatabaseManagerTests
             f.WB.ActiveWorksheet.Cells(2, 2).Value = "2,5"
             Assert.Equal({"Lentelė išsaugota."}, Atsakant(Sub() f.BarButtonItem25.PerformClick()))
         End Using
-        Assert.Equal(2.5, Scalar(db, "", "SELECT Norma FROM Rysiai WHERE IkainioKodas='N2-12' AND ResursoKodas='MAS01'"))
+        Assert.Equal(2.5, Scalar(db, "", "SELECT Norma FROM Rysiai WHERE IkainioKodas='N2-12' AND ResursoKodas='1200540'"))
         Assert.Equal(35L, Scalar(db, "", "SELECT count(*) FROM Rysiai"))
         Assert.Equal(2, Directory.GetFiles(Path.GetDirectoryName(db)).Length)
     End Sub
@@ -106,7 +106,7 @@ Public Class DatabaseManagerTests
     <Fact>
     Public Sub Job6_ItemAndResourceSentByEstimate_AreWrittenOnConnecting()
         Dim db As String = SampleCopy("NB.db3")
-        For Each m As String In {"IN99-1}Bandomasis įkainis}m3|MAS01}Smėlis}m3}2,4}10}20}199999000}1|XR-1}Naujas resursas}t}0,5}3}25}XK-1}1,5", "R|XR-2}Kitas resursas}kg}1}2}70}XK-2}2"}
+        For Each m As String In {"IN99-1}Bandomasis įkainis}m3|1200540}Smėlis}m3}2,4}10}20}199999000}1|XR-1}Naujas resursas}t}0,5}3}25}XK-1}1,5", "R|XR-2}Kitas resursas}kg}1}2}70}XK-2}2"}
             Dim f As New frmMain
             GetType(frmMain).GetField("Zinute", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, m)
             f.Show()
@@ -116,16 +116,16 @@ Public Class DatabaseManagerTests
             f.Dispose()
         Next
         Assert.Equal("Bandomasis įkainis|m3", Scalar(db, "", "SELECT Pavadinimas || '|' || MatoVienetuKodas FROM Ikainiai JOIN Pavadinimai USING (PavadinimoKodas) WHERE IkainioKodas='N99-1'"))
-        Assert.Equal("MAS01 2.4;XR-1 0.5", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Norma, ';') FROM Rysiai WHERE IkainioKodas='N99-1'"))
+        Assert.Equal("1200540 2.4;XR-1 0.5", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Norma, ';') FROM Rysiai WHERE IkainioKodas='N99-1'"))
         Assert.Equal("XR-1 25 XK-1 1.5;XR-2 70 XK-2 2.0", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Pozymis || ' ' || KainosKodas || ' ' || Koeficientas, ';') FROM Resursai WHERE ResursoKodas LIKE 'XR-%'"))
-        Assert.Equal(1L, Scalar(db, "", "SELECT count(*) FROM Resursai WHERE ResursoKodas='MAS01'"))
+        Assert.Equal(1L, Scalar(db, "", "SELECT count(*) FROM Resursai WHERE ResursoKodas='1200540'"))
     End Sub
 
     <Fact>
     Public Sub Job7_ItemAndResourceAlreadyInTheDb_ItemStandsOnceAsSent()
         Dim db As String = SampleCopy("NB.db3")
         Dim pranesimai As New List(Of String)
-        For Each m As String In {"IN2-12}Grunto kasimas}m3|MAS01}Mašinistai}žm.h}3}40}2}MAS01}1", "R|MAS01}Mašinistai}žm.h}1}40}2}MAS01}1"}
+        For Each m As String In {"IN2-12}Grunto kasimas}m3|1200540}Mašinistai}žm.h}3}40}2}1200540}1", "R|1200540}Mašinistai}žm.h}1}40}2}1200540}1"}
             Dim f As New frmMain
             GetType(frmMain).GetField("Zinute", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, m)
             f.Show()
@@ -135,7 +135,7 @@ Public Class DatabaseManagerTests
         Next
         Assert.Equal({"Įkainis įrašytas į bazę.", "Resursas su tokiu kodu jau yra bazėje, neįrašytas."}, pranesimai.ToArray())
         Assert.Equal("N2-12 Grunto kasimas m3", Scalar(db, "", "SELECT group_concat(FragmentoKodas || ' ' || Pavadinimas || ' ' || MatoVienetuKodas, ';') FROM Ikainiai JOIN Pavadinimai USING (PavadinimoKodas) WHERE IkainioKodas='N2-12'"))
-        Assert.Equal("MAS01 3.0", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Norma, ';') FROM Rysiai WHERE IkainioKodas='N2-12'"))
+        Assert.Equal("1200540 3.0", Scalar(db, "", "SELECT group_concat(ResursoKodas || ' ' || Norma, ';') FROM Rysiai WHERE IkainioKodas='N2-12'"))
     End Sub
 
     <Fact>

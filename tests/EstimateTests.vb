@@ -141,8 +141,8 @@ Public Class EstimateTests
         Dim c As Integer = Ws.Cells("cKaina").Column
         Forma.dFromExtracts_StartRow = Ws.Cells("cPavadinimas").Row
         Forma.dFromExtracts_Sections = False
-        Forma.mResourceChanged("R|Darbininkas|D0035|žm.val|12,5|1|" & Ws.Cells(dj, Ws.Cells("cPavadinimas").Column).Text & "|110010000|žm.val|" & Ws.Cells(dj, c).Value & "|1|" & Ws.Cells(dj, Ws.Cells("cPozymis").Column).Text)
-        Assert.Equal("D0035", Ws.Cells(dj, Ws.Cells("cKodas").Column).Text)
+        Forma.mResourceChanged("R|Darbininkas|1100350|žm.val|12,5|1|" & Ws.Cells(dj, Ws.Cells("cPavadinimas").Column).Text & "|110010000|žm.val|" & Ws.Cells(dj, c).Value & "|1|" & Ws.Cells(dj, Ws.Cells("cPozymis").Column).Text)
+        Assert.Equal("1100350", Ws.Cells(dj, Ws.Cells("cKodas").Column).Text)
         Assert.Equal(12.5, CDbl(Ws.Cells(dj, c).Value), 2)
     End Sub
 
@@ -182,7 +182,7 @@ Public Class EstimateTests
     ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row, with its companion PRN7-43 after it when asked.</summary>
     Private Shared Sub IterptiIsDB(Optional ByVal suPR As Boolean = False)
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
-        Dim linija As String = "I|Sienų mūrijimas iš keraminių blokelių|N7-43|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|D0035|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|D0035|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
+        Dim linija As String = "I|Sienų mūrijimas iš keraminių blokelių|N7-43|m3|1|1|1|{Q=1;STOR=38;ARMUOTI=1}~Statybininkai, vidutinė kategorija 3,5|1100350|žm.h|=U3*O3*O2*P3*Q3*R3/Valiuta_Kursas|1|1100350|1|1|1|1|1|1|3,1|34,87328~Keraminiai blokeliai 440x250x238|M1203|vnt.|=U4*O4*O2*P4*Q4*R4/Valiuta_Kursas|20|M1203|1|1|1|1|1|1|25|7,630688~Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744~Armatūra B500 Ø6|M1301|kg|=U6*O6*O2*P6*Q6*R6/Valiuta_Kursas|25|M1301|1|1|1|1|1|1|3|3,729024~Kitos medžiagos|KT001|Eur|=U7*O7*O2*P7*Q7*R7/Valiuta_Kursas|60|199999000|12,0848|1|1|1|1|1|1|12,0848~"
         ' The picker's second line for N7-43: the companion, its quantity that of the item six rows up.
         Dim pr As String = "I|Pagrindiniai resursai: Skiedinio maišyklė, 80 l, Inventoriniai pastoliai|PRN7-43|m3|=R[-6]C|1,52|1|{Q=1;STOR=38;ARMUOTI=1}~Skiedinio maišyklė, 80 l|E0301|maš.h|=U9*O9*O8*P9*Q9*R9/Valiuta_Kursas|72|E0301|1|1|1|1|1|1|0,02|11,39424~Inventoriniai pastoliai|I0101|m2|=U10*O10*O8*P10*Q10*R10/Valiuta_Kursas|90|I0101|1|1|1|1|1|1|1,5|3,038464~"
         For Each l As String In If(suPR, {linija, pr}, {linija})
@@ -408,7 +408,7 @@ Public Class EstimateTests
         Forma.LoadKainuLygiai()
         Forma.bEdit_CostLevels.EditValue = Forma.RepositoryItemComboBox4.Items.Cast(Of Object).First(Function(x) CStr(x).Contains("[ST2402, NB]"))
         Forma.bRefresh_KainuLygis.PerformClick()
-        ' D0035 costs 34,87328 Lt in the database: 10,1 EUR at the rate the code gives EUR.
+        ' 1100350 costs 34,87328 Lt in the database: 10,1 EUR at the rate the code gives EUR.
         Assert.Equal(10.1, CDbl(Ws.Cells(Eilute("4000-01") - 5, Ws.Cells("cKaina").Column).Value), 2)
     End Sub
 
@@ -480,7 +480,7 @@ Public Class EstimateTests
         Dim h As Byte() = Security.Cryptography.SHA1.Create().ComputeHash(Text.Encoding.UTF8.GetBytes("file://" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "InsertFromDB.exe")))
         Dim f As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "InsertFromDB", "InsertFromDB.exe_Url_" & BitConverter.ToString(h).Replace("-", "").ToLower(), "user.config")
         Dim buvo As String = If(File.Exists(f), File.ReadAllText(f), Nothing)
-        Dim n743 As String() = {"N7-43", "D0035", "M1203", "M1102", "M1301", "KT001"}
+        Dim n743 As String() = {"N7-43", "1100350", "M1203", "M1102", "M1301", "KT001"}
         Try
             Directory.CreateDirectory(Path.GetDirectoryName(f))
             For Each busena As Integer In {1, 0}

@@ -153,7 +153,7 @@ Public Class ExportImportTests
         Dim ws = SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(astera).ActiveWorksheet
         Assert.Equal("11", ws.Cells("C1").Text)
         Assert.Equal("E6-5", ws.Cells(13, 2).Text)
-        Assert.Equal("1-04", ws.Cells(14, 2).Text)
+        Assert.Equal("1000400", ws.Cells(14, 2).Text)
         Assert.Equal("Pamatai", ws.Cells("B8").Text)
         ' The header's "Suma:" carries the estimate's sum.
         Assert.Equal(suma, CDbl(ws.Cells("val").Value), 2)

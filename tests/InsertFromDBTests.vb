@@ -128,12 +128,12 @@ Public Class InsertFromDBTests
         Assert.Equal(14.950624 * 1.15, CDbl(ws.Cells("U" & Row("M2101")).Value), 6)
         ' N2-12: CLEARRES empties the norms R( sets again; DELZERO hides the zero row, SETZEROS clears the item's price.
         dbProcs.LoadFragmentas("N2-12")
-        Assert.True(ws.Cells("A" & Row("D0035")).EntireRow.Hidden)
+        Assert.True(ws.Cells("A" & Row("1100350")).EntireRow.Hidden)
         Assert.Equal("", ws.Cells("E2").Formula)
         Param("GYLIS", "4")
         Param("RANKINIS", "1")
-        Assert.False(ws.Cells("A" & Row("D0035")).EntireRow.Hidden)
-        Assert.Equal(2.88, CDbl(ws.Cells("T" & Row("MAS01")).Value), 6)
+        Assert.False(ws.Cells("A" & Row("1100350")).EntireRow.Hidden)
+        Assert.Equal(2.88, CDbl(ws.Cells("T" & Row("1200540")).Value), 6)
     End Sub
 
     <Fact>
@@ -230,10 +230,10 @@ Public Class InsertFromDBTests
         Dim p As frmParams = InsertFromDB.My.MyProject.Forms.frmParams
         Using conn As New SQLiteConnection("Data Source=DATABASES/NB.db3;Read Only=True")
             conn.Open()
-            Assert.Equal(34.87328, dbProcs.GetCost(conn, "D0035", True, "S"))
+            Assert.Equal(34.87328, dbProcs.GetCost(conn, "1100350", True, "S"))
             p.cGrid.CurrentCell = p.cGrid.Item(1, 0)
             Run(p, "cDown_Click")
-            Assert.Equal(33.83744, dbProcs.GetCost(conn, "D0035", True, "S"))
+            Assert.Equal(33.83744, dbProcs.GetCost(conn, "1100350", True, "S"))
         End Using
         p.RadioGroup2.SelectedIndex = 2
         Run(p, "Button1_Click")

@@ -158,15 +158,7 @@ Public Class ExtractsTests
         Assert.Equal(11.2, CDbl(Langelis(ws, r, "cKaina").Value), 6)
         Assert.Equal(755.44, CDbl(Langelis(ws, r, "cSuma").Value), 6)
         Assert.Equal(1067.8, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 6)
-    End Sub
-
-    <Fact>
-    Public Sub Darbo_Sanaudos_Ataskaitoms_Kategorija()
         ' "Vid. kategorija" is the labour line's code's last three digits over 100: 1000300 is 3, 1000400 is 4.
-        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae")
-        Samata(Path.Combine(S, "samata.xls"), 0, 1, 1)
-        Kviesti("ExtractDJa", True)
-        Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Assert.Equal({3.0, 4.0, 3.0}, {"Gruntas kasamas ekskavatoriumi, pakraunant į transportą", "Betoniniai juostiniai pamatai", "Hidroizoliacija bituminė, 2 sluoksniai"}.Select(Function(p) CDbl(Langelis(ws, Eilute(ws, p), "cVidKat").Value)))
     End Sub
 

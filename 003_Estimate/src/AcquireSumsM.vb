@@ -34,25 +34,25 @@ Module AcquireSumsM
             ' Searches the column under the named cell cPozymis, down as many rows as the used
             ' range has, for a whole-cell, case-insensitive match; 4000-15 feeds the sum without
             ' VAT, 4000-16 the VAT and 4000-17 the sum with VAT.
-            EilDe = XSheet.Range( _
+            EilDe = RastosEilute(XSheet.Range( _
                 XSheet.Cells("cPozymis").Address & ":" & _
                 XSheet.Cells("cPozymis").Offset(XSheet.UsedRange.RowCount, 0).Address _
-            ).Find("4000-15", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False).Row
+            ).Find("4000-15", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False))
             If EilDe > 0 Then
                 ' The amount is read from the found row in the column of the named cell cSuma.
                 SamatineVerte = CDbl(XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value)
             End If
-            EilDe = XSheet.Range( _
+            EilDe = RastosEilute(XSheet.Range( _
                 XSheet.Cells("cPozymis").Address & ":" & _
                 XSheet.Cells("cPozymis").Offset(XSheet.UsedRange.RowCount, 0).Address _
-            ).Find("4000-16", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False).Row
+            ).Find("4000-16", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False))
             If EilDe > 0 Then
                 SamatineVertePVM = CDbl(XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value)
             End If
-            EilDe = XSheet.Range( _
+            EilDe = RastosEilute(XSheet.Range( _
                 XSheet.Cells("cPozymis").Address & ":" & _
                 XSheet.Cells("cPozymis").Offset(XSheet.UsedRange.RowCount, 0).Address _
-            ).Find("4000-17", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False).Row
+            ).Find("4000-17", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False))
             If EilDe > 0 Then
                 SamatineVerteSuPVM = CDbl(XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value)
             End If
@@ -69,6 +69,7 @@ Module AcquireSumsM
             ' Each folder matching this pattern must hold its own aktas.xls.
             For Each S In FileIO.FileSystem.GetDirectories(Dir, FileIO.SearchOption.SearchTopLevelOnly, "*-* -=?a?")
                 x2D = x2Ds.Workbooks.Open(S & "\aktas.xls")
+                Try
 
                 ' Keeps the text between the first space and " -=", e.g. "7 03-2024.04 -=1a1"
                 ' gives "03-2024.04".
@@ -81,10 +82,10 @@ Module AcquireSumsM
                 PradzData = Year(CDate(Mid(S, (Len(S) + 1) \ 2 + 1, 999)))
 
                 XSheet = x2D.ActiveWorksheet
-                EilDe = XSheet.Range( _
+                EilDe = RastosEilute(XSheet.Range( _
                     XSheet.Cells("cPozymis").Address & ":" & _
                     XSheet.Cells("cPozymis").Offset(XSheet.UsedRange.RowCount, 0).Address _
-                ).Find("4000-15", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False).Row
+                ).Find("4000-15", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False))
 
                 If EilDe > 0 Then
                     NuoStatybosPradzios += XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value
@@ -93,20 +94,20 @@ Module AcquireSumsM
                     If PradzData = Now.Year Then NuoMetuPradzios += XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value
 
                 End If
-                EilDe = XSheet.Range( _
+                EilDe = RastosEilute(XSheet.Range( _
                     XSheet.Cells("cPozymis").Address & ":" & _
                     XSheet.Cells("cPozymis").Offset(XSheet.UsedRange.RowCount, 0).Address _
-                ).Find("4000-16", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False).Row
+                ).Find("4000-16", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False))
 
                 If EilDe > 0 Then
                     NuoStatybosPradziosPVM += XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value
                     If PradzData = Now.Year Then NuoMetuPradziosPVM += XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value
 
                 End If
-                EilDe = XSheet.Range( _
+                EilDe = RastosEilute(XSheet.Range( _
                     XSheet.Cells("cPozymis").Address & ":" & _
                     XSheet.Cells("cPozymis").Offset(XSheet.UsedRange.RowCount, 0).Address _
-                ).Find("4000-17", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False).Row
+                ).Find("4000-17", XSheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, False))
 
                 If EilDe > 0 Then
                     NuoStatybosPradziosSuPVM += XSheet.Cells(EilDe, XSheet.Cells("cSuma").Column).Value
@@ -115,10 +116,17 @@ Module AcquireSumsM
                 End If
                 XSheet = Nothing
 
-                x2D.Close()
+                Finally
+                    x2D.Close()
+                End Try
 
             Next
 
         End If
     End Sub
+
+    Private Function RastosEilute(ByVal R As IRange) As Long
+        If R Is Nothing Then Return -1
+        Return R.Row
+    End Function
 End Module

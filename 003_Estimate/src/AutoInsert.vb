@@ -2,6 +2,8 @@ Imports System.IO
 
 Module AutoInsert
     Public WaitForResults As Boolean
+    Private InsertProcess As Process
+    Private PacketPath As String
 
     ''' <summary>
     ''' Each line of ParamFile goes, in file order, to frmMain.DataReceivedFromAllPlan while the
@@ -9,9 +11,10 @@ Module AutoInsert
     ''' </summary>
     Public Sub AutoInsertFragments(ByVal ParamFile As String)
         Dim DataFromInsert As String
-        Dim r_stream As StreamReader
+        Dim r_stream As StreamReader = Nothing
         With frmMain.WorkbookView1
             .GetLock()
+            Try
             Dim wks As SpreadsheetGear.IWorksheet = .ActiveWorksheet
             r_stream = FileIO.FileSystem.OpenTextFileReader(ParamFile)
             While r_stream.EndOfStream = False
@@ -19,7 +22,10 @@ Module AutoInsert
                 frmMain.DataReceivedFromAllPlan(DataFromInsert)
             End While
             wks = Nothing
+            Finally
+            If r_stream IsNot Nothing Then r_stream.Close()
             .ReleaseLock()
+            End Try
         End With
     End Sub
 
@@ -33,6 +39,7 @@ Module AutoInsert
             Try
                 With frmMain
                     .WorkbookView1.GetLock()
+                    PacketPath = .WorkbookView1.ActiveWorkbook.FullName & ".packet"
                     With .WorkbookView1.ActiveWorksheet
                         Valiutos_PavadinimoKodas = CStr(.Cells("Valiuta_Kodas").Value & "|" & .Cells("Valiuta_Kursas").Value)
                     End With
@@ -42,8 +49,8 @@ Module AutoInsert
                 frmMain.WorkbookView1.ReleaseLock()
             End Try
             Dim p() As Process = Process.GetProcessesByName("Iterpti")
-            If UBound(p) > 0 Then
-                p(0).StandardInput.WriteLine("Hoho")
+            If UBound(p) > 0 AndAlso InsertProcess IsNot Nothing AndAlso Not InsertProcess.HasExited Then
+                InsertProcess.StandardInput.WriteLine("Hoho")
             Else
                 Dim psi As New ProcessStartInfo(Application.StartupPath & "\InsertFromDB.exe")
                 psi.WindowStyle = ProcessWindowStyle.Normal
@@ -57,6 +64,7 @@ Module AutoInsert
                 psi.RedirectStandardInput = True
                 WaitForResults = True
                 Dim p_p As Process = Process.Start(psi)
+                InsertProcess = p_p
                 p_p.EnableRaisingEvents = True
                 AddHandler p_p.OutputDataReceived, AddressOf DataReceivedFromInsert_forAuto
                 p_p.BeginOutputReadLine()
@@ -69,7 +77,7 @@ Module AutoInsert
         Dim w_stream As StreamWriter
 
         ' Append mode keeps every earlier result line in "<workbook path>.packet".
-        w_stream = FileIO.FileSystem.OpenTextFileWriter(frmMain.WorkbookView1.ActiveWorkbook.FullName & ".packet", True)
+        w_stream = FileIO.FileSystem.OpenTextFileWriter(PacketPath, True)
         w_stream.WriteLine(e.Data)
         w_stream.Close()
 

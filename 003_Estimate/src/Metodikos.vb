@@ -9,17 +9,21 @@ Public Class Metodikos
         Button3.Tag = 1
         With WorkbookView1
             .GetLock()
-            ' Closing first leaves the chosen file as the only workbook, and so the active one.
-            .ActiveWorkbookSet.Workbooks.Close()
-            ' For Tag 2 this opens Metodika_2.xls beside the executable.
-            .ActiveWorkbookSet.Workbooks.Open(FileIO.FileSystem.GetParentPath(Application.ExecutablePath) & "\" & "Metodika_" & Button3.Tag & ".xls")
-            .ReleaseLock()
+            Try
+                ' Closing first leaves the chosen file as the only workbook, and so the active one.
+                .ActiveWorkbookSet.Workbooks.Close()
+                ' For Tag 2 this opens Metodika_2.xls beside the executable.
+                .ActiveWorkbookSet.Workbooks.Open(FileIO.FileSystem.GetParentPath(Application.ExecutablePath) & "\" & "Metodika_" & Button3.Tag & ".xls")
+            Finally
+                .ReleaseLock()
+            End Try
         End With
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
 
         ' Overwrites the opened file in Excel 97-2003 format.
+        If Button3.Tag Is Nothing Then Exit Sub
         WorkbookView1.ActiveWorkbook.SaveAs(FileIO.FileSystem.GetParentPath(Application.ExecutablePath) & "\" & "Metodika_" & Button3.Tag & ".xls", FileFormat.Excel8)
     End Sub
 
@@ -29,15 +33,18 @@ Public Class Metodikos
 
         With WorkbookView1
             .GetLock()
-            .ActiveWorkbookSet.Workbooks.Close()
-            .ActiveWorkbookSet.Workbooks.Open(FileIO.FileSystem.GetParentPath(Application.ExecutablePath) & "\" & "Metodika_" & Button3.Tag & ".xls")
-            .ReleaseLock()
+            Try
+                .ActiveWorkbookSet.Workbooks.Close()
+                .ActiveWorkbookSet.Workbooks.Open(FileIO.FileSystem.GetParentPath(Application.ExecutablePath) & "\" & "Metodika_" & Button3.Tag & ".xls")
+            Finally
+                .ReleaseLock()
+            End Try
         End With
     End Sub
 
     Private Sub Metodikos_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        ' Saving targets Metodika_1.xls until Button2 is pressed.
-        Button3.Tag = 1
+        ' Saving does nothing until a method file has been opened.
+        Button3.Tag = Nothing
     End Sub
 End Class

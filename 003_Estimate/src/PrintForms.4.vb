@@ -13,6 +13,7 @@ Partial Module PrintForms
         ' Paired with ReleaseLock in Finally, so the main view is unlocked on every exit from the
         ' Try.
         frmMain.WorkbookView1.GetLock()
+        Dim previewView As SpreadsheetGear.Windows.Forms.WorkbookView = Nothing
 
         Try
 
@@ -48,6 +49,7 @@ Partial Module PrintForms
                 Dim oView As SpreadsheetGear.Windows.Forms.WorkbookView
                 oView = .Workbook_Document
                 oView.GetLock()
+                previewView = oView
                 ' All workbooks in the preview's set are closed first, so the template opened next
                 ' becomes its active workbook.
                 oView.ActiveWorkbookSet.Workbooks.Close()
@@ -281,7 +283,8 @@ Partial Module PrintForms
                         dr2 = dr
                         ' Find searches this marker column from row eil down to the used row
                         ' count, starting after the cell at eil.
-                        pozUsk = frmMain.WorkbookView1.ActiveWorksheet.Range(PozUnikalus & eil & ":" & PozUnikalus & frmMain.WorkbookView1.ActiveWorksheet.UsedRange.RowCount).Find("4000-17", frmMain.WorkbookView1.ActiveWorksheet.Range(PozUnikalus & eil)).Row
+                        Dim fnd17 As SpreadsheetGear.IRange = frmMain.WorkbookView1.ActiveWorksheet.Range(PozUnikalus & eil & ":" & PozUnikalus & frmMain.WorkbookView1.ActiveWorksheet.UsedRange.RowCount).Find("4000-17", frmMain.WorkbookView1.ActiveWorksheet.Range(PozUnikalus & eil))
+                        If Not IsNothing(fnd17) Then pozUsk = fnd17.Row
                         If pozUsk <> 0 Then    'jei randmas 4000-17 formulė
                             If Not frmMain.WorkbookView1.ActiveWorksheet.Cells(pozUsk, o_cPozymis.Column).EntireRow.Hidden Then
                                 dr = dr + 1
@@ -422,7 +425,7 @@ Partial Module PrintForms
                 ' Despite its name, this holds a row: the first row below the template's cPozymis.
                 ' Clearing runs from here to endrow2.
                 endcollumn = oView.ActiveWorksheet.Cells("cPozymis").Row + 1
-                endrow2 = eil + 1
+                endrow2 = dr
 
                 ' End of export
                 Try
@@ -601,6 +604,7 @@ Partial Module PrintForms
             MessageBox.Show(frmMain, ex.Message & " (document row " & CStr(eil) & ")", "SpreadsheetGear Explorer", _
             MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If Not IsNothing(previewView) Then previewView.ReleaseLock()
             frmMain.WorkbookView1.ReleaseLock()
         End Try
     End Sub

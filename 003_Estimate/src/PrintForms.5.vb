@@ -71,6 +71,7 @@ Partial Module PrintForms
             End If
         Else
             FromWS.Cells(FromEil, o_cPavadinimas.Column).Copy(ToWS.Cells(ToEil, t_cPavadinimas.Column), PasteType.Formats, PasteOperation.None, False, False)
+            MergedPreviously = False
         End If
 
         On Error Resume Next

@@ -115,6 +115,7 @@ Partial Module PrintForms
                             "SpreadsheetGear Explorer", MessageBoxButtons.OK, _
                             MessageBoxIcon.Error)
         Finally
+            PrintPreview.Workbook_Document.ReleaseLock()
             frmMain.WorkbookView1.ReleaseLock()
         End Try
     End Sub
@@ -255,7 +256,6 @@ Partial Module PrintForms
                     .Document = doc
                     .ShowDialog(frmMain)
                 End Using
-                .Workbook_Document.ReleaseLock()
             End With
 
         Catch ex As Exception
@@ -264,6 +264,7 @@ Partial Module PrintForms
                             MessageBoxIcon.Error)
         Finally
             ' Runs on success and on error alike, so the main view is never left locked.
+            PrintPreview.Workbook_Document.ReleaseLock()
             frmMain.WorkbookView1.ReleaseLock()
         End Try
     End Sub

@@ -53,22 +53,38 @@ Partial Module PrintForms
 #End Region
 
 #Region "Create new form..."
+    Private Function FormXPath(name As String) As String
+        Dim lit As String
+        If Not name.Contains("""") Then
+            lit = """" & name & """"
+        ElseIf Not name.Contains("'") Then
+            lit = "'" & name & "'"
+        Else
+            lit = "concat(""" & name.Replace("""", """, '""', """) & """)"
+        End If
+        Return "//PrintForm[@Name=" & lit & "]"
+    End Function
     ''' <summary>
-    ''' Deep-copies the named form with all its settings and appends it as "&lt;BaseForm&gt;-1" with
-    ''' picture 0. A second copy of the same base gets the same name, and every lookup by name then
-    ''' finds only the first of them.
+    ''' Deep-copies the named form with all its settings and appends it as "&lt;BaseForm&gt;-N" with
+    ''' picture 0, where N is the lowest number from 1 that gives a name not yet in use.
     ''' </summary>
     Public Sub AddForm(BaseForm As String)
-        Dim _sourceNode As XmlNode = g.SelectSingleNode("//PrintForm[@Name=""" & BaseForm & """]")
+        Dim _sourceNode As XmlNode = g.SelectSingleNode(FormXPath(BaseForm))
         Dim _addNode As XmlNode = _sourceNode.CloneNode(True)
-        _addNode.Attributes("Name").Value = BaseForm & "-1"
+        Dim _newName As String = BaseForm & "-1"
+        Dim _n As Integer = 1
+        While g.SelectSingleNode(FormXPath(_newName)) IsNot Nothing
+            _n += 1
+            _newName = BaseForm & "-" & _n
+        End While
+        _addNode.Attributes("Name").Value = _newName
         _addNode.Attributes("Picture").Value = "0"
         ' The node is appended before the Try block. If the save fails, the copy still stays in
         ' memory and is written by the next successful save.
         g.DocumentElement.AppendChild(_addNode)
 
         Try
-            PrintForms_parameters.PrintForms_list.Items.Add(BaseForm & "-1")
+            PrintForms_parameters.PrintForms_list.Items.Add(_newName)
             g.Save(Application.StartupPath & "\printforms.xml")
 
             ' Load gallery
@@ -81,14 +97,15 @@ Partial Module PrintForms
 
     End Sub
     Public Sub EditForm(BaseForm As String)
-        Dim _sourceNode As XmlNode = g.SelectSingleNode("//PrintForm[@Name=""" & BaseForm & """]")
+        Dim _sourceNode As XmlNode = g.SelectSingleNode(FormXPath(BaseForm))
         frmFormEdit.TextBox1.Text = _sourceNode.Attributes("Name").Value
 
         If (frmFormEdit.ShowDialog() = DialogResult.OK) Then
 
 
             _sourceNode.Attributes("Name").Value = frmFormEdit.TextBox1.Text
-            PrintForms_parameters.PrintForms_list.Items(PrintForms_parameters.PrintForms_list.Items.IndexOf(BaseForm)) = frmFormEdit.TextBox1.Text
+            Dim _idx As Integer = PrintForms_parameters.PrintForms_list.Items.IndexOf(BaseForm)
+            If _idx >= 0 Then PrintForms_parameters.PrintForms_list.Items(_idx) = frmFormEdit.TextBox1.Text
             Try
                 ' SelectedIndex is an Integer converted to text, so it is -1 when no image is
                 ' selected. A form without a Picture attribute throws here, the error is
@@ -103,7 +120,7 @@ Partial Module PrintForms
 
     End Sub
     Public Sub DeleteForm(BaseForm As String)
-        Dim _sourceNode As XmlNode = g.SelectSingleNode("//PrintForm[@Name=""" & BaseForm & """]")
+        Dim _sourceNode As XmlNode = g.SelectSingleNode(FormXPath(BaseForm))
         ' Only the first node with this name is removed.
         _sourceNode.ParentNode.RemoveChild(_sourceNode)
 
@@ -124,7 +141,7 @@ Partial Module PrintForms
         Dim _sourceNode As XmlNode
         _print_format = PrintForms_parameters.PrintForms_list.SelectedItem
 
-        _sourceNode = g.SelectSingleNode("//PrintForm[@Name=""" & _print_format & """]")
+        _sourceNode = g.SelectSingleNode(FormXPath(_print_format))
 
         If _sourceNode IsNot Nothing Then
 

@@ -14,9 +14,9 @@ Public Class PrintPreview
     Protected Overrides Sub WndProc(ByRef m As Message)
         If (m.Msg = WM_MOUSEWHEEL) Then
             ' Get the Wheel Direction.
-            Dim down As Integer = m.WParam.ToInt32() >> 16
-            ' The high word of WParam is the signed wheel delta. Shifting the Int32 right by 16
-            ' keeps its sign, so a negative value means the wheel turned toward the user (one
+            Dim down As Integer = CInt((m.WParam.ToInt64() << 32) >> 48)
+            ' The high word of the low 32 bits of WParam is the signed wheel delta. Shifting it
+            ' out arithmetically keeps its sign, so a negative value means the wheel turned toward the user (one
             ' notch is -120).
             If down < 0 Then
                 SendMessage(PrintPreviewControl1.Handle, WM_VSCROLL, SB_PAGEDOWN, 0) ' down
@@ -232,6 +232,8 @@ Public Class PrintPreview
             ' Send the End Scroll.
             SendMessage(PrintPreviewControl1.Handle, WM_VSCROLL, SB_ENDSCROLL, 0)
         End If
+        Dim hme As HandledMouseEventArgs = TryCast(e, HandledMouseEventArgs)
+        If hme IsNot Nothing Then hme.Handled = True
     End Sub
     Private Sub PrintPreviewControl1_StartPageChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewControl1.StartPageChanged
         CheckPageStatus()
@@ -371,6 +373,7 @@ Public Class PrintPreview
                 Case 1
                     With Workbook_Document
                         .GetLock()
+                        Try
                         ' Columns are walked from the last used one back to the first. Hidden
                         ' columns have their cells cleared below the row of the name cPavadinimas,
                         ' which the sheet must define. Cells merged across more than one column
@@ -386,7 +389,9 @@ Public Class PrintPreview
                             End If
                         Next i
                         .ActiveWorkbook.SaveAs(SaveFileDialog.FileName, SpreadsheetGear.FileFormat.Excel8)
-                        .ReleaseLock()
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
                 Case 2
                     ' For PDF, the workbook is first saved as xls to a TEMP folder under the
@@ -444,8 +449,8 @@ Public Class PrintPreview
     End Sub
 
     Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
-        SpinEdit9.Enabled = True
-        SpinEdit8.Enabled = True
+        SpinEdit9.Enabled = RadioButton5.Checked
+        SpinEdit8.Enabled = RadioButton5.Checked
     End Sub
 
     Private Sub SpinEdit7_EditValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinEdit7.EditValueChanged

@@ -8,8 +8,8 @@ Public Class frmCheckErrors
     ''' <summary>
     ''' Scans the active estimate sheet and records every problem cell as "row:column". The lock is
     ''' taken before any cell is read and released in Finally, so an exception still frees the
-    ''' workbook view. The empty Catch means a failed scan still saves the options and reports
-    ''' whatever was found before the failure.
+    ''' workbook view. The Catch records a failed scan as one more entry, so it still saves the
+    ''' options, reports whatever was found and sets Result_ErrorsFound.
     ''' </summary>
     Public Sub CheckForErrors()
 
@@ -124,6 +124,9 @@ Public Class frmCheckErrors
                 End With
             End If
         Catch ex As Exception
+            idx = idx + 1
+            ReDim Preserve idx_i(idx)
+            idx_i(idx) = ex.Message
         Finally
             frmMain.WorkbookView1.ReleaseLock()
             Dim s As String = ""

@@ -12,6 +12,8 @@ Imports SautinSoft
 ''' </summary>
 Public Class frmDOC
 
+    Private F29Buhalterine As Boolean
+
     Private Sub bDontShow_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bDontShow.ItemClick
         ' Tag flips between 0 and 1 (the designer sets it to "0"), and the same value picks the
         ' image: 0 is checkbox_no, 1 is checkbox_yes.
@@ -36,6 +38,7 @@ Public Class frmDOC
         If frmPaklaidos.ShowDialog = DialogResult.OK Then
             Call IstraukiamSumas()
             frmMain.WorkbookView1.GetLock()
+            Try
             Dim cKiekis As Long
             Dim cNormaColumn As Long
             Dim cPozymisColumn As Long
@@ -144,7 +147,9 @@ Public Class frmDOC
                 Call IstraukiamSumas()
             End If
 
-            frmMain.WorkbookView1.ReleaseLock()
+            Finally
+                frmMain.WorkbookView1.ReleaseLock()
+            End Try
         End If 'Ok
 
     End Sub
@@ -181,8 +186,14 @@ Public Class frmDOC
         frmTempDOC.WorkbookView1.GetLock()
         ' Closing every workbook in frmTempDOC's set first makes ActiveWorksheet the file opened
         ' next.
-        frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
-        frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(ParentDir & "\samata.xls")
+        Try
+            frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
+            frmTempDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(ParentDir & "\samata.xls")
+        Catch
+            frmTempDOC.WorkbookView1.ReleaseLock()
+            frmMain.WorkbookView1.ReleaseLock()
+            Throw
+        End Try
 
         'get column numbers of above fields
         Dim_cPozymis = frmTempDOC.WorkbookView1.ActiveWorksheet.Cells("cPozymis").Column
@@ -193,9 +204,11 @@ Public Class frmDOC
         psw = frmMain.WorkbookView1.ActiveWorksheet.Cells(Eilute, cPozymis).Text
         While psw <> "4000-01"
             ' An empty-marker row takes the samata.xls sum only when the same row is also
-            ' empty-marked there.
+            ' empty-marked there; otherwise it starts from 0.
             If psw = "" And frmPaklaidos.CheckBox2.Checked = True AndAlso frmTempDOC.WorkbookView1.ActiveWorksheet.Cells(Eilute, Dim_cPozymis).Text = "" Then
                 frmMain.WorkbookView1.ActiveWorksheet.Cells(Eilute, cEilNr).FormulaR1C1 = frmTempDOC.WorkbookView1.ActiveWorksheet.Cells(Eilute, Dim_cSuma).Value
+            ElseIf psw = "" And frmPaklaidos.CheckBox2.Checked = True Then
+                frmMain.WorkbookView1.ActiveWorksheet.Cells(Eilute, cEilNr).FormulaR1C1 = 0
             End If 'sum=""
             If Val(psw) > 0 And Val(psw) < 100 And frmPaklaidos.CheckBox1.Checked = True Then
 
@@ -428,6 +441,7 @@ Public Class frmDOC
 
             'find values to fill the form
             frmMain.WorkbookView1.GetLock()
+            Try
             ' Each marker from 4000-14 to 4000-17 must exist in the sheet. A missing one makes
             ' Find return Nothing, and .Row then throws.
             iseVISO = frmMain.WorkbookView1.ActiveWorksheet.UsedRange.Find _
@@ -454,6 +468,11 @@ Public Class frmDOC
                     SuLt = True
                 End If
             Catch ex As Exception
+            End Try
+            Catch
+                frmMain.WorkbookView1.ReleaseLock()
+                .ReleaseLock()
+                Throw
             End Try
             frmMain.WorkbookView1.ReleaseLock()
 
@@ -587,7 +606,8 @@ Public Class frmDOC
             Next i
             ' Sorting brings identical rows together, which SumEqualsF29 needs because it only
             ' merges neighbours.
-            SortF29(.ActiveWorksheet.Cells("cPavadinimas").Row + 1, cCurrentRow)
+            If cCurrentRow > .ActiveWorksheet.Cells("cPavadinimas").Row + 1 Then SortF29(.ActiveWorksheet.Cells("cPavadinimas").Row + 1, cCurrentRow - 1)
+            F29Buhalterine = Not gamybine
             ' EndRow is ByRef, so cCurrentRow comes back reduced by the number of merged rows, and
             ' the border below covers only the rows that remain.
             SumEqualsF29(.ActiveWorksheet.Cells("cPavadinimas").Row + 1, cCurrentRow)
@@ -630,11 +650,12 @@ Public Class frmDOC
         Dim CurentKodas As String
         Dim PreviousKodas As String
         With WorkbookView1.ActiveWorksheet
-            While CurRow < EndRow - 1
+            While CurRow < EndRow
                 CurentKodas = .Cells(CurRow, .Cells("cKodas").Column).Text
                 PreviousKodas = .Cells(CurRow - 1, .Cells("cKodas").Column).Text
                 While .Cells(CurRow, .Cells("cKodas").Column).Text = .Cells(CurRow - 1, .Cells("cKodas").Column).Text And .Cells(CurRow, .Cells("cPavadinimas").Column).Text = .Cells(CurRow - 1, .Cells("cPavadinimas").Column).Text And .Cells(CurRow, .Cells("cKaina").Column).Value = .Cells(CurRow - 1, .Cells("cKaina").Column).Value And .Cells(CurRow, .Cells("cMatoVnt").Column).Text = .Cells(CurRow - 1, .Cells("cMatoVnt").Column).Text
                     .Cells(CurRow - 1, .Cells("cKiekisPagalNorma").Column).FormulaR1C1 = .Cells(CurRow - 1, .Cells("cKiekisPagalNorma").Column).Value + .Cells(CurRow, .Cells("cKiekisPagalNorma").Column).Value
+                    If F29Buhalterine Then .Cells(CurRow - 1, .Cells("cVertePagalNorma").Column).FormulaR1C1 = .Cells(CurRow - 1, .Cells("cVertePagalNorma").Column).Value + .Cells(CurRow, .Cells("cVertePagalNorma").Column).Value
                     .Cells(CurRow, 1).EntireRow.Delete(DeleteShiftDirection.Up)
                     CurentKodas = .Cells(CurRow, .Cells("cKodas").Column).Text
                     PreviousKodas = .Cells(CurRow - 1, .Cells("cKodas").Column).Text

@@ -15,7 +15,7 @@ Partial Public Class frmMain
 
         Dim NewEil As Long = 0
         If Eil >= 0 Then
-            NewEil = Eil
+            NewEil = Eil + 1
             Ws.Cells(Eil, 1).EntireRow.Insert()
         Else
             ' RangeSelection.Row is zero-based, so NewEil is the one-based row of the selection
@@ -48,7 +48,7 @@ Partial Public Class frmMain
 
         Dim NewEil As Long = 0
         If Eil >= 0 Then
-            NewEil = Eil
+            NewEil = Eil + 1
             Ws.Cells(Eil, 1).EntireRow.Insert()
         Else
             NewEil = Ws.WindowInfo.RangeSelection.Row + 1
@@ -126,7 +126,7 @@ Partial Public Class frmMain
             For j As Long = FragmentoPradzia To NewEil - 1
                 ' Rows with an empty marker are work rows; their quantity becomes a multiple of
                 ' the header quantity, e.g. 2.5 three rows below the header gives "=2.5*R[-3]C".
-                If Ws.Cells(j - 1, Ws.Cells("cPozymis").Column).Text = "" Then
+                If Ws.Cells(j - 1, Ws.Cells("cPozymis").Column).Text = "" And Ws.Cells(j - 1, Ws.Cells("cKiekis").Column).Text <> "" Then
                     Ws.Cells(j - 1, Ws.Cells("cKiekis").Column).FormulaR1C1 = "=" & Ws.Cells(j - 1, Ws.Cells("cKiekis").Column).Value & "*R[-" & j - FragmentoPradzia & "]C"
                 End If
             Next

@@ -119,12 +119,12 @@ Partial Public Class frmMain
 
         With WorkbookView1.ActiveWorksheetWindowInfo.RangeSelection
             StartRow = .Row + 1
-            EndRow = .Row + .RowCount
+            EndRow = .Row + .RowCount + 1
         End With
 
         With WorkbookView1.ActiveWorksheet
             ' The range is widened both ways over rows coded 1..999 so no such block is split by
-            ' the new markers.
+            ' the new markers; EndRow ends on the first row below the range.
             While (Val(.Cells(StartRow - 1, 11).Value) > 0 And Val(.Cells(StartRow - 1, 11).Value) < 1000)
                 StartRow -= 1
             End While
@@ -381,9 +381,9 @@ Partial Public Class frmMain
                         EndRow += 1
                     End While
                     fSectionParametrize.ShowDialog()
-                    ' Both fields are needed. The quantity text is converted to Double on the
-                    ' call, so non-numeric text throws before any cell changes.
-                    If fSectionParametrize.ButtonEdit1.Text <> "" And fSectionParametrize.ButtonEdit2.Text <> "" Then
+                    ' Both fields are needed, and the quantity text must be numeric; otherwise
+                    ' no cell changes.
+                    If fSectionParametrize.ButtonEdit1.Text <> "" And fSectionParametrize.ButtonEdit2.Text <> "" And IsNumeric(fSectionParametrize.ButtonEdit1.Text) Then
                         SectionParametrize(StartRow, EndRow, fSectionParametrize.ButtonEdit1.Text, fSectionParametrize.ButtonEdit2.Text)
                     End If
                     fSectionParametrize.Dispose()

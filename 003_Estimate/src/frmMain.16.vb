@@ -201,7 +201,7 @@ Partial Public Class frmMain
 
         Try
             ' The lock is released in Finally even when an error stops the scan. Errors are
-            ' discarded.
+            ' shown to the user.
             tSheet.WorkbookSet.GetLock()
 
             Dim k As String
@@ -261,7 +261,7 @@ Partial Public Class frmMain
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "Dėmesio!")
         Finally
             tSheet.WorkbookSet.ReleaseLock()
 

@@ -16,6 +16,7 @@ Partial Public Class frmMain
 
     Private Sub BarButtonItem18_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem18.ItemClick
         WorkbookView1.GetLock()
+        Try
         Dim ActiveSheet As IWorksheet = WorkbookView1.ActiveWorksheet
         ' The scan starts on the row just below the cPavadinimas header cell.
         Dim lRow As Long = ActiveSheet.Cells("cPavadinimas").Row + 1
@@ -86,6 +87,7 @@ skipSkyrButton:
             End If
 skipPozButton:
             If sPozymis = "" Then
+                Scale = 1
                 sumSum = sumSum + ActiveSheet.Cells(lRow, ActiveSheet.Cells("cSuma").Column).Value
                 sumSumSkyrius = sumSumSkyrius + ActiveSheet.Cells(lRow, ActiveSheet.Cells("cSuma").Column).Value
                 If sMatoVnt <> "" Then
@@ -115,6 +117,8 @@ skipPozButton:
                     ' that position are compared against.
                     sMatoVnt = ActiveSheet.Cells(lRow, ActiveSheet.Cells("cMatoVnt").Column).Text
                 End If
+                iKiekis = iKiekis + ActiveSheet.Cells(lRow, ActiveSheet.Cells("cKiekis").Column).Value * Scale
+                Scale = 1
                 If sumMatoVnt <> "" Then
                     sMatoVntSum = Trim(ActiveSheet.Cells(lRow, ActiveSheet.Cells("cMatoVnt").Column).Text)
                     If sumMatoVnt <> sMatoVntSum Then
@@ -135,13 +139,16 @@ skipPozButton:
                     ' opener sets the unit for the section total.
                     sumMatoVnt = ActiveSheet.Cells(lRow, ActiveSheet.Cells("cMatoVnt").Column).Text
                 End If
-                iKiekis = iKiekis + ActiveSheet.Cells(lRow, ActiveSheet.Cells("cKiekis").Column).Value * Scale
                 sumKiekis = sumKiekis + ActiveSheet.Cells(lRow, ActiveSheet.Cells("cKiekis").Column).Value * Scale
             End If
             lRow = lRow + 1
             sPozymis = ActiveSheet.Cells(lRow, ActiveSheet.Cells("cPozymis").Column).Text
         End While
         ActiveSheet = Nothing
+        Catch ex As Exception
+            WorkbookView1.ReleaseLock()
+            Throw
+        End Try
         WorkbookView1.ReleaseLock()
         Exit Sub
 
@@ -188,8 +195,10 @@ skipPozButton:
                     If ActiveSheet.Cells(row - 1, ActiveSheet.Cells("cPozymis").Column).Text = "" And (Val(ActiveSheet.Cells(row + 1, ActiveSheet.Cells("cPozymis").Column).Text) > 100 Or ActiveSheet.Cells(row + 1, ActiveSheet.Cells("cPozymis").Column).Text = "") Then
                         ActiveSheet.Cells(row - 1, 1).EntireRow.Delete(DeleteShiftDirection.Up)
                         ActiveSheet.Cells(row - 1, 1).EntireRow.Delete(DeleteShiftDirection.Up)
+                        row = row - 2
                     Else
                         ActiveSheet.Cells(row, 1).EntireRow.Delete(DeleteShiftDirection.Up)
+                        row = row - 1
                         ' Two rows were inserted above the section end and one was removed above
                         ' it, so the end moved down by one. In the other branch two rows are
                         ' removed and the end stays put.
@@ -205,6 +214,7 @@ skipPozButton:
             End While
             ActiveSheet = Nothing
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical, "Dėmesio!")
             Exit Sub
         Finally
             ' This runs from Finally, so it also runs after a caught exception. Exit Sub in the
@@ -267,6 +277,7 @@ skipPozButton:
                         ActiveSheet.Cells(row, 1).EntireRow.Delete(DeleteShiftDirection.Up)
                         pozymis = ActiveSheet.Cells(row, ActiveSheet.Cells("cPozymis").Column).Text
                     End While
+                    row = row - 1
                 End If
                 row = row + 1
                 pozymis = ActiveSheet.Cells(row, ActiveSheet.Cells("cPozymis").Column).Text
@@ -353,7 +364,7 @@ skipPozButton:
 #End Region
 
     Private Sub BarButtonItem7_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem7.ItemClick
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
         Dim myProcess As Process
         Dim myProcessStartInfo As ProcessStartInfo
         Dim path As String
@@ -406,7 +417,9 @@ skipPozButton:
             ' only after the helper has finished.
             ReSetPositions(path & "\datafromautogeneral.txt")
         Catch Ex As Exception
+            MsgBox(Ex.Message, vbCritical, "Dėmesio!")
         Finally
+            If sw IsNot Nothing Then sw.Close()
             WorkbookView1.ReleaseLock()
         End Try
     End Sub

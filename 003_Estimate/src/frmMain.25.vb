@@ -12,17 +12,22 @@ Partial Public Class frmMain
     Private Sub cmNewWorksheet_EmptyCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmNewWorksheet_EmptyCopy.Click
         Dim wsCopy As SpreadsheetGear.IWorksheet
         WorkbookView1.GetLock()
+        Try
         wsCopy = WorkbookView1.ActiveWorkbook.ActiveWorksheet.CopyAfter(WorkbookView1.ActiveWorkbook.ActiveWorksheet)    'tuscia kopija
         With wsCopy
             Dim rowLastPi As Long
             ' The purchases marker is the first cell, searched row by row, whose whole value is
             ' "4000-01". It stays; only the rows above it are removed.
-            rowLastPi = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
+            Dim rngPi As SpreadsheetGear.IRange = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True)
+            If rngPi Is Nothing Then Exit Sub
+            rowLastPi = rngPi.Row
             ' Deletes from just under the cPavadinimas header through the row before the marker.
             ' For example, header at row 10 and marker at row 50 remove rows 11 to 49.
             .Range(.Cells("cPavadinimas").Offset(1, 0).Row, 1, rowLastPi - 1, 1).EntireRow.Delete(DeleteShiftDirection.Up)
         End With
-        WorkbookView1.ReleaseLock()
+        Finally
+            WorkbookView1.ReleaseLock()
+        End Try
     End Sub
 
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
@@ -53,7 +58,6 @@ Partial Public Class frmMain
                 End If
             End With
             If l_sData = "" Then
-                WorkbookView1.ReleaseLock()
                 Exit Sub
             End If
 

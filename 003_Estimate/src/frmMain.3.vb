@@ -78,6 +78,10 @@ Partial Public Class frmMain
                             log.WriteLine("Sąmata išsaugota")
                         Catch ex As Exception
                             log.WriteLine("Sąmata NEišsaugota, problema: " + ex.Message)
+                            log.Close()
+                            MsgBox("Sąmata neišsaugota: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                            e.Cancel = True
+                            Exit Sub
                         Finally
                             WorkbookView1.ReleaseLock()
                         End Try
@@ -109,6 +113,10 @@ Partial Public Class frmMain
                                 log.WriteLine("Sąmata išsaugota")
                             Catch ex As Exception
                                 log.WriteLine("Sąmata NEišsaugota, problema: " + ex.Message)
+                                log.Close()
+                                MsgBox("Sąmata neišsaugota: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                                e.Cancel = True
+                                Exit Sub
                             Finally
                                 WorkbookView1.ReleaseLock()
                             End Try
@@ -129,11 +137,19 @@ Partial Public Class frmMain
                             'ieskom kur saugot samata
                             log.WriteLine("Neįmanoma rasti kur saugoti sąmatą. saugoma atsarginė kopija")
                             MsgBox("Kažkas netvarkoj su sąmatos direktorija (" & WorkbookView1.ActiveWorkbook.FullName & ")! Nedelsiant skambinkite +37060000000", MsgBoxStyle.Critical, "Dėmesio!")
-                            WorkbookView1.GetLock()
-                            ' The fallback name holds only hour, minute and second, so copies made
-                            ' on different days can share a name.
-                            WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Hour(Now) & Minute(Now) & Second(Now) & ".xls", FileFormat.Excel8)
-                            WorkbookView1.ReleaseLock()
+                            Try
+                                WorkbookView1.GetLock()
+                                ' The fallback name holds the full date and time to the second.
+                                WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Now.ToString("yyyyMMddHHmmss") & ".xls", FileFormat.Excel8)
+                            Catch ex As Exception
+                                log.WriteLine("Sąmata NEišsaugota, problema: " + ex.Message)
+                                log.Close()
+                                MsgBox("Sąmata neišsaugota: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                                e.Cancel = True
+                                Exit Sub
+                            Finally
+                                WorkbookView1.ReleaseLock()
+                            End Try
                         End If
                     End If
                 Case vbNo

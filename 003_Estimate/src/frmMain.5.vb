@@ -24,11 +24,14 @@ Partial Public Class frmMain
                 'Tuomet išsaugome originalų failą 
 
                 WorkbookView1.GetLock()
-                WorkbookView1.ActiveWorkbook.Save()
-                ' The modified flag is cleared after the save so the workbook is no longer
-                ' reported as having unsaved changes.
-                WorkbookView1.ActiveWorkbook.IsModified = False
-                WorkbookView1.ReleaseLock()
+                Try
+                    WorkbookView1.ActiveWorkbook.Save()
+                    ' The modified flag is cleared after the save so the workbook is no longer
+                    ' reported as having unsaved changes.
+                    WorkbookView1.ActiveWorkbook.IsModified = False
+                Finally
+                    WorkbookView1.ReleaseLock()
+                End Try
             Else
                 'Jei tokio failo nėra, pranešame vartotojui, kad jo direktorija buvo pakeista ir klausiame kur jis nori išsaugoti šią sąmatą
                 Dim strFileName As String = GetChangedDirectory(WorkbookView1.ActiveWorkbook.FullName)
@@ -43,15 +46,15 @@ Partial Public Class frmMain
                         ' FullName is pointed at the new path so the next save passes the
                         ' FileExists check and takes the normal backup-and-save route.
                         WorkbookView1.ActiveWorkbook.FullName = strFileName
+                        WorkbookView1.ActiveWorkbook.IsModified = False
+                        ' Returning here keeps the temp-folder fallback below from also running after
+                        ' the workbook was saved to the new place.
+                        Exit Sub
                     Catch ex As Exception
 
                     Finally
-                        WorkbookView1.ActiveWorkbook.IsModified = False
                         WorkbookView1.ReleaseLock()
                     End Try
-                    ' Returning here keeps the temp-folder fallback below from also running after
-                    ' the workbook was saved to the new place.
-                    Exit Sub
                 End If
 
                 'Jeigu iškilo kokia nors klaida, niekas negerai, o aš nenoriu, kad vartotojas prarastų aktualią sąmatos būseną,
@@ -60,11 +63,14 @@ Partial Public Class frmMain
                 MsgBox("Kažkas negerai su sąmatos direktorija ar pačiu failu (" & WorkbookView1.ActiveWorkbook.FullName & ")! Nedelsiant skambinkite +370 600 00000", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Dėmesio!")
 
                 WorkbookView1.GetLock()
-                ' The fallback name is built from the current hour, minute and second with no
-                ' padding. At 9:05:07 the copy is saved as samata957.xls in the user's temp
-                ' folder, again in Excel8 format.
-                WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Hour(Now) & Minute(Now) & Second(Now) & ".xls", SpreadsheetGear.FileFormat.Excel8)
-                WorkbookView1.ReleaseLock()
+                Try
+                    ' The fallback name is built from the current hour, minute and second, each
+                    ' padded to two digits. At 9:05:07 the copy is saved as samata090507.xls in the
+                    ' user's temp folder, again in Excel8 format.
+                    WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Now.ToString("HHmmss") & ".xls", SpreadsheetGear.FileFormat.Excel8)
+                Finally
+                    WorkbookView1.ReleaseLock()
+                End Try
             End If
 
         Catch ex As Exception

@@ -504,20 +504,23 @@ Partial Public Class frmMetodikos
     End Sub
 
     Private Sub SimpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton1.Click
-        ' Same precondition as the list handler: a method must be selected, otherwise indexing
-        ' with -1 throws before AddForm_metodikos is reached.
+        ' A method must be selected; with SelectedIndex -1 the handler returns before
+        ' AddForm_metodikos is reached.
+        If ListBox1.SelectedIndex < 0 Then Return
         AddForm_metodikos(CStr(ListBox1.Items(ListBox1.SelectedIndex)))
     End Sub
 
     Private Sub SimpleButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton3.Click
-        ' A selected item is required; with SelectedIndex -1 the indexer throws before
+        ' A selected item is required; with SelectedIndex -1 the handler returns before
         ' DeleteForm_metodikos is called.
+        If ListBox1.SelectedIndex < 0 Then Return
         DeleteForm_metodikos(CStr(ListBox1.Items(ListBox1.SelectedIndex)))
     End Sub
 
     Private Sub SimpleButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton4.Click
-        ' A selected item is required; with SelectedIndex -1 the indexer throws before
+        ' A selected item is required; with SelectedIndex -1 the handler returns before
         ' EditForm_metodikos is called.
+        If ListBox1.SelectedIndex < 0 Then Return
         EditForm_metodikos(CStr(ListBox1.Items(ListBox1.SelectedIndex)))
     End Sub
 

@@ -13,10 +13,11 @@ Partial Module Export
     ''' under cPavadinimas. Each pass stops at the first row whose cPozymis value is 4000 or more.
     ''' </summary>
     Public Sub Export_Sistela(ByVal FileName As String)
-        ' Spaces are removed from the file name because the name, with a one-letter prefix,
+        ' Spaces and other non-word characters are removed from the file name, apart from its
+        ' extension, because the name, with a one-letter prefix,
         ' becomes an unquoted table name in every INSERT below. A space would split that name in
         ' the SQL text.
-        FileName = FileIO.FileSystem.GetParentPath(FileName) & "\" & Replace(FileIO.FileSystem.GetName(FileName), " ", "")
+        FileName = FileIO.FileSystem.GetParentPath(FileName) & "\" & System.Text.RegularExpressions.Regex.Replace(System.IO.Path.GetFileNameWithoutExtension(Replace(FileIO.FileSystem.GetName(FileName), " ", "")), "\W", "") & System.IO.Path.GetExtension(FileName)
         Dim conn As OleDb.OleDbConnection
         Dim cmd1, cmd2, cmd3 As OleDb.OleDbCommand
         Dim KURSAS As Double
@@ -31,13 +32,14 @@ Partial Module Export
         ' Pre-fills the dialog from the named cells Kompleksas, Objektas and Samata. Any failure
         ' is swallowed, so a missing name leaves that box and the ones after it as they were.
         With frmSistela
+            frmSPG.WorkbookView1.GetLock()
             Try
-                frmSPG.WorkbookView1.GetLock()
                 .TextBox2.Text = frmSPG.WorkbookView1.ActiveWorksheet.Cells("Kompleksas").Cells(0, 0).Value
                 .TextBox3.Text = frmSPG.WorkbookView1.ActiveWorksheet.Cells("Objektas").Cells(0, 0).Value
                 .TextBox5.Text = frmSPG.WorkbookView1.ActiveWorksheet.Cells("Samata").Cells(0, 0).Value
-                frmSPG.WorkbookView1.ReleaseLock()
             Catch ex As Exception
+            Finally
+                frmSPG.WorkbookView1.ReleaseLock()
             End Try
         End With
 
@@ -61,9 +63,10 @@ Partial Module Export
                     FileIO.FileSystem.CopyFile(Sys0301k & "SISTELA\STSA.DBF", FileIO.FileSystem.GetParentPath(FileName) & "\t" & FileIO.FileSystem.GetName(FileName), True)
 
                 Catch er As Exception
-                    ' A failed copy is only reported. The export goes on, and inserts into a table
-                    ' that was not copied fail row by row.
+                    ' A failed copy is reported and the export stops, because the inserts below
+                    ' need every template table.
                     MsgBox(er.Message)
+                    Exit Sub
                 End Try
                 ' Runs before the first MVNTCODE lookup below.
                 LoadMVNT()
@@ -71,6 +74,9 @@ Partial Module Export
                 ' That is why the table names below carry no path.
                 conn = New OleDb.OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & FileIO.FileSystem.GetParentPath(FileName) & ";codepage=1252")
                 conn.Open()
+                Dim nbook As IWorkbookSet = Nothing
+                Dim bLocked As Boolean = False
+                Try
                 Dim Worksheet_ As IWorksheet
                 sqlp1 = ""
                 qpav = ""
@@ -78,6 +84,7 @@ Partial Module Export
                 nKiekis = 0
                 Worksheet_ = ExportImport.frmSPG.WorkbookView1.ActiveWorksheet()
                 frmSPG.WorkbookView1.GetLock()
+                bLocked = True
                 ' The rate is read once and divides every converted price below. The lock taken
                 ' here stays in place for all reads and all writes back to the sheet, until the
                 ' release at the end.
@@ -704,7 +711,6 @@ Partial Module Export
 
                 ' Sudarytinės sąmatos
 
-                Dim nbook As IWorkbookSet
                 ' A separate in-memory workbook set is used as scratch space for grouping. The
                 ' user's workbook is not sorted or trimmed. It is closed at the end of the method.
                 nbook = Factory.GetWorkbookSet()
@@ -807,6 +813,7 @@ Partial Module Export
                         nEil = nEil + 1
 
                     Loop
+                End If
 
                     nEil = 1
 
@@ -823,8 +830,6 @@ Partial Module Export
 
                         nEil = nEil + 1
                     Loop
-
-                End If
 
                 'Sudarytinės sąmatos eilutės
 
@@ -2099,18 +2104,20 @@ Partial Module Export
                     poz2 = Worksheet_.Cells(nEil, Worksheet_.Cells("cPozymis").Column).Text
                 Loop
 
+                Worksheet_ = Nothing
+                Finally
                 ' Closes only the scratch workbooks created for grouping. The workbook in frmSPG
                 ' stays open.
-                nbook.Workbooks.Close()
+                If nbook IsNot Nothing Then nbook.Workbooks.Close()
 
                 ' Pairs with the GetLock taken before the first pass. The view stays locked for
                 ' the whole export.
-                ExportImport.frmSPG.WorkbookView1.ReleaseLock()
-                Worksheet_ = Nothing
+                If bLocked Then ExportImport.frmSPG.WorkbookView1.ReleaseLock()
 
                 ' Closing the connection releases the DBF files so that the estimating program can
                 ' open them.
                 conn.Close()
+                End Try
 
             End If
         End With

@@ -129,7 +129,7 @@ Partial Module Export
         Dim FileName As String = FileIO.FileSystem.GetParentPath(Application.StartupPath) & "\Templates\SISTELA\"
         Try
             Dim sTxt As String = My.Computer.FileSystem.ReadAllText(FileName & "matovnt.txt", System.Text.Encoding.UTF8)
-            MVNT = Split(sTxt, vbLf)
+            MVNT = Split(Replace(sTxt, vbCr, ""), vbLf)
         Catch ex As Exception
             MsgBox("Klaida nuskaitant mato vienetus: " & ex.Message, 0 + 16, "Dėmesio!")
         End Try
@@ -147,6 +147,7 @@ Partial Module Export
             For i = 1 To UBound(MVNT)
                 sarr = Split(MVNT(i), vbTab)
                 If UBound(sarr) < 1 Then i = i
+                If UBound(sarr) < 1 Then Continue For
                 If sarr(0) = 510 Then i = i
                 If UCase(vnt) = sarr(1) Then
                     MVNTCODE = sarr(0)

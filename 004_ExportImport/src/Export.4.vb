@@ -16,11 +16,11 @@ Partial Module Export
     Public Sub Export_Astera(ByVal FileName As String)
         Dim iEil As Long
         Dim TemplatePath As String = GetParentPath(Application.StartupPath) & "\Templates\"
+        frmDOC.WorkbookView1.GetLock()
         Try
             ' Overwrite is on, so an existing file of that name is replaced. The template itself
             ' is only read.
             CopyFile(TemplatePath & "astera.xls", FileName, True)
-            frmDOC.WorkbookView1.GetLock()
             ' Every workbook in this set is closed, so the opened copy becomes the active one that
             ' all later writes go to.
             frmDOC.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
@@ -28,6 +28,8 @@ Partial Module Export
         Catch ex As Exception
 
             MsgBox(ex.Message)
+            frmDOC.WorkbookView1.ReleaseLock()
+            Exit Sub
         End Try
         ' Row indexes are zero based. The first row written is 10, since iEil is raised before
         ' each insert.
@@ -35,6 +37,7 @@ Partial Module Export
 
         Dim wks As IWorksheet = frmSPG.WorkbookView1.ActiveWorksheet
         frmSPG.WorkbookView1.GetLock()
+        Try
         ' Data starts on the row after the cPavadinimas header cell. Column positions are looked
         ' up through named cells, so the source layout can move.
         Dim From As Long = wks.Cells("cPavadinimas").Row + 1
@@ -238,6 +241,7 @@ Partial Module Export
                 ' The item unit price is the SUMPRODUCT of norms in column 4 and unit prices in
                 ' column 6 over its resource rows. With four resources after the item the ranges
                 ' run from R[1] to R[4].
+                If iEil > iStart Then
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iStart, 6).FormulaR1C1 = "=SUMPRODUCT(R[1]C[-2]:R[" & iEil - iStart & "]C[-2];R[1]C:R[" & iEil - iStart & "]C)"
                 ' The item total is the sum of the four category columns 9 to 12. Every resource
                 ' row puts its amount in exactly one of them, chosen by code: below 20 goes to 9,
@@ -247,6 +251,7 @@ Partial Module Export
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iStart, 10).FormulaR1C1 = "=TEXT(SUM(OFFSET(RC;1;0):R[" & iEil - iStart & "]C);""0,00"")"
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iStart, 11).FormulaR1C1 = "=TEXT(SUM(OFFSET(RC;1;0):R[" & iEil - iStart & "]C);""0,00"")"
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iStart, 12).FormulaR1C1 = "=TEXT(SUM(OFFSET(RC;1;0):R[" & iEil - iStart & "]C);""0,00"")"
+                End If
                 ' Number of resource rows written under this item.
                 frmDOC.WorkbookView1.ActiveWorksheet.Cells(iStart, 13).FormulaR1C1 = iEil - iStart
                 With frmDOC.WorkbookView1.ActiveWorksheet.Range(iStart, 0, iEil, 12) 'nustatymo masyvas
@@ -361,8 +366,10 @@ Partial Module Export
 
         ' Saved in the Excel 97-2003 format over the copy made from the template.
         frmDOC.WorkbookView1.ActiveWorkbook.SaveAs(FileName, SpreadsheetGear.FileFormat.Excel8)
+        Finally
         frmDOC.WorkbookView1.ReleaseLock()
         frmSPG.WorkbookView1.ReleaseLock()
+        End Try
         wks = Nothing
 
     End Sub

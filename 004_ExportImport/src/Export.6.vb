@@ -92,10 +92,12 @@ Partial Module Export
         ' the workbook already shown in frmSPG is exported as it stands.
         If VariantsToExport <> "" Then
             Dim writer As XmlTextWriter = New XmlTextWriter(FileName, System.Text.Encoding.UTF8)
-
+            Dim lockCount As Integer = 0
+            Try
 
             Dim spg As SpreadsheetGear.IWorksheet
             frmSPG.WorkbookView1.GetLock()
+            lockCount += 1
 
             Dim i As Integer
             ' VariantsToExport is comma-separated, so "A,B" runs two passes.
@@ -109,6 +111,7 @@ Partial Module Export
                     For Each ObjektoID In folder
                         frmSPG.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(ObjektoID & "\" & SamataFilePrefix & ".xls")
                         frmSPG.WorkbookView1.GetLock()
+                        lockCount += 1
                         Exit For
                     Next
                     spg = frmSPG.WorkbookView1.ActiveWorksheet()
@@ -166,8 +169,12 @@ Partial Module Export
             writer.WriteEndElement()
             writer.WriteEndElement()
             writer.WriteEndDocument()
-            writer.Close()
-            frmSPG.WorkbookView1.ReleaseLock()
+            Finally
+                writer.Close()
+                For n As Integer = 1 To lockCount
+                    frmSPG.WorkbookView1.ReleaseLock()
+                Next
+            End Try
             frmMainMinimal.Close()
         Else
             Dim writer As XmlTextWriter = New XmlTextWriter(FileName, System.Text.Encoding.UTF8)

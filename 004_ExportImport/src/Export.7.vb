@@ -369,52 +369,52 @@ Partial Module Export
         ' The totals are searched from the row where the main loop stopped, the end row found
         ' above, down to the used row count. Each total is located by its marker in the cell
         ' formulas, and the column read depends on the total: materials, machinery or labour.
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-02", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-02", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("PAPMED")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cMedziagos").Column).Value)
             writer.WriteEndElement()
         End If
 
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-03", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-03", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("PAPMECH")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cMechanizmai").Column).Value)
             writer.WriteEndElement()
         End If
 
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-04", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-04", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("PAPDARB")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cDarbas").Column).Value)
             writer.WriteEndElement()
         End If
 
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-09", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-09", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("SODRA")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cDarbas").Column).Value)
@@ -423,13 +423,13 @@ Partial Module Export
 
         ' The "4000-22" row supplies three values, one each from the labour, materials and
         ' machinery columns. The "4000-12" row below is read the same way.
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-22", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-22", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("STATYBDARB")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cDarbas").Column).Value)
@@ -444,26 +444,26 @@ Partial Module Export
             writer.WriteEndElement()
         End If
 
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-08", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-08", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("PRIDET")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cDarbas").Column).Value)
             writer.WriteEndElement()
         End If
 
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-12", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-12", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("PELNASDARB")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cDarbas").Column).Value)
@@ -478,13 +478,13 @@ Partial Module Export
             writer.WriteEndElement()
         End If
 
-        i = worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-16", _
+        i = RastosEilutesNr(worksheet.Range(Address_Level & row & ":" & Address_Level & worksheet.UsedRange.RowCount).Find("4000-16", _
                                                      worksheet.Range(Address_Level & row), _
                                                      FindLookIn.Formulas, _
                                                      LookAt.Whole, _
                                          SearchOrder.ByRows, _
                                          SearchDirection.Next, _
-                                         False).Row
+                                         False))
         If i > 0 Then
             writer.WriteStartElement("PVM")
             writer.WriteString(worksheet.Cells(i, worksheet.Cells("cMedziagos").Column).Value)

@@ -24,8 +24,8 @@ Partial Module Export
                 Dim Folder As String
                 With frmSelectVariants
                     .ListBoxControl1.Items.Clear()
-                    For Each Path In Directories
-                        Folder = Split(Path, "\")(UBound(Split(Path, "\"), 1))
+                    For Each DirPath As String In Directories
+                        Folder = Split(DirPath, "\")(UBound(Split(DirPath, "\"), 1))
                         ' The text after " -=" is the variant suffix, and only its first character
                         ' is listed, so "Base -=A01" shows "A". Folders that share a first letter
                         ' appear more than once.
@@ -44,6 +44,8 @@ Partial Module Export
 
         ' The lock taken here is released only at the very end, after the writer is closed.
         frmSPG.WorkbookView1.GetLock()
+        Dim VariantLocked As Boolean = False
+        Try
         Dim sheet As SpreadsheetGear.IWorksheet = frmSPG.WorkbookView1.ActiveWorksheet
 
         ' True writes standalone="yes" in the XML declaration.
@@ -89,6 +91,7 @@ Partial Module Export
         Dim RowP As Long
         Dim RangeVarPoz As String
         Dim VarStr As String
+        Dim VariantPath As String = ""
 
         If VariantsToExport <> "" Then
             ' VariantsToExport is a comma-separated list that must end with a comma. The loop
@@ -108,9 +111,11 @@ Partial Module Export
                 ' A letter with no matching folder writes no Samata at all.
                 If FilesCount > 0 Then
                     ' Only the first matching folder is opened; Exit For leaves right after it.
-                    For Each Path In Files
-                        frmSPG.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(Path)
+                    For Each VariantPath In Files
+                        frmSPG.WorkbookView1.ActiveWorkbookSet.Workbooks.Open(VariantPath)
                         frmSPG.WorkbookView1.GetLock()
+                        VariantLocked = True
+                        sheet = frmSPG.WorkbookView1.ActiveWorksheet
                         Exit For
                     Next
 
@@ -121,7 +126,7 @@ Partial Module Export
                     xmlWriter.WriteEndElement()
                     xmlWriter.WriteStartElement("Kodas")
                     ' Kodas is the opened folder path up to its first space.
-                    xmlWriter.WriteString(Split(Path, " ")(0))
+                    xmlWriter.WriteString(Split(VariantPath, " ")(0))
                     xmlWriter.WriteEndElement()
                     xmlWriter.WriteStartElement("Variantas")
                     xmlWriter.WriteString(variantas)
@@ -412,7 +417,7 @@ Partial Module Export
                     ' UsedRange.RowCount. It looks for a cell whose entered content is exactly
                     ' "4000-02"; LookAt.Whole keeps "4000-020" from matching. The row found
                     ' supplies the value from the named column.
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-02", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-02", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     ' A row of 0 is treated as no match.
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("PAPMED")
@@ -420,28 +425,28 @@ Partial Module Export
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-03", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-03", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("PAPMECH")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cMechanizmai").Column).Value)
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-04", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-04", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("PAPDARB")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-09", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-09", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("SODRA")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-22", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-22", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("STATYBDARB")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
@@ -454,14 +459,14 @@ Partial Module Export
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-08", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-08", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("PRIDET")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-12", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-12", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("PELNASDARB")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
@@ -474,7 +479,7 @@ Partial Module Export
                         xmlWriter.WriteEndElement()
                     End If
 
-                    RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-16", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+                    RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-16", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
                     If RowPriskSumos > 0 Then
                         xmlWriter.WriteStartElement("PVM")
                         xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cMedziagos").Column).Value)
@@ -483,6 +488,8 @@ Partial Module Export
 
                     xmlWriter.WriteEndElement() 'Priskaiciavimai
                     xmlWriter.WriteEndElement() 'Samata
+                    frmSPG.WorkbookView1.ReleaseLock()
+                    VariantLocked = False
                 End If
             Next i
         Else
@@ -724,35 +731,35 @@ Partial Module Export
                 VarStr = Left(VarStr, 2)
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-02", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-02", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("PAPMED")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cMedziagos").Column).Value)
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-03", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-03", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("PAPMECH")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cMechanizmai").Column).Value)
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-04", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-04", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("PAPDARB")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-09", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-09", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("SODRA")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-22", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-22", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("STATYBDARB")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
@@ -765,14 +772,14 @@ Partial Module Export
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-08", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-08", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("PRIDET")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-12", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-12", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("PELNASDARB")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cDarbas").Column).Value)
@@ -785,7 +792,7 @@ Partial Module Export
                 xmlWriter.WriteEndElement()
             End If
 
-            RowPriskSumos = sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-16", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False).Row
+            RowPriskSumos = RastosEilutesNr(sheet.Range(VarStr & RowP & ":" & VarStr & sheet.UsedRange.RowCount).Find("4000-16", sheet.Range(VarStr & RowP), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, False))
             If RowPriskSumos > 0 Then
                 xmlWriter.WriteStartElement("PVM")
                 xmlWriter.WriteString(sheet.Cells(RowPriskSumos, sheet.Cells("cMedziagos").Column).Value)
@@ -801,8 +808,11 @@ Partial Module Export
         xmlWriter.WriteEndElement() 'Kompleksas
         xmlWriter.WriteEndDocument()
         sheet = Nothing
+        Finally
         ' Close flushes and closes the file before the workbook lock is released.
         xmlWriter.Close()
+        If VariantLocked Then frmSPG.WorkbookView1.ReleaseLock()
         frmSPG.WorkbookView1.ReleaseLock()
+        End Try
     End Sub
 End Module

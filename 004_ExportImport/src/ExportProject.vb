@@ -140,7 +140,8 @@ Module ExportProject
             ' back over it.
             FileIO.FileSystem.CopyFile(FileIO.FileSystem.GetParentPath(Application.ExecutablePath) & "\test.mpp", DestinationFile, True)
         Catch e As Exception
-
+            MsgBox(e.Message)
+            Exit Sub
         End Try
 
         Dim proj As New Project(DestinationFile)
@@ -168,6 +169,7 @@ Module ExportProject
 
             ' The lock is held for the whole row scan and released before saving.
             .GetLock()
+            Try
 
             Dim subtask As Aspose.Tasks.Task
             Dim TaskLink As Aspose.Tasks.TaskLink
@@ -385,12 +387,14 @@ Module ExportProject
                 Loop
 
             End With
-            .ReleaseLock()
+            Finally
+                .ReleaseLock()
+            End Try
 
             Try
                 proj.Save(DestinationFile, SaveFileFormat.MPP)
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
         End With

@@ -403,7 +403,7 @@ Partial Module Import
 
         Catch ex As Exception
             ' i is the zero-based index into the split lines, so the file line is i + 1.
-            MsgBox("Klaida importuojant iš Prosamos (eilutė " & i & "): " & ex.Message, vbCritical, "Dėmesio!")
+            MsgBox("Klaida importuojant iš Prosamos (eilutė " & (i + 1) & "): " & ex.Message, vbCritical, "Dėmesio!")
 
         Finally
 

@@ -129,6 +129,7 @@ Partial Module Import
         Dim StartRecordingLine As Long = 0
         ' The view's workbook lock is held while the sheet is edited and released at the end.
         WB.GetLock()
+        Try
 
         With WB.ActiveWorkbook.ActiveWorksheet
 
@@ -234,13 +235,17 @@ Partial Module Import
             Next
             ' i2i - 1 is the number of component rows, whether the loop ends on an empty
             ' segment or runs out. With 3 components this gives R[1]C:R[3]C.
+            If i2i > 1 Then
             .Cells("I" & CStr(RowStart)).FormulaR1C1 = "=SUM(R[1]C:R[" + CStr(i2i - 1) + "]C)"
             .Cells("J" & CStr(RowStart)).FormulaR1C1 = "=SUM(R[1]C:R[" + CStr(i2i - 1) + "]C)"
             .Cells("K" & CStr(RowStart)).FormulaR1C1 = "=SUM(R[1]C:R[" + CStr(i2i - 1) + "]C)"
+            End If
 
             .Cells("H" & CStr(RowStart)).FormulaR1C1 = "=RC[1]+RC[2]+RC[3]"
             ' The item's unit price is the sum of each component's F times its E.
+            If i2i > 1 Then
             .Cells("F" & CStr(RowStart)).FormulaR1C1 = "=SUMPRODUCT(R[1]C:R[" + CStr(i2i - 1) + "]C;R[1]C[-1]:R[" + CStr(i2i - 1) + "]C[-1])"
+            End If
             .Cells("F" & CStr(RowStart)).NumberFormat = "#0,00"
 
             .Range("B" & CStr(RowStart) & ":D" & CStr(RowStart + i2i - 1)).HorizontalAlignment = SpreadsheetGear.HAlign.Left
@@ -288,7 +293,9 @@ Partial Module Import
 
         End With
 
+        Finally
         WB.ReleaseLock()
+        End Try
 
     End Sub
 

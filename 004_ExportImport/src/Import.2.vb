@@ -48,7 +48,7 @@ Partial Module Import
             f = CreateObject("VSFlex7L.VSFlexGrid")
 
             With f
-                If Dir(FilePath + FileName, vbNormal) = "" Then Exit Sub
+                If Dir(FilePath + FileName, vbNormal) = "" Then frmSPG.WorkbookView1.ReleaseLock() : Exit Sub
                 ' Both archive entries are extracted beside the source, but only FG is loaded into
                 ' the grid.
                 .Archive(FilePath + FileName, FilePath + "FG", ArchiveSettings.arcExtract)
@@ -121,13 +121,13 @@ Partial Module Import
                                 ' columns in column 7.
                                 If Val(ss_eil) < 20 Then
                                     .Cells(l_eil_g, 8).FormulaR1C1 = "=RC[-1]"
-                                    .Range("F" & l_eil_g).NumberFormat = "#0,000"
+                                    .Range("F" & (l_eil_g + 1)).NumberFormat = "#0,000"
                                 ElseIf Val(ss_eil) < 70 Or Val(ss_eil) >= 90 Then
                                     .Cells(l_eil_g, 9).FormulaR1C1 = "=RC[-2]"
-                                    .Range("F" & l_eil_g).NumberFormat = "#0,00"
+                                    .Range("F" & (l_eil_g + 1)).NumberFormat = "#0,00"
                                 Else
                                     .Cells(l_eil_g, 10).FormulaR1C1 = "=RC[-3]"
-                                    .Range("F" & l_eil_g).NumberFormat = "#0,00"
+                                    .Range("F" & (l_eil_g + 1)).NumberFormat = "#0,00"
                                 End If
 
                                 .Cells(l_eil_g, 11).FormulaR1C1 = f.Cell(CellPropertySettings.flexcpText, L_eil_imp, 12)

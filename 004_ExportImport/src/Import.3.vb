@@ -105,10 +105,10 @@ Partial Module Import
                     Case Is = 1
                         Import_SES2004_Kompleksas(tOldPath, tDestinationPath)
                     Case Is = 2
-                        .Filter = "odata.ini"
+                        .Filter = "SES2004 objektas (odata.ini)|odata.ini"
                         Import_SES2004_Objektas(tOldPath, tDestinationPath)
                     Case Is = 3
-                        .Filter = "sdata.ini"
+                        .Filter = "SES2004 sąmata (sdata.ini)|sdata.ini"
                         Import_SES2004_samata(tOldPath, tDestinationPath)
                 End Select
             End With
@@ -160,8 +160,8 @@ Partial Module Import
         Dim tSutartis As String = ""
         Dim tPastabos As String = ""
         ' A folder named "0012.A05" gives number "0012". Below, it gives suffix " -=5ae"; any
-        ' letter other than A after the dot gives "ue" instead. The name must contain a dot, or
-        ' Split(...)(1) throws outside the Try.
+        ' letter other than A after the dot gives "ue" instead. Without a "|" destination, a name
+        ' with no dot is logged and the complex is skipped.
         Dim tKompleksoNr As String = Split(tOldkompleksoSuv, ".", )(0)
         Dim ExtraPath As String = ""
         Dim tExtraInfo As String = ""
@@ -207,6 +207,10 @@ Partial Module Import
             NewPath = Split(DestinationPath, "|")(0) & Split(DestinationPath, "|")(1) & " " & tProjPav & " -=1ae"
             DestinationPath = Split(DestinationPath, "|")(0)
         Else
+            If InStr(tOldkompleksoSuv, ".") = 0 Then
+                frmMainMinimal.ListBox1.Items.Add("Klaida: komplekso aplanko pavadinime nėra taško: " & tOldkompleksoSuv)
+                Exit Sub
+            End If
             Dim suvestineSuffix As String = ""
             If Left(Split(UCase(tOldkompleksoSuv), ".")(1), 1) = "A" Then
                 suvestineSuffix = " -=" & Val(Mid(Split(UCase(tOldkompleksoSuv), ".")(1), 2, 999)) & "ae"

@@ -192,7 +192,7 @@ Partial Module Import
         Dim command As OleDbCommand
         Dim command1 As OleDbCommand
         Dim command2 As OleDbCommand
-        Dim connection As OleDbConnection
+        Dim connection As OleDbConnection = Nothing
         Dim reader As IDataReader
         Dim reader1 As IDataReader
         Dim reader2 As IDataReader
@@ -245,11 +245,14 @@ Partial Module Import
                         frmMainMinimal.ListBox1.Items.Add("      [" & reader2.Item("SAMATA") & "] " & ToNormalTitleCase(reader2.Item("PAVADIN")))
 
                     End While
+                    reader2.Close()
                     command2.Dispose()
                 End While
+                reader1.Close()
                 command1.Dispose()
 
             End While
+            reader.Close()
             command.Dispose()
             connection.Close()
 
@@ -260,6 +263,8 @@ Partial Module Import
 
         Catch e As Exception
             MsgBox(e.Message)
+        Finally
+            If connection IsNot Nothing Then connection.Close()
         End Try
 
     End Sub
@@ -272,7 +277,7 @@ Partial Module Import
         Dim command As OleDbCommand
         Dim command1 As OleDbCommand
         Dim command2 As OleDbCommand
-        Dim connection As OleDbConnection
+        Dim connection As OleDbConnection = Nothing
         Dim reader As IDataReader
         Dim reader1 As IDataReader
         Dim reader2 As IDataReader
@@ -333,6 +338,8 @@ Partial Module Import
 
         Catch
             GetSisName = "..."
+        Finally
+            If connection IsNot Nothing Then connection.Close()
         End Try
     End Function
 
@@ -348,7 +355,7 @@ Partial Module Import
         Dim command As OleDbCommand
         Dim command1 As OleDbCommand
         Dim command2 As OleDbCommand
-        Dim connection As OleDbConnection
+        Dim connection As OleDbConnection = Nothing
         Dim reader As IDataReader
         Dim reader1 As IDataReader
         Dim reader2 As IDataReader
@@ -517,9 +524,11 @@ Partial Module Import
                         ' estimate just loaded is saved as an Excel 97-2003 .xls file in its own
                         ' folder.
                         frmSPG.WorkbookView1.GetLock()
-                        frmSPG.WorkbookView1.ActiveWorkbook.SaveAs(par & Sdest & " " & kName & " -=1ae\" & Trim(objektas) & " " & oName & " -=1ae\" & Trim(samata) & " " & tName & " -=1ae\samata.xls", SpreadsheetGear.FileFormat.Excel8)
-
-                        frmSPG.WorkbookView1.ReleaseLock()
+                        Try
+                            frmSPG.WorkbookView1.ActiveWorkbook.SaveAs(par & Sdest & " " & kName & " -=1ae\" & Trim(objektas) & " " & oName & " -=1ae\" & Trim(samata) & " " & tName & " -=1ae\samata.xls", SpreadsheetGear.FileFormat.Excel8)
+                        Finally
+                            frmSPG.WorkbookView1.ReleaseLock()
+                        End Try
 
                     End While
                     command2.Dispose()
@@ -533,6 +542,8 @@ Partial Module Import
 
         Catch e As Exception
             MsgBox(e.Message)
+        Finally
+            If connection IsNot Nothing Then connection.Close()
         End Try
 
 

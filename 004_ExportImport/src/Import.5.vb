@@ -68,6 +68,7 @@ Partial Module Import
                 Next c
             Else
                 Beep()
+                Exit Sub
             End If
         End With
 

@@ -30,6 +30,7 @@ Partial Module Import
         SpreadCode = Mid(SpreadCode, 2, 999)
         Cn = New OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & frmMainMinimal.ListBox1.Tag & ";codepage=1252")
         Cn.Open()
+        Try
         Cm = New OleDbCommand
         Cm = Cn.CreateCommand
         Cm.CommandText = "SELECT * FROM n" & SpreadCode & " WHERE (POZ=3)AND" & EstimateFilter_sistela(Cm, KCode, oCode, sCode)
@@ -52,6 +53,7 @@ Partial Module Import
             Val2 = "EUR"
             Val1 = 3.4528
         End Try
+        Dr.Close()
         Cm = Cn.CreateCommand
         Cm.CommandText = "SELECT * FROM n" & SpreadCode & " WHERE (POZ=4)AND" & EstimateFilter_sistela(Cm, KCode, oCode, sCode) & " ORDER BY SKYRIUS"
         Cm.ExecuteNonQuery()
@@ -223,6 +225,7 @@ Partial Module Import
                                 If Dr_NORMA.Read Then
                                     LOCNORMA = MyCDbl(Dr_NORMA.Item(0))
                                 End If
+                                Dr_NORMA.Close()
                                 Cm_NORMA.Dispose()
 
                             End Try
@@ -249,6 +252,7 @@ Partial Module Import
                     End Select
 
                 End While
+                Dr_DarboJėga.Close()
                 ' With no "~" in tmpS, no resource was added. A placeholder labour line with code
                 ' 110010000 and zero amounts is added, so each rate still reaches Add_Ikainis with
                 ' at least one sub-line.
@@ -257,10 +261,12 @@ Partial Module Import
                 End If
                 Add_Ikainis(frmSPG.WorkbookView1, tmpS, LocR)
             End While
+            Dr1.Close()
             ' Leaves a two-row gap after each section before the next one starts.
             LocR = LocR + 2
 
         End While
+        Dr.Close()
         Dim Cm_s As New OleDbCommand
         Dim SpPr As Double
         Dim SMi As Double
@@ -449,6 +455,9 @@ Partial Module Import
             End Try
         End With
         frmSPG.WorkbookView1.ReleaseLock()
+        Finally
+            Cn.Close()
+        End Try
     End Sub
 
     ''' <summary>

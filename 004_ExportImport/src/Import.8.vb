@@ -16,6 +16,7 @@ Partial Module Import
         End If
 
 
+        Dim docLocked As Boolean = False
         Try
             Dim CUR_SAV_ROW As Long = 0
             Dim rw As Long
@@ -34,6 +35,7 @@ Partial Module Import
             End With
             With frmDOC.WorkbookView1
                 .GetLock()
+                docLocked = True
                 .ActiveWorkbookSet.Workbooks.Close()
                 .ActiveWorkbookSet.Workbooks.Open(XLSFile)
                 Dim numb_format As String = .ActiveWorksheet.Cells("I8").NumberFormat
@@ -262,6 +264,9 @@ Partial Module Import
             End If
 
             frmSPG.WorkbookView1.ReleaseLock()
+            If docLocked Then
+                frmDOC.WorkbookView1.ReleaseLock()
+            End If
         End Try
 
 

@@ -259,11 +259,14 @@ Partial Module Import
 
                             ' Holds the workbook view lock while the workbook is read and saved.
                             frmSPG.WorkbookView1.GetLock()
-                            Dim wb As IWorkbook = frmSPG.WorkbookView1.ActiveWorkbook
-                            ' Excel8 writes the 97-2003 binary format, which matches the .xls
-                            ' name.
-                            wb.SaveAs(tSauksme & tCom & " " & tPav & " -=1ae\" & Trim(ObjectCode) & " " & tObj & " -=1ae\" & Trim(EstimateCode) & " " & tSample & " -=1ae\samata.xls", FileFormat.Excel8)
-                            frmSPG.WorkbookView1.ReleaseLock()
+                            Try
+                                Dim wb As IWorkbook = frmSPG.WorkbookView1.ActiveWorkbook
+                                ' Excel8 writes the 97-2003 binary format, which matches the .xls
+                                ' name.
+                                wb.SaveAs(tSauksme & tCom & " " & tPav & " -=1ae\" & Trim(ObjectCode) & " " & tObj & " -=1ae\" & Trim(EstimateCode) & " " & tSample & " -=1ae\samata.xls", FileFormat.Excel8)
+                            Finally
+                                frmSPG.WorkbookView1.ReleaseLock()
+                            End Try
                         End If
 
                         tcounter += 1

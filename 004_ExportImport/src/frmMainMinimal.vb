@@ -122,14 +122,14 @@ Public Class frmMainMinimal
                                         If objektas <> "" Then
                                             basicm = objektas
                                         End If
-                                        ' Without an estimate name, the new name is the object
-                                        ' name plus the source folder name from its first space
+                                        ' Without an estimate name, the new name is basicm
+                                        ' plus the source folder name from its first space
                                         ' on. A source folder name with no space makes Mid fail,
                                         ' and the Catch below reports it.
                                         If Trim(samata) = "" Then
-                                            realx = objektas & Mid(realx, InStr(realx, " "), 999)
+                                            realx = basicm & Mid(realx, InStr(realx, " "), 999)
                                         Else
-                                            realx = objektas & " " & samata & " -=1ae"
+                                            realx = basicm & " " & samata & " -=1ae"
 
                                         End If
                                         ' The filter is joined to the folder name with no
@@ -271,9 +271,12 @@ Public Class frmMainMinimal
                         wb.GetLock()
                         ' Closing every workbook first makes the opened file the only, and
                         ' therefore active, workbook that the exporters read.
-                        wb.ActiveWorkbookSet.Workbooks.Close()
-                        wb.ActiveWorkbookSet.Workbooks.Open(params)
-                        wb.ReleaseLock()
+                        Try
+                            wb.ActiveWorkbookSet.Workbooks.Close()
+                            wb.ActiveWorkbookSet.Workbooks.Open(params)
+                        Finally
+                            wb.ReleaseLock()
+                        End Try
                         ' With no action given, the export dialog opens with the workbook path as
                         ' the target.
                         If realx = "" Then
@@ -286,6 +289,7 @@ Public Class frmMainMinimal
                             Select Case realx
                                 Case "PDF"
                                     Export_PDF(format)
+                                    Application.Exit()
                                 Case "USF"
                                     Call Export_Universal(format, params)
                                     Try

@@ -29,14 +29,17 @@ Partial Public Class frmMain
                 MultipleEstimates = False
                 With frmDOC
                     .WorkbookView1.GetLock()
-                    .WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
-                    .WorkbookView1.ActiveWorkbookSet.Workbooks.Open(EstimateToLoad)
-                    ' Names are read from the top-left cell of the named ranges Samata, Objektas
-                    ' and Kompleksas in the loaded estimate while frmDOC still holds its lock.
-                    sPavadinimas = frmDOC.WorkbookView1.ActiveWorksheet.Cells("Samata").Cells(0, 0).Value 'sąmatos pavadinimas
-                    oPavadinimas = frmDOC.WorkbookView1.ActiveWorksheet.Cells("Objektas").Cells(0, 0).Value 'objekto pavadinimas
-                    kPavadinimas = frmDOC.WorkbookView1.ActiveWorksheet.Cells("Kompleksas").Cells(0, 0).Value 'komplekso pavadinimas
-                    .WorkbookView1.ReleaseLock()
+                    Try
+                        .WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
+                        .WorkbookView1.ActiveWorkbookSet.Workbooks.Open(EstimateToLoad)
+                        ' Names are read from the top-left cell of the named ranges Samata, Objektas
+                        ' and Kompleksas in the loaded estimate while frmDOC still holds its lock.
+                        sPavadinimas = frmDOC.WorkbookView1.ActiveWorksheet.Cells("Samata").Cells(0, 0).Value 'sąmatos pavadinimas
+                        oPavadinimas = frmDOC.WorkbookView1.ActiveWorksheet.Cells("Objektas").Cells(0, 0).Value 'objekto pavadinimas
+                        kPavadinimas = frmDOC.WorkbookView1.ActiveWorksheet.Cells("Kompleksas").Cells(0, 0).Value 'komplekso pavadinimas
+                    Finally
+                        .WorkbookView1.ReleaseLock()
+                    End Try
                 End With
 
                 ' An unknown or missing type builds the material extract.
@@ -63,9 +66,10 @@ Partial Public Class frmMain
                     WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
                     WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", oPavadinimas)
                     WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", sPavadinimas)
-                    WorkbookView1.ReleaseLock()
                 Catch ex As Exception
                     MsgBox("Klaida formuojant išranką: " & ex.Message)
+                Finally
+                    WorkbookView1.ReleaseLock()
                 End Try
             ElseIf ExtractWhat = "S" Then
                 With frmDOC
@@ -108,12 +112,15 @@ Partial Public Class frmMain
                     kPavadinimas = Mid(kPavadinimas, InStr(kPavadinimas, " ") + 1, 999)
                     kPavadinimas = Split(kPavadinimas, " -=")(0)
                     WorkbookView1.GetLock()
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", oPavadinimas)
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", sPavadinimas)
-                    WorkbookView1.ReleaseLock()
+                    Try
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", oPavadinimas)
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", sPavadinimas)
+                    Finally
+                        WorkbookView1.ReleaseLock()
+                    End Try
                 Catch ex As Exception
-
+                    MsgBox("Klaida formuojant išranką: " & ex.Message)
                 End Try
 
             ElseIf ExtractWhat = "O" Then
@@ -327,11 +334,14 @@ Partial Public Class frmMain
                     Dim SavedFileName As String = IO.Path.Combine(FileSystem.GetParentPath(Application.StartupPath), "TEMP", "forexport.xls")
                     With WorkbookView1
                         .GetLock()
-                        .ActiveWorkbook.SaveAs(SavedFileName, FileFormat.Excel8)
-                        ' SaveAs renames the workbook to the temporary file, and this puts the
-                        ' earlier name back.
-                        .ActiveWorkbook.FullName = EstimateToLoad
-                        .ReleaseLock()
+                        Try
+                            .ActiveWorkbook.SaveAs(SavedFileName, FileFormat.Excel8)
+                            ' SaveAs renames the workbook to the temporary file, and this puts the
+                            ' earlier name back.
+                            .ActiveWorkbook.FullName = EstimateToLoad
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
 
                     ' exportimport.exe receives "E|source|PDF|target" and is not waited for, so
@@ -353,7 +363,7 @@ Partial Public Class frmMain
                     End With
             End Select
         Catch ex As Exception
-
+            MsgBox("Klaida išsaugant: " & ex.Message)
         End Try
 
     End Sub

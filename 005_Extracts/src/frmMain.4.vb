@@ -454,6 +454,7 @@ Partial Public Class frmMain
 
         With WorkbookView1
             .GetLock()
+            Try
             ' The selection's Row is zero-based, so this gives the one-based rows the pasted block
             ' will cover. For example, Row 4 with 3 used rows on the clipboard gives "5:7".
             s = .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Row + 1 & ":" &
@@ -463,7 +464,9 @@ Partial Public Class frmMain
             ' workbook opened above.
             .Paste()
 
+            Finally
             .ReleaseLock()
+            End Try
         End With
 
     End Sub

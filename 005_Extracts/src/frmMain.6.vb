@@ -19,9 +19,12 @@ Partial Public Class frmMain
         If ExtractWhat = "S" Then
             With frmDOC
                 .WorkbookView1.GetLock()
-                .WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
-                .WorkbookView1.ActiveWorkbookSet.Workbooks.Open(EstimateToLoad & "\samata.xls")
-                .WorkbookView1.ReleaseLock()
+                Try
+                    .WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
+                    .WorkbookView1.ActiveWorkbookSet.Workbooks.Open(EstimateToLoad & "\samata.xls")
+                Finally
+                    .WorkbookView1.ReleaseLock()
+                End Try
             End With
             ' Saving writes back to the samata.xls that was just opened.
             EstimateToSave = EstimateToLoad & "\samata.xls"
@@ -111,6 +114,7 @@ Partial Public Class frmMain
 
             ' From here on, bISamata calls SaveToManyEstimates instead of bISamata_ItemClick.
             RemoveHandler bISamata.ItemClick, AddressOf bISamata_ItemClick
+            RemoveHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
             AddHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
         ElseIf ExtractWhat = "K" Then
             ' Kai Kompleksinės ištraukinėja ir objektinės ir sąmatinės.
@@ -171,7 +175,9 @@ Partial Public Class frmMain
             End Try
 
             RemoveHandler bISamata.ItemClick, AddressOf bISamata_ItemClick
+            RemoveHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
             AddHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
+            RemoveHandler WorkbookView1.RangeSelectionChanged, AddressOf WorkbookView1_RangeSelectionChanged
             AddHandler WorkbookView1.RangeSelectionChanged, AddressOf WorkbookView1_RangeSelectionChanged
         Else
             ExtractDarbRed(True)
@@ -246,12 +252,12 @@ Partial Public Class frmMain
                                 tSheet.Cells(rowCounter, tSheet.Cells("cKaina").Column).Value = DarboPapildoma
                                 tSheet.Cells(rowCounter, tSheet.Cells("cSuma").Column).Value = DarboJega
                                 tSheet.Cells(rowCounter, tSheet.Cells("cEilNr").Column).FormulaR1C1 = .Cells(SctRowA, .Cells("cEilNr").Column).Text
-                                ' The Do loop stopped on the first row that is not a resource
-                                ' line, and the For's Next adds one, so stepping back makes that
-                                ' row the next one examined.
-                                IRd = IRd - 1
                                 ' Parašom aukščiau.
                             End If
+                            ' The Do loop stopped on the first row that is not a resource
+                            ' line, and the For's Next adds one, so stepping back makes that
+                            ' row the next one examined.
+                            IRd = IRd - 1
                         Else
                             ' Section markers are 1000 to 1999 and are copied only when
                             ' checkSkyriai.Tag is 1.

@@ -292,16 +292,18 @@ Partial Public Class frmMain
         Dim lastSkyrius As Long
 
         WorkbookView1.GetLock()
+        Try
 
         With WorkbookView1.ActiveWorksheet
 
             Try
                 ' The last item row is the one above the "4000-01" marker. If the marker is
-                ' missing, the message is shown and LastRowIR stays 0.
+                ' missing, the message is shown and the handler stops.
                 LastRowIR = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address).Find("4000-01", .Cells("cPozymis"), SpreadsheetGear.FindLookIn.Formulas, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByColumns, SpreadsheetGear.SearchDirection.Next, True).Row - 1
 
             Catch ex As Exception
                 MsgBox("Klaida rūšiuojant išrankas: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                Exit Sub
             End Try
             Dim strV As String = ""
             ' With sections on, each section is sorted on its own between its header and end rows.
@@ -335,17 +337,18 @@ Partial Public Class frmMain
                 End With
             End With
         End With
-
-        WorkbookView1.ReleaseLock()
+        Finally
+            WorkbookView1.ReleaseLock()
+        End Try
     End Sub
 
     Public Sub SetSorting(ByVal FromRow As Long, ByVal ToRow As Long, ByVal SortColumn1 As Integer, ByVal SortColumn2 As Integer, ByVal SortOrder As SpreadsheetGear.SortOrder, ByVal IsSkyrius As Boolean, Optional ByVal SortOrder2 As SpreadsheetGear.SortOrder = SpreadsheetGear.SortOrder.Descending)
 
 
         Dim key1, key2 As SpreadsheetGear.SortKey
-        ' Both branches reduce to ToRow - FromRow > 1, so at least three rows are needed. For
-        ' example, rows 10 to 11 are left unsorted.
-        If ((ToRow - FromRow) > 1 And IsSkyrius) Or ((ToRow - FromRow) > 1 And IsSkyrius = False) Then
+        ' Both branches reduce to ToRow - FromRow > 0, so at least two rows are needed. For
+        ' example, rows 10 to 11 are sorted.
+        If ((ToRow - FromRow) > 0 And IsSkyrius) Or ((ToRow - FromRow) > 0 And IsSkyrius = False) Then
             With WorkbookView1.ActiveWorksheet
                 With .Range(.Cells(FromRow, .Cells("cEilNr").Column).Address & ":" & .Cells(ToRow, .Cells("LastCol").Column).Address)
 
@@ -454,6 +457,7 @@ Partial Public Class frmMain
         ' The lock stays held while the preview dialog is open. The print document is disposed
         ' when the dialog closes.
         WorkbookView1.GetLock()
+        Try
         ' Create a new workbook print document.
         Using document As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreatePrintDocument(WorkbookView1.ActiveWorkbook)
             ' Open a print preview dialog.
@@ -466,7 +470,9 @@ Partial Public Class frmMain
             End With
         End Using
 
-        WorkbookView1.ReleaseLock()
+        Finally
+            WorkbookView1.ReleaseLock()
+        End Try
 
     End Sub
 

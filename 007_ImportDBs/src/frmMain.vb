@@ -33,6 +33,8 @@ Public Class frmMain
             con.Open()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
         Dim to_conn As New System.Data.SQLite.SQLiteConnection()
         to_conn.ConnectionString = "Data Source=" & ButtonEdit2.Text
@@ -115,6 +117,7 @@ Public Class frmMain
 
         'begin transaction
         Dim tr As System.Data.SQLite.SQLiteTransaction
+        Dim sel_dataReader As OleDbDataReader = Nothing
         ' One transaction per table: rows are written together, and any failure rolls back that
         ' whole table.
         tr = to_conn.BeginTransaction
@@ -133,7 +136,7 @@ Public Class frmMain
             End With
 
             Dim sel_com As New OleDbCommand("Select * FROM " & TableName, from_conn)
-            Dim sel_dataReader As OleDbDataReader = sel_com.ExecuteReader()
+            sel_dataReader = sel_com.ExecuteReader()
             Dim n As Long = 0
             Dim sGv As String = ""
             Dim sDB As String = ""
@@ -172,6 +175,7 @@ Public Class frmMain
                     Me.Refresh()
                 End If
             End While
+            sel_dataReader.Close()
             sel_dataReader = Nothing
             sel_com.Dispose()
             sel_com = Nothing
@@ -199,6 +203,7 @@ Public Class frmMain
             Catch ex1 As Exception
 
             End Try
+            If sel_dataReader IsNot Nothing Then sel_dataReader.Close()
             ListBox1.Items(indx) = "Lentelė " & TableName & " neimportuota: " & ex.Message
             ListBox1.SelectedIndex = indx
             Me.Refresh()

@@ -110,6 +110,10 @@ Namespace Global.System.Data.OleDb
             Return current < rows.Count
         End Function
 
+        Public Sub Close()
+            rows.Clear()
+        End Sub
+
         ' The value as Jet gives it: DBNull for NULL, else typed by the column's Access type.
         Default Public ReadOnly Property Item(ByVal name As String) As Object
             Get

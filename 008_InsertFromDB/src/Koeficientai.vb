@@ -108,10 +108,11 @@ Public Class Koeficientai
         If Not frmIkainis.Tag > 0 Then Return
 
         frmIkainis.wbFragmentas.GetLock()
+        Try
         ws = frmIkainis.wbFragmentas.ActiveWorkbook.ActiveWorksheet
         ' Row 2 is overwritten only when the factor is not 1.
-        If Val(tbK4.Text) <> 1 Then ws.Cells("N2").FormulaR1C1 = tbK4.Text
-        If Val(tbK8.Text) <> 1 Then ws.Cells("O2").FormulaR1C1 = tbK8.Text
+        If KoefValue(tbK4.Text) <> 1 Then ws.Cells("N2").FormulaR1C1 = tbK4.Text
+        If KoefValue(tbK8.Text) <> 1 Then ws.Cells("O2").FormulaR1C1 = tbK8.Text
         For q = 3 To frmIkainis.Tag
             If ws.Cells("K" & q).Text <> "" Then
                 N = ws.Cells("K" & q).Value
@@ -142,8 +143,16 @@ Public Class Koeficientai
         Next
         frmIkainis.AddCoefsToCode()
         ws = Nothing
+        Finally
         frmIkainis.wbFragmentas.ReleaseLock()
+        End Try
     End Sub
+
+    Private Function KoefValue(ByVal t As String) As Double
+        Dim d As Double
+        If Double.TryParse(t, d) Then Return d
+        Return Val(t)
+    End Function
 
     Private Sub tbK1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbK1.TextChanged, tbK2.TextChanged, tbK3.TextChanged, tbK4.TextChanged, tbK5.TextChanged, tbK6.TextChanged, tbK7.TextChanged, tbK8.TextChanged, tbS9.TextChanged, tbS10.TextChanged, tbS11.TextChanged
         ' An emptied box reverts to 1, which raises TextChanged again. A value of 1 is shown grey.

@@ -29,6 +29,7 @@ Partial Module dbProcs
         While reader.Read()
             fPoskyrioKodas = reader(0)
         End While
+        reader.Close()
         comm.Dispose()
 
         comm = New SQLiteCommand
@@ -41,6 +42,7 @@ Partial Module dbProcs
         While reader.Read()
             fSkyriausKodas = reader(0)
         End While
+        reader.Close()
         comm.Dispose()
 
         comm = New SQLiteCommand
@@ -53,6 +55,7 @@ Partial Module dbProcs
         While reader.Read()
             fGrupesKodas = reader(0)
         End While
+        reader.Close()
         comm.Dispose()
 
         comm = New SQLiteCommand
@@ -65,6 +68,7 @@ Partial Module dbProcs
         While reader.Read()
             fHiperGrupesKodas = reader(0)
         End While
+        reader.Close()
         comm.Dispose()
         Dim LW As TreeList
         LW = frmMain._DBTree
@@ -172,6 +176,7 @@ Partial Module dbProcs
         frmIkainis.wbFragmentas.Tag = fCode
         ' The workbook lock is held through both passes and released only at the end.
         frmIkainis.wbFragmentas.GetLock()
+        Try
         frmIkainis.wbFragmentas.ActiveWorkbook.Worksheets(0).Select()
         frmIkainis.wbFragmentas.ActiveWorksheet.Cells("Valiuta_Kursas").Value = Valiuta_Kursas
 
@@ -224,7 +229,7 @@ Partial Module dbProcs
                 ' Row 2 takes its quantity from the main form's quantity control and becomes rf. A
                 ' value that cannot be used falls back to "1". Later rows get a formula pointing
                 ' at rf, so changing row 2 updates every item.
-                If frmIkainis.Tag <= 2 Then
+                If frmIkainis.Tag <= 2 Or rf Is Nothing Then
                     Try
                         .Cells("F" & frmIkainis.Tag).FormulaR1C1 = FixIfLooksNumeric(frmMain.Panel3.Controls(frmMain.QControl).Text)
                     Catch ex As Exception
@@ -242,6 +247,7 @@ Partial Module dbProcs
             frmIkainis.AddCoefsToCode()
 Nextis:
         End While
+        readere.Close()
         comm.Dispose()
 
         comm = conn.CreateCommand
@@ -269,8 +275,12 @@ Nextis:
                 sTMP = .Cells("A" & frmIkainis.Tag).Value
                 .Cells("B" & frmIkainis.Tag).Value = readere(1)
                 .Cells("C" & frmIkainis.Tag).Value = readere(3)
-                If frmIkainis.Tag <= 2 Then
-                    .Cells("F" & frmIkainis.Tag).FormulaR1C1 = FixIfLooksNumeric(frmMain.Panel3.Controls(frmMain.QControl).Text)
+                If frmIkainis.Tag <= 2 Or rf Is Nothing Then
+                    Try
+                        .Cells("F" & frmIkainis.Tag).FormulaR1C1 = FixIfLooksNumeric(frmMain.Panel3.Controls(frmMain.QControl).Text)
+                    Catch ex As Exception
+                        .Cells("F" & frmIkainis.Tag).FormulaR1C1 = "1"
+                    End Try
                     rf = .Cells("F" & frmIkainis.Tag)
                 Else
                     .Cells("F" & frmIkainis.Tag).FormulaR1C1 = "=" & rf.GetAddress(False, False, ReferenceStyle.A1, False, .Cells("F" & frmIkainis.Tag))
@@ -295,8 +305,11 @@ Nextis:
 
 Nextis2:
         End While
-        frmIkainis.wbFragmentas.ReleaseLock()
+        readere.Close()
         comm.Dispose()
+        Finally
+            frmIkainis.wbFragmentas.ReleaseLock()
+        End Try
 
     End Sub
 
@@ -362,6 +375,7 @@ Nextis2:
                         ' name.
                         Koeficientai.CheckedListBox1.Items.Add("??? (" & readere(3) & "=" & readere(4) & ")", bAutoS9S10)
                     End If
+                    readere2.Close()
                     comm2.Dispose()
                 End If
                 ' Updated only for rows inside the range, so out-of-range rows do not break a
@@ -369,6 +383,7 @@ Nextis2:
                 SalygosKodas = readere(0)
             End If
         End While
+        readere.Close()
         comm.Dispose()
         ' Called after the list is fully rebuilt.
         Koeficientai.ResetCoefs()
@@ -408,10 +423,13 @@ Nextis2:
 
                     frmDarbuSudetis.lDarbuSudetis.Items.Add(readere2(0))
                 End If
+                readere2.Close()
                 comm2.Dispose()
             End While
+            readere1.Close()
             comm1.Dispose()
         End If
+        readere.Close()
         comm.Dispose()
 
     End Sub

@@ -63,6 +63,7 @@ Partial Module dbProcs
                 End With
             End With
         End While
+        DataReader.Close()
         dbCom.Dispose()
 
         ' When the resources are not kept separate, the sort, formulas and totals cover everything
@@ -88,11 +89,15 @@ Partial Module dbProcs
 
             ' The offset reaches the last row. With FirstRow 5 and Tag 9, R[1]..R[4] covers rows 6
             ' to 9.
-            .Cells("H" & FirstRow).FormulaR1C1 = "=SUM(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C)"
-            .Cells("I" & FirstRow).FormulaR1C1 = "=SUM(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C)"
-            .Cells("J" & FirstRow).FormulaR1C1 = "=SUM(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C)"
+            If frmIkainis.Tag > FirstRow Then
+                .Cells("H" & FirstRow).FormulaR1C1 = "=SUM(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C)"
+                .Cells("I" & FirstRow).FormulaR1C1 = "=SUM(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C)"
+                .Cells("J" & FirstRow).FormulaR1C1 = "=SUM(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C)"
+            End If
             .Cells("G" & FirstRow).FormulaR1C1 = "=RC[1]+RC[2]+RC[3]"
-            .Cells("E" & FirstRow).FormulaR1C1 = "=SUMPRODUCT(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C;R[1]C[-1]:R[" & frmIkainis.Tag - FirstRow & "]C[-1])"
+            If frmIkainis.Tag > FirstRow Then
+                .Cells("E" & FirstRow).FormulaR1C1 = "=SUMPRODUCT(R[1]C:R[" & frmIkainis.Tag - FirstRow & "]C;R[1]C[-1]:R[" & frmIkainis.Tag - FirstRow & "]C[-1])"
+            End If
         End With
     End Sub
 
@@ -133,6 +138,7 @@ Partial Module dbProcs
                 End If
             End With
         End While
+        DataReader.Close()
         dbCom.Dispose()
     End Sub
 
@@ -165,6 +171,7 @@ Partial Module dbProcs
                     ' that has a positive price wins.
                     For j = 0 To .RowCount - 1
                         rGrid = GetDBDataSource(.Rows(j).Cells(3).Value)
+                        If rGrid = "" Then Continue For
                         ' The open connection is reused when it already points at this file.
                         ' Otherwise a read-only one is opened for this row.
                         If InStr(conn.ConnectionString, rGrid) > 0 Then
@@ -181,6 +188,7 @@ Partial Module dbProcs
                             ' A positive test skips both a missing price (-999) and a zero price.
                             If cost > 0 Then
                                 GetCost = cost
+                                If Not z Then sConn.Close()
                                 GoTo finish1
                             End If
                         End If
@@ -241,6 +249,7 @@ finish1:
         If DataReader.Read = True Then
             GetCost_inLevel = DataReader.Item(0)
         End If
+        DataReader.Close()
         dbCom.Dispose()
     End Function
 
@@ -258,6 +267,7 @@ finish1:
         While DataReader.Read
             GetPavadinimas = DataReader.Item(1)
         End While
+        DataReader.Close()
         dbCom.Dispose()
     End Function
 
@@ -296,6 +306,7 @@ finish1:
             .Tag = conn.ConnectionString & "|" & fCode
             tagValue = .Tag
         End With
+        DataReader.Close()
         dbCom.Dispose()
     End Sub
 

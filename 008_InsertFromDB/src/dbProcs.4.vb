@@ -57,6 +57,7 @@ Partial Module dbProcs
         End If
 
         frmIkainis.wbFragmentas.GetLock()
+        Try
 
         frmIkainis.wbFragmentas.ActiveWorkbook.ActiveWorksheet.Cells("A2").Value = frmIkainis.tPavadinimas.Text
 
@@ -359,6 +360,7 @@ Partial Module dbProcs
 
 
         End While
+        dr1.Close()
 
 
         ' The collected sub-estimate rows replace the first sheet from row index 1. The third
@@ -408,7 +410,9 @@ Partial Module dbProcs
 
         myCmd.Dispose()
 
+        Finally
         frmIkainis.wbFragmentas.ReleaseLock()
+        End Try
 
     End Sub
 

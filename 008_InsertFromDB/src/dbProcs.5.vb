@@ -53,6 +53,7 @@ Partial Module dbProcs
             End If
         End If
 
+        Try
         frmMain._DBTree.SuspendLayout()
         frmMain._DBTree.Nodes.Clear()
         frmMain.UseWaitCursor = True
@@ -116,7 +117,9 @@ Partial Module dbProcs
             Next
 
             'jei tik vienas žodis, tada jokios intelektualios paieškos
-            If UBound(strArray) = 0 Then
+            If IsNothing(strArray) Then
+                ' No word passed the filter, so the tree stays empty.
+            ElseIf UBound(strArray) = 0 Then
                 ' Only one word passed the filter, so a single GLOB is used.
                 SQL_Statement = "Pavadinimas GLOB """ & "*" & strArray(0) & "*"""
                 Dim pref As String = SQL_Statement
@@ -170,10 +173,12 @@ Partial Module dbProcs
             SearchInAllDBs(pref & " ORDER BY PavadinimoKodas")
         End If
 
+        Finally
         frmMain._DBTree.ResumeLayout()
         Windows7.DesktopIntegration.WindowsForms.WindowsFormsExtensions.SetTaskbarProgressState(frmMain, Windows7.DesktopIntegration.Windows7Taskbar.ThumbnailProgressState.NoProgress)
         frmMain.UseWaitCursor = False
         Cursor.Current = previousCursor
+        End Try
 
     End Sub
 
@@ -208,10 +213,13 @@ Partial Module dbProcs
                 conn.ConnectionString = "Data Source=" & sDBSrc & ";Password=" & GetPassForDB(sDBSrc) & ";Read Only=True"
 
                 conn.Open()
-                ' The result is overwritten on every database, so it reflects only the last one
-                ' searched.
-                returnVar = SearchinDB(conn, SearchText)
-                conn.Close()
+                Try
+                    ' The result is overwritten on every database, so it reflects only the last one
+                    ' searched.
+                    returnVar = SearchinDB(conn, SearchText)
+                Finally
+                    conn.Close()
+                End Try
             End If
         Next
         If tComment <> "" Then
@@ -242,6 +250,8 @@ Partial Module dbProcs
             ' The node tag is "F " plus the database path.
             Dim infoNode As TreeListNode = frmMain._DBTree.AppendNode(New Object() {scommReader(0) & " " & scommReader(1)}, ResNode, "F " & dbTitle)
         End While
+        scommReader.Close()
+        scomm.Dispose()
         Return returnVar
     End Function
 
@@ -305,7 +315,7 @@ Partial Module dbProcs
                 End If
             Next
 
-            If My.Settings.Paieska_VisiZodziai_RES = True Then
+            If My.Settings.Paieska_VisiZodziai_RES = True AndAlso IsNothing(strArray) = False Then
                 'Visi žodžiai
                 SQL_Statement = "(Pavadinimas GLOB """ & "*" & strArray(0) & "*"")"
                 For i = 1 To UBound(strArray)
@@ -319,7 +329,7 @@ Partial Module dbProcs
 
             End If
 
-            If My.Settings.Paieska_BetKuris_RES = True Then
+            If My.Settings.Paieska_BetKuris_RES = True AndAlso IsNothing(strArray) = False Then
                 'Bet kuris žodis
                 SQL_Statement = "(Pavadinimas GLOB """ & "*" & strArray(0) & "*"")"
                 For i = 1 To UBound(strArray)

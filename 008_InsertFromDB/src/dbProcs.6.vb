@@ -15,6 +15,7 @@ Partial Module dbProcs
         Do While dbReader.Read
             node = frmMain._RTree.AppendNode(New Object() {dbReader.Item("ResursoKodas") & " " & dbReader.Item("Pavadinimas")}, parentNode, "F " & _DBPath)
         Loop
+        dbReader.Close()
         dbCommand.Dispose()
     End Sub
 
@@ -47,7 +48,7 @@ Partial Module dbProcs
             Dim startPos As Integer
             startPos = cursorPos - 1
 
-            Do While Not ((Mid(f, startPos, 1) = "*") Or (Mid(f, startPos, 1) = "/") Or (Mid(f, startPos, 1) = "+") Or (Mid(f, startPos, 1) = "-"))
+            Do While startPos > 0 AndAlso Not ((Mid(f, startPos, 1) = "*") Or (Mid(f, startPos, 1) = "/") Or (Mid(f, startPos, 1) = "+") Or (Mid(f, startPos, 1) = "-"))
                 If Mid(f, startPos, 1) = ")" Then
                     startPos = startPos - 1
                     Do While Not (Mid(f, startPos, 1) = "(")
@@ -265,6 +266,8 @@ NextJobNr:
         dbReader = dbCommand.ExecuteReader
         DBGrid.Rows.Clear()
         Do While dbReader.Read
+            tName = ""
+            tClass = "S"
             GetCostLevelName(conD, dbReader.Item(0), dbReader.Item(1), tName, tClass)
             DBGrid.Rows.Add(dbReader.Item(2), dbReader.Item(0), tName, dbReader.Item(1), tClass, dbReader.Item(3) = "1")
 
@@ -281,28 +284,38 @@ NextJobNr:
         dbCommand.Parameters.AddWithValue("@Kodas", DatabaseCode)
         dbCommand.ExecuteNonQuery()
         dbReader = dbCommand.ExecuteReader
-        dbReader.Read()
+        If Not dbReader.Read() Then
+            dbReader.Close()
+            dbCommand.Dispose()
+            Exit Sub
+        End If
+        Dim dbFile As String = dbReader.Item(7) & dbReader.Item(8)
+        dbReader.Close()
 
         Dim conD As New SQLiteConnection
-        conD.ConnectionString = "Data Source=" & dbReader.Item(7) & dbReader.Item(8) & ";Password=" & GetPassForDB(dbReader.Item(7) & dbReader.Item(8)) & ";Read Only=True"
+        conD.ConnectionString = "Data Source=" & dbFile & ";Password=" & GetPassForDB(dbFile) & ";Read Only=True"
         conD.Open()
-        Dim levelCommand As New SQLiteCommand
-        levelCommand = conD.CreateCommand
-        levelCommand.CommandText = "SELECT * FROM KainuLygiai WHERE LygioKodas=@LygioKodas"
-        levelCommand.Parameters.AddWithValue("@LygioKodas", Trim(CostLevelCode))
         Try
-            levelCommand.ExecuteNonQuery()
-        Catch ex As Exception
-            MsgBox(ex.Message)
-        End Try
+            Dim levelCommand As New SQLiteCommand
+            levelCommand = conD.CreateCommand
+            levelCommand.CommandText = "SELECT * FROM KainuLygiai WHERE LygioKodas=@LygioKodas"
+            levelCommand.Parameters.AddWithValue("@LygioKodas", Trim(CostLevelCode))
+            Try
+                levelCommand.ExecuteNonQuery()
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
 
-        dbReader = levelCommand.ExecuteReader
-        Do While dbReader.Read
-            CostLevelName = dbReader.Item(1)
-            costLevelClass = dbReader.Item(3)
-        Loop
-        levelCommand.Dispose()
-        conD.Close()
+            dbReader = levelCommand.ExecuteReader
+            Do While dbReader.Read
+                CostLevelName = dbReader.Item(1)
+                costLevelClass = dbReader.Item(3)
+            Loop
+            dbReader.Close()
+            levelCommand.Dispose()
+        Finally
+            conD.Close()
+        End Try
         dbCommand.Dispose()
     End Sub
 
@@ -324,6 +337,7 @@ NextJobNr:
         Loop
         dbCommand.Dispose()
         If _RC Then
+            dbCommand = conD.CreateCommand
             dbCommand.CommandText = "SELECT * FROM ResursuSkyriai"
             dbCommand.ExecuteNonQuery()
             dbReader = dbCommand.ExecuteReader

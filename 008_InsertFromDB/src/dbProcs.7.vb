@@ -21,7 +21,7 @@ Partial Module dbProcs
                     cmd.Parameters.AddWithValue("@PoskyrioKodas", Split(Parent.GetValue(0), " ")(0))
                 End If
                 cmd.ExecuteNonQuery()
-                Dim reader As SQLiteDataReader = cmd.ExecuteReader()
+                Using reader As SQLiteDataReader = cmd.ExecuteReader()
                 While reader.Read()
                     If My.Settings.Resursai_KainaSarase = True Then
                         ' The price is rounded to two decimals after dividing by Valiuta_Kursas.
@@ -33,8 +33,9 @@ Partial Module dbProcs
                         Node = frmMain._RTree.AppendNode(New Object() {reader("ResursoKodas") & " " & reader("Pavadinimas")}, Parent)
                     End If
                 End While
+                End Using
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
         Finally
             cmd.Dispose()
@@ -53,6 +54,9 @@ Partial Module dbProcs
 
         ' The workbook stays locked until ReleaseLock after the rows are filled.
         frmResursas.wbFragmentas.GetLock()
+        Dim cmd As SQLiteCommand = Nothing
+        Dim reader As SQLiteDataReader = Nothing
+        Try
         frmResursas.wbFragmentas.ActiveWorkbook.ActiveWorksheet.Range("A2").EntireRow.Hidden = False
         ' Rows 2 to 4 are cleared so values from the previously shown resource do not remain.
         frmResursas.wbFragmentas.ActiveWorkbook.ActiveWorksheet.Cells("A2:Z4").ClearContents()
@@ -64,12 +68,12 @@ Partial Module dbProcs
         Dim kodas As String = Left(fNode.GetValue(0), InStr(fNode.GetValue(0), " ") - 1)
         proc = Mid(fNode.GetValue(0), Len(kodas) + 2, 9999)
 
-        Dim cmd As SQLiteCommand = New SQLiteCommand()
+        cmd = New SQLiteCommand()
         cmd = tConn.CreateCommand
         cmd.CommandText = "SELECT * FROM Resursai WHERE ResursoKodas=@ResursoKodas"
         cmd.Parameters.AddWithValue("@ResursoKodas", kodas)
         cmd.ExecuteNonQuery()
-        Dim reader As SQLiteDataReader = cmd.ExecuteReader()
+        reader = cmd.ExecuteReader()
         While reader.Read()
             Dim poz As Object = reader("Pozymis")
             ' Pozymis outside 1 to 99 selects the last option and shows the raw value in
@@ -166,9 +170,12 @@ Partial Module dbProcs
             End With
 
         End While
-        cmd.Dispose()
-        frmResursas.wbFragmentas.ReleaseLock()
-        tConn.Close()
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            frmResursas.wbFragmentas.ReleaseLock()
+            tConn.Close()
+        End Try
         frmMain._RTree.Focus()
     End Sub
 End Module

@@ -36,6 +36,7 @@ Partial Module dbProcs
                             ' The workbook stays locked for all sheet edits until the ReleaseLock
                             ' below.
                             .wbFragmentas.GetLock()
+                            Try
                             .wbFragmentas.ActiveWorkbook.ActiveWorksheet.Range("A2").EntireRow.Hidden = False
                             'išvalom visas eilutes
                             .wbFragmentas.ActiveWorkbook.ActiveWorksheet.Cells("A2:Z4").ClearContents()
@@ -156,14 +157,17 @@ Partial Module dbProcs
 
                             End With
                             SQLCmd.Dispose()
-
+                            Finally
                             .wbFragmentas.ReleaseLock()
+                            End Try
                         End With
+                        SQLReader.Close()
                         SQLCon.Close()
                         ' Only the first checked database that holds the code is loaded. Earlier
                         ' databases without the code are closed and skipped.
                         Exit For
                     End If
+                    SQLReader.Close()
                     SQLCon.Close()
                 End With
             End If
@@ -213,6 +217,7 @@ Partial Module dbProcs
         End If
 
         File1 = FileIO.FileSystem.OpenTextFileReader(Parameters)
+        Try
         'Apskaičiuojam kelintos eilutės parametrų eilutė yra pažymėta
         Do While Not File1.EndOfStream
             AllparamString = File1.ReadLine
@@ -236,9 +241,9 @@ Partial Module dbProcs
             If InStr(AllparamString, "PavadinimoKodas=") > 0 Then
                 Dim resCode2 As String
                 ' The offset 16 is the length of "PavadinimoKodas=". The code runs to the next
-                ' "|"; if no "|" follows, Left gets a negative length and throws.
+                ' "|"; if no "|" follows, the code runs to the end of the line.
                 resCode2 = Mid(AllparamString, InStr(AllparamString, "PavadinimoKodas=") + 16, 9999)
-                resCode2 = Left(resCode2, InStr(resCode2, "|") - 1)
+                If InStr(resCode2, "|") > 0 Then resCode2 = Left(resCode2, InStr(resCode2, "|") - 1)
                 includeParam = True
                 frmMain.AlwaysDelZeros = True
 
@@ -315,7 +320,9 @@ Partial Module dbProcs
             End If
 
         Loop
+        Finally
         File1.Close()
+        End Try
 
         frmMain.Close()
 

@@ -60,7 +60,7 @@ Partial Module dbProcs
                 ' cut again at the first space, so "SASID=123 a;..." gives "123".
                 aecosimID = Mid(FailoTekstas, InStr(FailoTekstas, "SASID=") + 6, 9999)
                 aecosimID = Left(aecosimID, InStr(aecosimID, ";") - 1)
-                aecosimID = Left(aecosimID, InStr(aecosimID, " ") - 1)
+                If InStr(aecosimID, " ") > 0 Then aecosimID = Left(aecosimID, InStr(aecosimID, " ") - 1)
                 ' Drops the first field, then the second field plus one character after it. For
                 ' example, "A;B; x=1; y=2;" becomes "x=1; y=2;", then "x=1;y=2;" after the next
                 ' line, then "x=1;y=2" after the last character is cut.
@@ -207,7 +207,7 @@ Partial Module dbProcs
                 Dim tmp() As String = Split(Eilute, "|")
 
                 ' Mid strips the first and last character, so "{a=1}" becomes "a=1".
-                Call LoadFragmentas(tmp(0), Mid(tmp(1), 2, Len(tmp(1)) - 2))
+                Call LoadFragmentas(tmp(0), Mid(tmp(1), 2, Math.Max(0, Len(tmp(1)) - 2)))
             Else
                 Call LoadFragmentas(Eilute, "")
             End If
@@ -285,6 +285,7 @@ Partial Module dbProcs
                 resultFilewriter.WriteLine("Nothing")
             End If
         Loop
+        FileReader.Close()
         resultFilewriter.Close()
     End Sub
 

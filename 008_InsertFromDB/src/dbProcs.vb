@@ -24,7 +24,7 @@ Partial Module dbProcs
         Dim conn As New SQLiteConnection
         ' The password comes from GetPassForDB, which returns "" for any path not ending in
         ' ".DB3P".
-        conn.ConnectionString = "Data Source=" & Directory.GetParent(Application.StartupPath).FullName & "\DATABASES\" & "nb3.db3" & ";Password=" & GetPassForDB("C:\Sol SES\DATABASES\nb3.db3") & ";Read Only=True"" 'SES3_NBn.db"
+        conn.ConnectionString = "Data Source=" & Directory.GetParent(Application.StartupPath).FullName & "\DATABASES\" & "nb3.db3" & ";Password=" & GetPassForDB("C:\Sol SES\DATABASES\nb3.db3") 'SES3_NBn.db
         conn.Open()
         Dim command As SQLiteCommand
         command = New SQLiteCommand
@@ -84,6 +84,7 @@ Partial Module dbProcs
                 ' the text before the first space.
                 Parent = frmMain._DBTree.AppendNode(New Object() {reader.Item(0) & " " & reader.Item(1)}, parentH, dbPath)
             End While
+            reader.Close()
         Catch ex As Exception
             MsgBox("Klaida kraunant bazę: " & ex.Message)
             Exit Sub
@@ -110,6 +111,7 @@ Partial Module dbProcs
             Dim ChildNode As TreeListNode = frmMain._DBTree.AppendNode(New Object() {reader.Item(1) & " " & reader.Item(2)}, Parent)
             If Not NoSubnodes Then LoadSkyriai(conn, ChildNode)
         End While
+        reader.Close()
 
         command.Dispose()
     End Sub
@@ -128,6 +130,7 @@ Partial Module dbProcs
             Dim ChildNode As TreeListNode = frmMain._DBTree.AppendNode(New Object() {reader.Item(2)}, Parent, reader.Item(1))
             If Not NoSubnodes Then LoadPoskyriai(conn, ChildNode)
         End While
+        reader.Close()
 
         command.Dispose()
     End Sub
@@ -166,6 +169,7 @@ Partial Module dbProcs
             Dim ChildNode As TreeListNode = frmMain._DBTree.AppendNode(New Object() {prefix & reader.Item(2)}, Parent, reader.Item(1))
             If Not NoSubnodes Then LoadFragmentai(conn, ChildNode)
         End While
+        reader.Close()
         command.Dispose()
 
         ' A section without subsections gets its fragments hung directly under it.
@@ -230,8 +234,10 @@ Partial Module dbProcs
             End If
 
             Dim ChildNode As TreeListNode = frmMain._DBTree.AppendNode(New Object() {reader.Item(1) & " " & pavadinimas}, Parent)
+            CheapReader.Close()
             commandPav.Dispose()
         End While
+        reader.Close()
 
         commandPav.Dispose()
         command.Dispose()
@@ -317,6 +323,7 @@ Partial Module dbProcs
 
                         ChildNode = frmMain._DBTree.AppendNode(New Object() {fKodas & " " & fPav}, daddynode, "F " & useThisConnection)
                     End While
+                    reader.Close()
 
 
                     commandPav.Dispose()
@@ -350,7 +357,7 @@ Partial Module dbProcs
                             Next
 
                             'remove the last semicolon
-                            PredefinedParams = Left(PredefinedParams, Len(PredefinedParams) - 1)
+                            If cc > 0 Then PredefinedParams = Left(PredefinedParams, Len(PredefinedParams) - 1)
                         ElseIf Not ExtendedLogic_Public Then
                             'we already know all possible options from some other database
                             LoadLogic_Variables(conn, fCode, "")

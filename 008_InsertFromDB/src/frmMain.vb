@@ -306,7 +306,7 @@ Public Class frmMain
             End If
             Ikainis_RelativeTop = .Ikainis_RelativeTop
             If Ikainis_RelativeTop = 0 Then
-                Ikainis_RelativeTop = Me.Top
+                Ikainis_RelativeTop = 0
             End If
             Ikainis_width = .Ikainis_width
             If Ikainis_width = 0 Then
@@ -328,9 +328,9 @@ Public Class frmMain
             End If
             Koef_RelativeTop = .Koeficientai_RelativeTop
             If Koef_RelativeTop = 0 Then
-                ' With the default heights, Koef_RelativeTop becomes Me.Top + 202 and
-                ' DarbuSudetis_RelativeTop becomes Me.Top + 400.
-                Koef_RelativeTop = Me.Top + Ikainis_height + 2
+                ' With the default heights, Koef_RelativeTop becomes 202 and
+                ' DarbuSudetis_RelativeTop becomes 400.
+                Koef_RelativeTop = Ikainis_height + 2
             End If
             Koef_width = .Koeficientai_width
             If Koef_width = 0 Then
@@ -350,7 +350,7 @@ Public Class frmMain
             End If
             DarbuSudetis_RelativeTop = .DarbuSudetis_RelativeTop
             If DarbuSudetis_RelativeTop = 0 Then
-                DarbuSudetis_RelativeTop = Me.Top + Ikainis_height + 2 + Koef_height + 2
+                DarbuSudetis_RelativeTop = Ikainis_height + 2 + Koef_height + 2
             End If
             DarbuSudetis_width = .DarbuSudetis_width
             If DarbuSudetis_width = 0 Then
@@ -465,8 +465,8 @@ Public Class frmMain
         Dim QTextbox As TextBox
         Panel3.SuspendLayout()
 
-        For Each Obj In Panel3.Controls
-            Obj.dispose()
+        For i As Integer = Panel3.Controls.Count - 1 To 0 Step -1
+            Panel3.Controls(i).Dispose()
         Next
         Panel3.Controls.Clear()
 
@@ -544,9 +544,12 @@ Public Class frmMain
             Case ParameterType.pInteger
                 newNumeric = New NumericUpDown
                 newNumeric.BorderStyle = BorderStyle.FixedSingle
-                ' NumericUpDown keeps its default range of 0 to 100, and a Value outside it
-                ' throws. Val("") gives 0.
-                newNumeric.Value = Val(pValues)
+                ' NumericUpDown's default range of 0 to 100 is widened to take in the default
+                ' value, since a Value outside the range throws. Val("") gives 0.
+                Dim defaultValue As Decimal = CDec(Val(pValues))
+                newNumeric.Minimum = Math.Min(newNumeric.Minimum, defaultValue)
+                newNumeric.Maximum = Math.Max(newNumeric.Maximum, defaultValue)
+                newNumeric.Value = defaultValue
                 newNumeric.Left = Q1Width + 2
                 newNumeric.Top = Newy
                 newNumeric.Width = Q2Width
@@ -1225,8 +1228,9 @@ Public Class frmMain
         Dim n As Long = 1
 
         ' The data ends at the first row, counting from 1, where column K (index 10) is empty in
-        ' that row and the next two. That row index is kept in frmIkainis.Tag as the exclusive end
-        ' of the loop below.
+        ' that row and the next two. That row index, or the used row count when there is none, is
+        ' kept in frmIkainis.Tag as the exclusive end of the loop below.
+        frmIkainis.Tag = workPage.UsedRange.RowCount
         While n < workPage.UsedRange.RowCount
             If workPage.Cells(n, 10).Text = "" And workPage.Cells(n + 1, 10).Text = "" And workPage.Cells(n + 2, 10).Text = "" Then
                 frmIkainis.Tag = n

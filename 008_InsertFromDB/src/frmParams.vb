@@ -71,7 +71,7 @@ Public Class frmParams
 
                 .Rows.Remove(Row)
                 .Rows.Insert(Index - 1, Row)
-                .Rows(Index - 1).Cells(.CurrentCell.ColumnIndex).Selected = True
+                .CurrentCell = .Rows(Index - 1).Cells(.CurrentCell.ColumnIndex)
             End If
         End With
     End Sub
@@ -98,7 +98,7 @@ Public Class frmParams
 
                 .Rows.Remove(Row)
                 .Rows.Insert(Index - 1, Row)
-                .Rows(Index - 1).Cells(.CurrentCell.ColumnIndex).Selected = True
+                .CurrentCell = .Rows(Index - 1).Cells(.CurrentCell.ColumnIndex)
             End If
         End With
     End Sub
@@ -110,7 +110,7 @@ Public Class frmParams
 
                 .Rows.Remove(Row)
                 .Rows.Insert(Index + 1, Row)
-                .Rows(Index + 1).Cells(.CurrentCell.ColumnIndex).Selected = True
+                .CurrentCell = .Rows(Index + 1).Cells(.CurrentCell.ColumnIndex)
             End If
         End With
     End Sub
@@ -209,8 +209,7 @@ Public Class frmParams
         Dim tempFont As Font = frmMain._DBTree.Appearance.FocusedCell.Font
         ' UseFont must be True, or the appearance keeps the default font and ignores the bold one.
         frmMain._DBTree.Appearance.FocusedCell.Options.UseFont = True
-        frmMain._DBTree.Appearance.FocusedCell.Font = New Font(tempFont, FontStyle.Bold)
-        MsgBox(frmMain._DBTree.Appearance.FocusedCell.Font.Bold)
+        frmMain._DBTree.Appearance.FocusedCell.Font = New Font(tempFont, If(CheckEdit14.Checked, tempFont.Style Or FontStyle.Bold, tempFont.Style And Not FontStyle.Bold))
 
     End Sub
 

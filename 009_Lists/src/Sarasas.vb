@@ -141,6 +141,7 @@ Module Sarasas
                         LoadList(TLW)
                     End If
                 Catch ex As Exception
+                    MsgBox("Klaida kuriant kompleksą: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
                 End Try
             End If
             .Close()
@@ -201,6 +202,7 @@ Module Sarasas
         Code = "S" & GetNewCode(O.TreeList, 2, O)
         Dim blnProtected As String = "|N"
         Dim Samata As String = ""
+        Dim NewFolder As String = ""
         With frmSamata
             .TextBox1.Text = Code
             .TextBox1.Tag = Code
@@ -227,6 +229,7 @@ Module Sarasas
                     If Len(.TextBox2.Text) > MaxNameLen Then
                         .TextBox2.Text = Left(.TextBox2.Text, MaxNameLen) & "..."
                     End If
+                    If Not My.Computer.FileSystem.DirectoryExists(tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae") Then NewFolder = tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae"
                     My.Computer.FileSystem.CreateDirectory(tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae")
                     Dim tWrite = My.Computer.FileSystem.OpenTextFileWriter(tPath & "\" & .TextBox1.Text & " " & .TextBox2.Text & " -=1ae\properties.dat", False)
                     tWrite.WriteLine(.ComboSudarytojas.Text)
@@ -252,6 +255,11 @@ Module Sarasas
                     O.ExpandAll()
                     ' --------
                 Catch ex As Exception
+                    Try
+                        If NewFolder <> "" Then FileIO.FileSystem.DeleteDirectory(NewFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                    Catch
+                    End Try
+                    MsgBox("Klaida kuriant sąmatą: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
                 End Try
             End If
             .Close()
@@ -405,6 +413,7 @@ Module Sarasas
                                 .Range("1:" & .Cells("cEilNr").Row) _
                                     .Copy(frmDOCtoDOC.wbTo.ActiveWorksheet.Range("A1"))
                             End With
+                            .ReleaseLock()
                         End With
                         ' These are written after the header paste, so the values read earlier are
                         ' the ones that stay.
@@ -431,13 +440,13 @@ Module Sarasas
                                     Catch ex As Exception
                                         ' The fallback unmerges merged cells in the
                                         ' cSamatinisKiekis column first and records each as
-                                        ' "column:count:row|", so they can be merged again after
+                                        ' "column:last column:row|", so they can be merged again after
                                         ' the insert.
                                         Dim tRow1 = .Cells("cSamatinisKiekis").Row
                                         For tRow = tRow1 To .Cells("cSamatinisKiekis").Row + LastVal
                                             If .Cells(tRow, .Cells("cSamatinisKiekis").Column).MergeCells Then
                                                 FirstMergedRowToHide = .Cells(tRow, .Cells("cSamatinisKiekis").Column).MergeArea.Column
-                                                LastMergedRowToHide = .Cells(tRow, .Cells("cSamatinisKiekis").Column).MergeArea.ColumnCount
+                                                LastMergedRowToHide = .Cells(tRow, .Cells("cSamatinisKiekis").Column).MergeArea.Column + .Cells(tRow, .Cells("cSamatinisKiekis").Column).MergeArea.ColumnCount - 1
                                                 ArrayOfHideRows &= FirstMergedRowToHide & ":" & LastMergedRowToHide & ":" & tRow & "|"
                                                 .Cells(tRow, .Cells("cSamatinisKiekis").Column).MergeArea.UnMerge()
                                             End If
@@ -834,6 +843,7 @@ Module Sarasas
                 MaxV = i
             End If
         Next
+        Dim FirstVariant As Boolean = (MaxV = 0)
         If MaxV < 9 Then
             ' A node without marks has only its original folder: it becomes variant 1 and the copy
             ' becomes variant 2.
@@ -866,6 +876,14 @@ Module Sarasas
                 FileIO.FileSystem.RenameDirectory(tPath1, Name0 & " -=" & ActiveV & "u" & Name0R)
             Catch ex As Exception
                 MsgBox("Klaida kuriant variantą: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
+                tNode.SetValue(MaxV, "")
+                If FirstVariant Then
+                    tNode.SetValue(1, "")
+                    tNode.SetValue(10, Nothing)
+                Else
+                    tNode.SetValue(10, ActiveV)
+                End If
+                Exit Sub
             End Try
             tNode.Tag = tPath0 & " -=" & MaxV & "a" & Name0R & tCodesDir
             ' Children are reloaded from the new active folder. The Select picks the loader by the
@@ -884,7 +902,7 @@ Module Sarasas
 
     ''' <summary>
     ''' Deletes an inactive variant's folder and clears its column. The active variant is refused.
-    ''' The folder name is built with the e/c letter of the active folder.
+    ''' The folder is looked for with the e/c letter of the active folder, then with the other.
     ''' </summary>
     Public Sub DeleteVariant(ByRef tNode As TreeListNode, ByVal vn As Integer)
         If tNode.GetValue(vn) & "" = "" Then Exit Sub
@@ -901,8 +919,11 @@ Module Sarasas
             Dim Name0 = Left(Name, InStr(Name, " -=") - 1)
             Dim Name0R = Right(Name, 1)
             Try
-                FileIO.FileSystem.DeleteDirectory(tPath0 & " -=" & vn & "u" & Name0R, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                Dim VariantPath As String = tPath0 & " -=" & vn & "u" & Name0R
+                If Not FileIO.FileSystem.DirectoryExists(VariantPath) Then VariantPath = tPath0 & " -=" & vn & "u" & If(Name0R = "e", "c", "e")
+                FileIO.FileSystem.DeleteDirectory(VariantPath, FileIO.DeleteDirectoryOption.DeleteAllContents)
             Catch ex As Exception
+                tNode.SetValue(vn, vn)
                 MsgBox("Klaida kuriant variantą: " & ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
             End Try
         End If
@@ -1162,7 +1183,7 @@ Module Sarasas
 
                 'Objektinėse sąmatose negali būt tarpinio lygio variantų
                 nData = K.TreeList.AppendNode(New Object() {tName}, K, FolderNです & "|" & j)
-                ShowVariants_DEVX(nData, Path, strNodeName, ActiveVariant)
+                ShowVariants_DEVX(nData, Path, Split(Split(FolderNです, IO.Path.DirectorySeparatorChar)(UBound(Split(FolderNです, IO.Path.DirectorySeparatorChar))), " -=")(0), ActiveVariant)
                 ' Only a folder named "suvestine" in lower case skips loading children. This test
                 ' is case-sensitive, unlike the title check above.
                 If strBeforeSlash = "suvestine" Then
@@ -1233,7 +1254,7 @@ Module Sarasas
                     If Name <> "" Then tName = Split(strNodeName, " ")(0) & " " & Name Else tName = strNodeName
 
                     nData = O.TreeList.AppendNode(New Object() {tName}, O, itemPath & "|" & sTypeCode & "|" & i)
-                    ShowVariants_DEVX(nData, path, strNodeName, ActiveVariant)
+                    ShowVariants_DEVX(nData, path, Split(Split(itemPath, IO.Path.DirectorySeparatorChar)(UBound(Split(itemPath, IO.Path.DirectorySeparatorChar))), " -=")(0), ActiveVariant)
                     Dim tDeltaS = Now.Subtract(dtStart)
                     _timerS += CLng(tDeltaS.TotalMilliseconds)
                     Dim ButThereAreAktai = LoadAktai_DEVX(nData)

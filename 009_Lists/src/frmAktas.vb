@@ -18,6 +18,7 @@ Public Shared Function DwmExtendFrameIntoClientArea(ByVal hWnd As IntPtr, ByRef 
             margin.TopHeight = -1
             margin.Buttomheight = -1
             Dim result As Integer = DwmExtendFrameIntoClientArea(MyBase.Handle, margin)
+            If result <> 0 Then Me.TransparencyKey = Color.Empty
 
         Catch ex As Exception
 

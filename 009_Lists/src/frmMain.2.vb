@@ -66,6 +66,7 @@ Partial Public Class frmMain
             Dim listReader As XmlReader
             ' With no resolver, the reader fetches no external DTDs or entities named in the file.
             listReader = New XmlTextReader(UserFolder & "lists.xml") With {.XmlResolver = Nothing}
+            Try
 
             While listReader.Read()
                 If listReader.NodeType = XmlNodeType.Element Then
@@ -92,6 +93,10 @@ Partial Public Class frmMain
                             "Sąmatų: " & Sarasas.GetNodeCountAtLevel(2, TreeList_Trash)
                         ' The trash tree reuses the main tree's handlers, so both lists behave the
                         ' same.
+                        RemoveHandler TreeList_Trash.AfterCollapse, AddressOf TreeList_Main_AfterCollapse
+                        RemoveHandler TreeList_Trash.AfterExpand, AddressOf TreeList_Main_AfterExpand
+                        RemoveHandler TreeList_Trash.MouseUp, AddressOf TreeList_Main_MouseUp
+                        RemoveHandler TreeList_Trash.CustomDrawNodeCell, AddressOf TreeList_Main_CustomDrawNodeCell
                         AddHandler TreeList_Trash.AfterCollapse, AddressOf TreeList_Main_AfterCollapse
                         AddHandler TreeList_Trash.AfterExpand, AddressOf TreeList_Main_AfterExpand
                         AddHandler TreeList_Trash.MouseUp, AddressOf TreeList_Main_MouseUp
@@ -151,7 +156,9 @@ Partial Public Class frmMain
                     End If
                 End If
             End While
-            listReader.Close()
+            Finally
+                listReader.Close()
+            End Try
         End If
         ' Reached only when reading finished without an exception.
         UserlistsLoadedSuccessfully = True

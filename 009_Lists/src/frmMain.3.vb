@@ -74,10 +74,10 @@ Partial Public Class frmMain
             Sarasas.LoadComboList(.ComboRangovas, "rangovai.dat")
             Sarasas.LoadComboList(.ComboSutartis, "sutartys.dat")
             Sarasas.LoadComboList(.ComboVadovas, "vadovai.dat")
-            If Dir(list.Selection(0).Tag & "\properties.dat") <> "" Then
+            If Dir(Split(list.Selection(0).Tag, "|")(0) & "\properties.dat") <> "" Then
                 ' properties.dat holds five lines in a fixed order: customer, contractor,
                 ' contract, manager, notes. An optional sixth line holds the full name.
-                Dim Reader As System.IO.StreamReader = FileIO.FileSystem.OpenTextFileReader(list.Selection(0).Tag & "\properties.dat")
+                Dim Reader As System.IO.StreamReader = FileIO.FileSystem.OpenTextFileReader(Split(list.Selection(0).Tag, "|")(0) & "\properties.dat")
                 .ComboUzsakovas.Text = Reader.ReadLine
                 .ComboRangovas.Text = Reader.ReadLine
                 .ComboSutartis.Text = Reader.ReadLine
@@ -101,7 +101,7 @@ Partial Public Class frmMain
                 End If
                 ' The file is overwritten, not appended. Short names write no sixth line, so an
                 ' old full name is dropped.
-                Dim Writer As System.IO.StreamWriter = FileIO.FileSystem.OpenTextFileWriter(list.Selection(0).Tag & "\properties.dat", False)
+                Dim Writer As System.IO.StreamWriter = FileIO.FileSystem.OpenTextFileWriter(Split(list.Selection(0).Tag, "|")(0) & "\properties.dat", False)
                 Writer.WriteLine(.ComboUzsakovas.Text)
                 Writer.WriteLine(.ComboRangovas.Text)
                 Writer.WriteLine(.ComboSutartis.Text)
@@ -213,13 +213,14 @@ Partial Public Class frmMain
         'Kopijuojami SĄMATŲ aplankai
         Directories = My.Computer.FileSystem.GetDirectories(Path, FileIO.SearchOption.SearchTopLevelOnly, OldNodeName & " " & ComplexName & " -=*")
         DirName = NewFolder
+        Dim WasCut As Boolean = Cutted
         For Each CodeDir In Directories
             ComplexName = Mid(CodeDir, InStrRev(CodeDir, IO.Path.DirectorySeparatorChar) + 1, 999) 'Objekto katalogas sąmatoje
             ComplexName = Mid(ComplexName, InStr(ComplexName, " ") + 1, 999)
             Try
                 Dim SourceDirectory As String = CodeDir
                 FileIO.FileSystem.CopyDirectory(SourceDirectory, DirName & OldNodeName & Trailer & " " & ComplexName)
-                If Cutted Then
+                If WasCut Then
                     FileIO.FileSystem.DeleteDirectory(CodeDir, FileIO.DeleteDirectoryOption.DeleteAllContents)
                     Cutted = False
                 End If
@@ -229,8 +230,8 @@ Partial Public Class frmMain
                 ComplexName = ShortenName(ComplexName)
                 Dim SourceDirectory As String = CodeDir
                 FileIO.FileSystem.CopyDirectory(SourceDirectory, DirName & OldNodeName & Trailer & " " & ComplexName)
-                If Cutted Then
-                    FileIO.FileSystem.DeleteDirectory(Sarasas.KCopy.Tag, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                If WasCut Then
+                    FileIO.FileSystem.DeleteDirectory(CodeDir, FileIO.DeleteDirectoryOption.DeleteAllContents)
                     Cutted = False
                 End If
             Finally
@@ -284,6 +285,7 @@ Partial Public Class frmMain
             Dim NodesDirectories As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
             Dim SearchDirectory As String = FolderName
             Dim NewName As String = ""
+            Dim Failed As Boolean = False
             ' All sibling folders starting with the same code and name are moved to the trash
             ' together.
             NodesDirectories = My.Computer.FileSystem.GetDirectories(SearchDirectory, FileIO.SearchOption.SearchTopLevelOnly, NodeName & " -=*")
@@ -305,19 +307,25 @@ Partial Public Class frmMain
                         FileIO.FileSystem.MoveDirectory(NodeDir, TrashFolder & NodeName)
                     Catch ex As Exception
                         MsgBox("Nepavyksta pašalinti komplekso: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                        Failed = True
+                        Continue For
                     End Try
                 Else
                     Try
                         FileIO.FileSystem.MoveDirectory(NodeDir, TrashFolder & NodeName)
                     Catch ex As Exception
                         MsgBox("Nepavyksta pašalinti komplekso: " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
+                        Failed = True
+                        Continue For
                     End Try
                 End If
                 ' The folder matching " -=?a?" is the one shown as a node in the trash list.
                 If NodeName Like "* -=?a?" Then NewName = NodeName
             Next
-            Sarasas.LoadKompleksas_DEVX(TreeList_Trash, TrashFolder & NewName)
-            list.Nodes.Remove(list.Selection(0))
+            If Not Failed OrElse NewName <> "" Then
+                Sarasas.LoadKompleksas_DEVX(TreeList_Trash, TrashFolder & NewName)
+                list.Nodes.Remove(list.Selection(0))
+            End If
         End If
     End Sub
 #End Region

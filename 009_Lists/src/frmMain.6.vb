@@ -122,8 +122,9 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            ' Any failure ends the method with the labels only partly updated. Finally still
-            ' restores the cursor.
+            ' Any failure ends the method with the labels only partly updated and is reported to
+            ' the user. Finally still restores the cursor.
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Dėmesio!")
             Exit Sub
 
         Finally
@@ -224,6 +225,7 @@ Partial Public Class frmMain
         Dim workBookSet As IWorkbookSet = Factory.GetWorkbookSet()
 
         workBookSet.GetLock()
+        Try
         ' Every call gets its own workbook set. Closing its workbooks first makes sure the one
         ' opened below is the only one in it.
         workBookSet.Workbooks.Close()
@@ -232,8 +234,10 @@ Partial Public Class frmMain
         ' Nothing, which converts to 0. Non-numeric text throws.
         GetSum = workBook.ActiveWorksheet.Cells("Total").Value
         workBook.Close()
+        Finally
         workBookSet.ReleaseLock()
         workBookSet.Dispose()
+        End Try
     End Function
 
     Function GetActSum(ByVal tPath As String) As Double
@@ -246,12 +250,15 @@ Partial Public Class frmMain
                 Dim workBookSet As IWorkbookSet = Factory.GetWorkbookSet()
 
                 workBookSet.GetLock()
+                Try
                 workBookSet.Workbooks.Close()
                 Dim workBook As SpreadsheetGear.IWorkbook = workBookSet.Workbooks.Open(tStr & "\aktas.xls")
                 GetActSum += workBook.ActiveWorksheet.Cells("Total").Value
                 workBook.Close()
+                Finally
                 workBookSet.ReleaseLock()
                 workBookSet.Dispose()
+                End Try
             Next
         End If
     End Function

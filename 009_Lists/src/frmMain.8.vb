@@ -54,7 +54,7 @@ Partial Public Class frmMain
             RenameNode(MyList.Selection(0), frmAktas.TextBox1.Text, (frmAktas.MonthCalendar1.SelectionStart).ToShortDateString & "-" & (frmAktas.MonthCalendar1.SelectionEnd).ToShortDateString)
             ' Rebuilt the same way as the node's folder. aktas.xls is opened here, so this must
             ' match the folder's name after RenameNode. If it doesn't, Open throws and the catch
-            ' below drops the change silently.
+            ' below reports the error to the user.
             AktasDir = FileIO.FileSystem.GetParentPath(Path) & "\" & AktasDir & " " & NewDateIntStr
             With frmDOCtoDOC.wbTo
                 ' The lock is held for the close, open, replace and save. Finally releases it even
@@ -71,6 +71,7 @@ Partial Public Class frmMain
                     r.Replace(frmAktas.TextBox1.Tag, frmAktas.TextBox1.Text, LookAt.Whole, SearchOrder.ByColumns, MatchCase:=False)  'Akto Nr.
                     .ActiveWorkbook.Save()  'Išsaugom šaltinį
                 Catch ex As Exception
+                    MsgBox("Klaida atnaujinant akto datas: " & ex.Message, , "Dėmesio!")
                 Finally
                     .ReleaseLock()
                 End Try
@@ -246,8 +247,9 @@ Partial Public Class frmMain
                 TabControl1.TabPages.Remove(_SourceTabPage)
                 ' After Remove, a target to the right shifts down by one, so adding 1 puts the
                 ' source just after it. For example, dragging B onto D in A B C D gives A C D, D
-                ' is at 2, and the result is A C D B.
-                TabControl1.TabPages.Insert(TabControl1.TabPages.IndexOf(tp) + 1, _SourceTabPage)
+                ' is at 2, and the result is A C D B. The last (trash) tab always stays last, so
+                ' a source dropped on it goes just before it.
+                TabControl1.TabPages.Insert(Math.Min(TabControl1.TabPages.IndexOf(tp) + 1, TabControl1.TabPages.Count - 1), _SourceTabPage)
                 TabControl1.SelectedTab = _SourceTabPage
                 TabsReordered = True
             End If

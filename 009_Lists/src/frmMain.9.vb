@@ -233,7 +233,7 @@ Partial Public Class frmMain
             StartInfo.WindowStyle = ProcessWindowStyle.Normal
             StartInfo.Arguments = "/samata"
             StartInfo.UseShellExecute = False
-            ProcPath = Process.Start(next_app)
+            ProcPath = Process.Start(next_app, "/samata")
         End If
 
     End Sub
@@ -282,7 +282,7 @@ Partial Public Class frmMain
             StartInfo.WindowStyle = ProcessWindowStyle.Normal
             StartInfo.Arguments = "/aktas"
             StartInfo.UseShellExecute = False
-            ProcPath = Process.Start(next_app)
+            ProcPath = Process.Start(next_app, "/aktas")
         End If
 
     End Sub

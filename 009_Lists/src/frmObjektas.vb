@@ -89,7 +89,7 @@ Public Class frmObjektas
             If Sarasas.ValidForFolder(TextBox1.Text) = False Then
                 Beep()
                 Label1.ForeColor = Color.Red
-                TextBox2.Focus()
+                TextBox1.Focus()
                 Exit Sub
             ElseIf Sarasas.ValidForFolder(TextBox2.Text) = False Then
                 Beep()
@@ -146,6 +146,7 @@ Public Class frmObjektas
             Thread.Sleep(1000)
         Loop
         Thread.Sleep(1000)
+        proc.Dispose()
 
         Me.Tag = arg
         Me.DialogResult = DialogResult.OK

@@ -168,9 +168,11 @@ Public Class frmPreviousVersions
                 n = n + 1
             Loop
 
-            ' Only a single-digit n renames the target folder.
+            ' Only a single-digit n names a free variant folder; with none free, nothing is restored.
             If n < 10 Then
                 fd = Split(fd, " -=")(0) + " -=" & n & "u" & Strings.Right(version, 1)
+            Else
+                Exit Sub
 
             End If
 

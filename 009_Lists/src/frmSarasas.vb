@@ -40,7 +40,14 @@ Public Class frmSarasas
         ' dialog closes.
         If Trim(TextBox1.Text) <> "" And Trim(TextBox2.Text) <> "" Then
             If FileIO.FileSystem.DirectoryExists(TextBox2.Text) = False Then
-                FileIO.FileSystem.CreateDirectory(TextBox2.Text)
+                Try
+                    FileIO.FileSystem.CreateDirectory(TextBox2.Text)
+                Catch ex As Exception
+                    MsgBox(ex.Message, vbCritical + vbOKOnly, "Klaida")
+                    TextBox2.Select()
+                    Me.DialogResult = Windows.Forms.DialogResult.Retry
+                    Exit Sub
+                End Try
             End If
             ' The path is always returned ending in a path separator, so a file name can be appended
             ' directly.

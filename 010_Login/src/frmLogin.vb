@@ -219,6 +219,10 @@ Public Class frmLogin
     Private Sub AutomaticUpdater1_DownloadingOrExtractingFailed(ByVal sender As System.Object, ByVal e As wyDay.Controls.FailArgs) Handles AutomaticUpdater1.DownloadingOrExtractingFailed
         WaitForUpdate = False
         If (HiddenUpdate) Then
+            HiddenUpdate = False
+            Progress.Close()
+            Shell(My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "lists.exe " & UsersList.SelectedItems(0).Text, AppWinStyle.NormalFocus)
+            Me.Close()
             Exit Sub
         End If
     End Sub

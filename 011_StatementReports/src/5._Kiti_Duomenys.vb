@@ -45,10 +45,12 @@ Partial Module GatherData
             ' The report view stays locked until just before the window is shown. The frmMain view
             ' is locked only while its sheet is read.
             frmDOC_F3etc.WorkbookView1.GetLock()
+            Try
             iNomerisF1Apyskaitai = 0
 
             With frmMain.WorkbookView1
                 .GetLock()
+                Try
                 ' Closing every workbook in the report view's set first makes ActiveWorksheet
                 ' refer to the freshly opened template for all later writes.
                 frmDOC_F3etc.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
@@ -101,12 +103,12 @@ Partial Module GatherData
                     ' Each test that finds a difference above 0.01 overwrites iSkaicius, so the
                     ' last differing pair wins and the checks are not combined. For example, cSuma
                     ' of 200 in 4000-01 and 210 in 4000-15 gives 1.05 unless a later pair also
-                    ' differs. A zero divisor gives Infinity, not an exception, because these are
-                    ' Double divisions.
-                    If Math.Abs(fSuma_IKiAtaskaitinio_ceha - fNumberOfItems) > 0.01 Then iSkaicius = CDbl(fSuma_IKiAtaskaitinio_ceha / fNumberOfItems)
-                    If Math.Abs(fSuma_UzAtaskaitini_IKiAtask_suma - fSuma_UzAtaskaitini_IKiAtask_ceha) > 0.01 Then iSkaicius = CDbl(fSuma_UzAtaskaitini_IKiAtask_suma / fSuma_UzAtaskaitini_IKiAtask_ceha)
-                    If Math.Abs(fSuma_NuoStPradzios_IKiAtask_suma - fSuma_NuoStPradzios_IKiAtask_ceha) > 0.01 Then iSkaicius = CDbl(fSuma_NuoStPradzios_IKiAtask_suma / fSuma_NuoStPradzios_IKiAtask_ceha)
-                    If Math.Abs(fSuma_Likutis_IKiAtask_suma - fSuma_Likutis_IKiAtask_ceha) > 0.01 Then iSkaicius = CDbl(fSuma_Likutis_IKiAtask_suma / fSuma_Likutis_IKiAtask_ceha)
+                    ' differs. A test whose 4000-01 value is zero is skipped, since the Double
+                    ' division would give Infinity rather than an exception.
+                    If Math.Abs(fSuma_IKiAtaskaitinio_ceha - fNumberOfItems) > 0.01 AndAlso fNumberOfItems <> 0 Then iSkaicius = CDbl(fSuma_IKiAtaskaitinio_ceha / fNumberOfItems)
+                    If Math.Abs(fSuma_UzAtaskaitini_IKiAtask_suma - fSuma_UzAtaskaitini_IKiAtask_ceha) > 0.01 AndAlso fSuma_UzAtaskaitini_IKiAtask_ceha <> 0 Then iSkaicius = CDbl(fSuma_UzAtaskaitini_IKiAtask_suma / fSuma_UzAtaskaitini_IKiAtask_ceha)
+                    If Math.Abs(fSuma_NuoStPradzios_IKiAtask_suma - fSuma_NuoStPradzios_IKiAtask_ceha) > 0.01 AndAlso fSuma_NuoStPradzios_IKiAtask_ceha <> 0 Then iSkaicius = CDbl(fSuma_NuoStPradzios_IKiAtask_suma / fSuma_NuoStPradzios_IKiAtask_ceha)
+                    If Math.Abs(fSuma_Likutis_IKiAtask_suma - fSuma_Likutis_IKiAtask_ceha) > 0.01 AndAlso fSuma_Likutis_IKiAtask_ceha <> 0 Then iSkaicius = CDbl(fSuma_Likutis_IKiAtask_suma / fSuma_Likutis_IKiAtask_ceha)
                 End If
 
                 linecount = .ActiveWorksheet.Cells("cPozymis"). _
@@ -183,7 +185,9 @@ Partial Module GatherData
                 frmDOC_F3etc.WorkbookView1.ActiveWorksheet.Cells(iNomerisF1Apyskaitai + 2, frmDOC_F3etc.WorkbookView1.ActiveWorksheet.Cells("cSuma_IkiAtaskaitinio").Column).FormulaR1C1 = "=RC[-2]-RC[2]"
                 frmDOC_F3etc.WorkbookView1.ActiveWorksheet.Cells(iNomerisF1Apyskaitai + 3, frmDOC_F3etc.WorkbookView1.ActiveWorksheet.Cells("cSuma_IkiAtaskaitinio").Column).FormulaR1C1 = "=RC[-2]-RC[2]"
 
+                Finally
                 .ReleaseLock()
+                End Try
             End With
 
             ' apipavidalinimai F1 skaiciuoklej
@@ -217,7 +221,9 @@ Partial Module GatherData
                 End With
             End With
 
+            Finally
             frmDOC_F3etc.WorkbookView1.ReleaseLock()
+            End Try
             ' Set only after the report has been filled.
             frmMain.GristaF3 = True
 

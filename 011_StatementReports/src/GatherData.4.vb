@@ -45,6 +45,7 @@ Partial Module GatherData
         Dim savivalda_kat As String = ""
         ' ciklas eina per visus Action Time Workbook'us
         frmMain.WorkbookView1.GetLock()
+        Try
         With frmMain.WorkbookView1.ActiveWorksheet
             ' Category rows are read upward from the row above cTotal3, stopping at the first
             ' blank cell in column A.
@@ -110,7 +111,9 @@ Partial Module GatherData
                 BalanceRow = BalanceRow - 1
             End While
         End With
-        frmMain.WorkbookView1.ReleaseLock()
+        Finally
+            frmMain.WorkbookView1.ReleaseLock()
+        End Try
     End Sub
 
 End Module

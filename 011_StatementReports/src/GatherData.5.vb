@@ -10,6 +10,7 @@ Partial Module GatherData
         Dim WV As SpreadsheetGear.Windows.Forms.WorkbookView = frmDOC_F3etc.WorkbookView1
         WV.GetLock()
         frmMain.WorkbookView1.GetLock()
+        Try
         WV.ActiveWorkbookSet.Workbooks.Close()
         Dim dbPavad As String = "IsrankaMed.Priedas.xls"
 
@@ -37,6 +38,7 @@ Partial Module GatherData
                         Dim SubDoc As String
                         SubDoc = frmMain.WorkbookView1.ActiveWorksheet.Cells(subRow, 20).Text
                         frmDOC.WB.GetLock()
+                        Try
                         ' Only one source workbook is open at a time. ExtractResources reads
                         ' frmDOC.WB, so it must run after this Open.
                         frmDOC.WB.ActiveWorkbookSet.Workbooks.Close()
@@ -62,7 +64,9 @@ Partial Module GatherData
                             End If
                         Catch ex As Exception
                         End Try
-                        frmDOC.WB.ReleaseLock()
+                        Finally
+                            frmDOC.WB.ReleaseLock()
+                        End Try
 
                     End If
                     subRow = subRow + 1
@@ -158,6 +162,8 @@ Partial Module GatherData
                     ' R11C is zero-based index 10, so the subtotal runs from there down to the row
                     ' above it.
                     WV.ActiveWorksheet.Cells(toeil, WV.ActiveWorksheet.Cells("cSuma").Column).FormulaR1C1 = "=SUM(R11C:R[-1]C)"
+                Else
+                    WV.ActiveWorksheet.Cells(toeil, 2).EntireRow.Insert(InsertShiftDirection.Down)
                 End If
                 MechanizET = toeil
                 WV.ActiveWorksheet.Cells(toeil + 1, 2).EntireRow.Insert(InsertShiftDirection.Down)
@@ -197,7 +203,7 @@ Partial Module GatherData
         WV.ActiveWorksheet.Cells(EndCell + 5, 5).FormulaR1C1 = "Darbo užmokestis"
         WV.ActiveWorksheet.Cells(EndCell + 5, 5, EndCell + 5, 6).Merge()
         ' The average rate is wages over hours: 250 Eur over 12.5 h gives 20 (Eur/val).
-        WV.ActiveWorksheet.Cells(EndCell + 6, 2).FormulaR1C1 = " " & ZmVal & " (žm.val.)                             " & Math.Round((DarbSum / ZmVal), 2) & " (Eur/val)"
+        WV.ActiveWorksheet.Cells(EndCell + 6, 2).FormulaR1C1 = " " & ZmVal & " (žm.val.)                             " & If(ZmVal <> 0, Math.Round((DarbSum / ZmVal), 2), 0) & " (Eur/val)"
         WV.ActiveWorksheet.Cells(EndCell + 6, 5).FormulaR1C1 = DarbSum & "Eur"
         WV.ActiveWorksheet.Cells(EndCell + 5, 2, EndCell + 6, 6).Font.Bold = True
 
@@ -236,9 +242,11 @@ Partial Module GatherData
 
         WV.ActiveWorksheet.PageSetup.PrintArea = Join(Prin, "$")
 
-        ' Both locks are released before ShowDialog, which blocks until the dialog closes.
-        frmMain.WorkbookView1.ReleaseLock()
-        WV.ReleaseLock()
+        Finally
+            ' Both locks are released before ShowDialog, which blocks until the dialog closes.
+            frmMain.WorkbookView1.ReleaseLock()
+            WV.ReleaseLock()
+        End Try
         WV = Nothing
 
         frmDOC_F3etc.ShowDialog()

@@ -17,6 +17,7 @@ Partial Module GatherData
             ' released before the modal dialog opens.
             .GetLock()
             frmMain.WorkbookView1.GetLock()
+            Try
 
             ' Any previous statement is closed, so each run starts from an unmodified template.
             frmDOC_F3etc.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
@@ -247,8 +248,10 @@ Partial Module GatherData
             frmDOC_F3etc.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", "", LookAt.Part, SearchOrder.ByRows, False)
             frmDOC_F3etc.WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "", LookAt.Part, SearchOrder.ByRows, False)
 
+            Finally
             frmMain.WorkbookView1.ReleaseLock()
             .ReleaseLock()
+            End Try
         End With
 
         frmDOC_F3etc.ShowDialog()

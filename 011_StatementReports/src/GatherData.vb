@@ -108,10 +108,10 @@ Partial Module GatherData
         Dim i005 As Long
         Dim i006 As Long
         Dim i007 As Long
+        ' The view lock is held from here until ReleaseLock in the Finally below.
+        frmMain.WorkbookView1.GetLock()
+        Try
         With frmMain.WorkbookView1
-            ' The view lock is held from here until ReleaseLock at the end of whichever branch
-            ' runs.
-            .GetLock()
             .ActiveWorkbookSet.Workbooks.Close()
             ' The template is looked up in a Templates folder beside the startup folder's
             ' parent, and tStepID is always "Standartinė" here.
@@ -192,7 +192,6 @@ Partial Module GatherData
                         .UsedRange.Replace("@SkaiciuFormatas", tValiuta & ", ct")
                     End If
                 End With
-                .ReleaseLock()
             End With
         ElseIf tK = "O" Then
             With frmMain.WorkbookView1.ActiveWorksheet
@@ -246,7 +245,6 @@ Partial Module GatherData
                     .UsedRange.Replace("@SkaiciuFormatas", tValiuta & ", ct")
                 End If
             End With
-            frmMain.WorkbookView1.ReleaseLock()
         ElseIf tK = "S" Then
             With frmMain.WorkbookView1.ActiveWorksheet
                 i004 = 0
@@ -307,8 +305,10 @@ Partial Module GatherData
                     .UsedRange.Replace("@SkaiciuFormatas", tValiuta & ", ct")
                 End If
             End With
-            frmMain.WorkbookView1.ReleaseLock()
         End If
+        Finally
+            frmMain.WorkbookView1.ReleaseLock()
+        End Try
         ' Always returns an empty string, and the results are left in the workbook view and
         ' the public fields.
         Return ("")

@@ -51,8 +51,8 @@ Public Class PrintPreview
         cbPrinters.Properties.Items.Clear()
         Dim imgIndex As Integer = 0
         Dim query As ObjectQuery = New ObjectQuery("SELECT * FROM Win32_Printer")
-        Dim search As ManagementObjectSearcher = New ManagementObjectSearcher(query)
-        Dim info As ManagementObjectCollection = search.Get()
+        Using search As ManagementObjectSearcher = New ManagementObjectSearcher(query)
+        Using info As ManagementObjectCollection = search.Get()
         For Each info2 As ManagementObject In info
             ' Image indices follow the Printer_pictures order: 0 for the default printer, 2 for
             ' the others, and the offline variant at the next index.
@@ -66,6 +66,8 @@ Public Class PrintPreview
             If CBool(info2("WorkOffline")) Then imgIndex = imgIndex + 1
             cbPrinters.Properties.Items.Add(New ImageComboBoxItem(info2("DeviceID"), imgIndex))
         Next
+        End Using
+        End Using
     End Sub
 
     Private ReadOnly Property HasPreviousPage() As Boolean
@@ -216,6 +218,7 @@ Public Class PrintPreview
             Me.Refresh()
         Catch tEx As Exception
             Dim ex As Exception = tEx
+            If Me.Visible Then MessageBox.Show(ex.Message, "Lapo orientacija", MessageBoxButtons.OK)
         End Try
     End Sub
     Public Function CreatePrintDocument(ByVal workbook As IWorkbook) As WorkbookPrintDocument

@@ -27,9 +27,9 @@ Module SumaZodziais
         strMilijonai = Mid$(strNumber, 5, 3)
         strTukstanciai = Mid$(strNumber, 9, 3)
 
-        ' Amounts below one, including negatives, print the zero wording. The cents are still
+        ' Amounts whose formatted value is below one, and negatives, print the zero wording. The cents are still
         ' appended below, so 0.45 ends in "45 ct".
-        If NumberArg < 1 Then
+        If NumberArg < 1 AndAlso (NumberArg < 0 OrElse strTukstanciai = "000") Then
             If Valiuta = "LTL" Then
                 strText = "NULIS LITŲ "
             ElseIf Valiuta = "EUR" Then

@@ -401,6 +401,7 @@ Partial Public Class frmMain
             Dim Address As String
             With Me.WorkbookView1
                 .GetLock()
+                Try
                 ' Row is zero-based, so Row + 1 is the sheet row number of the selection's first
                 ' row. The address spans as many rows as the clipboard holds. With the selection
                 ' at index 4 and three copied rows, it is "5:7".
@@ -410,7 +411,9 @@ Partial Public Class frmMain
                 ' rows instead of overwriting data below the selection.
                 .ActiveWorkbook.ActiveWorksheet.Range(Address).EntireRow.Insert()
                 .Paste()
-                .ReleaseLock()
+                Finally
+                    .ReleaseLock()
+                End Try
             End With
         End If
     End Sub

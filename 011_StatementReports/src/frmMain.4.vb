@@ -24,8 +24,11 @@ Partial Public Class frmMain
     Private Sub bDeleteRow_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bDeleteRow.ItemClick
         With WorkbookView1
             .GetLock()
-            .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.EntireRow.Delete()
-            .ReleaseLock()
+            Try
+                .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.EntireRow.Delete()
+            Finally
+                .ReleaseLock()
+            End Try
         End With
     End Sub
 
@@ -99,22 +102,31 @@ Partial Public Class frmMain
             Select Case sfd.FilterIndex
                 Case 1
                     WorkbookView1.GetLock()
-                    WorkbookView1.ActiveWorkbook.SaveAs(sfd.FileName, FileFormat.Excel8)
-                    WorkbookView1.ReleaseLock()
+                    Try
+                        WorkbookView1.ActiveWorkbook.SaveAs(sfd.FileName, FileFormat.Excel8)
+                    Finally
+                        WorkbookView1.ReleaseLock()
+                    End Try
                 Case 2
                     WorkbookView1.GetLock()
-                    WorkbookView1.ActiveWorkbook.SaveAs(sfd.FileName, FileFormat.OpenXMLWorkbook)
-                    WorkbookView1.ReleaseLock()
+                    Try
+                        WorkbookView1.ActiveWorkbook.SaveAs(sfd.FileName, FileFormat.OpenXMLWorkbook)
+                    Finally
+                        WorkbookView1.ReleaseLock()
+                    End Try
                 Case 3
 
                 Case 4
                     WorkbookView1.GetLock()
-                    WorkbookView1.ActiveWorkbook.SaveAs(sfd.FileName, FileFormat.UnicodeText)
-                    WorkbookView1.ReleaseLock()
+                    Try
+                        WorkbookView1.ActiveWorkbook.SaveAs(sfd.FileName, FileFormat.UnicodeText)
+                    Finally
+                        WorkbookView1.ReleaseLock()
+                    End Try
             End Select
 
         Catch ex As Exception
-
+            MessageBox.Show(Me, ex.Message, "SpreadsheetGear Explorer", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

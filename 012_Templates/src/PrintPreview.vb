@@ -53,13 +53,14 @@ Public Class PrintPreview
         Dim printerStatus As Integer = 0
         Dim printersQuery As _
             New System.Management.ObjectQuery("SELECT * FROM Win32_Printer")
-        Dim printersSearcher As New _
+        Using printersSearcher As New _
             System.Management.ManagementObjectSearcher(printersQuery)
-        Dim printers As System.Management.ManagementObjectCollection = _
+        Using printers As System.Management.ManagementObjectCollection = _
             printersSearcher.Get()
 
         Dim printer As System.Management.ManagementObject
         For Each printer In printers
+            Using printer
 
             ' printerStatus is an index into Printer_pictures: 0 is the default printer, 2 is any
             ' other, and each gets +1 when offline (1 and 3).
@@ -84,7 +85,10 @@ Public Class PrintPreview
             ' The DeviceID is the item value, which is later passed as PrinterName.
             Me.cbPrinters.Properties.Items.Add(New ImageComboBoxItem(printer("DeviceID"), printerStatus))
 
+            End Using
         Next
+        End Using
+        End Using
 
     End Sub
     Private ReadOnly Property HasPreviousPage() As Boolean
@@ -146,6 +150,7 @@ Public Class PrintPreview
         ' Workbook access is bracketed by GetLock and ReleaseLock, so every exit from here must
         ' reach the release.
         Workbook_Document.GetLock()
+        Try
         Dim workbookPrintDocument As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument
         Dim HeaderFooter As HeaderFooter = My.Forms.HeaderFooter
         HeaderFooter.Text = "Tekstas lapo viršuje"
@@ -170,11 +175,14 @@ Public Class PrintPreview
             Me.Refresh()
         End If
         HeaderFooter = Nothing
+        Finally
         Workbook_Document.ReleaseLock()
+        End Try
     End Sub
 
     Private Sub SimpleButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimpleButton2.Click
         Workbook_Document.GetLock()
+        Try
         Dim workbookPrintDocument As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument
         Dim HeaderFooter As HeaderFooter = My.Forms.HeaderFooter
         HeaderFooter.Text = "Tekstas lapo apačioje"
@@ -196,7 +204,9 @@ Public Class PrintPreview
             Me.Refresh()
         End If
         HeaderFooter = Nothing
+        Finally
         Workbook_Document.ReleaseLock()
+        End Try
     End Sub
 
     Private Sub ZoomTrackBarControl1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoomTrackBarControl1.ValueChanged
@@ -250,6 +260,9 @@ Public Class PrintPreview
             Document = pd
             Me.Refresh()
         Catch ex As Exception
+            ' InitializeComponent runs this on the empty view before any print area is set, so
+            ' only a shown dialog reports the error.
+            If Visible Then MessageBox.Show(ex.Message, "Puslapio orientacija", MessageBoxButtons.OK)
         End Try
     End Sub
     Public Function CreatePrintDocument(ByVal workbook As IWorkbook) As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument

@@ -55,10 +55,10 @@ Partial Public Class frmMain
         bPasalintiVarianta.Enabled = False
 
         BarLinkContainerItem1.PerformClick()
-        If Command() <> "" Then
+        If Command() <> "" AndAlso InStr(Command(), "}}") > 0 Then
             ' The command line carries two values joined by "}}"; the text before the first "}}"
             ' and the text between the first and second go to OpenTemplate_. With no "}}" present,
-            ' Split returns one element and index 1 throws.
+            ' no template is opened.
             Call OpenTemplate_(Split(Command(), "}}")(0), Split(Command(), "}}")(1))
         End If
     End Sub
@@ -76,8 +76,11 @@ Partial Public Class frmMain
         ' Access to the view's workbook goes inside a GetLock/ReleaseLock pair, and each GetLock
         ' here is matched by a ReleaseLock.
         WorkbookView1.GetLock()
-        Call WorkbookView1.ActiveWorkbook.Save()
-        WorkbookView1.ReleaseLock()
+        Try
+            Call WorkbookView1.ActiveWorkbook.Save()
+        Finally
+            WorkbookView1.ReleaseLock()
+        End Try
 
     End Sub
 
@@ -87,8 +90,11 @@ Partial Public Class frmMain
             .GetLock()
             ' Only the active cell's column is used: a new column goes in at that position and the
             ' existing one shifts right.
-            .ActiveWorkbook.ActiveWorksheet.WindowInfo.ActiveCell.EntireColumn.Insert()
-            .ReleaseLock()
+            Try
+                .ActiveWorkbook.ActiveWorksheet.WindowInfo.ActiveCell.EntireColumn.Insert()
+            Finally
+                .ReleaseLock()
+            End Try
         End With
     End Sub
 

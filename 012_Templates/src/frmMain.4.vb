@@ -38,8 +38,11 @@ Partial Public Class frmMain
             .GetLock()
             ' The edit value is converted late-bound at run time, so text that is not a number
             ' throws an InvalidCastException.
-            .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.Font.Size = sender.editvalue
-            .ReleaseLock()
+            Try
+                .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.Font.Size = sender.editvalue
+            Finally
+                .ReleaseLock()
+            End Try
         End With
     End Sub
     Private Sub bFontBold_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bFontBold.ItemClick

@@ -265,6 +265,7 @@ Partial Public Class frmMain
     Private Sub BarButtonItem10_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bPrintPreview.ItemClick
 
         WorkbookView1.GetLock()
+        Try
         Dim document As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreatePrintDocument(WorkbookView1.ActiveWorkbook)
         Dim m_PrintPreview As PrintPreview = My.Forms.PrintPreview
         m_PrintPreview.Workbook_Document = WorkbookView1
@@ -274,7 +275,9 @@ Partial Public Class frmMain
             m_PrintPreview.ShowDialog(Me)
         End Using
         m_PrintPreview = Nothing
+        Finally
         WorkbookView1.ReleaseLock()
+        End Try
     End Sub
 
     Public Function CreatePrintDocument(ByVal workbook As SpreadsheetGear.IWorkbook) As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument
@@ -298,6 +301,7 @@ Partial Public Class frmMain
         ' A blank name cancels the operation. Otherwise the name becomes part of the file name.
         If xVariantas <> "" Then
             WorkbookView1.GetLock()
+            Try
             Dim FullTemplateName As String = WorkbookView1.ActiveWorkbook.Name
             ' The base name is the text before the first dot, so a template base name cannot
             ' contain a dot. The variant file names are rebuilt from this part.
@@ -305,10 +309,16 @@ Partial Public Class frmMain
 
             Dim xFilePath As String
             xFilePath = My.Computer.FileSystem.GetParentPath(WorkbookView1.ActiveWorkbook.FullName)
+            If My.Computer.FileSystem.FileExists(xFilePath & "\" & xTemplateName & "." & xVariantas & ".xls") Then
+                MessageBox.Show(Me, "Toks variantas jau yra.", "Klaida", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
             ' SaveAs writes the current workbook under the new variant name. After this, the
             ' active workbook refers to the new file.
             WorkbookView1.ActiveWorkbook.SaveAs(xFilePath & "\" & xTemplateName & "." & xVariantas & ".xls", SpreadsheetGear.FileFormat.Excel8)
+            Finally
             WorkbookView1.ReleaseLock()
+            End Try
 
 
             RepositoryItemComboBox4.Items.Add(xVariantas)
@@ -365,6 +375,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub RepositoryItemComboBox4_SelectedIndexChanged(ByVal sender As DevExpress.XtraEditors.ComboBoxEdit, ByVal e As System.EventArgs) Handles RepositoryItemComboBox4.SelectedIndexChanged
         WorkbookView1.GetLock()
+        Try
         Dim xTemplateName As String
         Dim FullTemplateName As String = WorkbookView1.ActiveWorkbook.Name
         xTemplateName = Split(FullTemplateName, ".")(0)
@@ -373,7 +384,9 @@ Partial Public Class frmMain
         xFilePath = My.Computer.FileSystem.GetParentPath(WorkbookView1.ActiveWorkbook.FullName)
         WorkbookView1.ActiveWorkbook.Close()
         WorkbookView1.ActiveWorkbookSet.Workbooks.Open(xFilePath & "\" & xTemplateName & "." & sender.EditValue & ".xls")
+        Finally
         WorkbookView1.ReleaseLock()
+        End Try
 
     End Sub
 

@@ -105,7 +105,7 @@ Public Class myInputMessageBox
 
   Private Sub ButtonEdit1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButtonEdit1.Enter
     If ButtonEdit1.Text <> "" Then
-      SimpleButton1.PerformClick()
+      ButtonEdit1.SelectAll()
     End If
   End Sub
 

@@ -399,8 +399,11 @@ Public Class PrintPreview
                     Dim tfile As String = IO.Path.Combine(FileIO.FileSystem.GetParentPath(Application.StartupPath), "TEMP", "forexport.xls")
                     With Workbook_Document
                         .GetLock()
-                        .ActiveWorkbook.SaveAs(tfile, SpreadsheetGear.FileFormat.Excel8)
-                        .ReleaseLock()
+                        Try
+                            .ActiveWorkbook.SaveAs(tfile, SpreadsheetGear.FileFormat.Excel8)
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
                     Dim p As New System.Diagnostics.ProcessStartInfo( _
                         Application.StartupPath & IO.Path.DirectorySeparatorChar & "exportimport.exe")
@@ -418,8 +421,11 @@ Public Class PrintPreview
                 Case 3
                     With Workbook_Document
                         .GetLock()
-                        .ActiveWorkbook.SaveAs(SaveFileDialog.FileName, SpreadsheetGear.FileFormat.UnicodeText)
-                        .ReleaseLock()
+                        Try
+                            .ActiveWorkbook.SaveAs(SaveFileDialog.FileName, SpreadsheetGear.FileFormat.UnicodeText)
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
 
                 Case Else

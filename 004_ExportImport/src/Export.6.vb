@@ -179,6 +179,7 @@ Partial Module Export
         Else
             Dim writer As XmlTextWriter = New XmlTextWriter(FileName, System.Text.Encoding.UTF8)
             frmSPG.WorkbookView1.GetLock()
+            Try
             Dim spg = frmSPG.WorkbookView1.ActiveWorksheet
 
             writer.WriteStartDocument(True)
@@ -219,8 +220,10 @@ Partial Module Export
             writer.WriteEndElement()
             writer.WriteEndDocument()
             spg = Nothing
-            writer.Close()
-            frmSPG.WorkbookView1.ReleaseLock()
+            Finally
+                writer.Close()
+                frmSPG.WorkbookView1.ReleaseLock()
+            End Try
 
         End If
     End Sub

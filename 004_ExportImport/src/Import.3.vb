@@ -14,10 +14,12 @@ Partial Module Import
         ' Formulas cover the rows between SES3_ik_eil + 1 and SES3Eil, counted from the header
         ' row. For example, with header 10 and last row 15, R[1]..R[5] means rows 11-15. Column E
         ' gets the sum of E×D products, and H to J get plain sums.
+        If SES3Eil > SES3_ik_eil Then
         frmSPG.WorkbookView1.ActiveWorksheet.Cells(SES3_ik_eil, 5).FormulaR1C1 = "=SUMPRODUCT(R[1]C:R[" & SES3Eil - SES3_ik_eil & "]C;R[1]C[-1]:R[" & SES3Eil - SES3_ik_eil & "]C[-1])"
         frmSPG.WorkbookView1.ActiveWorksheet.Cells(SES3_ik_eil, 8).FormulaR1C1 = "=SUM(R[1]C:R[" & SES3Eil - SES3_ik_eil & "]C)"
         frmSPG.WorkbookView1.ActiveWorksheet.Cells(SES3_ik_eil, 9).FormulaR1C1 = "=SUM(R[1]C:R[" & SES3Eil - SES3_ik_eil & "]C)"
         frmSPG.WorkbookView1.ActiveWorksheet.Cells(SES3_ik_eil, 10).FormulaR1C1 = "=SUM(R[1]C:R[" & SES3Eil - SES3_ik_eil & "]C)"
+        End If
         ' Formatting reaches one row further than the formulas, to SES3Eil + 1 (row 16 in the
         ' example above).
         frmSPG.WorkbookView1.ActiveWorksheet.Range("B" & SES3_ik_eil + 1 & ":D" & SES3Eil + 1).HorizontalAlignment = SpreadsheetGear.HAlign.Center

@@ -258,15 +258,17 @@ Partial Module Import
             ' The error is shown instead of rethrown, and Finally still runs.
             MsgBox("Klaida importuojant iš Asteros: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Dėmesio!")
         Finally
+            Try
             If tDestination <> "" Then
                 ' Excel8 writes the binary XLS format.
                 frmSPG.WorkbookView1.ActiveWorkbook.SaveAs(tDestination, SpreadsheetGear.FileFormat.Excel8)
             End If
-
+            Finally
             frmSPG.WorkbookView1.ReleaseLock()
             If docLocked Then
                 frmDOC.WorkbookView1.ReleaseLock()
             End If
+            End Try
         End Try
 
 

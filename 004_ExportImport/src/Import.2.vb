@@ -324,12 +324,15 @@ Partial Module Import
         With frmSPG.WorkbookView1
             ' With a destination the workbook is saved in the Excel8 format. Without one, Button2
             ' is enabled for further work on the open sheet.
+            Try
             If DestinationFile <> "" Then
                 frmSPG.WorkbookView1.ActiveWorkbook.SaveAs(DestinationFile, SpreadsheetGear.FileFormat.Excel8)
             Else
                 frmMainMinimal.Button2.Enabled = True
             End If
+            Finally
             .ReleaseLock()
+            End Try
         End With
 
     End Sub

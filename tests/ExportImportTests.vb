@@ -191,6 +191,32 @@ Public Class ExportImportTests
     End Sub
 
     <Fact>
+    Public Sub Sistela_Eksportas_Kai_Pavadinime_Bruksnys()
+        ' Saved as "pamatai-2.dbf": the tables are written under the name without the dash, and read back.
+        Atidaryta()
+        Forma.Button2.Tag = Path.GetDirectoryName(Samata)
+        Assert.Empty(Atsakant(Sub() Export.Export_Sistela(Path.Combine(Aplankas, "pamatai-2.dbf"))))
+        Forma.dFileOpen.FileName = Path.Combine(Aplankas, "npamatai2.dbf")
+        Assert.Empty(Atsakant(Sub() Import.Import_Sistela()))
+        Import.ImportSpecificEstimateFromList(Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      [")))
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
+    End Sub
+
+    <Fact>
+    Public Sub Eksportas_I_USF_Be_Sodros_Eilutes()
+        ' An estimate without the social insurance total (4000-09): the file is written, with no SODRA.
+        Atidaryta()
+        Lapas.Cells(Eilute("4000-09"), 0).EntireRow.Delete()
+        Lapas.Workbook.Save()
+        Dim usf As String = Path.Combine(Aplankas, "samata.usf")
+        Export.VariantsToExport = ""
+        Export.Export_Universal(usf, Samata)
+        Dim x = System.Xml.Linq.XDocument.Load(usf)
+        Assert.Empty(x.Descendants("SODRA"))
+        Assert.Equal(3, x.Descendants("Darbas").Count)
+    End Sub
+
+    <Fact>
     Public Sub Samata_2004_Importuojama()
         Dim smt As String = Path.Combine(Aplankas, "samata.smt")
         File.Copy(Path.Combine(Duomenys, "samata2004.smt"), smt)

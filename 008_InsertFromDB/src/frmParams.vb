@@ -84,7 +84,7 @@ Public Class frmParams
 
                 .Rows.Remove(Row)
                 .Rows.Insert(Index + 1, Row)
-                .Rows(Index + 1).Cells(.CurrentCell.ColumnIndex).Selected = True
+                .CurrentCell = .Rows(Index + 1).Cells(.CurrentCell.ColumnIndex)
             End If
         End With
     End Sub

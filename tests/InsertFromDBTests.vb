@@ -137,6 +137,22 @@ Public Class InsertFromDBTests
     End Sub
 
     <Fact>
+    Public Sub Job3_ItemFactorTypedWithADecimalCommaReachesTheItemRow()
+        Dim f As frmMain = Picker()
+        Dim k As Koeficientai = InsertFromDB.My.MyProject.Forms.Koeficientai
+        dbProcs.LoadFragmentas("N7-43")
+        ' As after frmMain_Load: editing a factor box re-applies the factors to the sheet.
+        f.Koef_RelativeLock = False
+        Try
+            k.tbK4.Text = "1,2"
+            Assert.Equal(1.2, CDbl(InsertFromDB.My.MyProject.Forms.frmIkainis.wbFragmentas.ActiveWorksheet.Cells("N2").Value), 6)
+        Finally
+            k.tbK4.Text = "1"
+            f.Koef_RelativeLock = True
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job4_ProcessFragmentTypedByCodeIsWrappedInCsasbCsasf()
         Dim f As frmMain = Picker()
         f.GreituojuBuduRodytiSarase = True

@@ -55,6 +55,19 @@ Public Class ImportDBsTests
     End Sub
 
     <Fact>
+    Public Sub Job1_Import_FromAFileThatDoesNotOpenIsNotReportedAsImported()
+        Dim dir As String = Path.GetDirectoryName(DatabaseManagerTests.SampleCopy("NB.db3"))
+        Using f As New ImportDBs.frmMain
+            f.Show()
+            f.ButtonEdit1.Text = Path.Combine(dir, "nera.mdb")
+            f.ButtonEdit2.Text = Path.Combine(dir, "NB2.db3")
+            Assert.Single(Atsakant(Sub() f.SimpleButton1.PerformClick()))
+            Assert.NotEqual("Bazė importuota", f.Label4.Text)
+            Assert.Equal("", f.TextEdit2.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job3_ImportResources_AsksForAFileAndShowsItsPath()
         Dim xls As String = Path.Combine(Path.GetDirectoryName(DatabaseManagerTests.SampleCopy("NB.db3")), "kainos.xls")
         File.WriteAllText(xls, "")

@@ -284,6 +284,7 @@ Partial Module dbProcs
             End If
         End If
 
+        Try
         frmMain._RTree.SuspendLayout()
         frmMain._RTree.Nodes.Clear()
 
@@ -355,10 +356,12 @@ Partial Module dbProcs
 
         End If
 
+        Finally
         frmMain._RTree.ResumeLayout()
         Windows7.DesktopIntegration.WindowsForms.WindowsFormsExtensions.SetTaskbarProgressState(frmMain, Windows7.DesktopIntegration.Windows7Taskbar.ThumbnailProgressState.NoProgress)
         frmMain.UseWaitCursor = False
         Cursor.Current = previousCursor
+        End Try
     End Sub
 
 
@@ -379,6 +382,7 @@ Partial Module dbProcs
         Cursor.Current = Cursors.WaitCursor
         frmMain.UseWaitCursor = True
 
+        Try
         frmMain._RTree.SuspendLayout()
         frmMain._RTree.Nodes.Clear()
 
@@ -422,10 +426,12 @@ Partial Module dbProcs
 
         End If
 
+        Finally
         frmMain._RTree.ResumeLayout()
         Windows7.DesktopIntegration.WindowsForms.WindowsFormsExtensions.SetTaskbarProgressState(frmMain, Windows7.DesktopIntegration.Windows7Taskbar.ThumbnailProgressState.NoProgress)
         frmMain.UseWaitCursor = False
         Cursor.Current = previousCursor
+        End Try
     End Sub
 
 
@@ -446,8 +452,11 @@ Partial Module dbProcs
                     ' connection object.
                     conn.ConnectionString = "Data Source=" & sDBSrc & ";Password=" & GetPassForDB(sDBSrc) & ";Read Only=True"
                     conn.Open()
-                    SearchinDB_Resources(conn, SearchText, sDBSrc)
-                    conn.Close()
+                    Try
+                        SearchinDB_Resources(conn, SearchText, sDBSrc)
+                    Finally
+                        conn.Close()
+                    End Try
                 End If
 
             End If

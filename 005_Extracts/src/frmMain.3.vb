@@ -74,11 +74,14 @@ Partial Public Class frmMain
             ElseIf ExtractWhat = "S" Then
                 With frmDOC
                     .WorkbookView1.GetLock()
-                    .WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
-                    ' In this mode the path is the estimate folder itself, and samata.xls inside
-                    ' it is opened.
-                    .WorkbookView1.ActiveWorkbookSet.Workbooks.Open(EstimateToLoad & "\samata.xls")
-                    .WorkbookView1.ReleaseLock()
+                    Try
+                        .WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
+                        ' In this mode the path is the estimate folder itself, and samata.xls inside
+                        ' it is opened.
+                        .WorkbookView1.ActiveWorkbookSet.Workbooks.Open(EstimateToLoad & "\samata.xls")
+                    Finally
+                        .WorkbookView1.ReleaseLock()
+                    End Try
                 End With
                 EstimateToSave = EstimateToLoad & "\samata.xls"
                 ' Folder modes choose the extract from tWhat, not ExtractWhat. An unrecognised
@@ -200,10 +203,10 @@ Partial Public Class frmMain
 
                 End Try
 
-                ' Calling MakeExtract more than once in this mode adds SaveToManyEstimates again
-                ' each time, so the save button would run it twice. RemoveHandler does nothing
-                ' when bISamata_ItemClick is already detached.
+                ' RemoveHandler does nothing when the handler is already detached, so SaveToManyEstimates
+                ' stays attached once however often MakeExtract runs.
                 RemoveHandler bISamata.ItemClick, AddressOf bISamata_ItemClick
+                RemoveHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
                 AddHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
             ElseIf ExtractWhat = "K" Then
                 MultipleEstimates = True
@@ -292,8 +295,10 @@ Partial Public Class frmMain
                 End Try
 
                 RemoveHandler bISamata.ItemClick, AddressOf bISamata_ItemClick
+                RemoveHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
                 AddHandler bISamata.ItemClick, AddressOf SaveToManyEstimates
                 ' Only complex mode reacts to selection changes.
+                RemoveHandler WorkbookView1.RangeSelectionChanged, AddressOf WorkbookView1_RangeSelectionChanged
                 AddHandler WorkbookView1.RangeSelectionChanged, AddressOf WorkbookView1_RangeSelectionChanged
             End If
         Else

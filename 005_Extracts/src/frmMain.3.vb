@@ -321,14 +321,20 @@ Partial Public Class frmMain
                 Case 1
                     With WorkbookView1
                         .GetLock()
-                        .ActiveWorkbook.SaveAs(dialog.FileName, FileFormat.Excel8)
-                        .ReleaseLock()
+                        Try
+                            .ActiveWorkbook.SaveAs(dialog.FileName, FileFormat.Excel8)
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
                 Case 2
                     With WorkbookView1
                         .GetLock()
-                        .ActiveWorkbook.SaveAs(dialog.FileName, FileFormat.OpenXMLWorkbook)
-                        .ReleaseLock()
+                        Try
+                            .ActiveWorkbook.SaveAs(dialog.FileName, FileFormat.OpenXMLWorkbook)
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
                 Case 3 'PDF
                     ' This local name hides the EstimateToLoad field. It holds the workbook's
@@ -363,8 +369,11 @@ Partial Public Class frmMain
                 Case 4
                     With WorkbookView1
                         .GetLock()
-                        .ActiveWorkbook.SaveAs(dialog.FileName, FileFormat.Text)
-                        .ReleaseLock()
+                        Try
+                            .ActiveWorkbook.SaveAs(dialog.FileName, FileFormat.Text)
+                        Finally
+                            .ReleaseLock()
+                        End Try
                     End With
             End Select
         Catch ex As Exception

@@ -164,7 +164,7 @@ Public Class ExtractsTests
 
     <Fact>
     Public Sub Pagal_Pozymi_Kompleksui()
-        ' As MakeExtract("POZ") walks a complex: the first estimate opens the template, each adds its rows flagged 55.
+        ' As MakeExtract("POZ") walks a complex: the first estimate opens the template, each adds its rows flagged 55; the two are sorted by sum, largest first.
         Dim K As String = Duomenys()
         Dim S2 As String = Path.Combine(K, "O002 Vidaus inžinerinės sistemos -=1ae", "S001 Šildymas -=1ae", "samata.xls")
         Dim wb = SpreadsheetGear.Factory.GetWorkbook(S2)
@@ -179,7 +179,7 @@ Public Class ExtractsTests
         Assert.True(Forma.bPagalPozymi.Down)
         Dim ws = Forma.WorkbookView1.ActiveWorksheet
         Dim r As Integer = ws.Cells("cPavadinimas").Row + 1
-        Assert.Equal({"Tvirtinimo detalės", "Bituminė mastika", "Iš viso:"}, Enumerable.Range(r, 3).Select(Function(i) Langelis(ws, i, "cPavadinimas").Text).ToArray)
+        Assert.Equal({"Bituminė mastika", "Tvirtinimo detalės", "Iš viso:"}, Enumerable.Range(r, 3).Select(Function(i) Langelis(ws, i, "cPavadinimas").Text).ToArray)
     End Sub
 
     <Fact>

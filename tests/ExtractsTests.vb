@@ -163,6 +163,24 @@ Public Class ExtractsTests
     End Sub
 
     <Fact>
+    Public Sub Darbo_Sanaudos_Po_Ikainio_Be_Resursu()
+        ' A position with no resource lines just above the concrete one: the concrete position is still listed.
+        Dim S As String = Path.Combine(Duomenys(), "O001 Bendrastatybiniai darbai -=1ae", "S001 Pamatai -=1ae", "samata.xls")
+        Dim wb = SpreadsheetGear.Factory.GetWorkbook(S)
+        With wb.ActiveWorksheet
+            Dim r As Integer = Eilute(wb.ActiveWorksheet, "Betoniniai juostiniai pamatai")
+            .Cells(r, 0).EntireRow.Insert()
+            .Cells(r, .Cells("cPavadinimas").Column).Value = "Paruošiamieji darbai"
+        End With
+        wb.Save() : wb.Close()
+        Samata(S, 0, 1, 1)
+        Kviesti("ExtractDJa", True)
+        Dim ws = Forma.WorkbookView1.ActiveWorksheet
+        Assert.Equal(755.44, CDbl(Langelis(ws, Eilute(ws, "Betoniniai juostiniai pamatai"), "cSuma").Value), 6)
+        Assert.Equal(1067.8, CDbl(Langelis(ws, Eilute(ws, "Iš viso:"), "cSuma").Value), 6)
+    End Sub
+
+    <Fact>
     Public Sub Pagal_Pozymi_Kompleksui()
         ' As MakeExtract("POZ") walks a complex: the first estimate opens the template, each adds its rows flagged 55; the two are sorted by sum, largest first.
         Dim K As String = Duomenys()

@@ -65,6 +65,26 @@ Public Class TemplatesTests
     End Sub
 
     <Fact>
+    Public Sub Naujas_Variantas_Esamu_Vardu()
+        ' A new variant given the name of one that exists: the file stays as it was and the list keeps one entry.
+        Dim failas As String = Path.Combine(Aplankas, "IsrankaMech.Standartinė.xls")
+        Dim buvo As Byte() = File.ReadAllBytes(failas)
+        Try
+            Forma.OpenTemplate_("Mechanizmų išranka", "IsrankaMech")
+            Forma.WorkbookView1.ActiveWorksheet.Cells("B13").Value = "Pastaba"
+            SuDialogu(Of myInputMessageBox)(Sub(d)
+                                                d.ButtonEdit1.Text = "Standartinė"
+                                                d.SimpleButton1.PerformClick()
+                                            End Sub, Sub() Kviesti("bNaujasVariantas_ItemClick"))
+            Assert.Equal(buvo, File.ReadAllBytes(failas))
+            Assert.Equal(1, Forma.RepositoryItemComboBox4.Items.Cast(Of Object).Count(Function(i) CStr(i) = "Standartinė"))
+        Finally
+            Forma.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
+            File.WriteAllBytes(failas, buvo)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Metodika_Atidaryti_Ir_Issaugoti()
         Dim failas As String = Path.Combine(Aplankas, "Metodika.M2 Standartinė Jalronex.xls")
         Dim buvo As Byte() = File.ReadAllBytes(failas)

@@ -193,14 +193,17 @@ Partial Public Class frmMain
                     kPavadinimas = Mid(kPavadinimas, InStr(kPavadinimas, " ") + 1, 999)
                     kPavadinimas = Split(kPavadinimas, " -=")(0)
                     WorkbookView1.GetLock()
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", oPavadinimas)
-                    ' The extract merges many estimates, so "..." takes the place of a single
-                    ' estimate name.
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...")
-                    WorkbookView1.ReleaseLock()
+                    Try
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", oPavadinimas)
+                        ' The extract merges many estimates, so "..." takes the place of a single
+                        ' estimate name.
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...")
+                    Finally
+                        WorkbookView1.ReleaseLock()
+                    End Try
                 Catch ex As Exception
-
+                    MsgBox("Klaida formuojant išranką: " & ex.Message)
                 End Try
 
                 ' RemoveHandler does nothing when the handler is already detached, so SaveToManyEstimates
@@ -284,14 +287,17 @@ Partial Public Class frmMain
                     kPavadinimas = Mid(kPavadinimas, InStr(kPavadinimas, " ") + 1, 999)
                     kPavadinimas = Split(kPavadinimas, " -=")(0)
                     WorkbookView1.GetLock()
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
-                    ' Object and estimate names are both "..." because the extract spans a whole
-                    ' complex.
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", "...")
-                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...")
-                    WorkbookView1.ReleaseLock()
+                    Try
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", kPavadinimas)
+                        ' Object and estimate names are both "..." because the extract spans a whole
+                        ' complex.
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", "...")
+                        WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...")
+                    Finally
+                        WorkbookView1.ReleaseLock()
+                    End Try
                 Catch ex As Exception
-
+                    MsgBox("Klaida formuojant išranką: " & ex.Message)
                 End Try
 
                 RemoveHandler bISamata.ItemClick, AddressOf bISamata_ItemClick

@@ -29,7 +29,6 @@ Partial Public Class frmMain
             ' Saving writes back to the samata.xls that was just opened.
             EstimateToSave = EstimateToLoad & "\samata.xls"
             ExtractDarbRed(True)
-            ' The Catch is empty, so any error here leaves the placeholders unchanged.
             Try
                 ' Names come from folder names: the text after the first space and before " -=".
                 ' E.g. "05 Roof -=Xa1" gives "Roof". With no space the whole name is kept, and Mid
@@ -48,14 +47,15 @@ Partial Public Class frmMain
                 BtName = Split(BtName, " -=")(0)
 
                 WorkbookView1.GetLock()
-
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", BtName, LookAt.Part, SearchOrder.ByRows, False)
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", TName, LookAt.Part, SearchOrder.ByRows, False)
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", CName, LookAt.Part, SearchOrder.ByRows, False)
-
-                WorkbookView1.ReleaseLock()
+                Try
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", BtName, LookAt.Part, SearchOrder.ByRows, False)
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", TName, LookAt.Part, SearchOrder.ByRows, False)
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", CName, LookAt.Part, SearchOrder.ByRows, False)
+                Finally
+                    WorkbookView1.ReleaseLock()
+                End Try
             Catch ex As Exception
-
+                MsgBox("Klaida formuojant išranką: " & ex.Message)
             End Try
         ElseIf ExtractWhat = "O" Then
             ' Kai čia objekto samatos.
@@ -101,15 +101,16 @@ Partial Public Class frmMain
                 BtName = Split(BtName, " -=")(0)
 
                 WorkbookView1.GetLock()
-
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", BtName, LookAt.Part, SearchOrder.ByRows, False)
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", OName, LookAt.Part, SearchOrder.ByRows, False)
-                ' Several estimates are merged, so no single estimate name is shown.
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...", LookAt.Part, SearchOrder.ByRows, False)
-
-                WorkbookView1.ReleaseLock()
+                Try
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", BtName, LookAt.Part, SearchOrder.ByRows, False)
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", OName, LookAt.Part, SearchOrder.ByRows, False)
+                    ' Several estimates are merged, so no single estimate name is shown.
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...", LookAt.Part, SearchOrder.ByRows, False)
+                Finally
+                    WorkbookView1.ReleaseLock()
+                End Try
             Catch ex As Exception
-
+                MsgBox("Klaida formuojant išranką: " & ex.Message)
             End Try
 
             ' From here on, bISamata calls SaveToManyEstimates instead of bISamata_ItemClick.
@@ -164,14 +165,15 @@ Partial Public Class frmMain
                 CName = Split(CName, " -=")(0)
 
                 WorkbookView1.GetLock()
-
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", CName, LookAt.Part, SearchOrder.ByRows, False)
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", "...", LookAt.Part, SearchOrder.ByRows, False)
-                WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...", LookAt.Part, SearchOrder.ByRows, False)
-
-                WorkbookView1.ReleaseLock()
+                Try
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Kompleksas", CName, LookAt.Part, SearchOrder.ByRows, False)
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Objektas", "...", LookAt.Part, SearchOrder.ByRows, False)
+                    WorkbookView1.ActiveWorksheet.UsedRange.Replace("@Samata", "...", LookAt.Part, SearchOrder.ByRows, False)
+                Finally
+                    WorkbookView1.ReleaseLock()
+                End Try
             Catch ex As Exception
-
+                MsgBox("Klaida formuojant išranką: " & ex.Message)
             End Try
 
             RemoveHandler bISamata.ItemClick, AddressOf bISamata_ItemClick

@@ -177,6 +177,8 @@ Public Class StatementReportsTests
             ' Their equipment: S1's acts, 242 + 121 with VAT, 200 + 100 without.
             Assert.Equal(363.0, CDbl(ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cIrengimai").Column).Value), 2)
             Assert.Equal(300.0, CDbl(ws.Cells(Eilute(ws, "", ws.Cells("cPavadinimas").Row + 1), ws.Cells("cIrengimaiBePVM").Column).Value), 2)
+            ' Its SMD is the summary's "Iš viso atlikta" SMD of that object, 4175,95, not its total without VAT.
+            Assert.Equal(4175.95, CDbl(ws.Cells(ws.Cells("cPavadinimas").Row + 1, ws.Cells("cSMD").Column).Value), 2)
 
             GatherData.Grista_F3()
             ws = F3.WorkbookView1.ActiveWorksheet

@@ -436,8 +436,8 @@ Public Class PrintPreview
 
     ''' <summary>
     ''' This handler runs for both radio buttons, so one switch calls it twice. RadioButton2 means
-    ''' portrait, and anything else means landscape. Any failure is caught and dropped, leaving the
-    ''' previous preview.
+    ''' portrait, and anything else means landscape. A failure leaves the previous preview, and a
+    ''' shown dialog reports it.
     ''' </summary>
     Private Sub horiz_ver_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged
         Try
@@ -450,7 +450,7 @@ Public Class PrintPreview
             Document = doc
             Refresh()
         Catch ex As Exception
-
+            If Visible Then MessageBox.Show(ex.Message, "Lapo orientacija", MessageBoxButtons.OK)
         End Try
     End Sub
 

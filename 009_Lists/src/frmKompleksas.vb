@@ -25,6 +25,7 @@ ByRef pMarinset As MARGINS) As Integer
             marg.TopHeight = -1
             marg.Buttomheight = -1
             Dim a As Integer = DwmExtendFrameIntoClientArea(Handle, marg)
+            If a <> 0 Then TransparencyKey = Color.Empty
         Catch Ex As Exception
             MsgBox("Sistema nepalaiko Aero stiliaus!", MsgBoxStyle.Critical, "Kritinė klaida")
             Application.Exit()

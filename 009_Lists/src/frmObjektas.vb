@@ -30,6 +30,7 @@ Public Class frmObjektas
             ObjPrimaryNonClientInset.TopHeight = -1
             ObjPrimaryNonClientInset.Buttomheight = -1
             Dim intError As Integer = DwmExtendFrameIntoClientArea(Me.Handle, ObjPrimaryNonClientInset)
+            If intError <> 0 Then Me.TransparencyKey = Color.Empty
         Catch ex As Exception
             ' A missing dwmapi.dll throws here, and the whole application exits.
             MsgBox("Sistema nepalaiko Aero stiliaus!", MsgBoxStyle.Critical, "Kritinė klaida")

@@ -23,6 +23,7 @@ Public Class frmObjektine
             m.TopHeight = -1
             m.Buttomheight = -1
             i = DwmExtendFrameIntoClientArea(Me.Handle, m)
+            If i <> 0 Then Me.TransparencyKey = System.Drawing.Color.Empty
         Catch ex As Exception
             MsgBox("Sistema nepalaiko Aero stiliaus!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Kritinė klaida")
             Application.Exit()

@@ -20,6 +20,7 @@ Public Class frmSarasas
             PanelMargins.Buttomheight = -1
 
             Dim result As Integer = DwmExtendFrameIntoClientArea(Me.Handle, PanelMargins)
+            If result <> 0 Then Me.TransparencyKey = System.Drawing.Color.Empty
 
         Catch ex As Exception
             MsgBox("Sistema nepalaiko Aero stiliaus!", vbCritical + vbOKOnly, "Kritinė klaida")

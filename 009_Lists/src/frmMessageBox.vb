@@ -47,9 +47,10 @@ Public Class frmMessageBox
             Margin.Buttomheight = -1
 
 
-            ' The returned HRESULT is not checked. Only an exception, such as a missing
+            ' A failed HRESULT drops the TransparencyKey. Only an exception, such as a missing
             ' dwmapi.dll, reaches the Catch, and that exits the whole application.
             Dim rtnCode As Integer = DwmExtendFrameIntoClientArea(Me.Handle, Margin)
+            If rtnCode <> 0 Then Me.TransparencyKey = Drawing.Color.Empty
         Catch ex As Exception
             MsgBox("Sistema nepalaiko Aero stiliaus!", MsgBoxStyle.Critical, "Kritinė klaida")
             Application.Exit()

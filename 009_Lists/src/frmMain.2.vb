@@ -213,6 +213,7 @@ Partial Public Class frmMain
             frameMargins.TopHeight = -1
             frameMargins.Buttomheight = -1
             Dim retVal As Integer = DwmExtendFrameIntoClientArea(Me.Handle, frameMargins)
+            If retVal <> 0 Then Me.TransparencyKey = Color.Empty
         Catch ex As Exception
             MsgBox("Sistema nepalaiko Aero stiliaus!", MsgBoxStyle.Critical, "Kritinė klaida")
             Application.Exit()

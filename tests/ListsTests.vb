@@ -310,4 +310,25 @@ Public Class ListsTests
         SuDialogu(Of Lists.frmMessageBox)(Sub(d) d.OK_Button.PerformClick(), Sub() Paspausti(f, "mnuObjektas_Pasalinti_Click"))
         Assert.True(Directory.Exists(Path.Combine(Saknis, "TRASH", "S Bendras -=1ae", "O002 Vidaus inžinerinės sistemos -=1ae")))
     End Sub
+
+    <Fact>
+    Public Sub IskirptasKompleksasSuVariantu_SaltinioVariantuNelieka()
+        Dim f = Pagrindinis()
+        Lists.Sarasas.VariantNode(Mazgas(f, "K001"))
+        f.TreeList_Main.FocusedNode = Mazgas(f, "K001")
+        GetType(Lists.frmMain).GetMethod("TreeList_Main_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.TreeList_Main, New KeyEventArgs(Keys.Control Or Keys.X)})
+        Paspausti(f, "mnuKompleksas_iterpti_Click")
+        Assert.Equal(2, Directory.GetDirectories(Saknis, "K001-1 Gyvenamasis namas Vilniuje -=*").Length)
+        Assert.Empty(Directory.GetDirectories(Saknis, "K001 *"))
+    End Sub
+
+    <Fact>
+    Public Sub Suvestine_RodomiJosVariantai()
+        Dim k = Path.Combine(Saknis, "K001 Gyvenamasis namas Vilniuje -=1ae")
+        Directory.CreateDirectory(Path.Combine(k, "suvestine -=1ae"))
+        Directory.CreateDirectory(Path.Combine(k, "suvestine -=2ue"))
+        Dim f = Pagrindinis()
+        Dim s = Mazgas(f, "K001", "Kompleksinė")
+        Assert.Equal({"1", "2"}, {s.GetDisplayText(1), s.GetDisplayText(2)})
+    End Sub
 End Class

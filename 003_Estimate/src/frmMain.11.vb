@@ -101,7 +101,7 @@ Partial Public Class frmMain
         Dim Ws As IWorksheet = WorkbookView1.ActiveWorkbook.ActiveWorksheet
         Dim NewEil As Long = 0
         If Eil >= 0 Then
-            NewEil = Eil
+            NewEil = Eil + 1
             Ws.Cells(Eil, 1).EntireRow.Insert()
         Else
             NewEil = Ws.WindowInfo.RangeSelection.Row + 1

@@ -187,17 +187,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try
@@ -210,17 +210,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try
@@ -233,17 +233,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try
@@ -257,17 +257,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try
@@ -281,17 +281,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try
@@ -304,17 +304,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try
@@ -327,17 +327,17 @@ Partial Public Class frmMain
             Try
                 lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
             Catch ex2 As Exception
-                lRow = 0
+                lRow = -1
             End Try
 
-            While lRow > 0
-                For i = 1 To WB.UsedRange.ColumnCount
+            While lRow >= 0
+                For i = 0 To WB.UsedRange.ColumnCount
                     If InStr(WB.Cells(lRow, i).FormulaR1C1, sReplace) > 0 Then WB.Cells(lRow, i).FormulaR1C1 = Replace(WB.Cells(lRow, i).FormulaR1C1, sReplace, sStr)
                 Next
                 Try
                     lRow = oRc.Find(What:=sReplace, After:=oRc.Cells(0, 0)).Row
                 Catch ex2 As Exception
-                    lRow = 0
+                    lRow = -1
                 End Try
             End While
         End Try

@@ -27,9 +27,9 @@ Partial Public Class frmMain
         With WorkbookView1.ActiveWorksheetWindowInfo.RangeSelection
             ' RangeSelection.Row is zero-based. Adding 1 makes MyStart and MyEnd 1-based row
             ' numbers for the "n:n" range strings, so every Cells() call below subtracts 1 again.
-            ' For zero-based rows 10 to 14, MyStart is 11 and MyEnd is 15.
+            ' For zero-based rows 10 to 14, MyStart is 11 and MyEnd is 16, the row below them.
             MyStart = .Row + 1
-            MyEnd = .Row + .RowCount
+            MyEnd = .Row + .RowCount + 1
         End With
 
         With WorkbookView1.ActiveWorksheet
@@ -40,8 +40,8 @@ Partial Public Class frmMain
                 MyStart -= 1
             Loop
 
-            ' Same rule downwards: MyEnd stops on the first row, from the last selected one on,
-            ' whose marker is not 1 to 999.
+            ' Same rule downwards: MyEnd stops on the first row, from the one below the
+            ' selection on, whose marker is not 1 to 999.
             Do While Val(.Cells(MyEnd - 1, 11).Value) > 0 And Val(.Cells(MyEnd - 1, 11).Value) < 1000
                 MyEnd += 1
             Loop

@@ -284,6 +284,7 @@ skipPozButton:
             End While
             ActiveSheet = Nothing
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical, "Dėmesio!")
             Exit Sub
         Finally
             ChangeMetodics(1)

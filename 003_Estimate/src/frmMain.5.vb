@@ -64,10 +64,10 @@ Partial Public Class frmMain
 
                 WorkbookView1.GetLock()
                 Try
-                    ' The fallback name is built from the current hour, minute and second, each
-                    ' padded to two digits. At 9:05:07 the copy is saved as samata090507.xls in the
-                    ' user's temp folder, again in Excel8 format.
-                    WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Now.ToString("HHmmss") & ".xls", SpreadsheetGear.FileFormat.Excel8)
+                    ' The fallback name is built from the current date and time, each part padded
+                    ' to two digits. On 2024-03-01 at 9:05:07 the copy is saved as
+                    ' samata20240301090507.xls in the user's temp folder, again in Excel8 format.
+                    WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Now.ToString("yyyyMMddHHmmss") & ".xls", SpreadsheetGear.FileFormat.Excel8)
                 Finally
                     WorkbookView1.ReleaseLock()
                 End Try

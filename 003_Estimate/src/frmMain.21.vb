@@ -73,10 +73,13 @@ Partial Public Class frmMain
                 MsgBox("Kažkas netvarkoj su sąmatos direktorija (" & FileIO.FileSystem.GetParentPath(f) &
                    ")! Nedelsiant skambinkite +37060000000", vbCritical, "Dėmesio!")
                 WorkbookView1.GetLock()
-                ' Used when the folder cannot be found. UndoIndex has still advanced, though no
-                ' numbered copy was written.
-                WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Hour(Now) & Minute(Now) & Second(Now) & ".xls", FileFormat.Excel8)
-                WorkbookView1.ReleaseLock()
+                Try
+                    ' Used when the folder cannot be found. UndoIndex has still advanced, though no
+                    ' numbered copy was written.
+                    WorkbookView1.ActiveWorkbook.SaveAs(FileIO.SpecialDirectories.Temp & "\samata" & Now.ToString("yyyyMMddHHmmss") & ".xls", FileFormat.Excel8)
+                Finally
+                    WorkbookView1.ReleaseLock()
+                End Try
             End If
 
         End If

@@ -179,6 +179,24 @@ Public Class EstimateTests
         Assert.Equal(Suma(s + 1), Suma(Eilute("4000-01")), 2)
     End Sub
 
+    ''' <summary>A section formed from the selected item row takes in the item with its resource rows.</summary>
+    <Fact>
+    Public Sub Skyrius_Is_Pazymeto_Ikainio()
+        Atidaryti()
+        Ikainis()
+        Dim i As Integer = Eilute("4000-01") - 4
+        Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value = 10
+        Ws.Cells(i, 0).Select()
+        Atsakant(Sub() Forma.bSection_set.PerformClick(),
+                 Sub(m)
+                     CType(m, myInputMessageBox).ButtonEdit1.Text = "Stogas"
+                     CType(m, myInputMessageBox).SimpleButton1.PerformClick()
+                 End Sub)
+        Assert.Equal(i, Eilute("1000"))
+        Assert.Equal(i + 5, Eilute("1000-01"))
+        Assert.Equal(Suma(i + 1), Suma(Eilute("1000-01")), 2)
+    End Sub
+
     ''' <summary>Feeds the picker's output line for item N7-43 to the main window above the end row, with its companion PRN7-43 after it when asked.</summary>
     Private Shared Sub IterptiIsDB(Optional ByVal suPR As Boolean = False)
         ' A line as InsertFromDB.exe prints it for item N7-43 of the sample price database.
@@ -370,6 +388,17 @@ Public Class EstimateTests
         Assert.True(Eilute("1100-01") < Eilute("4000-01"))
         Assert.Equal(22.8, CDbl(Ws.Cells(Eilute("90"), Ws.Cells("cKiekis").Column).Value), 6)
         Assert.Equal(viso, Suma(Eilute("4000-15")), 2)
+    End Sub
+
+    ''' <summary>Two equipment rows in a row under companion PRN7-43 (its machine row retyped 90) both go to "Įrengimai".</summary>
+    <Fact>
+    Public Sub Du_Irengimai_Is_Eiles_Perkeliami()
+        Atidaryti()
+        IterptiIsDB(True)
+        Ikainis()
+        Ws.Cells(Eilute("72"), Ws.Cells("cPozymis").Column).Value = 90
+        Forma.bSeparateEquipment.PerformClick()
+        Assert.True(Eilute("90") > Eilute("1100"))
     End Sub
 
     <Fact>

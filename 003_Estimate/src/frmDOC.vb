@@ -12,8 +12,6 @@ Imports SautinSoft
 ''' </summary>
 Public Class frmDOC
 
-    Private F29Buhalterine As Boolean
-
     Private Sub bDontShow_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bDontShow.ItemClick
         ' Tag flips between 0 and 1 (the designer sets it to "0"), and the same value picks the
         ' image: 0 is checkbox_no, 1 is checkbox_yes.
@@ -607,10 +605,9 @@ Public Class frmDOC
             ' Sorting brings identical rows together, which SumEqualsF29 needs because it only
             ' merges neighbours.
             If cCurrentRow > .ActiveWorksheet.Cells("cPavadinimas").Row + 1 Then SortF29(.ActiveWorksheet.Cells("cPavadinimas").Row + 1, cCurrentRow - 1)
-            F29Buhalterine = Not gamybine
             ' EndRow is ByRef, so cCurrentRow comes back reduced by the number of merged rows, and
             ' the border below covers only the rows that remain.
-            SumEqualsF29(.ActiveWorksheet.Cells("cPavadinimas").Row + 1, cCurrentRow)
+            SumEqualsF29(.ActiveWorksheet.Cells("cPavadinimas").Row + 1, cCurrentRow, Not gamybine)
 
             cLastRowCol = .ActiveWorksheet.Cells("cPavadinimas").Row
             cLastColumnCol = .ActiveWorksheet.Cells("cLastColumn").Column
@@ -644,8 +641,9 @@ Public Class frmDOC
     ''' Merges each row into the one above when the cKodas, cPavadinimas and cMatoVnt text and the
     ''' cKaina value all match. For example, quantities 3 and 4.5 become one row of 7.5. After a
     ''' delete the next row moves up into CurRow, so the inner loop checks the same position again.
+    ''' The accounting variant (Buhalterine) adds the cVertePagalNorma values too.
     ''' </summary>
-    Sub SumEqualsF29(ByVal StartRow As Long, ByRef EndRow As Long)
+    Sub SumEqualsF29(ByVal StartRow As Long, ByRef EndRow As Long, ByVal Buhalterine As Boolean)
         Dim CurRow As Long = StartRow + 1
         Dim CurentKodas As String
         Dim PreviousKodas As String
@@ -655,7 +653,7 @@ Public Class frmDOC
                 PreviousKodas = .Cells(CurRow - 1, .Cells("cKodas").Column).Text
                 While .Cells(CurRow, .Cells("cKodas").Column).Text = .Cells(CurRow - 1, .Cells("cKodas").Column).Text And .Cells(CurRow, .Cells("cPavadinimas").Column).Text = .Cells(CurRow - 1, .Cells("cPavadinimas").Column).Text And .Cells(CurRow, .Cells("cKaina").Column).Value = .Cells(CurRow - 1, .Cells("cKaina").Column).Value And .Cells(CurRow, .Cells("cMatoVnt").Column).Text = .Cells(CurRow - 1, .Cells("cMatoVnt").Column).Text
                     .Cells(CurRow - 1, .Cells("cKiekisPagalNorma").Column).FormulaR1C1 = .Cells(CurRow - 1, .Cells("cKiekisPagalNorma").Column).Value + .Cells(CurRow, .Cells("cKiekisPagalNorma").Column).Value
-                    If F29Buhalterine Then .Cells(CurRow - 1, .Cells("cVertePagalNorma").Column).FormulaR1C1 = .Cells(CurRow - 1, .Cells("cVertePagalNorma").Column).Value + .Cells(CurRow, .Cells("cVertePagalNorma").Column).Value
+                    If Buhalterine Then .Cells(CurRow - 1, .Cells("cVertePagalNorma").Column).FormulaR1C1 = .Cells(CurRow - 1, .Cells("cVertePagalNorma").Column).Value + .Cells(CurRow, .Cells("cVertePagalNorma").Column).Value
                     .Cells(CurRow, 1).EntireRow.Delete(DeleteShiftDirection.Up)
                     CurentKodas = .Cells(CurRow, .Cells("cKodas").Column).Text
                     PreviousKodas = .Cells(CurRow - 1, .Cells("cKodas").Column).Text

@@ -254,7 +254,6 @@ Partial Module Import
             End While
             reader.Close()
             command.Dispose()
-            connection.Close()
 
             ' Both tags are set only after the whole listing succeeds. On an error they keep their
             ' previous values.
@@ -537,7 +536,6 @@ Partial Module Import
 
             End While
             command.Dispose()
-            connection.Close()
             Console.WriteLine(par & Sdest & " " & kName & " -=1ae")
 
         Catch e As Exception

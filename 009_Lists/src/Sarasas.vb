@@ -1183,7 +1183,7 @@ Module Sarasas
 
                 'Objektinėse sąmatose negali būt tarpinio lygio variantų
                 nData = K.TreeList.AppendNode(New Object() {tName}, K, FolderNです & "|" & j)
-                ShowVariants_DEVX(nData, Path, Split(Split(FolderNです, IO.Path.DirectorySeparatorChar)(UBound(Split(FolderNです, IO.Path.DirectorySeparatorChar))), " -=")(0), ActiveVariant)
+                ShowVariants_DEVX(nData, Path, Split(IO.Path.GetFileName(FolderNです), " -=")(0), ActiveVariant)
                 ' Only a folder named "suvestine" in lower case skips loading children. This test
                 ' is case-sensitive, unlike the title check above.
                 If strBeforeSlash = "suvestine" Then
@@ -1254,7 +1254,7 @@ Module Sarasas
                     If Name <> "" Then tName = Split(strNodeName, " ")(0) & " " & Name Else tName = strNodeName
 
                     nData = O.TreeList.AppendNode(New Object() {tName}, O, itemPath & "|" & sTypeCode & "|" & i)
-                    ShowVariants_DEVX(nData, path, Split(Split(itemPath, IO.Path.DirectorySeparatorChar)(UBound(Split(itemPath, IO.Path.DirectorySeparatorChar))), " -=")(0), ActiveVariant)
+                    ShowVariants_DEVX(nData, path, Split(IO.Path.GetFileName(itemPath), " -=")(0), ActiveVariant)
                     Dim tDeltaS = Now.Subtract(dtStart)
                     _timerS += CLng(tDeltaS.TotalMilliseconds)
                     Dim ButThereAreAktai = LoadAktai_DEVX(nData)

@@ -41,12 +41,13 @@ Public Class myYesNoBox
   Public Function MyYesNoBox(ByVal Title As String, ByVal Message As String, Optional ByVal Comment As String = "") As Boolean
     Label1.Text = Message
     Label1.AutoSize = False
-    ' Fixed at 70 high and as wide as the hidden note (419), so a long message wraps instead of
+    ' Fixed at 70 high and as wide as the note label (419), so a long message wraps instead of
     ' widening.
     Label1.Height = 70
     Label1.Width = Label2.Width
     Me.Text = Title
-    Label2.Visible = False
+    Label2.Text = Comment
+    Label2.Visible = (Comment <> "")
     Me.ShowDialog()
     ' Tag is set to 1 only by the Taip click; closing by Ne or the window leaves it unset, giving
     ' False.

@@ -74,7 +74,8 @@ Public Class myInputMessageBox
     Label1.Height = 70
     Label1.Width = Label2.Width
     Me.Text = Title
-    Label2.Visible = False
+    Label2.Text = Comment
+    Label2.Visible = (Comment <> "")
     ButtonEdit1.Visible = False
     CheckEdit1.Visible = False
     Label2.Top = CheckEdit1.Top

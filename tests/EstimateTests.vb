@@ -223,12 +223,19 @@ Public Class EstimateTests
         Assert.Equal(Suma(i), Suma(r), 2)
     End Sub
 
-    ''' <summary>"Perskaičiuoti" on a new estimate with an item from the database: the totals keep the item's sum.</summary>
+    ''' <summary>"Perskaičiuoti" on a new estimate with an item from the database: its prompt shows its note, and the
+    ''' totals keep the item's sum.</summary>
     <Fact>
     Public Sub Perskaiciavimas_Naujoje_Samatoje()
         Atidaryti()
         IterptiIsDB()
-        Atsakant(Sub() Forma.BarButtonItem15.PerformClick(), Sub(m) CType(m, myInputMessageBox).SimpleButton1.PerformClick())
+        Dim pastaba As String = ""
+        Atsakant(Sub() Forma.BarButtonItem15.PerformClick(),
+                 Sub(m)
+                     If CType(m, myInputMessageBox).Label2.Visible Then pastaba = CType(m, myInputMessageBox).Label2.Text
+                     CType(m, myInputMessageBox).SimpleButton1.PerformClick()
+                 End Sub)
+        Assert.Equal("Pasikeitus skaičiavimo metodikai, gali pasikeisti sumos", pastaba)
         Assert.Equal(102.9, Suma(Eilute("4000-01")), 2)
     End Sub
 

@@ -224,7 +224,7 @@ Module GatherData
 
                 With osheet.Range(osheet.Cells(para, osheet.Cells("cEilNr").Column).Address & ":" & osheet.Cells(para, osheet.Cells("cViso").Column).Address)
                     .Borders.Color = Color.LightGray
-                    .Borders.LineStyle = CType(6, LineStyle)
+                    .Borders.LineStyle = LineStyle.Continuous
                 End With
                 With osheet.Range(osheet.Cells(para, osheet.Cells("cPavadinimas").Column).Address & ":" & osheet.Cells(para, osheet.Cells("cViso").Column).Address)
                     .HorizontalAlignment = HAlign.General

@@ -259,7 +259,6 @@ Partial Public Class frmMain
         ' the marker, the string is returned unchanged.
         If InStr(s, "... -=") > 0 Then
             Dim SplitStr() As String = Split(s, "... -=")
-            Dim NewName As String = Microsoft.VisualBasic.Left(SplitStr(0), Int(Len(SplitStr(0)) / 2)) & "... -=" & SplitStr(1)
             Return Microsoft.VisualBasic.Left(SplitStr(0), Int(Len(SplitStr(0)) / 2)) & "... -=" & SplitStr(1)
         Else
             Return s

@@ -35,12 +35,12 @@ Public Shared Function DwmExtendFrameIntoClientArea(ByVal hWnd As IntPtr, ByRef 
             With Me
                 ' Height is scaled by AutoScaleDimensions.Height/100 rounded to one decimal; 120
                 ' gives 1.2, so 485 becomes 582 and 369 becomes 443.
-                .Height = CInt(Math.Round(485 * Math.Round(AutoScaleDimensions.Height / 100, 1)))
+                .Height = CInt(Math.Round(MaximizedHeight * Math.Round(AutoScaleDimensions.Height / 100, 1)))
             End With
             Button3.Text = "Mažiau..."
         Else
             With Me
-                .Height = CInt(Math.Round(369 * Math.Round(AutoScaleDimensions.Height / 100, 1)))
+                .Height = CInt(Math.Round(MinimizedHeight * Math.Round(AutoScaleDimensions.Height / 100, 1)))
             End With
         End If
 
@@ -49,16 +49,16 @@ Public Shared Function DwmExtendFrameIntoClientArea(ByVal hWnd As IntPtr, ByRef 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' Taller than the scaled collapsed height means expanded; the new state goes to
         ' My.Settings.
-        If Me.Height > 369 * Math.Round(AutoScaleDimensions.Height / 100, 1) Then
+        If Me.Height > MinimizedHeight * Math.Round(AutoScaleDimensions.Height / 100, 1) Then
             With Me
-                .Height = CInt(Math.Round(369 * Math.Round(AutoScaleDimensions.Height / 100, 1)))
+                .Height = CInt(Math.Round(MinimizedHeight * Math.Round(AutoScaleDimensions.Height / 100, 1)))
             End With
             Button3.Text = "Daugiau..."
             My.Settings.Aktas_daugiau = False
         Else
 
             With Me
-                .Height = CInt(Math.Round(485 * Math.Round(AutoScaleDimensions.Height / 100, 1)))
+                .Height = CInt(Math.Round(MaximizedHeight * Math.Round(AutoScaleDimensions.Height / 100, 1)))
             End With
             Button3.Text = "Mažiau..."
             My.Settings.Aktas_daugiau = True

@@ -33,23 +33,23 @@ ByRef pMarinset As MARGINS) As Integer
         If My.Settings.Kompleksas_daugiau = True Then
             ' The height is scaled by the form's AutoScaleDimensions. For example, with a value of
             ' 96, 340 becomes 326.4 and is stored as 326.
-            Me.Height = 340 * Me.AutoScaleDimensions.Height / 100
+            Me.Height = MaximizedHeight * Me.AutoScaleDimensions.Height / 100
             Button3.Text = "Mažiau..."
         Else
-            Me.Height = 154 * Me.AutoScaleDimensions.Height / 100
+            Me.Height = MinimizedHeight * Me.AutoScaleDimensions.Height / 100
         End If
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' This recomputes the collapsed height the same way, so any larger height counts as
         ' expanded.
-        If Me.Height > Math.Round(154 * Me.AutoScaleDimensions.Height / 100, 0) Then
-            Me.Height = 154 * Me.AutoScaleDimensions.Height / 100
+        If Me.Height > Math.Round(MinimizedHeight * Me.AutoScaleDimensions.Height / 100, 0) Then
+            Me.Height = MinimizedHeight * Me.AutoScaleDimensions.Height / 100
             Button3.Text = "Daugiau..."
             ' The state is saved so Load reopens the form at the same size.
             My.Settings.Kompleksas_daugiau = False
         Else
-            Me.Height = 340 * Me.AutoScaleDimensions.Height / 100
+            Me.Height = MaximizedHeight * Me.AutoScaleDimensions.Height / 100
             Button3.Text = "Mažiau..."
             My.Settings.Kompleksas_daugiau = True
         End If

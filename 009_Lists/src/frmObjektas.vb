@@ -40,22 +40,22 @@ Public Class frmObjektas
         If My.Settings.Objektas_daugiau = True Then
             ' Scales by AutoScaleDimensions.Height / 100; at a height of 96 this gives 275 * 0.96
             ' = 264 pixels.
-            Me.Height = 275 * Me.AutoScaleDimensions.Height / 100
+            Me.Height = MaximizedHeight * Me.AutoScaleDimensions.Height / 100
             Button3.Text = "Mažiau..."
         Else
-            Me.Height = 154 * Me.AutoScaleDimensions.Height / 100
+            Me.Height = MinimizedHeight * Me.AutoScaleDimensions.Height / 100
         End If
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' Height is an integer, so the rounded collapsed height is what a collapsed form actually
         ' has; anything taller counts as expanded.
-        If Me.Height > Math.Round(154 * Me.AutoScaleDimensions.Height / 100, 0) Then
-            Me.Height = 154 * Me.AutoScaleDimensions.Height / 100
+        If Me.Height > Math.Round(MinimizedHeight * Me.AutoScaleDimensions.Height / 100, 0) Then
+            Me.Height = MinimizedHeight * Me.AutoScaleDimensions.Height / 100
             Button3.Text = "Daugiau..."
             My.Settings.Objektas_daugiau = False
         Else
-            Me.Height = 275 * Me.AutoScaleDimensions.Height / 100
+            Me.Height = MaximizedHeight * Me.AutoScaleDimensions.Height / 100
             Button3.Text = "Mažiau..."
             My.Settings.Objektas_daugiau = True
 

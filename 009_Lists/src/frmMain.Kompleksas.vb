@@ -93,9 +93,9 @@ Partial Public Class frmMain
                 ' Names over 50 characters are shown as the first 50 plus "...", and the full text
                 ' goes to the sixth line. A 60-character name shows 53 characters on the node,
                 ' while the file keeps all 60.
-                If Len(.TextBox2.Text) > 50 Then
+                If Len(.TextBox2.Text) > Sarasas.MaxNameLen Then
                     MsgString = .TextBox2.Text
-                    .TextBox2.Text = Microsoft.VisualBasic.Left(.TextBox2.Text, 50) & "..."
+                    .TextBox2.Text = Microsoft.VisualBasic.Left(.TextBox2.Text, Sarasas.MaxNameLen) & "..."
                 Else
                     MsgString = ""
                 End If

@@ -223,9 +223,9 @@ Partial Public Class frmMain
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Names over 50 characters show in the tree as the first 50 plus "...". The full
                 ' name is saved as the fourth line of properties.dat.
-                If Len(.TextBox2.Text) > 50 Then
+                If Len(.TextBox2.Text) > Sarasas.MaxNameLen Then
                     strObjNot = .TextBox2.Text
-                    .TextBox2.Text = Strings.Left(.TextBox2.Text, 50) & "..."
+                    .TextBox2.Text = Strings.Left(.TextBox2.Text, Sarasas.MaxNameLen) & "..."
                 Else
                     strObjNot = ""
                 End If

@@ -53,9 +53,9 @@ Partial Public Class frmMain
             End If
 
             If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                If Len(.TextBox2.Text) > 50 Then
+                If Len(.TextBox2.Text) > Sarasas.MaxNameLen Then
                     ValueTMP = .TextBox2.Text
-                    .TextBox2.Text = Strings.Left(.TextBox2.Text, 50) & "..."
+                    .TextBox2.Text = Strings.Left(.TextBox2.Text, Sarasas.MaxNameLen) & "..."
                 Else
                     ValueTMP = ""
                 End If

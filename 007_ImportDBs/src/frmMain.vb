@@ -107,8 +107,8 @@ Public Class frmMain
         For Each row As DataRow In SchemaTable.Rows
             flda.Add(CStr(row("Column_Name")))
             fldt.Add(CStr(row("DATA_TYPE")))
-            fld1 = CStr(fld1 & ",""" & row("Column_Name") & """")
-            flds = CStr(flds & ",:" & row("Column_Name"))
+            fld1 = fld1 & ",""" & row("Column_Name") & """"
+            flds = flds & ",:" & row("Column_Name")
         Next
         ' Drops the leading comma. For columns A and B this gives "A","B" and :A,:B, in the same
         ' order as flda and fldt.

@@ -62,7 +62,7 @@ Partial Public Class frmMain
             Dim first As Boolean = True
             ' Only subfolders ending in " -=" plus three characters with "a" in the middle are
             ' read. Folders without samata.xls are skipped and do not use up the first call.
-            Dim Dirs As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(EstimateToLoad, CType(FileIO.SearchOption.SearchTopLevelOnly, FileIO.SearchOption), "* -=?a?")
+            Dim Dirs As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(EstimateToLoad, FileIO.SearchOption.SearchTopLevelOnly, "* -=?a?")
             If Dirs.Count > 0 Then
                 For Each Dr As String In Dirs
                     If FileIO.FileSystem.FileExists(Dr & "\samata.xls") Then
@@ -123,9 +123,9 @@ Partial Public Class frmMain
             Try
                 ' Two levels are read: object folders, then their estimate folders. The same name
                 ' pattern applies at both levels.
-                For Each Ds As String In My.Computer.FileSystem.GetDirectories(EstimateToLoad, CType(FileIO.SearchOption.SearchTopLevelOnly, FileIO.SearchOption), "* -=?a?")
+                For Each Ds As String In My.Computer.FileSystem.GetDirectories(EstimateToLoad, FileIO.SearchOption.SearchTopLevelOnly, "* -=?a?")
 
-                    Dim SubDirs As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(Ds, CType(FileIO.SearchOption.SearchTopLevelOnly, FileIO.SearchOption), "* -=?a?")
+                    Dim SubDirs As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(Ds, FileIO.SearchOption.SearchTopLevelOnly, "* -=?a?")
                     If SubDirs.Count > 0 Then
                         For Each Dr As String In SubDirs
                             If FileIO.FileSystem.FileExists(Dr & "\samata.xls") Then

@@ -483,9 +483,7 @@ Partial Public Class frmMain
         ' Create the object that represents the contents of the page.
         Dim print_range As SpreadsheetGear.IRange = workbook.ActiveWorksheet.Range(workbook.ActiveWorksheet.PageSetup.PrintArea)
         printables.Add(print_range)
-        Dim WBP As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(printables)
-
-        Return WBP
+        Return New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(printables)
     End Function
 
 End Class

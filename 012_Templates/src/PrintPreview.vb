@@ -273,9 +273,7 @@ Public Class PrintPreview
         ' address.
         Dim usedRange As IRange = workbook.ActiveWorksheet.Range(workbook.ActiveWorksheet.PageSetup.PrintArea)
         pl.Add(usedRange)
-        Dim pdoc As New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(pl)
-
-        Return pdoc
+        Return New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(pl)
 
     End Function
 End Class

@@ -200,7 +200,7 @@ Partial Public Class frmMain
             frmDOC.WorkbookView1.GetLock()
             tSheet.WorkbookSet.GetLock()
             DocumentReady = False
-            Dim txteee As String = ""
+            Dim sPozymis As String = ""
             ' Rows are inserted below the cPavadinimas row, which pushes the template rows under
             ' it down.
             Dim rowCounter As Long = tSheet.Cells("cPavadinimas").Row
@@ -212,21 +212,21 @@ Partial Public Class frmMain
                                                                     Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
                 If esRow <> 10 Then
                     For IRd As Long = .Cells("cPozymis").Row + 1 To esRow
-                        txteee = .Cells(IRd, .Cells("cPozymis").Column).Text
+                        sPozymis = .Cells(IRd, .Cells("cPozymis").Column).Text
                         SctRowA = IRd
                         ' A blank cPozymis starts a position. Its own row gives the code, name,
                         ' unit, amount and number, and the rows after it give the sums.
-                        If Trim(txteee) = "" Then
+                        If Trim(sPozymis) = "" Then
                             DarboKaina = 0
                             DarboJega = 0
                             DarboPapildoma = 0
                             DarboPerskaciavimas = 0
                             IRd = IRd + 1
-                            txteee = .Cells(IRd, .Cells("cPozymis").Column).Text
+                            sPozymis = .Cells(IRd, .Cells("cPozymis").Column).Text
                             ' Resource lines carry a marker whose Val is 1 to 19. Val reads only
                             ' the leading digits, so "4000-01" gives 4000 and ends this loop at
                             ' esRow at the latest.
-                            Do While Val(txteee) > 0 And Val(txteee) < 20
+                            Do While Val(sPozymis) > 0 And Val(sPozymis) < 20
                                 DarboKaina = DarboKaina + .Cells(IRd, .Cells("cKiekis").Column).Value
                                 DarboJega = DarboJega + .Cells(IRd, .Cells("cDarbas").Column).Value
                                 ' Holds the first resource line's cKaina. Once another line
@@ -239,7 +239,7 @@ Partial Public Class frmMain
                                 ' same rule as cKaina.
                                 If DarboPerskaciavimas = 0 Then DarboPerskaciavimas = MyCDbl(Microsoft.VisualBasic.Right(.Cells(IRd, .Cells("cKodas").Column).Text, 3)) / 100 Else DarboPerskaciavimas = -1 * Math.Abs(DarboPerskaciavimas)
                                 IRd = IRd + 1
-                                txteee = .Cells(IRd, .Cells("cPozymis").Column).Text
+                                sPozymis = .Cells(IRd, .Cells("cPozymis").Column).Text
                             Loop
                             ' Positions with no cDarbas total are not written.
                             If DarboJega > 0 Then
@@ -263,7 +263,7 @@ Partial Public Class frmMain
                         Else
                             ' Section markers are 1000 to 1999 and are copied only when
                             ' checkSkyriai.Tag is 1.
-                            If Val(txteee) >= 1000 And Val(txteee) < 2000 And skyriaisBool Then
+                            If Val(sPozymis) >= 1000 And Val(sPozymis) < 2000 And skyriaisBool Then
                                 rowCounter = rowCounter + 1
                                 tSheet.Cells(rowCounter, 1).EntireRow.Insert()
                                 tSheet.Cells(rowCounter, tSheet.Cells("cPavadinimas").Column).FormulaR1C1 = .Cells(IRd, .Cells("cPavadinimas").Column).Text
@@ -272,7 +272,7 @@ Partial Public Class frmMain
                                 tSheet.Cells(rowCounter, tSheet.Cells("LastCol").Column).FormulaR1C1 = IRd
                                 ' A marker without "-" opens a section and one with "-" closes it
                                 ' with a subtotal, so headings and closings must come in pairs.
-                                If InStr(txteee, "-") = 0 Then
+                                If InStr(sPozymis, "-") = 0 Then
                                     AmountFirstCell = rowCounter
 
                                     ' Inside this With the leading dot still means the source
@@ -335,17 +335,17 @@ Partial Public Class frmMain
 
                 ' Rows 4000-02, 4000-03 and 4000-04 supply the cMedziagos, cMechanizmai and
                 ' cDarbas values. With Whole matching, a placeholder must be the entire cell text.
-                Dim r1 As Long = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address). _
+                Dim medziagosRow As Long = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address). _
                                                                     Find("4000-02", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
-                tSheet.UsedRange.Replace("@PMedV", CStr(.Cells(r1, .Cells("cMedziagos").Column).Value), LookAt.Whole, SearchOrder.ByRows, False)
+                tSheet.UsedRange.Replace("@PMedV", CStr(.Cells(medziagosRow, .Cells("cMedziagos").Column).Value), LookAt.Whole, SearchOrder.ByRows, False)
 
-                Dim r2 As Long = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address). _
+                Dim mechanizmaiRow As Long = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address). _
                                                                     Find("4000-03", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
-                tSheet.UsedRange.Replace("@PMechV", CStr(.Cells(r2, .Cells("cMechanizmai").Column).Value), LookAt.Whole, SearchOrder.ByRows, False)
+                tSheet.UsedRange.Replace("@PMechV", CStr(.Cells(mechanizmaiRow, .Cells("cMechanizmai").Column).Value), LookAt.Whole, SearchOrder.ByRows, False)
 
-                Dim r3 As Long = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address). _
+                Dim darbasRow As Long = .Range(.Cells("cPozymis").Address & ":" & .Cells("cPozymis").Offset(.UsedRange.RowCount, 0).Address). _
                                                                     Find("4000-04", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
-                tSheet.UsedRange.Replace("@PDarbV", CStr(.Cells(r3, .Cells("cDarbas").Column).Value), LookAt.Whole, SearchOrder.ByRows, False)
+                tSheet.UsedRange.Replace("@PDarbV", CStr(.Cells(darbasRow, .Cells("cDarbas").Column).Value), LookAt.Whole, SearchOrder.ByRows, False)
 
                 ' Cells(0, 0) is the first cell of the KainuLygis range. Part matching lets this
                 ' placeholder sit inside longer text.

@@ -335,16 +335,16 @@ Partial Module GatherData
             ' The range ends three rows up, at the last act row or at the estimate row itself, so
             ' the completed and remaining rows are left out here.
             With wsh01.Range(wsh01.Cells(_atld_eil, wsh01.Cells("cEilNr").Column).Address & ":" & wsh01.Cells(atld_eil - 3, wsh01.Cells("cIsViso").Column).Address)
-                .Borders.Color = System.Drawing.Color.LightGray : .Borders.LineStyle = CType(6, SpreadsheetGear.LineStyle) : .Font.Bold = False : End With
+                .Borders.Color = System.Drawing.Color.LightGray : .Borders.LineStyle = SpreadsheetGear.LineStyle.Continuous : .Font.Bold = False : End With
 
             With wsh01.Range(wsh01.Cells(_atld_eil, wsh01.Cells("cDarbas").Column).Address & ":" & wsh01.Cells(atld_eil - 1, wsh01.Cells("cIsViso").Column).Address)
-                .Borders.Color = System.Drawing.Color.LightGray : .Borders.LineStyle = CType(6, SpreadsheetGear.LineStyle) : .Font.Bold = False : End With
+                .Borders.Color = System.Drawing.Color.LightGray : .Borders.LineStyle = SpreadsheetGear.LineStyle.Continuous : .Font.Bold = False : End With
 
 
             ' This runs after the grey borders are set above, so this border setting on the cEilNr
             ' cells is the one that stays.
             With wsh01.Range(wsh01.Cells(_atld_eil, wsh01.Cells("cEilNr").Column).Address & ":" & wsh01.Cells(atld_eil - 3, wsh01.Cells("cEilNr").Column).Address)
-                .Borders.Item(CType(6, BordersIndex)).LineStyle = CType(0, SpreadsheetGear.LineStyle) : End With
+                .Borders.Item(BordersIndex.InsideHorizontal).LineStyle = SpreadsheetGear.LineStyle.None : End With
 
             wsh01 = Nothing
 

@@ -92,7 +92,7 @@ Public Class frmDOC_F3etc
     Sub Export_ExcelXML(ByVal FileName As String)
         Try
             WorkbookView1.GetLock()
-            WorkbookView1.ActiveWorkbook.SaveAs(FileName, CType(2, SpreadsheetGear.FileFormat))
+            WorkbookView1.ActiveWorkbook.SaveAs(FileName, SpreadsheetGear.FileFormat.OpenXMLWorkbook)
         Catch ex As System.Exception
             MsgBox("Klaida saugant Excel XML formatu: " & ex.Message)
         Finally

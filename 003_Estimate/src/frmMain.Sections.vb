@@ -20,7 +20,7 @@ Partial Public Class frmMain
             .VerticalAlignment = VAlign.Bottom
         End With
         With w.Cells(StartRow - 1, 7)
-            .FormulaR1C1 = CStr(MatoVienetai)
+            .FormulaR1C1 = MatoVienetai
             .HorizontalAlignment = HAlign.General
             .VerticalAlignment = VAlign.Bottom
         End With

@@ -134,13 +134,13 @@ Partial Module PrintForms
                         ' With ZeroSums item 0 checked, unmarked rows whose sum evaluates to 0 are
                         ' skipped. Val turns non-numeric text into 0, so such rows are skipped
                         ' too.
-                        If (CType(PrintForms_parameters.Rows2, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked And (((CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked) And (Not it = 0)) Or (CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Unchecked))) Then
+                        If (PrintForms_parameters.Rows2.Items(0).CheckState = CheckState.Checked And (((PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Checked) And (Not it = 0)) Or (PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Unchecked))) Then
                             dr = dr + 1
                             CopyRow(frmMain.WorkbookView1.ActiveWorksheet, eil, oView.ActiveWorksheet, dr, israsyti)
                             eU = dr
                             ' This clears bold on row dr + 1, the next target row, not on the row
                             ' just copied.
-                            If CType(PrintForms_parameters.Bolds, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked Then oView.ActiveWorksheet.Range(dr + 1 & ":" & dr + 1).Font.Bold = False
+                            If PrintForms_parameters.Bolds.Items(0).CheckState = CheckState.Checked Then oView.ActiveWorksheet.Range(dr + 1 & ":" & dr + 1).Font.Bold = False
 
                             If PrintForms_parameters.RadioGroup1.SelectedIndex = 1 Then
                                 Dim sal As String = oView.ActiveWorksheet.Cells(dr, t_cKodas.Column).Text
@@ -163,7 +163,7 @@ Partial Module PrintForms
                         End If
                     ElseIf Val(kam) > 0 And Val(kam) < 20 Then
                         'salyga ar Irasyti skyriu - jei langelis nera tuscias
-                        If CType(PrintForms_parameters.Rows1, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked And (CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Unchecked) Then
+                        If PrintForms_parameters.Rows1.Items(0).CheckState = CheckState.Checked And (PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Unchecked) Then
                             ' Markers 1–19 copy when Rows1 item 0 is checked, under the same
                             ' zero-sum rule as unmarked rows.
                             dr = dr + 1
@@ -172,21 +172,21 @@ Partial Module PrintForms
 
                     ElseIf Val(kam) >= 20 And Val(kam) < 70 Then
                         'salyga ar irasyti skiltis jei  ir nebuveo kategorijos irasymo
-                        If CType(PrintForms_parameters.Rows1, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked And (CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Unchecked) Then
+                        If PrintForms_parameters.Rows1.Items(1).CheckState = CheckState.Checked And (PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Unchecked) Then
                             ' Markers 20–69 are governed by Rows1 item 1.
                             dr = dr + 1
                             CopyRow(frmMain.WorkbookView1.ActiveWorksheet, eil, oView.ActiveWorksheet, dr, israsyti)
                         End If
                     ElseIf Val(kam) >= 70 And Val(kam) < 90 Then
                         'salyga ar irasyti kolona
-                        If CType(PrintForms_parameters.Rows1, DevExpress.XtraEditors.CheckedListBoxControl).Items(2).CheckState = CheckState.Checked And (CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Unchecked) Then
+                        If PrintForms_parameters.Rows1.Items(2).CheckState = CheckState.Checked And (PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Unchecked) Then
                             ' Markers 70–89 are governed by Rows1 item 2.
                             dr = dr + 1
                             CopyRow(frmMain.WorkbookView1.ActiveWorksheet, eil, oView.ActiveWorksheet, dr, israsyti)
                         End If
                     ElseIf Val(kam) >= 90 And Val(kam) < 100 Then
                         'salyga ar irasyti eiluciu grupe
-                        If CType(PrintForms_parameters.Rows1, DevExpress.XtraEditors.CheckedListBoxControl).Items(3).CheckState = CheckState.Checked And (CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState = CheckState.Unchecked) Then
+                        If PrintForms_parameters.Rows1.Items(3).CheckState = CheckState.Checked And (PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Checked And (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value <> 0) Or PrintForms_parameters.ZeroSums.Items(0).CheckState = CheckState.Unchecked) Then
                             ' Markers 90–99 are governed by Rows1 item 3.
                             dr = dr + 1
                             CopyRow(frmMain.WorkbookView1.ActiveWorksheet, eil, oView.ActiveWorksheet, dr, israsyti)
@@ -195,16 +195,16 @@ Partial Module PrintForms
                         ' last copied unmarked row, whether or not this group row was copied
                         ' itself. Repeated group rows keep accumulating into the same cell.
                         If eU > 0 Then oView.ActiveWorksheet.Cells("AA" & eU).FormulaR1C1 = oView.ActiveWorksheet.Cells("AA" & eU).Value + frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cMedziagos.Column).Value
-                    ElseIf kam = PrintForms_parameters.SuPozymiu_value.Text And CType(PrintForms_parameters.Rows1, DevExpress.XtraEditors.CheckedListBoxControl).Items(4).CheckState = CheckState.Checked Then
+                    ElseIf kam = PrintForms_parameters.SuPozymiu_value.Text And PrintForms_parameters.Rows1.Items(4).CheckState = CheckState.Checked Then
                         'salyga ar irasyti su pozymiu
                         dr = dr + 1
                         ' Reached only when the marker text equals SuPozymiu_value and no 1–99
                         ' range matched first. No zero-sum check applies here.
                         CopyRow(frmMain.WorkbookView1.ActiveWorksheet, eil, oView.ActiveWorksheet, dr, israsyti)
 
-                    ElseIf (Val(kam) >= 1000 And Val(kam) < 3000) And CType(PrintForms_parameters.Rows2, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked Then
+                    ElseIf (Val(kam) >= 1000 And Val(kam) < 3000) And PrintForms_parameters.Rows2.Items(1).CheckState = CheckState.Checked Then
                         'salyga ar irasyti eilute
-                        If InStr(kam, "-") > 0 AndAlso CType(PrintForms_parameters.ZeroSums, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked AndAlso (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value = 0) Then
+                        If InStr(kam, "-") > 0 AndAlso PrintForms_parameters.ZeroSums.Items(1).CheckState = CheckState.Checked AndAlso (frmMain.WorkbookView1.ActiveWorksheet.Cells(eil, o_cSuma.Column).Value = 0) Then
                             ' A dashed marker with a zero sum, when ZeroSums item 1 is checked, is
                             ' not copied. Instead it deletes the row last recorded for its band:
                             ' PozEil for 1000–1999, PozEil3 for 2000–2999. The delete shifts the
@@ -227,10 +227,10 @@ Partial Module PrintForms
                             End If
 
                             CopyRow(frmMain.WorkbookView1.ActiveWorksheet, eil, oView.ActiveWorksheet, dr, israsyti)
-                            If CType(PrintForms_parameters.Bolds, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState = CheckState.Checked Then oView.ActiveWorksheet.Range(dr + 1 & ":" & dr + 1).Font.Bold = False
+                            If PrintForms_parameters.Bolds.Items(1).CheckState = CheckState.Checked Then oView.ActiveWorksheet.Range(dr + 1 & ":" & dr + 1).Font.Bold = False
 
                         End If
-                    ElseIf (Val(kam) >= 3000 And Val(kam) < 4000) And CType(PrintForms_parameters.Rows2, DevExpress.XtraEditors.CheckedListBoxControl).Items(2).CheckState = CheckState.Checked Then
+                    ElseIf (Val(kam) >= 3000 And Val(kam) < 4000) And PrintForms_parameters.Rows2.Items(2).CheckState = CheckState.Checked Then
                         'salyga ar irasyti eilute
                         dr = dr + 1
                         ' Markers 3000–3999 are copied regardless of their sum. Markers outside
@@ -433,68 +433,68 @@ Partial Module PrintForms
                     ' Each column check box has three states. Unchecked (0) hides the column.
                     ' Checked (1) shows it. Indeterminate (2) also converts to True, so the column
                     ' stays visible, but its cells below the header are cleared on the next line.
-                    oView.ActiveWorksheet.Cells("cEilNr").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(0).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cEilNr").Column, endrow2, oView.ActiveWorksheet.Cells("cEilNr").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cEilNr").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(0).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(0).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cEilNr").Column, endrow2, oView.ActiveWorksheet.Cells("cEilNr").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
 
                 Try
-                    oView.ActiveWorksheet.Cells("cPavadinimas").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(1).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cPavadinimas").Column, endrow2, oView.ActiveWorksheet.Cells("cPavadinimas").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cPavadinimas").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(1).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(1).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cPavadinimas").Column, endrow2, oView.ActiveWorksheet.Cells("cPavadinimas").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
                 Try
-                    oView.ActiveWorksheet.Cells("cKodas").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(2).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(2).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cKodas").Column, endrow2, oView.ActiveWorksheet.Cells("cKodas").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cKodas").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(2).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(2).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cKodas").Column, endrow2, oView.ActiveWorksheet.Cells("cKodas").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
                 Try
-                    oView.ActiveWorksheet.Cells("cMatoVnt").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(3).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(3).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cMatoVnt").Column, endrow2, oView.ActiveWorksheet.Cells("cMatoVnt").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cMatoVnt").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(3).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(3).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cMatoVnt").Column, endrow2, oView.ActiveWorksheet.Cells("cMatoVnt").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
                 Try
-                    oView.ActiveWorksheet.Cells("cNorma").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(4).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(4).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cNorma").Column, endrow2, oView.ActiveWorksheet.Cells("cNorma").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cNorma").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(4).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(4).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cNorma").Column, endrow2, oView.ActiveWorksheet.Cells("cNorma").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
                 Try
-                    oView.ActiveWorksheet.Cells("cKaina").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(5).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(5).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cKaina").Column, endrow2, oView.ActiveWorksheet.Cells("cKaina").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cKaina").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(5).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(5).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cKaina").Column, endrow2, oView.ActiveWorksheet.Cells("cKaina").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
                 Try
-                    oView.ActiveWorksheet.Cells("cKiekis").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(6).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(6).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cKiekis").Column, endrow2, oView.ActiveWorksheet.Cells("cKiekis").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cKiekis").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(6).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(6).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cKiekis").Column, endrow2, oView.ActiveWorksheet.Cells("cKiekis").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
 
                 Try
-                    oView.ActiveWorksheet.Cells("cSuma").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(7).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(7).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cSuma").Column, endrow2, oView.ActiveWorksheet.Cells("cSuma").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cSuma").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(7).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(7).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cSuma").Column, endrow2, oView.ActiveWorksheet.Cells("cSuma").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
                 Try
-                    oView.ActiveWorksheet.Cells("cDarbas").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(8).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(8).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cDarbas").Column, endrow2, oView.ActiveWorksheet.Cells("cDarbas").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cDarbas").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(8).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(8).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cDarbas").Column, endrow2, oView.ActiveWorksheet.Cells("cDarbas").Column).ClearContents()
                 Catch ex As Exception
                 End Try
                 Try
-                    oView.ActiveWorksheet.Cells("cMedziagos").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(9).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(9).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cMedziagos").Column, endrow2, oView.ActiveWorksheet.Cells("cMedziagos").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cMedziagos").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(9).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(9).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cMedziagos").Column, endrow2, oView.ActiveWorksheet.Cells("cMedziagos").Column).ClearContents()
                 Catch ex As Exception
                 End Try
                 Try
-                    oView.ActiveWorksheet.Cells("cMechanizmai").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(10).CheckState)
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(10).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cMechanizmai").Column, endrow2, oView.ActiveWorksheet.Cells("cMechanizmai").Column).ClearContents()
+                    oView.ActiveWorksheet.Cells("cMechanizmai").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(10).CheckState)
+                    If Val(PrintForms_parameters.Columns.Items(10).CheckState) = 2 Then oView.ActiveWorksheet.Range(endcollumn, oView.ActiveWorksheet.Cells("cMechanizmai").Column, endrow2, oView.ActiveWorksheet.Cells("cMechanizmai").Column).ClearContents()
                 Catch ex As Exception
                 End Try
 
@@ -534,7 +534,7 @@ Partial Module PrintForms
 
                     ' The header sum is copied only when the cSuma column is not set to the
                     ' cleared (indeterminate) state.
-                    If Val(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(7).CheckState) <> 2 Then
+                    If Val(PrintForms_parameters.Columns.Items(7).CheckState) <> 2 Then
                         .Cells("SumaAntrasteje").FormulaR1C1 = frmMain.WorkbookView1.ActiveWorksheet.Cells("SumaAntrasteje").Text
                     End If
 
@@ -585,7 +585,7 @@ Partial Module PrintForms
 
                     ' Re-applied as the last column change before the preview, after FitWidth has
                     ' run on cSuma.
-                    oView.ActiveWorksheet.Cells("cSuma").EntireColumn.Hidden = Not CBool(CType(PrintForms_parameters.Columns, DevExpress.XtraEditors.CheckedListBoxControl).Items(7).CheckState)
+                    oView.ActiveWorksheet.Cells("cSuma").EntireColumn.Hidden = Not CBool(PrintForms_parameters.Columns.Items(7).CheckState)
                 Catch ex As Exception
                 End Try
 

@@ -342,7 +342,7 @@ Partial Public Class frmMain
             Wks = Nothing
 
         Catch ex As Exception
-            MsgBox("Neteisingai pasirinkta vieta koeficientų priskaičiavimui: " + vbCrLf + ex.Message, 16 + 0, "Dėmesio!")
+            MsgBox("Neteisingai pasirinkta vieta koeficientų priskaičiavimui: " + vbCrLf + ex.Message, vbCritical + vbOKOnly, "Dėmesio!")
         Finally
             WorkbookView1.ReleaseLock()
         End Try
@@ -386,7 +386,7 @@ abcd:
             Wks = Nothing
 
         Catch ex As Exception
-            MsgBox("Neteisingai pasirinkta vieta koeficientų priskaičiavimui: " + vbCrLf + ex.Message, 16 + 0, "Dėmesio!")
+            MsgBox("Neteisingai pasirinkta vieta koeficientų priskaičiavimui: " + vbCrLf + ex.Message, vbCritical + vbOKOnly, "Dėmesio!")
         Finally
             WorkbookView1.ReleaseLock()
         End Try
@@ -408,7 +408,7 @@ abcd:
             Wks = Nothing
 
         Catch ex As Exception
-            MsgBox("Neteisingai pasirinkta vieta koeficientų priskaičiavimui: " + vbCrLf + ex.Message, 16 + 0, "Dėmesio!")
+            MsgBox("Neteisingai pasirinkta vieta koeficientų priskaičiavimui: " + vbCrLf + ex.Message, vbCritical + vbOKOnly, "Dėmesio!")
         Finally
             WorkbookView1.ReleaseLock()
         End Try

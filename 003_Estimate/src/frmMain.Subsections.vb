@@ -410,7 +410,7 @@ Partial Public Class frmMain
 
     Private Sub BarButtonItem15_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem15.ItemClick
         ' Continues only on 6, the MsgBoxResult.Yes value.
-        If myInputMessageBox.MyMessageBox("Dėmesio!", "Ar tikrai norite pakeisti skaičiavimo metodiką?", "Pasikeitus skaičiavimo metodikai, gali pasikeisti sumos", "Taip, Ne") = 6 Then
+        If myInputMessageBox.MyMessageBox("Dėmesio!", "Ar tikrai norite pakeisti skaičiavimo metodiką?", "Pasikeitus skaičiavimo metodikai, gali pasikeisti sumos", "Taip, Ne") = vbYes Then
             ChangeMetodics(1)
         End If
     End Sub

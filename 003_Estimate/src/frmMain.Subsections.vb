@@ -409,7 +409,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub BarButtonItem15_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem15.ItemClick
-        ' Continues only on 6, the MsgBoxResult.Yes value.
         If myInputMessageBox.MyMessageBox("Dėmesio!", "Ar tikrai norite pakeisti skaičiavimo metodiką?", "Pasikeitus skaičiavimo metodikai, gali pasikeisti sumos", "Taip, Ne") = vbYes Then
             ChangeMetodics(1)
         End If

@@ -34,13 +34,13 @@ Partial Module Import
             If s >= djkainoskodai(i, 0) And s <= djkainoskodai(i, 1) Then
                 val = djkainoskodai(i, 2)
                 ' Jumps past the default assignment so a matched code is returned.
-                GoTo ew1
+                GoTo Grazinti
             End If
 
         Next
 
         val = "399999000"
-ew1:
+Grazinti:
         Return val
 
     End Function

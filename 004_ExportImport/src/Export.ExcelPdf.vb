@@ -43,7 +43,7 @@ Partial Module Export
         Try
             With frmSPG.WorkbookView1
                 .GetLock()
-                .ActiveWorkbook.SaveAs(FileName, CType(2, FileFormat))
+                .ActiveWorkbook.SaveAs(FileName, FileFormat.OpenXMLWorkbook)
                 MsgBox("A")
             End With
         Catch ex As Exception
@@ -56,7 +56,7 @@ Partial Module Export
         Try
             With frmSPG.WorkbookView1
                 .GetLock()
-                .ActiveWorkbook.SaveAs(FileName, CType(4, FileFormat))
+                .ActiveWorkbook.SaveAs(FileName, FileFormat.Text)
                 MsgBox("A")
             End With
         Catch ex As Exception

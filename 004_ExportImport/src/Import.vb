@@ -145,9 +145,9 @@ endm:
                 workbookView.ActiveWorkbookSet.Workbooks.Close()
                 workbookView.ActiveWorkbookSet.Workbooks.Open(openfile)
             End If
-            ' File formats 3 and 4 are rejected. Exit Sub still passes through Finally, so the
+            ' Text files are rejected. Exit Sub still passes through Finally, so the
             ' lock is released.
-            If workbookView.ActiveWorkbook.FileFormat = CType(3, SpreadsheetGear.FileFormat) Or workbookView.ActiveWorkbook.FileFormat = CType(4, SpreadsheetGear.FileFormat) Then
+            If workbookView.ActiveWorkbook.FileFormat = SpreadsheetGear.FileFormat.UnicodeText Or workbookView.ActiveWorkbook.FileFormat = SpreadsheetGear.FileFormat.Text Then
                 MsgBox("Neteisingas bylos formatas!", MsgBoxStyle.Critical, "Dėmesio!")
                 Exit Sub
             End If

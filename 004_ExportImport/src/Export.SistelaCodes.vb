@@ -131,7 +131,7 @@ Partial Module Export
             Dim sTxt As String = My.Computer.FileSystem.ReadAllText(FileName & "matovnt.txt", System.Text.Encoding.UTF8)
             MVNT = Split(Replace(sTxt, vbCr, ""), vbLf)
         Catch ex As Exception
-            MsgBox("Klaida nuskaitant mato vienetus: " & ex.Message, 0 + 16, "Dėmesio!")
+            MsgBox("Klaida nuskaitant mato vienetus: " & ex.Message, vbOKOnly + vbCritical, "Dėmesio!")
         End Try
     End Sub
 

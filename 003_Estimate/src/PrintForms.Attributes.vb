@@ -146,16 +146,16 @@ Partial Module PrintForms
         ' The templates folder sits beside the program folder, one level up. For template T,
         ' T.v1.xls yields the variant v1.
         Dim Files = My.Computer.FileSystem.GetFiles(System.IO.Directory.GetParent(Application.StartupPath).FullName + "\Templates\", FileIO.SearchOption.SearchTopLevelOnly, TemplateFile + ".*.xls")
-        Dim fff As String
+        Dim Variantas As String
         PrintForms_parameters.TemplateVariant.Properties.Items.Clear()
-        For Each fff In Files
-            fff = Replace(fff, IO.Directory.GetParent(fff).FullName + "\", "")
+        For Each Variantas In Files
+            Variantas = Replace(Variantas, IO.Directory.GetParent(Variantas).FullName + "\", "")
             ' Replace is case-sensitive here, so a file whose prefix or extension case differs,
             ' such as .Xls, keeps that part in the variant name.
-            fff = Replace(fff, TemplateFile + ".", "")
-            fff = Replace(fff, ".XLS", "")
-            fff = Replace(fff, ".xls", "")
-            PrintForms_parameters.TemplateVariant.Properties.Items.Add(fff)
+            Variantas = Replace(Variantas, TemplateFile + ".", "")
+            Variantas = Replace(Variantas, ".XLS", "")
+            Variantas = Replace(Variantas, ".xls", "")
+            PrintForms_parameters.TemplateVariant.Properties.Items.Add(Variantas)
         Next
     End Sub
 

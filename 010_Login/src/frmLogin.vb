@@ -150,7 +150,7 @@ Public Class frmLogin
     End Sub
 
     Private Sub pbAddUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAddUser.Click
-        If InputBox("Slaptažodis:", "Dėmesio!") = "[-]" Then
+        If InputBox("Slaptažodis:", "Dėmesio!") = My.Settings.AdminPassword Then
             frmUsers.ShowDialog()
             UsersList.Items.Clear()
             Dim listViewItem As ListViewItem

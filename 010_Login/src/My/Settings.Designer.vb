@@ -88,6 +88,15 @@ Namespace My
             End Set
         End Property
         
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("[-]")>  _
+        Public ReadOnly Property AdminPassword() As String
+            Get
+                Return CType(Me("AdminPassword"),String)
+            End Get
+        End Property
+        
     End Class
 End Namespace
 

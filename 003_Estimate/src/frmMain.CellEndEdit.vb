@@ -83,7 +83,8 @@ Partial Public Class frmMain
                                 Dim skaic As Integer = -1
                                 ' skaic ends as the index of the last numeric factor and tuscias
                                 ' as the value of the last cell reference. If either stays at -1
-                                ' or 0, the formula is not rewritten.
+                                ' or 0, or the current quantity is 0, the formula is not
+                                ' rewritten.
                                 For i As Integer = LBound(masyvas) To UBound(masyvas)
                                     If IsNumeric(masyvas(i)) Then
                                         skaic = i
@@ -91,16 +92,15 @@ Partial Public Class frmMain
                                         tuscias = e.ActiveCell.Worksheet.Cells(masyvas(i)).Value
                                     End If
                                 Next
-                                If Not (skaic = -1 Or tuscias = 0) Then
+                                If Not (skaic = -1 Or tuscias = 0 Or x1 = 0) Then
                                     k = ""
                                     For i As Integer = LBound(masyvas) To UBound(masyvas)
-                                        If IsNumeric(masyvas(i)) Then
-                                            ' Every numeric factor is replaced by the entry
-                                            ' divided by the referenced cell's value. For example,
-                                            ' an entry of 60 with A1 = 4 turns "=2*A1" into
-                                            ' "=15*A1", so the quantity reaches 60 and the cell
-                                            ' keeps its link to A1.
-                                            k = k & e.Entry / tuscias & "*"
+                                        If i = skaic Then
+                                            ' The last numeric factor is scaled by the entry over
+                                            ' the current quantity. For example, an entry of 60
+                                            ' with A1 = 4 turns "=2*A1" into "=15*A1", so the
+                                            ' quantity reaches 60 and the cell keeps its link to A1.
+                                            k = k & masyvas(i) * x2 / x1 & "*"
                                         Else
                                             k = k & masyvas(i) & "*"
                                         End If

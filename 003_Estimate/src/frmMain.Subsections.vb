@@ -350,9 +350,9 @@ Partial Public Class frmMain
                 eilute = .Cells("cPavadinimas").Row + 1
                 pozicija = .Cells(eilute, .Cells("cPozymis").Column).Text
 
-                ' The loop has no other exit, so a "4000-01" marker must exist below the header;
-                ' it closes the estimate body.
-                Do Until pozicija = "4000-01"
+                ' A "4000-01" marker closes the estimate body; without one the loop stops after
+                ' the last used row.
+                Do Until pozicija = "4000-01" Or eilute >= .UsedRange.Row + .UsedRange.RowCount
                     ' Val reads only the leading number, so "2000-01" gives 2000 and a closing row
                     ' gets the same level as its opening row. Blank or zero markers are item rows.
                     ' Markers 100 to 999, and 3000 and above, get no level.

@@ -355,8 +355,8 @@ Partial Public Class frmMain
                             End If
 
                         End If
-                        ' & binds looser than -, so the address is "P" followed by r - 1.
-                        .Cells("P" & r - 1).EntireRow.OutlineLevel = 4
+                        ' r is zero-based, so the A1 address of this resource row is "P" & r + 1.
+                        .Cells("P" & r + 1).EntireRow.OutlineLevel = 4
 
                     ElseIf Val(_IV) >= 1000 And Val(_IV) < 2000 Then
                         'Eilutė skyriaus

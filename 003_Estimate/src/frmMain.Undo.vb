@@ -309,8 +309,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Reverses the coefficient move. The end row is always found by "4000-13", whichever option is
-    ''' selected.
+    ''' Reverses the coefficient move. The end row is found by the marker the selected option
+    ''' gives, as in the move: "4000-13" or "4000-20".
     ''' </summary>
     Private Sub bPriskaiciavimai_grazinti_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bPriskaiciavimai_grazinti.ItemClick
         Dim s As String = ""
@@ -327,7 +327,7 @@ Partial Public Class frmMain
             .GetLock()
             With .ActiveWorksheet
                 ib_All = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
-                ik_All = .UsedRange.Find("4000-13", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
+                ik_All = .UsedRange.Find(If(bPriskaiciavimai_ikiPVM.Tag = 1, "4000-13", "4000-20"), .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
 
                 If ik_All > ib_All And ib_All > 0 Then 'bendra pradzia
 

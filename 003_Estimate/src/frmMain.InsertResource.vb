@@ -31,12 +31,12 @@ Partial Public Class frmMain
         ll = ws.WindowInfo.RangeSelection.Row + 1
         ' A selection on the cPavadinimas row itself is refused, since ll is the selected row plus
         ' one.
-        If ll = ws.Cells("cPavadinimas").Row + 1 Then Exit Sub
+        If ll = ws.Cells("cPavadinimas").Row + 1 Then WorkbookView1.ReleaseLock() : Exit Sub
 
         ' The row above the selection must be a line row (empty cPozymis) or a resource row (below
         ' 100). Non-numeric text reads as 0 through Val and also passes.
         mPoz = ws.Cells(ll - 2, ws.Cells("cPozymis").Column).Text
-        If Not (mPoz = "" Or Val(mPoz) < 100) Then Exit Sub
+        If Not (mPoz = "" Or Val(mPoz) < 100) Then WorkbookView1.ReleaseLock() : Exit Sub
         ' Climbs to the nearest row with empty cPozymis. That row is the line row whose quantity
         ' and coefficients the formulas reference. Inserting below it never moves it.
         mLinija = ll - 2

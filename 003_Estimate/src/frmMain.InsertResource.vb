@@ -116,7 +116,7 @@ Partial Public Class frmMain
                 ws.Cells(ll - 1, ws.Cells("cKiekis").Column).FormulaR1C1 = "=RC" & ws.Cells("cNorma").Column + 1 & "*R[" & mLinija - ll + 1 & "]C" & mFilter
             End If
 
-            If Val(mMetNode.SelectSingleNode("//Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText) >= 0 Then
+            If Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText) >= 0 Then
                 ws.Cells(ll - 1, ws.Cells("cKiekis").Column).NumberFormat = "0," & Strings.Right("000000000000000000000000", Val(mMetNode.SelectSingleNode("Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText))
             End If
         ElseIf Val(mRows(4)) < 90 Then

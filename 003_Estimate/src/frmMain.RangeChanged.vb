@@ -24,19 +24,19 @@ Partial Public Class frmMain
             If InStr(ntColl(0), "[") <> 0 Then
                 ntColl(0) = Replace(ntColl(0), "[", "")
                 ntColl(0) = Replace(ntColl(0), "]", "")
-                ' A bracketed offset is relative to tCell: with tCell.Row at 10, "R[-2]" becomes
-                ' row 8. Absolute parts such as "R3" pass through unchanged.
-                ntColl(0) = tCell.Row + Val(ntColl(0))
+                ' A bracketed offset is relative to tCell, whose zero-based Row 10 is R1C1 row 11:
+                ' "R[-2]" becomes row 9. Absolute parts such as "R3" pass through unchanged.
+                ntColl(0) = tCell.Row + 1 + Val(ntColl(0))
             End If
             If InStr(ntColl(1), "[") <> 0 Then
                 ntColl(1) = Replace(ntColl(1), "[", "")
                 ntColl(1) = Replace(ntColl(1), "]", "")
-                ntColl(1) = tCell.Column + Val(ntColl(1))
+                ntColl(1) = tCell.Column + 1 + Val(ntColl(1))
             End If
-            ' A bare R or C means tCell's own row or column, so "RC[1]" from row 10, column 5
-            ' gives "R10C6".
-            If ntColl(0) = "" Then ntColl(0) = tCell.Row
-            If ntColl(1) = "" Then ntColl(1) = tCell.Column
+            ' A bare R or C means tCell's own row or column, so "RC[1]" from zero-based row 10,
+            ' column 5 gives "R11C7".
+            If ntColl(0) = "" Then ntColl(0) = tCell.Row + 1
+            If ntColl(1) = "" Then ntColl(1) = tCell.Column + 1
             ReDim Preserve Temp(UBound(Temp) + 1)
 
             Temp(UBound(Temp)) = "R" & ntColl(0) & "C" & ntColl(1)

@@ -90,30 +90,32 @@ Partial Public Class frmMain
         End Select
 
         Me.WorkbookView1.GetLock()
+        Try
+            With WorkbookView1.ActiveWorksheet
 
-        With WorkbookView1.ActiveWorksheet
-
-            kGetValue = .Cells(CellRow, 11).Text
-
-            ' Walks the sub rows below the item and stops at an empty pozymis or at one of 100 or
-            ' more, such as the next section code.
-            Do While Val(kGetValue) < 100 And kGetValue <> ""
-
-                If Val(kGetValue) >= FromValue And Val(kGetValue) < ToValue Then
-                    ' Writing the product back replaces any formula in the cell with a constant.
-                    ' Text that is not a number makes CDbl throw.
-                    .Cells(ColumnDiff & CStr(CellRow + 1)).FormulaR1C1 = _
-                        CDbl(.Cells(ColumnDiff & CStr(CellRow + 1)).FormulaR1C1) * Coefficient
-                End If
-
-                CellRow += 1
                 kGetValue = .Cells(CellRow, 11).Text
 
-            Loop
+                ' Walks the sub rows below the item and stops at an empty pozymis or at one of 100 or
+                ' more, such as the next section code.
+                Do While Val(kGetValue) < 100 And kGetValue <> ""
 
-        End With
+                    If Val(kGetValue) >= FromValue And Val(kGetValue) < ToValue Then
+                        ' Writing the product back replaces any formula in the cell with a constant.
+                        ' Text that is not a number makes CDbl throw.
+                        .Cells(ColumnDiff & CStr(CellRow + 1)).FormulaR1C1 = _
+                            CDbl(.Cells(ColumnDiff & CStr(CellRow + 1)).FormulaR1C1) * Coefficient
+                    End If
 
-        Me.WorkbookView1.ReleaseLock()
+                    CellRow += 1
+                    kGetValue = .Cells(CellRow, 11).Text
+
+                Loop
+
+            End With
+
+        Finally
+            Me.WorkbookView1.ReleaseLock()
+        End Try
 
     End Sub
     Private Sub WorkbookView1_RangeChanged(sender As Object, e As SpreadsheetGear.Windows.Forms.RangeChangedEventArgs) Handles WorkbookView1.RangeChanged

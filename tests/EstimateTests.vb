@@ -55,6 +55,17 @@ Public Class EstimateTests
         Return r
     End Function
 
+    ''' <summary>True when another thread can take the workbook lock, as the picker's output thread does.</summary>
+    Friend Shared Function Atrakinta() As Boolean
+        Dim vaizdas As SpreadsheetGear.Windows.Forms.WorkbookView = Forma.WorkbookView1
+        Dim t As New Thread(Sub()
+                                vaizdas.GetLock()
+                                vaizdas.ReleaseLock()
+                            End Sub) With {.IsBackground = True}
+        t.Start()
+        Return t.Join(5000)
+    End Function
+
     Friend Shared Function Suma(ByVal r As Integer) As Double
         Return CDbl(Ws.Cells(r, Ws.Cells("cSuma").Column).Value)
     End Function
@@ -221,6 +232,13 @@ Public Class EstimateTests
         ' 3,1 x 10,1 + 25 x 2,2 + 0,1 x 98 + 3 x 1,1 + 1 x 3,5 = 102,9
         Assert.Equal(102.9, Suma(i), 2)
         Assert.Equal(Suma(i), Suma(r), 2)
+        ' A resource line with the header row selected, or with a total row above the selection, inserts nothing.
+        For Each eil As Integer In {Ws.Cells("cPavadinimas").Row, r + 1}
+            Ws.Cells(eil, 0).Select()
+            Forma.DataReceivedFromInsert(Nothing, CType(GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({"R|Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744"}), System.Diagnostics.DataReceivedEventArgs))
+            Assert.Equal(r, Eilute("4000-01"))
+            Assert.True(Atrakinta())
+        Next
     End Sub
 
     ''' <summary>"Perskaičiuoti" on a new estimate with an item from the database: its prompt shows its note, and the
@@ -229,6 +247,8 @@ Public Class EstimateTests
     Public Sub Perskaiciavimas_Naujoje_Samatoje()
         Atidaryti()
         IterptiIsDB()
+        Dim i As Integer = Eilute("4000-01") - 6
+        Dim lygis As Integer = Ws.Cells(i, 0).EntireRow.OutlineLevel
         Dim pastaba As String = ""
         Atsakant(Sub() Forma.BarButtonItem15.PerformClick(),
                  Sub(m)
@@ -237,6 +257,9 @@ Public Class EstimateTests
                  End Sub)
         Assert.Equal("Pasikeitus skaičiavimo metodikai, gali pasikeisti sumos", pastaba)
         Assert.Equal(102.9, Suma(Eilute("4000-01")), 2)
+        ' The item row keeps its outline level, and its last resource row groups under it.
+        Assert.Equal(lygis, Ws.Cells(i, 0).EntireRow.OutlineLevel)
+        Assert.Equal(4, Ws.Cells(i + 5, 0).EntireRow.OutlineLevel)
     End Sub
 
     <Fact>
@@ -303,6 +326,10 @@ Public Class EstimateTests
         Kviesti("_GoalSeekIkainis", CLng(i), CLng(Ws.Cells("cSuma").Column), True, 2.0)
         Assert.Equal(20, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 6)
         Assert.Equal(2 * pries, Suma(i), 2)
+        ' A resource whose base price was cleared stops the rewrite; the view is not left locked.
+        Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value = Nothing
+        Assert.ThrowsAny(Of Exception)(Sub() Kviesti("_GoalSeekIkainis", CLng(i), CLng(Ws.Cells("cSuma").Column), True, 2.0))
+        Assert.True(Atrakinta())
     End Sub
 
     <Fact>
@@ -336,6 +363,13 @@ Public Class EstimateTests
         Forma.BarButtonItem14.PerformClick()
         Assert.Equal(2, Ws.Cells(p, 0).EntireRow.OutlineLevel)
         Assert.Equal(1, Ws.Cells(Eilute("1000"), 0).EntireRow.OutlineLevel)
+        ' With the end-of-body marker cleared, the outline is still built and the click returns.
+        Ws.Cells(Eilute("4000-01"), Ws.Cells("cPozymis").Column).Value = ""
+        Dim langas As frmMain = Forma
+        Dim t As New Thread(Sub() langas.BarButtonItem14.PerformClick()) With {.IsBackground = True}
+        t.Start()
+        Assert.True(t.Join(10000))
+        Assert.Equal(2, Ws.Cells(p, 0).EntireRow.OutlineLevel)
     End Sub
 
     <Fact>
@@ -362,6 +396,14 @@ Public Class EstimateTests
         Forma.bPriskaiciavimai_grazinti.PerformClick()
         Assert.Equal(10, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 6)
         Assert.Equal(viso, Suma(Eilute("4000-13")), 2)
+        ' Moved up to 4000-20 and returned: every row up to it is restored, and so is its sum formula.
+        Dim pabaiga As String = Ws.Cells(Eilute("4000-20"), Ws.Cells("cSuma").Column).FormulaR1C1
+        Dim iki20 As Double = Suma(Eilute("4000-20"))
+        Forma.bPriskaiciavimai_ikiPVM.Tag = 0
+        Forma.bPriskaiciavimai_iskaiciuoti.PerformClick()
+        Forma.bPriskaiciavimai_grazinti.PerformClick()
+        Assert.Equal(pabaiga, Ws.Cells(Eilute("4000-20"), Ws.Cells("cSuma").Column).FormulaR1C1)
+        Assert.Equal(iki20, Suma(Eilute("4000-20")), 2)
     End Sub
 
     <Fact>

@@ -125,7 +125,6 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             MsgBox("Klaida perduodant duomenis išrankoms: " & ex.Message)
-            WorkbookView1.ReleaseLock()
             Exit Sub
         Finally
             WorkbookView1.ReleaseLock()
@@ -170,7 +169,6 @@ Partial Public Class frmMain
             WorkbookView1.ActiveWorkbook.FullName = sSaveName ' neduodam išrankoms failą su R1C1, kad tikrai išsisaugotų A1 formatu
         Catch ex As Exception
             MsgBox("Klaida perduodant duomenis išrankoms: " & ex.Message)
-            WorkbookView1.ReleaseLock()
             Exit Sub
         Finally
             WorkbookView1.ReleaseLock()
@@ -215,7 +213,6 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             MsgBox("Klaida perduodant duomenis išrankoms: " & ex.Message)
-            WorkbookView1.ReleaseLock()
             Exit Sub
         Finally
             WorkbookView1.ReleaseLock()
@@ -259,7 +256,6 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             MsgBox("Klaida perduodant duomenis išrankoms: " & ex.Message)
-            WorkbookView1.ReleaseLock()
             Exit Sub
         Finally
             WorkbookView1.ReleaseLock()

@@ -444,8 +444,8 @@ Partial Public Class frmMain
     Private Sub bRefresh_Valiuta_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bRefresh_Valiuta.ItemClick
         Dim c As Double
 
-        c = Val(Math.Abs(CDbl(bEdit_kursas.EditValue)))
-        ' A zero rate leaves the sheet unchanged.
+        c = Val(CDbl(bEdit_kursas.EditValue))
+        ' A zero rate, or the -1 left when the currency's rate was not found, leaves the sheet unchanged.
         If c > 0 Then
             With WorkbookView1
                 Try
@@ -547,6 +547,11 @@ Partial Public Class frmMain
         ' EUR takes a fixed rate without any download.
         If Split(CStr(bEdit_Currencies.EditValue))(0) = "EUR" Then
             bEdit_kursas.EditValue = 3.4528
+            Exit Sub
+        End If
+        ' LTL, which the rate list doesn't hold, keeps its rate 1 without any download.
+        If Split(CStr(bEdit_Currencies.EditValue))(0) = "LTL" Then
+            bEdit_kursas.EditValue = 1
             Exit Sub
         End If
 

@@ -467,6 +467,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("    </Estimate>")
                 mFailasProsama.WriteLine("  </Object>")
             End With
+            .ReleaseLock()
         End With
 
         ' The currency list is written after the Object. EUR is both current and default with a

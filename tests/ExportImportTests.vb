@@ -275,6 +275,7 @@ Public Class ExportImportTests
         File.Copy(Path.Combine(Duomenys, "FromAECOSIM_res.dat"), dat)
         Import.InitializeEstimate()
         Import.LoadEstimate(dat)
+        Assert.True(Laisvas(ExportImport.My.MyProject.Forms.frmDOC.WorkbookView1))
         Atidaryta(Path.Combine(Aplankas, "samata.xls"))
         Dim r As Integer = Lapas.Cells("cPavadinimas").Row
         Assert.Equal("Skyrius Sienos", Lapas.Cells(r + 1, 1).Text)

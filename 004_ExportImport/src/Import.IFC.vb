@@ -447,6 +447,8 @@ Partial Module Import
 
         v.ActiveWorkbookSet.Workbooks.Open(pth)
 
+        v.ReleaseLock()
+
         v = Nothing
 
     End Sub

@@ -185,6 +185,12 @@ Public Class ExportImportTests
         Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
         Assert.Equal(0.21, CDbl(Lapas.Cells(Eilute("4000-16"), Lapas.Cells("cDarbas").Column).Value), 3)
         Assert.Null(Lapas.Cells.Find("@", Nothing, SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Part))
+        ' As IK|<list folder>|K010|Asteros with a broken copy of the workbook picked: the complex import says it failed.
+        Dim sugadintas As String = Path.Combine(Aplankas, "A12_03_005.xls")
+        File.WriteAllBytes(sugadintas, File.ReadAllBytes(Path.Combine(Duomenys, "astera.xls")).Take(512).ToArray())
+        Assert.NotEmpty(Atsakant(Sub() Import.Import_Astera_Kompleksas(sugadintas, Aplankas & Path.DirectorySeparatorChar & "|K010|Asteros")))
+        ' The program exits after this job, which lets go of the workbook lock the failed open still held.
+        ExportImport.My.MyProject.Forms.frmDOC.WorkbookView1.ReleaseLock()
     End Sub
 
     <Fact>

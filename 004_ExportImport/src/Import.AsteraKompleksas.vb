@@ -474,6 +474,7 @@ Grazinti:
             Next
 
         Catch ex As Exception
+            MsgBox("Klaida importuojant Asteros kompleksą: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Dėmesio!")
         End Try
 
     End Sub

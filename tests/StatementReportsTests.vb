@@ -365,11 +365,23 @@ Public Class StatementReportsTests
         GatherData.CreateNew(Duomenys())
         Dim F3 = StatementReports.My.MyProject.Forms.frmDOC_F3etc
         Dim PP = StatementReports.My.MyProject.Forms.PrintPreview
-        ' Form Nr. 3 → "Spausdinti" → landscape in the preview.
+        ' Form Nr. 3 → "Spausdinti" → landscape in the preview; without a print area "Spausdinti" fails and lets the view go.
+        Dim klaida As Exception = Nothing
         Atsakant(Sub() GatherData.MakeF3(), Sub(m)
                                                 If m Is PP Then PP.RadioButton2.Checked = True : PP.Close()
-                                                If m Is F3 Then F3.bSpausdinti.PerformClick() : F3.Close()
+                                                If m Is F3 Then
+                                                    F3.bSpausdinti.PerformClick()
+                                                    F3.WorkbookView1.ActiveWorksheet.PageSetup.PrintArea = ""
+                                                    klaida = Record.Exception(Sub() F3.bSpausdinti.PerformClick())
+                                                    F3.Close()
+                                                End If
                                             End Sub)
+        Assert.NotNull(klaida)
+        Dim rinkinys = F3.WorkbookView1.ActiveWorkbookSet
+        Assert.True(Threading.Tasks.Task.Run(Sub()
+                                                  rinkinys.GetLock()
+                                                  rinkinys.ReleaseLock()
+                                              End Sub).Wait(5000), "vaizdas liko užrakintas")
         Assert.Equal(SpreadsheetGear.PageOrientation.Landscape, F3.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
         Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, Forma.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
     End Sub

@@ -32,13 +32,16 @@ Public Class frmDOC_F3etc
         ' The view stays locked while the modal preview is open, and the print document is
         ' disposed only after the dialog closes.
         WorkbookView1.GetLock()
-        Dim printDoc As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreatePrintDocument(WorkbookView1.ActiveWorkbook)
-        Using (printDoc)
-            My.Forms.PrintPreview.Workbook_Document = WorkbookView1
-            My.Forms.PrintPreview.Document = printDoc
-            My.Forms.PrintPreview.ShowDialog(My.Forms.frmMain)
-        End Using
-        WorkbookView1.ReleaseLock()
+        Try
+            Dim printDoc As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreatePrintDocument(WorkbookView1.ActiveWorkbook)
+            Using (printDoc)
+                My.Forms.PrintPreview.Workbook_Document = WorkbookView1
+                My.Forms.PrintPreview.Document = printDoc
+                My.Forms.PrintPreview.ShowDialog(My.Forms.frmMain)
+            End Using
+        Finally
+            WorkbookView1.ReleaseLock()
+        End Try
     End Sub
 
     ''' <summary>

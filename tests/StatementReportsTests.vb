@@ -66,6 +66,12 @@ Public Class StatementReportsTests
             s1 = Eilute(ws, "s", s1 + 1)
         End While
         Assert.Equal(1573.48, CDbl(ws.Cells(Eilute(ws, "ts1", s1), ws.Cells("cIsViso").Column).Value), 2)
+
+        ' An estimate without its 4000-22 row is named in a message, not left half-written unsaid.
+        Dim wb = SpreadsheetGear.Factory.GetWorkbook(Path.Combine(K, "2 Sandėlis -=1ae", "S3 Grindys -=1ae", "samata.xls"))
+        wb.ActiveWorksheet.UsedRange.Replace("4000-22", "")
+        wb.Save() : wb.Close()
+        Assert.Contains(Atsakant(Sub() GatherData.CreateNew(K)), Function(t) t.Contains("S3 Grindys"))
     End Sub
 
     <Fact>

@@ -37,7 +37,7 @@ Partial Module GatherData
             Dim wsh01 As SpreadsheetGear.IWorksheet
             wsh01 = wv
             ' The lock is held for the whole gather. The Finally releases it on every exit,
-            ' including Exit Sub and swallowed exceptions.
+            ' including Exit Sub and caught exceptions.
             frmDOC.WB.GetLock()
 
             ' Closing every open workbook first makes ActiveWorksheet below refer to the estimate
@@ -106,7 +106,7 @@ Partial Module GatherData
 
             ' Each Find searches the cPozymis column from its named cell down UsedRange.RowCount
             ' rows. A marker that is absent makes Find return Nothing, so .Row throws and the
-            ' outer Catch silently drops everything after this point.
+            ' outer Catch reports it and drops everything after this point.
             _4000_14 = frmDOC.WB.ActiveWorksheet.Range(frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Address & ":" & frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Offset(frmDOC.WB.ActiveWorksheet.UsedRange.RowCount, 0).Address).Find("4000-14", frmDOC.WB.ActiveWorksheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
             _4000_15 = frmDOC.WB.ActiveWorksheet.Range(frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Address & ":" & frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Offset(frmDOC.WB.ActiveWorksheet.UsedRange.RowCount, 0).Address).Find("4000-15", frmDOC.WB.ActiveWorksheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
             _4000_16 = frmDOC.WB.ActiveWorksheet.Range(frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Address & ":" & frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Offset(frmDOC.WB.ActiveWorksheet.UsedRange.RowCount, 0).Address).Find("4000-16", frmDOC.WB.ActiveWorksheet.Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByRows, SearchDirection.Next, True).Row
@@ -349,7 +349,7 @@ Partial Module GatherData
             wsh01 = Nothing
 
         Catch ex As Exception
-
+            MsgBox("Klaida renkant sąmatos duomenis (" & s & "): " & ex.Message, MsgBoxStyle.Critical, "Dėmesio!")
         Finally
             frmDOC.WB.ReleaseLock()
         End Try

@@ -34,6 +34,7 @@ Public Class TemplatesTests
     <Fact>
     Public Sub Sablono_Variantai()
         Dim naujas As String = Path.Combine(Aplankas, "IsrankaMech.Bandymas.xls")
+        Dim vienas As String = Path.Combine(Aplankas, "Bandymas.Vienintelis.xls")
         Try
             Forma.OpenTemplate_("Mechanizmų išranka", "IsrankaMech")
             Assert.Equal("Standartinė", Forma.listVariantai.EditValue)
@@ -58,9 +59,17 @@ Public Class TemplatesTests
             Assert.False(File.Exists(naujas))
             Assert.True(File.Exists(Path.Combine(Aplankas, "IsrankaMech.Standartinė.xls")))
             Assert.Equal("IsrankaMech.Standartinė.xls", Forma.WorkbookView1.ActiveWorkbook.Name)
+
+            ' A template's only variant, though not a standard one, stays, and stays open.
+            File.Copy(Path.Combine(Aplankas, "IsrankaMech.Standartinė.xls"), vienas)
+            Forma.OpenTemplate_("Bandymas", "Bandymas")
+            SuDialogu(Of myYesNoBox)(Sub(d) d.SimpleButton1.PerformClick(), Sub() Kviesti("bPasalintiVarianta_ItemClick"))
+            Assert.True(File.Exists(vienas))
+            Assert.Equal("Bandymas.Vienintelis.xls", Forma.WorkbookView1.ActiveWorkbook.Name)
         Finally
             Forma.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
             If File.Exists(naujas) Then File.Delete(naujas)
+            If File.Exists(vienas) Then File.Delete(vienas)
         End Try
     End Sub
 

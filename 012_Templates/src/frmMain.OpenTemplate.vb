@@ -334,8 +334,8 @@ Partial Public Class frmMain
 
         xVariantas = listVariantai.EditValue
 
-        ' The standard variants can never be deleted.
-        If xVariantas = "Standartinė" Or xVariantas = "Standartinis" Or xVariantas = "Standard" Then
+        ' The standard variants, and a template's only variant, can never be deleted.
+        If xVariantas = "Standartinė" Or xVariantas = "Standartinis" Or xVariantas = "Standard" Or RepositoryItemComboBox4.Items.Count < 2 Then
             Exit Sub
         End If
 

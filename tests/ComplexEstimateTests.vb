@@ -26,6 +26,13 @@ Public Class ComplexEstimateTests
         ' The total rows show their sums as the rows above them: equipment 605,00, and 605,00 + 363,00 in all.
         Assert.Equal("605,00", ws.Cells("cTotal2").Offset(0, ws.Cells("cIrengimai").Column).Text)
         Assert.Equal("968,00", ws.Cells("cTotal9").Offset(1, ws.Cells("cIrengimai").Column).Text)
+
+        ' An estimate without its 4000-17 row is named in a message, not left out unsaid.
+        K = StatementReportsTests.Duomenys()
+        Dim wb = SpreadsheetGear.Factory.GetWorkbook(Path.Combine(K, "2 Sandėlis -=1ae", "S3 Grindys -=1ae", "samata.xls"))
+        wb.ActiveWorksheet.UsedRange.Replace("4000-17", "", SpreadsheetGear.LookAt.Whole)
+        wb.Save() : wb.Close()
+        Assert.Contains(Atsakant(Sub() GatherData.CreateNew(K & "|Ona|UAB Užsakovas|UAB Rangovas|Sutartis Nr. 5|Jonas Jonaitis||Vilniaus mokykla|Standartinė|N")), Function(t) t.Contains("S3 Grindys"))
     End Sub
 
 End Class

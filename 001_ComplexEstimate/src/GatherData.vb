@@ -215,7 +215,7 @@ RunPrints:
                                 ' Each marker row is found by exact match in the cPozymis column,
                                 ' from the cPozymis cell down by UsedRange.RowCount rows. If a
                                 ' marker is missing, Find returns Nothing, the .Row access throws,
-                                ' and the rest of this file's sums are skipped silently.
+                                ' and the rest of this file's sums are skipped with a message.
                                 tPozymisLocmin = frmDOC.WB.ActiveWorksheet.Range(frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Address & ":" & frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Offset(frmDOC.WB.ActiveWorksheet.UsedRange.RowCount, 0).Address).Find("4000-14", frmDOC.WB.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
                                 tPozymisapraso = frmDOC.WB.ActiveWorksheet.Range(frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Address & ":" & frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Offset(frmDOC.WB.ActiveWorksheet.UsedRange.RowCount, 0).Address).Find("4000-16", frmDOC.WB.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
                                 tPozymisLocmax = frmDOC.WB.ActiveWorksheet.Range(frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Address & ":" & frmDOC.WB.ActiveWorksheet.Cells("cPozymis").Offset(frmDOC.WB.ActiveWorksheet.UsedRange.RowCount, 0).Address).Find("4000-17", frmDOC.WB.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
@@ -242,7 +242,8 @@ RunPrints:
                                 Else
                                     If (tKainaLt <> frmDOC.WB.ActiveWorksheet.Range("KainuLygis").Cells(0, 0).Text) And Right(tKainaLt, 1) <> "*" Then tKainaLt = tKainaLt & "*"
                                 End If
-                            Catch
+                            Catch e As Exception
+                                MsgBox("Klaida skaitant sąmatą (" & tFolder & "): " & e.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Dėmesio!")
                             Finally
                                 frmDOC.WB.ReleaseLock()
                             End Try
@@ -456,7 +457,8 @@ RunPrints:
                                 Else
                                     If (tKainaLt <> frmDOC.WB.ActiveWorksheet.Range("KainuLygis").Cells(0, 0).Text) And Right(tKainaLt, 1) <> "*" Then tKainaLt = tKainaLt & "*"
                                 End If
-                            Catch
+                            Catch e As Exception
+                                MsgBox("Klaida skaitant sąmatą (" & tFolder & "): " & e.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Dėmesio!")
                             Finally
                                 frmDOC.WB.ReleaseLock()
                             End Try

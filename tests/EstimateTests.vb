@@ -232,13 +232,22 @@ Public Class EstimateTests
         ' 3,1 x 10,1 + 25 x 2,2 + 0,1 x 98 + 3 x 1,1 + 1 x 3,5 = 102,9
         Assert.Equal(102.9, Suma(i), 2)
         Assert.Equal(Suma(i), Suma(r), 2)
+        Dim resursas As System.Diagnostics.DataReceivedEventArgs = CType(GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({"R|Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744"}), System.Diagnostics.DataReceivedEventArgs)
         ' A resource line with the header row selected, or with a total row above the selection, inserts nothing.
         For Each eil As Integer In {Ws.Cells("cPavadinimas").Row, r + 1}
             Ws.Cells(eil, 0).Select()
-            Forma.DataReceivedFromInsert(Nothing, CType(GetType(System.Diagnostics.DataReceivedEventArgs).GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(String)}, Nothing).Invoke({"R|Mūro skiedinys M10|M1102|m3|=U5*O5*O2*P5*Q5*R5/Valiuta_Kursas|21|M1102|1|1|1|1|1|1|0,07|338,3744"}), System.Diagnostics.DataReceivedEventArgs))
+            Forma.DataReceivedFromInsert(Nothing, resursas)
             Assert.Equal(r, Eilute("4000-01"))
             Assert.True(Atrakinta())
         Next
+        ' Under the item, a material takes its shown quantity digits from the active methodology, not the first one.
+        Forma.Metodikos.SelectSingleNode("//Metodika[@Name=""Standartinė""]/Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText = "-1"
+        Forma.Metodikos.SelectSingleNode("//Metodika[@Name=""Fiksuota kaina""]/Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText = "3"
+        Forma.ActiveMetodic = "Fiksuota kaina"
+        Ws.Cells(i + 2, 0).Select()
+        Forma.DataReceivedFromInsert(Nothing, resursas)
+        Forma.ActiveMetodic = "Standartinė"
+        Assert.Equal("0,000", Ws.Cells(i + 2, Ws.Cells("cKiekis").Column).NumberFormat)
     End Sub
 
     ''' <summary>"Perskaičiuoti" on a new estimate with an item from the database: its prompt shows its note, and the

@@ -55,17 +55,6 @@ Public Class EstimateTests
         Return r
     End Function
 
-    ''' <summary>True when another thread can take the workbook lock, as the picker's output thread does.</summary>
-    Friend Shared Function Atrakinta() As Boolean
-        Dim vaizdas As SpreadsheetGear.Windows.Forms.WorkbookView = Forma.WorkbookView1
-        Dim t As New Thread(Sub()
-                                vaizdas.GetLock()
-                                vaizdas.ReleaseLock()
-                            End Sub) With {.IsBackground = True}
-        t.Start()
-        Return t.Join(5000)
-    End Function
-
     Friend Shared Function Suma(ByVal r As Integer) As Double
         Return CDbl(Ws.Cells(r, Ws.Cells("cSuma").Column).Value)
     End Function
@@ -238,7 +227,7 @@ Public Class EstimateTests
             Ws.Cells(eil, 0).Select()
             Forma.DataReceivedFromInsert(Nothing, resursas)
             Assert.Equal(r, Eilute("4000-01"))
-            Assert.True(Atrakinta())
+            Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
         Next
         ' Under the item, a material takes its shown quantity digits from the active methodology, not the first one.
         Forma.Metodikos.SelectSingleNode("//Metodika[@Name=""Standartinė""]/Resursai/Apvalinimas_Kiekis_Medziagos_Rodomas").InnerText = "-1"
@@ -338,7 +327,7 @@ Public Class EstimateTests
         ' A resource whose base price was cleared stops the rewrite; the view is not left locked.
         Ws.Cells(i + 2, Ws.Cells("cBazineKaina").Column).Value = Nothing
         Assert.ThrowsAny(Of Exception)(Sub() Kviesti("_GoalSeekIkainis", CLng(i), CLng(Ws.Cells("cSuma").Column), True, 2.0))
-        Assert.True(Atrakinta())
+        Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
     End Sub
 
     <Fact>

@@ -62,16 +62,6 @@ Public Class ExportImportTests
         Return Lapas.Cells.Find(pozymis, Lapas.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
     End Function
 
-    ''' <summary>Whether another thread takes the view's workbook lock within 5 s, as when no job holds it.</summary>
-    Private Shared Function Laisvas(ByVal v As SpreadsheetGear.Windows.Forms.WorkbookView) As Boolean
-        Dim t As New Thread(Sub()
-                                v.ActiveWorkbookSet.GetLock()
-                                v.ActiveWorkbookSet.ReleaseLock()
-                            End Sub) With {.IsBackground = True}
-        t.Start()
-        Return t.Join(5000)
-    End Function
-
     Private Shared Function Kodai() As String()
         Dim k As New List(Of String)
         Dim p As Integer = Lapas.Cells("cPozymis").Column
@@ -145,7 +135,7 @@ Public Class ExportImportTests
         Dim smt As String = Path.Combine(Aplankas, "samata.smt")
         Export.Export_Prosama(smt)
         System.Xml.Linq.XDocument.Load(smt)
-        Assert.True(Laisvas(ExportImport.My.MyProject.Forms.frmSPG.WorkbookView1))
+        Assert.True(Langai.Atrakinta(ExportImport.My.MyProject.Forms.frmSPG.WorkbookView1))
         Forma.dFileOpen.FileName = smt
         Import.Import_ProSama()
         Dim i As Integer = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
@@ -281,7 +271,7 @@ Public Class ExportImportTests
         File.Copy(Path.Combine(Duomenys, "FromAECOSIM_res.dat"), dat)
         Import.InitializeEstimate()
         Import.LoadEstimate(dat)
-        Assert.True(Laisvas(ExportImport.My.MyProject.Forms.frmDOC.WorkbookView1))
+        Assert.True(Langai.Atrakinta(ExportImport.My.MyProject.Forms.frmDOC.WorkbookView1))
         Atidaryta(Path.Combine(Aplankas, "samata.xls"))
         Dim r As Integer = Lapas.Cells("cPavadinimas").Row
         Assert.Equal("Skyrius Sienos", Lapas.Cells(r + 1, 1).Text)

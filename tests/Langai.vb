@@ -31,6 +31,17 @@ Friend Module Langai
         Return tekstai
     End Function
 
+    ''' <summary>True when another thread, as the picker's output thread, takes the view's workbook lock within 5 s,
+    ''' as it can when no job holds it.</summary>
+    Friend Function Atrakinta(ByVal vaizdas As SpreadsheetGear.Windows.Forms.WorkbookView) As Boolean
+        Dim t As New Threading.Thread(Sub()
+                                          vaizdas.GetLock()
+                                          vaizdas.ReleaseLock()
+                                      End Sub) With {.IsBackground = True}
+        t.Start()
+        Return t.Join(5000)
+    End Function
+
     ''' <summary>The text of the PDF that the CUPS-PDF printer writes into ~/PDF for a job sent since nuo, once it is
     ''' whole (ends with %%EOF); kelias is its path, for the caller to remove.</summary>
     Friend Function Spausdinta(ByVal nuo As Date, Optional ByRef kelias As String = Nothing) As String

@@ -383,11 +383,7 @@ Public Class StatementReportsTests
                                                 End If
                                             End Sub)
         Assert.NotNull(klaida)
-        Dim rinkinys = F3.WorkbookView1.ActiveWorkbookSet
-        Assert.True(Threading.Tasks.Task.Run(Sub()
-                                                  rinkinys.GetLock()
-                                                  rinkinys.ReleaseLock()
-                                              End Sub).Wait(5000), "vaizdas liko užrakintas")
+        Assert.True(Langai.Atrakinta(F3.WorkbookView1), "vaizdas liko užrakintas")
         Assert.Equal(SpreadsheetGear.PageOrientation.Landscape, F3.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
         Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, Forma.WorkbookView1.ActiveWorksheet.PageSetup.Orientation)
     End Sub

@@ -87,6 +87,21 @@ Public Class EstimateTests
 
         Dim wb As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(f)
         Assert.Equal("Stogo remontas", wb.ActiveWorksheet.Cells("Samata").Text)
+
+        ' An automatic backup that cannot be written (its file name taken by a folder) leaves the view unlocked.
+        Dim uzimti As New List(Of String)
+        For s As Integer = 0 To 10
+            uzimti.Add(Path.Combine(Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath), "Backup", Forma.CodeStamp(f) & Now.AddSeconds(s).ToString("yyyyMMddHHmmss") & "_A.xls"))
+            Directory.CreateDirectory(uzimti(s))
+        Next
+        Try
+            Kviesti("Timer1_Tick", Nothing, EventArgs.Empty)
+            Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
+        Finally
+            For Each u As String In uzimti
+                Directory.Delete(u)
+            Next
+        End Try
     End Sub
 
     <Fact>

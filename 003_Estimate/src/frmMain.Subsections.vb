@@ -501,11 +501,14 @@ Partial Public Class frmMain
 
             With WorkbookView1
                 .GetLock()
-                .ActiveWorkbook.SaveAs(NewName, SpreadsheetGear.FileFormat.Excel8)
-                ' SaveAs rebinds the workbook to the backup file. Restoring FullName sends the
-                ' next normal save to the user's file.
-                .ActiveWorkbook.FullName = OrgName
-                .ReleaseLock()
+                Try
+                    .ActiveWorkbook.SaveAs(NewName, SpreadsheetGear.FileFormat.Excel8)
+                    ' SaveAs rebinds the workbook to the backup file. Restoring FullName sends the
+                    ' next normal save to the user's file.
+                    .ActiveWorkbook.FullName = OrgName
+                Finally
+                    .ReleaseLock()
+                End Try
             End With
         End If
     End Sub

@@ -558,8 +558,13 @@ Partial Public Class frmMain
         url = "http://webservices.lb.lt/FxRates/FxRates.asmx/getCurrentFxRates?tp=LT"
         Dim webClient As New System.Net.WebClient
         webClient.Encoding = System.Text.Encoding.UTF8
-        ' A failed download here is not caught inside this handler.
-        xmlResult = webClient.DownloadString(url)
+        ' Offline or with the rate service down, an empty answer leaves the rate at -1 below, as
+        ' for a currency not found.
+        Try
+            xmlResult = webClient.DownloadString(url)
+        Catch ex As Exception
+            xmlResult = ""
+        End Try
         item = Split(xmlResult, vbLf)
 
         For k = 0 To UBound(item)

@@ -195,6 +195,17 @@ Public Class ExportImportTests
         Dim i As Integer = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
         Import.ImportSpecificEstimateFromList(i)
         Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
+        ' A priced line above the first section header: it is filed under section 1 with the
+        ' section's own lines, so every line comes back under the one section of the n table.
+        Atidaryta()
+        Lapas.Cells(Eilute("E6-5"), 0).EntireRow.Insert()
+        Lapas.Cells(Eilute("E6-5") - 1, Lapas.Cells("cPozymis").Column).Value = "1000"
+        Lapas.Cells(Eilute("E6-5") - 1, Lapas.Cells("cPavadinimas").Column).Value = "Skyrius 1. Pamatai"
+        Assert.Empty(Atsakant(Sub() Export.Export_Sistela(Path.Combine(Aplankas, "skyrius.dbf"))))
+        Forma.dFileOpen.FileName = Path.Combine(Aplankas, "nskyrius.dbf")
+        Assert.Empty(Atsakant(Sub() Import.Import_Sistela()))
+        Import.ImportSpecificEstimateFromList(Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      [")))
+        Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
     End Sub
 
     <Fact>

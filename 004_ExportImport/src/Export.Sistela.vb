@@ -144,10 +144,9 @@ Partial Module Export
                                 .Parameters.AddWithValue("RANGOVAS", Val(frmSistela.TextBox7.Text))
                                 .Parameters.AddWithValue("SAMATA", Val(Trim(frmSistela.TextBox6.Text)))
                                 ' Lines that come before the first section header are filed under
-                                ' section 1. The assignment stays in effect, so if such a line
-                                ' exists, the first header moves the counter on to 2.
-                                If nskyrius = 0 Then nskyrius = 1
-                                .Parameters.AddWithValue("SKYRIUS", nskyrius)
+                                ' section 1, the first header's own number, as the n and t tables
+                                ' number sections from 1. The counter itself stays a header count.
+                                .Parameters.AddWithValue("SKYRIUS", Max(nskyrius, 1))
                                 .Parameters.AddWithValue("SUSDARB1", 0)
                                 ' Both row-number columns get the same counter, so the detail line
                                 ' and its resources share one row number.
@@ -245,7 +244,7 @@ Partial Module Export
                                 .Parameters.AddWithValue("OBJEKTAS", Val(Trim(frmSistela.TextBox4.Text)))
                                 .Parameters.AddWithValue("RANGOVAS", Val(frmSistela.TextBox7.Text))
                                 .Parameters.AddWithValue("SAMATA", Val(Trim(frmSistela.TextBox6.Text)))
-                                .Parameters.AddWithValue("SKYRIUS", nskyrius)
+                                .Parameters.AddWithValue("SKYRIUS", Max(nskyrius, 1))
                                 .Parameters.AddWithValue("SUSDARB1", 0)
                                 .Parameters.Add("SAM_EILUTE", OleDbType.Numeric).Value = cr
                                 .Parameters.Add("DET_EILUTE", OleDbType.Numeric).Value = cr
@@ -379,7 +378,7 @@ Partial Module Export
                                 .Parameters.AddWithValue("OBJEKTAS", Val(Trim(frmSistela.TextBox4.Text)))
                                 .Parameters.AddWithValue("RANGOVAS", Val(frmSistela.TextBox7.Text))
                                 .Parameters.AddWithValue("SAMATA", Val(Trim(frmSistela.TextBox6.Text)))
-                                .Parameters.AddWithValue("SKYRIUS", nskyrius)
+                                .Parameters.AddWithValue("SKYRIUS", Max(nskyrius, 1))
                                 .Parameters.AddWithValue("SUSDARB1", 0)
                                 .Parameters.Add("SAM_EILUTE", OleDbType.Numeric).Value = cr
                                 .Parameters.Add("DET_EILUTE", OleDbType.Numeric).Value = cr
@@ -498,7 +497,7 @@ Partial Module Export
                                 .Parameters.AddWithValue("OBJEKTAS", Val(Trim(frmSistela.TextBox4.Text)))
                                 .Parameters.AddWithValue("RANGOVAS", Val(frmSistela.TextBox7.Text))
                                 .Parameters.AddWithValue("SAMATA", Val(Trim(frmSistela.TextBox6.Text)))
-                                .Parameters.AddWithValue("SKYRIUS", nskyrius)
+                                .Parameters.AddWithValue("SKYRIUS", Max(nskyrius, 1))
                                 .Parameters.AddWithValue("SUSDARB1", 0)
                                 .Parameters.Add("SAM_EILUTE", OleDbType.Numeric).Value = cr
                                 .Parameters.Add("DET_EILUTE", OleDbType.Numeric).Value = cr
@@ -610,7 +609,7 @@ Partial Module Export
                                     .Parameters.AddWithValue("OBJEKTAS", Val(Trim(frmSistela.TextBox4.Text)))
                                     .Parameters.AddWithValue("RANGOVAS", Val(frmSistela.TextBox7.Text))
                                     .Parameters.AddWithValue("SAMATA", Val(Trim(frmSistela.TextBox6.Text)))
-                                    .Parameters.AddWithValue("SKYRIUS", nskyrius)
+                                    .Parameters.AddWithValue("SKYRIUS", Max(nskyrius, 1))
                                     .Parameters.AddWithValue("SUSDARB1", 0)
                                     .Parameters.Add("SAM_EILUTE", OleDbType.Numeric).Value = cr
                                     .Parameters.Add("DET_EILUTE", OleDbType.Numeric).Value = cr
@@ -732,13 +731,12 @@ Partial Module Export
                     ' Only markers 20 to 99 (materials, additions and equipment) go to the grouped
                     ' table. Labour rows are not collected.
                     If Val(poz2) >= 20 And Val(poz2) < 100 Then 'rašom į excel
-                        If nskyrius = 0 Then nskyrius = 1
                         nEil2 = nEil2 + 1
                         ' Scratch layout: 1 section, 2 code, 3 name, 4 unit, 5 base price, 6
                         ' quantity, 7 marker, 8 price code text, 9 cKainosKoef, 10 cKoefNormai, 11
                         ' cKoefKainai, 12 code as text. The sort keys and the merge test depend on
                         ' columns 1, 2, 3 and 5.
-                        workbook.ActiveWorksheet.Cells(nEil2, 1).FormulaR1C1 = nskyrius
+                        workbook.ActiveWorksheet.Cells(nEil2, 1).FormulaR1C1 = Max(nskyrius, 1)
                         If Trim(Worksheet_.Cells(nEil, Worksheet_.Cells("cKodas").Column).Value) <> "" Then
                             workbook.ActiveWorksheet.Cells(nEil2, 2).FormulaR1C1 = Worksheet_.Cells(nEil, Worksheet_.Cells("cKodas").Column).Value
                         Else
@@ -921,8 +919,7 @@ Partial Module Export
                                 .Parameters.AddWithValue("OBJEKTAS", Val(Trim(frmSistela.TextBox4.Text)))
                                 .Parameters.AddWithValue("RANGOVAS", Val(Trim(frmSistela.TextBox7.Text)))
                                 .Parameters.AddWithValue("SAMATA", Val(Trim(frmSistela.TextBox6.Text)))
-                                If nskyrius = 0 Then nskyrius = 1
-                                .Parameters.AddWithValue("SKYRIUS", nskyrius)
+                                .Parameters.AddWithValue("SKYRIUS", Max(nskyrius, 1))
                                 .Parameters.AddWithValue("SUSDARB1", 0)
                                 .Parameters.AddWithValue("SUSDARB2", 0)
                                 .Parameters.AddWithValue("SAM_EILUTE", frmSPG.WorkbookView1.ActiveWorksheet.Cells(nEil, frmSPG.WorkbookView1.ActiveWorksheet.Cells("cEilNr").Column).Value)

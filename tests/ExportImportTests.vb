@@ -143,6 +143,23 @@ Public Class ExportImportTests
         Assert.Equal({"E1-12", "E6-5", "E11-3"}, Kodai())
         ' The file's BasePrice is in the estimate's currency: the round trip gives back the same total.
         Assert.Equal(suma, CDbl(Lapas.Cells("Total").Value), 2)
+        ' Names and units holding "&", "<" or ">": the file stays well-formed and reads back the same.
+        Atidaryta()
+        Dim pav As Integer = Lapas.Cells("cPavadinimas").Column
+        Lapas.Cells("Samata").Value = "Pamatai & sienos"
+        Lapas.Cells(Eilute("E6-5"), pav).Value = "Pamatai <juostiniai> & monolitiniai"
+        Lapas.Cells(Eilute("21-0045"), pav).Value = "Betonas C20/25 & priedai"
+        Lapas.Cells(Eilute("21-0045"), Lapas.Cells("cMatoVnt").Column).Value = "m3 <&>"
+        Export.Export_Prosama(smt)
+        System.Xml.Linq.XDocument.Load(smt)
+        Forma.dFileOpen.FileName = smt
+        Import.Import_ProSama()
+        i = Forma.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(x) x.StartsWith("      ["))
+        Assert.EndsWith("] Pamatai & sienos", Forma.ListBox1.Items(i))
+        Import.ImportSpecificEstimateFromList(i)
+        Assert.Equal("Pamatai <juostiniai> & monolitiniai", Lapas.Cells(Eilute("E6-5"), pav).Text)
+        Assert.Equal("Betonas C20/25 & priedai", Lapas.Cells(Eilute("21-0045"), pav).Text)
+        Assert.Equal("m3 <&>", Lapas.Cells(Eilute("21-0045"), Lapas.Cells("cMatoVnt").Column).Text)
     End Sub
 
     <Fact>

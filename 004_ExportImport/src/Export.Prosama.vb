@@ -28,14 +28,14 @@ Partial Module Export
                 ' as 10. No other price or rate in the file is converted.
                 Val_Kursas = .Cells("Valiuta_Kursas").value
 
-                mFailasProsama.WriteLine("  <Name language=""lt"">" & .Cells("Kompleksas").text & "</Name>")
+                mFailasProsama.WriteLine("  <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells("Kompleksas").text) & "</Name>")
                 mFailasProsama.WriteLine("  <Code>K001</Code>")
                 mFailasProsama.WriteLine("  <Collapsed>false</Collapsed>")
                 mFailasProsama.WriteLine("  <PriceListDate>2015-10-01</PriceListDate>")
                 mFailasProsama.WriteLine("  <DocDate>2016-03-25</DocDate>")
 
                 mFailasProsama.WriteLine("  <Object id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                mFailasProsama.WriteLine("    <Name language=""lt"">" & .Cells("Objektas").text & "</Name>")
+                mFailasProsama.WriteLine("    <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells("Objektas").text) & "</Name>")
                 mFailasProsama.WriteLine("    <Name language=""en"">Object</Name>")
                 mFailasProsama.WriteLine("    <Code>O001</Code>")
                 mFailasProsama.WriteLine("    <Collapsed>false</Collapsed>")
@@ -68,7 +68,7 @@ Partial Module Export
                 mFailasProsama.WriteLine("    <DocDate>" & Year(Now) & "-" & Month(Now) & "-" & Now.Day & "</DocDate>")
 
                 mFailasProsama.WriteLine("    <Estimate id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                mFailasProsama.WriteLine("      <Name language=""lt"">" & .Cells("Samata").text & "</Name>")
+                mFailasProsama.WriteLine("      <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells("Samata").text) & "</Name>")
                 mFailasProsama.WriteLine("      <Name language=""en"">Estimate</Name>")
                 mFailasProsama.WriteLine("      <Code>S001</Code>")
                 mFailasProsama.WriteLine("      <Collapsed>false</Collapsed>")
@@ -123,7 +123,7 @@ Partial Module Export
                 Do While Val(poz) < 4000
                     If Val(poz) >= 1000 And Val(poz) < 2000 Then
                         mFailasProsama.WriteLine("                    <Chapter id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                        mFailasProsama.WriteLine("                    <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).offset(0, 0).Text & "</Name>")
+                        mFailasProsama.WriteLine("                    <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cPavadinimas").Column).offset(0, 0).Text) & "</Name>")
                         mFailasProsama.WriteLine("                    <Quantity>1</Quantity>")
                         eilut_nr += 1
                         poz = .Cells(eilut_nr, .Cells("cPozymis").Column).text
@@ -133,13 +133,13 @@ Partial Module Export
                         Do While Val(poz) < 1000
                             If Trim(poz) = "" Then
                                 mFailasProsama.WriteLine("                    <Job id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                                mFailasProsama.WriteLine("                      <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).Text & "</Name>")
+                                mFailasProsama.WriteLine("                      <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cPavadinimas").Column).Text) & "</Name>")
                                 ' Only the text before the first " (" is kept, so "A (B)" becomes
                                 ' "A". A code without " (" is written whole.
-                                mFailasProsama.WriteLine("                      <Code>" & Split(.Cells(eilut_nr, .Cells("cKodas").Column).Text, " (")(0) & "</Code>")
+                                mFailasProsama.WriteLine("                      <Code>" & System.Security.SecurityElement.Escape(Split(.Cells(eilut_nr, .Cells("cKodas").Column).Text, " (")(0)) & "</Code>")
                                 mFailasProsama.WriteLine("                      <Price>" & .Cells(eilut_nr, .Cells("cKaina").Column).value & "</Price>")
                                 mFailasProsama.WriteLine("                      <Quantity>" & .Cells(eilut_nr, .Cells("cKiekis").Column).text & "</Quantity>")
-                                mFailasProsama.WriteLine("                      <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).text() & "</Unit>")
+                                mFailasProsama.WriteLine("                      <Unit language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cMatoVnt").Column).text()) & "</Unit>")
 
                                 eilut_nr = eilut_nr + 1
                                 poz = .Cells(eilut_nr, .Cells("cPozymis").Column).text
@@ -147,15 +147,15 @@ Partial Module Export
                                 ' The first row whose marker is not 1 to 99 ends the job.
                                 Do While Val(poz) > 0 And Val(poz) < 100
                                     mFailasProsama.WriteLine("                        <Resource id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                                    mFailasProsama.WriteLine("                          <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).text & "</Name>")
+                                    mFailasProsama.WriteLine("                          <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cPavadinimas").Column).text) & "</Name>")
                                     ' Resources marked below 20 keep only the last five characters
                                     ' of their code and get two factor blocks, K8 from cSpecif and
                                     ' K9 from cSezon. Resources marked 20 to 99 keep the full code
                                     ' and get no factors.
                                     If Val(poz) < 20 Then
-                                        mFailasProsama.WriteLine("                          <Code>" & Right(.Cells(eilut_nr, .Cells("cKodas").Column).Text, 5) & "</Code>")
+                                        mFailasProsama.WriteLine("                          <Code>" & System.Security.SecurityElement.Escape(Right(.Cells(eilut_nr, .Cells("cKodas").Column).Text, 5)) & "</Code>")
                                     Else
-                                        mFailasProsama.WriteLine("                          <Code>" & .Cells(eilut_nr, .Cells("cKodas").Column).Text & "</Code>")
+                                        mFailasProsama.WriteLine("                          <Code>" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cKodas").Column).Text) & "</Code>")
                                     End If
                                     If Val(poz) < 20 Then
                                         mFailasProsama.WriteLine("                          <Factors>")
@@ -174,7 +174,7 @@ Partial Module Export
                                     mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value / Val_Kursas & "</BasePrice>")
                                     mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKoefKainai").Column).value & "</PriceFactor>")
                                     mFailasProsama.WriteLine("                          <ResourceType>" & .Cells(eilut_nr, .Cells("cPozymis").Column).text & "</ResourceType>")
-                                    mFailasProsama.WriteLine("                          <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).Text & "</Unit>")
+                                    mFailasProsama.WriteLine("                          <Unit language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cMatoVnt").Column).Text) & "</Unit>")
                                     mFailasProsama.WriteLine("                        </Resource>")
 
                                     eilut_nr = eilut_nr + 1
@@ -197,22 +197,22 @@ Partial Module Export
                         mFailasProsama.WriteLine("                    </Chapter>")
                     ElseIf Trim(poz) = "" Then
                         mFailasProsama.WriteLine("                    <Job id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                        mFailasProsama.WriteLine("                      <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).Text & "</Name>")
-                        mFailasProsama.WriteLine("                      <Code>" & Split(.Cells(eilut_nr, .Cells("cKodas").Column).Text, " (")(0) & "</Code>")
+                        mFailasProsama.WriteLine("                      <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cPavadinimas").Column).Text) & "</Name>")
+                        mFailasProsama.WriteLine("                      <Code>" & System.Security.SecurityElement.Escape(Split(.Cells(eilut_nr, .Cells("cKodas").Column).Text, " (")(0)) & "</Code>")
                         mFailasProsama.WriteLine("                      <Price>" & .Cells(eilut_nr, .Cells("cKaina").Column).value & "</Price>")
                         mFailasProsama.WriteLine("                      <Quantity>" & .Cells(eilut_nr, .Cells("cKiekis").Column).text & "</Quantity>")
-                        mFailasProsama.WriteLine("                      <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).text() & "</Unit>")
+                        mFailasProsama.WriteLine("                      <Unit language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cMatoVnt").Column).text()) & "</Unit>")
 
                         eilut_nr = eilut_nr + 1
                         poz = .Cells(eilut_nr, .Cells("cPozymis").Column).text
                         Do While Val(poz) > 0 And Val(poz) < 100
 
                             mFailasProsama.WriteLine("                        <Resource id=""" & GenerateID() & """ num=""" & GenerateEilNr() & """>")
-                            mFailasProsama.WriteLine("                          <Name language=""lt"">" & .Cells(eilut_nr, .Cells("cPavadinimas").Column).text & "</Name>")
+                            mFailasProsama.WriteLine("                          <Name language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cPavadinimas").Column).text) & "</Name>")
                             If Val(poz) < 20 Then
-                                mFailasProsama.WriteLine("                          <Code>" & Right(.Cells(eilut_nr, .Cells("cKodas").Column).Text, 5) & "</Code>")
+                                mFailasProsama.WriteLine("                          <Code>" & System.Security.SecurityElement.Escape(Right(.Cells(eilut_nr, .Cells("cKodas").Column).Text, 5)) & "</Code>")
                             Else
-                                mFailasProsama.WriteLine("                          <Code>" & .Cells(eilut_nr, .Cells("cKodas").Column).Text & "</Code>")
+                                mFailasProsama.WriteLine("                          <Code>" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cKodas").Column).Text) & "</Code>")
                             End If
                             If Val(poz) < 20 Then
                                 mFailasProsama.WriteLine("                          <Factors>")
@@ -229,7 +229,7 @@ Partial Module Export
                             mFailasProsama.WriteLine("                          <BasePrice>" & .Cells(eilut_nr, .Cells("cBazineKaina").Column).value / Val_Kursas & "</BasePrice>")
                             mFailasProsama.WriteLine("                          <PriceFactor>" & .Cells(eilut_nr, .Cells("cKoefKainai").Column).value & "</PriceFactor>")
                             mFailasProsama.WriteLine("                          <ResourceType>" & .Cells(eilut_nr, .Cells("cPozymis").Column).text & "</ResourceType>")
-                            mFailasProsama.WriteLine("                          <Unit language=""lt"">" & .Cells(eilut_nr, .Cells("cMatoVnt").Column).Text & "</Unit>")
+                            mFailasProsama.WriteLine("                          <Unit language=""lt"">" & System.Security.SecurityElement.Escape(.Cells(eilut_nr, .Cells("cMatoVnt").Column).Text) & "</Unit>")
                             mFailasProsama.WriteLine("                        </Resource>")
 
                             eilut_nr = eilut_nr + 1

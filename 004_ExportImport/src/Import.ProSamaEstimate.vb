@@ -456,7 +456,8 @@ Partial Module Import
         If St.StartsWith(Parameter) Then
             ' "~" separates records in SandInfo, so it is rewritten to "{aprox}" to stop a value
             ' from splitting a resource record. Only up to 999 characters after ">" are kept.
-            Return Replace(Split(Mid(St, InStr(St, ">") + 1, 999), "</")(0), "~", "{aprox}")
+            ' Escaped characters such as "&amp;" and "&lt;" are read back as "&" and "<".
+            Return Replace(System.Net.WebUtility.HtmlDecode(Split(Mid(St, InStr(St, ">") + 1, 999), "</")(0)), "~", "{aprox}")
         Else
             Return ""
         End If

@@ -219,6 +219,26 @@ Public Class InsertFromDBTests
         Assert.StartsWith("R|Keraminiai blokeliai 440x250x238|M1203|vnt.|=U2/1|20|M1203|1|", lines(0))
         ' The resource's own record only, no empty one after it.
         Assert.Single(lines(0).Split({"~"c}, StringSplitOptions.RemoveEmptyEntries))
+        ' A material factor of 2 for the resource in row 2 enters its norm D2 once, whether the
+        ' resource is typed by code or picked in the resource tree.
+        Dim r As frmResursas = InsertFromDB.My.MyProject.Forms.frmResursas
+        Dim ws As SpreadsheetGear.IWorksheet = r.wbFragmentas.ActiveWorksheet
+        Try
+            r.tbK3.Text = "2"
+            dbProcs.LoadResursas("M1203")
+            Assert.Equal(2, CDbl(ws.Cells("D2").Value), 6)
+            Dim root As TreeListNode = f._RTree.Nodes.Cast(Of TreeListNode).First(Function(n) n.Tag <> "")
+            Dim db As String = root.Tag
+            Dim visi As TreeListNode = f._RTree.AppendNode(New Object() {"..."}, root)
+            Using c As New SQLiteConnection("Data Source=" & db & ";Password=" & dbProcs.GetPassForDB(db) & ";Read Only=True")
+                c.Open()
+                dbProcs.LoadResursai(c, visi)
+            End Using
+            dbProcs.LoadResursas(visi.Nodes.Cast(Of TreeListNode).First(Function(n) n.GetValue(0).StartsWith("M1203 ")))
+            Assert.Equal(2, CDbl(ws.Cells("D2").Value), 6)
+        Finally
+            r.tbK3.Text = "1"
+        End Try
     End Sub
 
     <Fact>

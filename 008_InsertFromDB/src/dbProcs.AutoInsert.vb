@@ -123,8 +123,9 @@ Partial Module dbProcs
                                 End If
 
                                 ' D = T * N of this row * N2. With T = 1, N = 1.2 and N2 = 1.1
-                                ' this gives 1.32.
-                                .Cells("D" & RowIndex).FormulaR1C1 = "=RC[16]*RC[10]*R2C[10]"
+                                ' this gives 1.32. A resource in row 2 is its own N2, so its N
+                                ' enters once.
+                                .Cells("D" & RowIndex).FormulaR1C1 = "=RC[16]*RC[10]" & If(RowIndex = 3, "*R2C[10]", "")
                                 'jeigu resursai, insertinam ir antrašte (kiekis ir t.t.)
                                 If frmResursas.RadioGroup2.SelectedIndex = 0 Then
                                     With frmResursas.wbFragmentas.ActiveWorkbook.ActiveWorksheet

@@ -144,8 +144,9 @@ Partial Module dbProcs
                 End If
 
                 ' D multiplies T by N and by the shared N2 in row 2, so the cost stays unchanged
-                ' only while those factors are 1.
-                .Cells("D" & iEil).FormulaR1C1 = "=RC[16]*RC[10]*R2C[10]"
+                ' only while those factors are 1. A resource in row 2 is its own N2, so its N
+                ' enters once.
+                .Cells("D" & iEil).FormulaR1C1 = "=RC[16]*RC[10]" & If(iEil = 3, "*R2C[10]", "")
                 If frmResursas.RadioGroup2.SelectedIndex = 0 Then
                     With frmResursas.wbFragmentas.ActiveWorkbook.ActiveWorksheet
                         .Cells("F2").Formula = frmMain.TextEdit3.Text

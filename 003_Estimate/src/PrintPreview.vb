@@ -377,8 +377,12 @@ Public Class PrintPreview
                         ' Columns are walked from the last used one back to the first. Hidden
                         ' columns have their cells cleared below the row of the name cPavadinimas,
                         ' which the sheet must define. Cells merged across more than one column
-                        ' are kept. This clears the displayed workbook itself, so the contents
-                        ' stay cleared after saving.
+                        ' are kept. They are cleared in a copy of the displayed workbook, which
+                        ' keeps its contents (the preview may show the estimate itself).
+                        Dim kopija As New IO.MemoryStream
+                        .ActiveWorkbook.SaveToStream(kopija, SpreadsheetGear.FileFormat.Excel8)
+                        kopija.Position = 0
+                        With SpreadsheetGear.Factory.GetWorkbookSet(.ActiveWorkbookSet.Culture).Workbooks.OpenFromStream(kopija)
                         For i = .ActiveWorksheet.UsedRange.ColumnCount To 1 Step -1
                             If .ActiveWorksheet.Cells(1, i).EntireColumn.Hidden = True Then
                                 For j = .ActiveWorksheet.Cells("cPavadinimas").Row + 1 To .ActiveWorksheet.UsedRange.RowCount
@@ -388,7 +392,8 @@ Public Class PrintPreview
                                 Next
                             End If
                         Next i
-                        .ActiveWorkbook.SaveAs(SaveFileDialog.FileName, SpreadsheetGear.FileFormat.Excel8)
+                        .SaveAs(SaveFileDialog.FileName, SpreadsheetGear.FileFormat.Excel8)
+                        End With
                         Finally
                             .ReleaseLock()
                         End Try

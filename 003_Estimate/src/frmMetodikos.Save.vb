@@ -405,9 +405,15 @@ Partial Public Class frmMetodikos
         Dim ExistingNode As Xml.XmlNode = frmMain.Metodikos.SelectSingleNode("//Metodika[@Name=""" & BaseForm & """]")
         Dim ClonedNode As Xml.XmlNode = ExistingNode.CloneNode(True)
 
-        ' The copy is named by appending "-1", e.g. "A" becomes "A-1" and copying "A-1" gives
-        ' "A-1-1". Copying "A" twice gives two nodes named "A-1".
-        ClonedNode.Attributes("Name").Value = BaseForm & "-1"
+        ' The copy is named "<BaseForm>-N", N the lowest number from 1 not yet in use: "A" becomes
+        ' "A-1", copying "A" again gives "A-2", and copying "A-1" gives "A-1-1".
+        Dim NewName As String = BaseForm & "-1"
+        Dim n As Integer = 1
+        While frmMain.Metodikos.SelectSingleNode("//Metodika[@Name=""" & NewName & """]") IsNot Nothing
+            n += 1
+            NewName = BaseForm & "-" & n
+        End While
+        ClonedNode.Attributes("Name").Value = NewName
 
         ' The copy is added in memory before the save, so it remains even if the save below fails.
         frmMain.Metodikos.DocumentElement.AppendChild(ClonedNode)
@@ -416,7 +422,7 @@ Partial Public Class frmMetodikos
 
             ' ListBox1 gains the new name before the file is touched, so list and document match
             ' even when saving fails.
-            ListBox1.Items.Add(BaseForm & "-1")
+            ListBox1.Items.Add(NewName)
 
             Dim apppath As String = ""
 

@@ -417,6 +417,22 @@ Public Class EstimateTests
         Forma.bPriskaiciavimai_grazinti.PerformClick()
         Assert.Equal(pabaiga, Ws.Cells(Eilute("4000-20"), Ws.Cells("cSuma").Column).FormulaR1C1)
         Assert.Equal(iki20, Suma(Eilute("4000-20")), 2)
+        ' Without the end row the option gives, or without the start row, neither moves nor returns
+        ' anything, shows nothing and leaves the workbook unlocked.
+        Dim poz As Integer = Ws.Cells("cPozymis").Column
+        Ws.Cells(Eilute("4000-20"), poz).Value = "4000-99"
+        Assert.Empty(Langai.Atsakant(Sub() Forma.bPriskaiciavimai_iskaiciuoti.PerformClick()))
+        Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
+        Assert.Empty(Langai.Atsakant(Sub() Forma.bPriskaiciavimai_grazinti.PerformClick()))
+        Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
+        Ws.Cells(Eilute("4000-99"), poz).Value = "4000-20"
+        Ws.Cells(Eilute("4000-01"), poz).Value = "4000-98"
+        Assert.Empty(Langai.Atsakant(Sub() Forma.bPriskaiciavimai_iskaiciuoti.PerformClick()))
+        Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
+        Assert.Empty(Langai.Atsakant(Sub() Forma.bPriskaiciavimai_grazinti.PerformClick()))
+        Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
+        Assert.Equal(10, CDbl(Ws.Cells(i + 1, Ws.Cells("cBazineKaina").Column).Value), 6)
+        Assert.Equal(iki20, Suma(Eilute("4000-20")), 2)
     End Sub
 
     <Fact>

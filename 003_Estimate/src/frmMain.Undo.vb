@@ -242,6 +242,7 @@ Partial Public Class frmMain
             Dim ib_Mec As Long
             .GetLock()
             With .ActiveWorksheet
+                If .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Or .UsedRange.Find(DFrom, .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Then WorkbookView1.ReleaseLock() : Exit Sub
                 ib_All = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
                 ik_All = .UsedRange.Find(DFrom, .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
 
@@ -326,6 +327,7 @@ Partial Public Class frmMain
             Dim j As Long
             .GetLock()
             With .ActiveWorksheet
+                If .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Or .UsedRange.Find(If(bPriskaiciavimai_ikiPVM.Tag = 1, "4000-13", "4000-20"), .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Then WorkbookView1.ReleaseLock() : Exit Sub
                 ib_All = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
                 ik_All = .UsedRange.Find(If(bPriskaiciavimai_ikiPVM.Tag = 1, "4000-13", "4000-20"), .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
 

@@ -102,6 +102,20 @@ Public Class EstimateTests
                 Directory.Delete(u)
             Next
         End Try
+
+        ' The workbook in a plain subfolder of an estimate folder since renamed (-=1zz to -=1ae): the undo
+        ' copy and the workbook's name go to that subfolder of the renamed folder.
+        Dim aplankas As String = Path.GetDirectoryName(f)
+        Directory.CreateDirectory(Path.Combine(aplankas, "Kopija"))
+        Forma.WorkbookView1.ActiveWorkbook.FullName = Path.Combine(aplankas.Substring(0, aplankas.Length - 2) & "zz", "Kopija", "samata.xls")
+        Forma.SaveForUndo()
+        Assert.True(File.Exists(Path.Combine(aplankas, "Kopija", "samata." & Forma.UndoIndex & ".xls")))
+        Assert.Equal(Path.Combine(aplankas, "Kopija", "samata.xls"), Forma.WorkbookView1.ActiveWorkbook.FullName.Replace("\", Path.DirectorySeparatorChar))
+
+        ' A missing folder with no marked folder in its path: the warning, and the copy goes to the temp folder.
+        Forma.WorkbookView1.ActiveWorkbook.FullName = Path.Combine(Path.GetTempPath(), "estest_" & Guid.NewGuid().ToString("N"), "samata.xls")
+        Assert.StartsWith("Kažkas netvarkoj su sąmatos direktorija", Assert.Single(Langai.Atsakant(Sub() Forma.SaveForUndo())))
+        Assert.StartsWith(Path.Combine(Microsoft.VisualBasic.FileIO.SpecialDirectories.Temp, "samata"), Forma.WorkbookView1.ActiveWorkbook.FullName.Replace("\", Path.DirectorySeparatorChar))
     End Sub
 
     <Fact>

@@ -88,7 +88,8 @@ Partial Public Class frmMain
     ''' Rebuilds a path whose folders with " -=" in their names were renamed. Each such folder is
     ''' matched in its parent by replacing its last two characters with "??", and the first match is
     ''' taken. For example, "C:\Est -=01\a.xls" becomes "C:\Est -=07\a.xls" when "C:\Est -=07"
-    ''' exists. Returns "" when any marked folder has no match.
+    ''' exists. Returns "" when any marked folder has no match, or when the path has folders but
+    ''' none is marked.
     ''' </summary>
     Function GetChangedDirectory(ByVal OriPath As String) As String
         Dim NewPath As String
@@ -110,6 +111,7 @@ Partial Public Class frmMain
                 Exit For
             End If
         Next
+        If dirb_i = 0 And UBound(s1) > 0 Then GetChangedDirectory = "" : Exit Function
 
         dirb = ""
         For j = dirb_i To UBound(s1)
@@ -125,9 +127,9 @@ Partial Public Class frmMain
                     Exit Function
                 End If
             Else
-                ' The first unmarked segment after the marked ones ends the search, and only that
-                ' segment is appended.
-                GetChangedDirectory = dir & "\" & s1(j)
+                ' The first unmarked segment after the marked ones ends the search, and it and the
+                ' segments after it are appended unchanged.
+                GetChangedDirectory = dir & "\" & String.Join("\", s1, CInt(j), UBound(s1) - CInt(j) + 1)
                 Exit Function
             End If
         Next

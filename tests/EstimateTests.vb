@@ -449,6 +449,37 @@ Public Class EstimateTests
         Assert.Equal(iki20, Suma(Eilute("4000-20")), 2)
     End Sub
 
+    ''' <summary>Redone from a template keeping the overhead sums, when the estimate lacks one of the kept codes
+    ''' (4000-22) and the template another (4000-12): the sums of the codes both have are kept and both views are
+    ''' left unlocked.</summary>
+    <Fact>
+    Public Sub Perdaryti_Pagal_Sablona_Palieka_Priskaiciavimu_Sumas()
+        Atidaryti()
+        Ikainis()
+        Dim sablonas As String = Path.Combine(Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName, "Templates", "Samata.Bandymas.xls")
+        File.Copy(Path.Combine(Path.GetDirectoryName(sablonas), "samata.Standartinė.xls"), sablonas)
+        Try
+            ' The template lacks another kept code (4000-12) that the estimate has.
+            With SpreadsheetGear.Factory.GetWorkbookSet(New CultureInfo("lt-LT")).Workbooks.Open(sablonas)
+                .ActiveWorksheet.Cells("cPozymis").EntireColumn.Find("4000-12", .ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole).Value = "4000-96"
+                .Save()
+            End With
+            Ws.Cells(Eilute("4000-08"), Ws.Cells("cDarbas").Column).Value = 0.5
+            Ws.Cells(Eilute("4000-22"), Ws.Cells("cPozymis").Column).Value = "4000-97"
+            Forma.BarButtonItem26.Tag = 1
+            Forma.BarEditItem5.EditValue = "Bandymas"
+            Forma.BarButtonItem23.PerformClick()
+            Assert.Equal(0.5, CDbl(Ws.Cells(Eilute("4000-08"), Ws.Cells("cDarbas").Column).Value), 6)
+            Assert.True(Langai.Atrakinta(Forma.WorkbookView1))
+            Assert.True(Langai.Atrakinta(Estimate.My.MyProject.Forms.frmDOC.WorkbookView1))
+        Finally
+            Forma.BarButtonItem26.Tag = 0
+            ' The switch ends marking the form loaded, which the form the other tests use never is.
+            Forma.frmMainLoading = True
+            File.Delete(sablonas)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Darbo_Sanaudos_I_Vienetus_Ir_Atgal()
         Atidaryti()

@@ -125,46 +125,46 @@ NextRow:
             Dim col As Long = WorkbookView1.ActiveWorksheet.Cells("cPozymis").Column
             ' The search starts after the cPozymis header cell, matches whole values only and
             ' covers the cPozymis column down to UsedRange.RowCount.
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-02", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-02", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(1, 0) = "4000-02"
                 V(1, 2) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cMedziagos").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-03", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-03", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(2, 0) = "4000-03"
                 V(2, 3) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cMechanizmai").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-04", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-04", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(3, 0) = "4000-04"
                 V(3, 1) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-09", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-09", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(4, 0) = "4000-09"
                 V(4, 1) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-22", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-22", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(5, 0) = "4000-22"
                 V(5, 1) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value
                 V(5, 2) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cMedziagos").Column).Value
                 V(5, 3) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cMechanizmai").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-08", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-08", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(6, 0) = "4000-08"
                 V(6, 1) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-12", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-12", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(7, 0) = "4000-12"
                 V(7, 1) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value
                 V(7, 2) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cMedziagos").Column).Value
                 V(7, 3) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cMechanizmai").Column).Value
             End If
-            r = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-16", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+            r = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find("4000-16", WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
             If r > 0 Then
                 V(8, 0) = "4000-16"
                 V(8, 1) = WorkbookView1.ActiveWorksheet.Cells(r, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value
@@ -206,7 +206,7 @@ NextRow:
                 If V(i, 0) <> "" Then
                     ' Rows are looked up again by code because the rebuilt sheet has its own row
                     ' numbers.
-                    Dim cRow As Long = WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find(V(i, 0), WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True).Row
+                    Dim cRow As Long = If(WorkbookView1.ActiveWorksheet.Cells(1, col, WorkbookView1.ActiveWorksheet.UsedRange.RowCount, col).Find(V(i, 0), WorkbookView1.ActiveWorksheet.Cells("cPozymis"), SpreadsheetGear.FindLookIn.Values, SpreadsheetGear.LookAt.Whole, SpreadsheetGear.SearchOrder.ByRows, SpreadsheetGear.SearchDirection.Next, True)?.Row, 0)
                     If cRow > 0 Then
                         WorkbookView1.ActiveWorksheet.Cells(cRow, WorkbookView1.ActiveWorksheet.Cells("cDarbas").Column).Value = MyCDbl(V(i, 1))
                         WorkbookView1.ActiveWorksheet.Cells(cRow, WorkbookView1.ActiveWorksheet.Cells("cMedziagos").Column).Value = MyCDbl(V(i, 2))

@@ -456,7 +456,7 @@ Public Class EstimateTests
     Public Sub Perdaryti_Pagal_Sablona_Palieka_Priskaiciavimu_Sumas()
         Atidaryti()
         Ikainis()
-        Dim sablonas As String = Path.Combine(Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName, "Templates", "Samata.Bandymas.xls")
+        Dim sablonas As String = Path.Combine(Directory.GetParent(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)).FullName, "Templates", "samata.Bandymas.xls")
         File.Copy(Path.Combine(Path.GetDirectoryName(sablonas), "samata.Standartinė.xls"), sablonas)
         Try
             ' The template lacks another kept code (4000-12) that the estimate has.
@@ -467,6 +467,9 @@ Public Class EstimateTests
             Ws.Cells(Eilute("4000-08"), Ws.Cells("cDarbas").Column).Value = 0.5
             Ws.Cells(Eilute("4000-22"), Ws.Cells("cPozymis").Column).Value = "4000-97"
             Forma.BarButtonItem26.Tag = 1
+            ' The "Šablonas" page lists the templates on disk.
+            Forma.RibbonControl.SelectedPage = Forma.RibbonPage6
+            Assert.Contains("Standartinė", Forma.RepositoryItemComboBox6.Items.Cast(Of String)())
             Forma.BarEditItem5.EditValue = "Bandymas"
             Forma.BarButtonItem23.PerformClick()
             Assert.Equal(0.5, CDbl(Ws.Cells(Eilute("4000-08"), Ws.Cells("cDarbas").Column).Value), 6)

@@ -420,10 +420,10 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Default
         ElseIf RibbonControl.SelectedPage.Name = "RibbonPage6" Then
 
-            ' Templates are named Samata.<name>.xls and only <name> is listed. For
-            ' "Samata.Namai.xls", Mid from position 8 gives "Namai.xls", and dropping four
+            ' Templates are named samata.<name>.xls and only <name> is listed. For
+            ' "samata.Namai.xls", Mid from position 8 gives "Namai.xls", and dropping four
             ' characters gives "Namai".
-            af = My.Computer.FileSystem.GetFiles(Directory.GetParent(Application.StartupPath).FullName & "\Templates\", FileIO.SearchOption.SearchTopLevelOnly, "Samata.*.xls")
+            af = My.Computer.FileSystem.GetFiles(Directory.GetParent(Application.StartupPath).FullName & "\Templates\", FileIO.SearchOption.SearchTopLevelOnly, "samata.*.xls")
             ' With no template files, the list keeps its earlier items.
             If af.Count > 0 Then
                 RepositoryItemComboBox6.Items.Clear()

@@ -105,7 +105,7 @@ NextRow:
     End Sub
 
     Private Sub BarButtonItem23_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItem23.ItemClick
-        ' The template is Samata.<BarEditItem5 value>.xls in Templates under the parent of the
+        ' The template is samata.<BarEditItem5 value>.xls in Templates under the parent of the
         ' startup folder.
         Dim SamataTempl As String = IO.Directory.GetParent(Application.StartupPath).FullName & "\Templates\"
         Dim V(8, 3) As String, r As Long = 0
@@ -114,7 +114,7 @@ NextRow:
             ' The template replaces whatever frmDOC showed. frmDOC stays locked to the end because
             ' its sheet is the copy source.
             .ActiveWorkbookSet.Workbooks.Close()
-            .ActiveWorkbookSet.Workbooks.Open(SamataTempl & "Samata." & Me.BarEditItem5.EditValue & ".xls")
+            .ActiveWorkbookSet.Workbooks.Open(SamataTempl & "samata." & Me.BarEditItem5.EditValue & ".xls")
         End With
         WorkbookView1.GetLock()
         ' Tag 1 means the overhead sums are kept. V(i, 0) holds the row code and V(i, 1..3) hold

@@ -100,12 +100,25 @@ Public Class ListsTests
         Dim f = Pagrindinis()
         SuDialogu(Of Lists.frmKompleksas)(Sub(d)
                                                d.TextBox2.Text = "Mokykla"
+                                               ' A right-click on the contractor's box (the WM_CONTEXTMENU it gets) deletes
+                                               ' its entry while the customer's box keeps the focus.
+                                               d.ComboUzsakovas.Text = "UAB Užsakovas"
+                                               d.ActiveControl = d.ComboUzsakovas
+                                               d.ComboRangovas.SelectedIndex = 0
+                                               Dim p = d.ComboRangovas.PointToScreen(New Drawing.Point(5, 5))
+                                               GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.ComboRangovas,
+                                                   {Message.Create(d.ComboRangovas.Handle, &H7B, d.ComboRangovas.Handle, New IntPtr(p.Y << 16 Or p.X))})
+                                               d.mnuDeleteConfirmed.PerformClick()
+                                               d.mnuPasalinti.Close()
+                                               d.ComboRangovas.Text = ""
                                                d.ComboUzsakovas.Text = "Savivaldybė"
                                                d.Button1.PerformClick()
                                            End Sub, Sub() Lists.Sarasas.Kompleksas_New(f.TreeList_Main))
         Dim aplankas = Path.Combine(Saknis, "K002 Mokykla -=1ae")
         Assert.Equal({"Savivaldybė", "", "", "", "", ""}, File.ReadAllLines(Path.Combine(aplankas, "properties.dat")))
         Assert.Contains("Savivaldybė", File.ReadAllLines(Path.Combine(VartotojoAplankas, "uzsakovai.dat")))
+        Assert.Contains("UAB Užsakovas", File.ReadAllLines(Path.Combine(VartotojoAplankas, "uzsakovai.dat")))
+        Assert.DoesNotContain("UAB Statybos rangovas", File.ReadAllLines(Path.Combine(VartotojoAplankas, "rangovai.dat")))
     End Sub
 
     <Fact>

@@ -152,8 +152,8 @@ ByRef pMarinset As MARGINS) As Integer
     End Sub
 
     Private Sub mnuDeleteConfirmed_Click(sender As Object, e As EventArgs) Handles mnuDeleteConfirmed.Click
-        ' All four combos share one menu, so the focused combo decides which list file is edited.
-        Dim Control As String = ActiveControl.Name
+        ' All four combos share one menu, so the combo it was opened on decides which list file is edited.
+        Dim Control As String = mnuPasalinti.SourceControl.Name
         Select Case Control
             Case "ComboUzsakovas"
                 Sarasas.RemoveFromList(ComboUzsakovas.Text, "uzsakovai.dat", ComboUzsakovas)

@@ -147,6 +147,33 @@ Public Class ListsTests
     End Sub
 
     <Fact>
+    Public Sub Ipvs_PakartotinaiSiunciant_FailaiPerrasomi()
+        Dim f = Pagrindinis()
+        Dim kur = Path.Combine(Saknis, "iPVS") & "/"
+        Dim cfg = Path.Combine(Application.StartupPath, "iPVS.cfg")
+        Directory.CreateDirectory(kur)
+        File.WriteAllText(cfg, "iPVS" & vbLf & kur & vbLf & "samata.usf" & vbLf & "aktas.usf" & vbLf & vbLf)
+        ' A previous send left its workbooks in the target folder.
+        File.WriteAllText(kur & "samata.xls", "ankstesnis")
+        File.WriteAllText(kur & "aktas.xls", "ankstesnis")
+        Dim s = Mazgas(f, "K001", "O001", "S001")
+        Try
+            f.TreeList_Main.FocusedNode = s
+            Paspausti(f, "mnuSamata_iPVS_Click")
+            f.TreeList_Main.FocusedNode = s.Nodes(0)
+            Paspausti(f, "mnuAktas_iPVS_Click")
+            Dim iki = Now.AddSeconds(60)
+            Do Until (File.Exists(kur & "samata.usf") AndAlso File.Exists(kur & "aktas.usf")) OrElse Now > iki
+                Thread.Sleep(500)
+            Loop
+        Finally
+            File.Delete(cfg)
+        End Try
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Split(s.Tag, "|")(0), "samata.xls")), File.ReadAllBytes(kur & "samata.xls"))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Split(s.Nodes(0).Tag, "|")(0), "aktas.xls")), File.ReadAllBytes(kur & "aktas.xls"))
+    End Sub
+
+    <Fact>
     Public Sub Aktas_Naujas_IsSamatos_KiekiaiIrLikuciai()
         Dim f = Pagrindinis()
         SuDialogu(Of Lists.frmAktas)(Sub(d) d.Button1.PerformClick(),

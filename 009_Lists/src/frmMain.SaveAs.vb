@@ -216,9 +216,8 @@ Partial Public Class frmMain
 
         End Try
         Try
-            ' CopyFile does not overwrite, so an existing samata.xls in the target folder stays
-            ' and the error is swallowed.
-            FileIO.FileSystem.CopyFile(Split(list.Selection(0).Tag, "|")(0) & "\samata.xls", path & "samata.xls")
+            ' A samata.xls left in the target folder by an earlier send is overwritten.
+            FileIO.FileSystem.CopyFile(Split(list.Selection(0).Tag, "|")(0) & "\samata.xls", path & "samata.xls", True)
         Catch ex As Exception
 
         End Try
@@ -268,7 +267,7 @@ Partial Public Class frmMain
         End Try
 
         Try
-            FileIO.FileSystem.CopyFile(Split(list.Selection(0).Tag, "|")(0) & "\aktas.xls", path & "aktas.xls")
+            FileIO.FileSystem.CopyFile(Split(list.Selection(0).Tag, "|")(0) & "\aktas.xls", path & "aktas.xls", True)
         Catch ex As Exception
 
         End Try

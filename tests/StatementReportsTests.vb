@@ -145,6 +145,20 @@ Public Class StatementReportsTests
         Assert.StartsWith("Kompleksas:", ws.Cells(2, 2).Text)
         Assert.True(ws.Cells(2, 2).Font.Bold)
         Assert.Equal("", ws.Cells(1, 2).Text)
+        ' One more decimal on a whole percentage and on a grouped integer; a date keeps its format.
+        Dim gs As String = CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
+        ws.Cells(3, 3).Select()
+        Forma.bPercent.PerformClick()
+        Forma.bIncreaseDecimal.PerformClick()
+        Assert.Equal("0,0%", ws.Cells(3, 3).NumberFormat)
+        ws.Cells(3, 4).NumberFormat = "#" & gs & "##0"
+        ws.Cells(3, 4).Select()
+        Forma.bIncreaseDecimal.PerformClick()
+        Assert.Equal("#" & gs & "##0,0", ws.Cells(3, 4).NumberFormat)
+        ws.Cells(3, 5).NumberFormat = "yyyy-mm-dd"
+        ws.Cells(3, 5).Select()
+        Forma.bIncreaseDecimal.PerformClick()
+        Assert.Equal("yyyy-mm-dd", ws.Cells(3, 5).NumberFormat)
     End Sub
 
     <Fact>

@@ -139,6 +139,20 @@ Public Class TemplatesTests
             Assert.True(ws.WindowInfo.FreezePanes)
             Kviesti("bInsertRow_ItemClick")
             Assert.Equal({"", "x"}, {ws.Cells("C5").Text, ws.Cells("C6").Text})
+            ' One more decimal on a whole percentage and on a grouped integer; a date keeps its format.
+            Dim gs As String = CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
+            ws.Cells("D5").Select()
+            Kviesti("bPercent_ItemClick")
+            Kviesti("bIncreaseDecimal_ItemClick")
+            Assert.Equal("0,0%", ws.Cells("D5").NumberFormat)
+            ws.Cells("E5").NumberFormat = "#" & gs & "##0"
+            ws.Cells("E5").Select()
+            Kviesti("bIncreaseDecimal_ItemClick")
+            Assert.Equal("#" & gs & "##0,0", ws.Cells("E5").NumberFormat)
+            ws.Cells("F5").NumberFormat = "yyyy-mm-dd"
+            ws.Cells("F5").Select()
+            Kviesti("bIncreaseDecimal_ItemClick")
+            Assert.Equal("yyyy-mm-dd", ws.Cells("F5").NumberFormat)
         Finally
             Forma.WorkbookView1.ActiveWorkbookSet.Workbooks.Close()
         End Try

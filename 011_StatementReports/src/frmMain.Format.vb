@@ -330,7 +330,10 @@ Partial Public Class frmMain
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(tFormat, tNumberDecimalSeparator & "0", tNumberDecimalSeparator & "00", 1, -1)
             ElseIf tFormat = "General" Or tFormat = "0" Then
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatNumber(0.0, 1)
-            Else
+            ElseIf InStr(tFormat, "0") > 0 Then
+                ' With no separator, "0%" becomes "0.0%" and "#,##0" becomes "#,##0.0".
+                .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(tFormat, "0", "0" & tNumberDecimalSeparator & "0", 1, -1)
+            ElseIf .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormatType < SpreadsheetGear.NumberFormatType.Date Then
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatCurrency(0.0, CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalDigits)
             End If
             .ReleaseLock()

@@ -347,8 +347,8 @@ Partial Public Class frmMain
     Private Sub bPercent_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bPercent.ItemClick
         With WorkbookView1
             .GetLock()
-            ' Zero with no decimals gives "0%" under en-US, and bIncreaseDecimal recognises
-            ' exactly that string.
+            ' Zero with no decimals gives "0%" under en-US, which bIncreaseDecimal lengthens to
+            ' "0.0%".
             .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatPercent(CDbl("0"), 0)
             .ReleaseLock()
         End With
@@ -384,9 +384,10 @@ Partial Public Class frmMain
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(cFormat, sDecimal + "0", sDecimal + "00")
             ElseIf cFormat = "General" Or cFormat = "0" Then
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatNumber(CDbl(0), 1)
-            ElseIf cFormat = "0%" Then
+            ElseIf InStr(cFormat, "0") > 0 Then
+                ' With no separator, "0%" becomes "0.0%" and "#,##0" becomes "#,##0.0".
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(cFormat, "0", "0" + sDecimal + "0")
-            Else
+            ElseIf .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormatType < SpreadsheetGear.NumberFormatType.Date Then
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatCurrency(CDbl(0), Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalDigits)
             End If
             .ReleaseLock()

@@ -130,6 +130,14 @@ Public Class EstimateTests
         Ws.Cells(r + 1, Ws.Cells("cSuma").Column).Select()
         Forma.bPercent.PerformClick()
         Assert.Contains("%", Ws.Cells(r + 1, Ws.Cells("cSuma").Column).NumberFormat)
+        ' One more decimal on a grouped integer; a date keeps its format.
+        Dim gs As String = CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
+        Ws.Cells(r + 1, Ws.Cells("cSuma").Column).NumberFormat = "#" & gs & "##0"
+        Forma.bIncreaseDecimal.PerformClick()
+        Assert.Equal("#" & gs & "##0,0", Ws.Cells(r + 1, Ws.Cells("cSuma").Column).NumberFormat)
+        Ws.Cells(r + 1, Ws.Cells("cSuma").Column).NumberFormat = "yyyy-mm-dd"
+        Forma.bIncreaseDecimal.PerformClick()
+        Assert.Equal("yyyy-mm-dd", Ws.Cells(r + 1, Ws.Cells("cSuma").Column).NumberFormat)
     End Sub
 
     <Fact>

@@ -225,6 +225,17 @@ Public Class ExtractsTests
         Kviesti("bInsertRow_ItemClick", Forma, Nothing)
         Assert.True(Langelis(ws, r + 1, "cPavadinimas").Font.Bold)
         Assert.Equal("Iš viso:", Langelis(ws, r + 1, "cPavadinimas").Text)
+        ' One more decimal on a whole percentage and on a grouped integer; a date keeps its format.
+        Dim gs As String = CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
+        Kviesti("bPercent_ItemClick", Forma, Nothing)
+        Kviesti("bIncreaseDecimal_ItemClick", Forma, Nothing)
+        Assert.Equal("0,0%", Langelis(ws, r, "cPavadinimas").NumberFormat)
+        Langelis(ws, r, "cPavadinimas").NumberFormat = "#" & gs & "##0"
+        Kviesti("bIncreaseDecimal_ItemClick", Forma, Nothing)
+        Assert.Equal("#" & gs & "##0,0", Langelis(ws, r, "cPavadinimas").NumberFormat)
+        Langelis(ws, r, "cPavadinimas").NumberFormat = "yyyy-mm-dd"
+        Kviesti("bIncreaseDecimal_ItemClick", Forma, Nothing)
+        Assert.Equal("yyyy-mm-dd", Langelis(ws, r, "cPavadinimas").NumberFormat)
     End Sub
 
     <Fact>

@@ -94,11 +94,12 @@ Partial Public Class frmMain
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(tNumberFormat, pDecimalSeparator & "0", pDecimalSeparator & "00")
             ElseIf tNumberFormat = "General" Or tNumberFormat = "0" Then
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatNumber(0.0, 1)
-            ElseIf tNumberFormat = "0%" Then
+            ElseIf InStr(tNumberFormat, "0") > 0 Then
+                ' With no separator, "0%" becomes "0.0%" and "#,##0" becomes "#,##0.0".
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(tNumberFormat, "0", "0" & pDecimalSeparator & "0")
-            Else
-                ' Any other format without a separator is replaced by a currency format that uses
-                ' the culture's currency digits.
+            ElseIf .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormatType < SpreadsheetGear.NumberFormatType.Date Then
+                ' Any other number format without a separator is replaced by a currency format that
+                ' uses the culture's currency digits; dates, times and text keep theirs.
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = FormatCurrency(0.0, CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalDigits)
             End If
             .ReleaseLock()

@@ -351,9 +351,12 @@ Partial Public Class frmMain
                                     TriState.UseDefault, _
                                     TriState.UseDefault, _
                                     TriState.UseDefault)
-            Else
-                ' Any other format without a separator, such as "@" or "0%", is replaced by the
-                ' culture's currency format rather than gaining a decimal.
+            ElseIf InStr(nformat, "0") > 0 Then
+                ' With no separator, "0%" becomes "0.0%" and "#,##0" becomes "#,##0.0".
+                .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = Replace(nformat, "0", "0" & localDecimal & "0")
+            ElseIf .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormatType < SpreadsheetGear.NumberFormatType.Date Then
+                ' Any other number format without a separator is replaced by the culture's
+                ' currency format; dates, times and text keep theirs.
                 .ActiveWorkbook.ActiveWorksheet.WindowInfo.RangeSelection.Cells.NumberFormat = _
                          FormatCurrency(0.0, _
                                         System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalDigits, _

@@ -244,9 +244,9 @@ Partial Public Class frmMain
             Dim ib_Mec As Long
             .GetLock()
             With .ActiveWorksheet
-                If .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Or .UsedRange.Find(DFrom, .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Then WorkbookView1.ReleaseLock() : Exit Sub
-                ib_All = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
-                ik_All = .UsedRange.Find(DFrom, .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
+                ib_All = If(.UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False)?.Row, 0)
+                ik_All = If(.UsedRange.Find(DFrom, .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False)?.Row, 0)
+                If ib_All = 0 Or ik_All = 0 Then WorkbookView1.ReleaseLock() : Exit Sub
 
                 ' Any text in cBazineNorma inside the range means this has already been applied. A
                 ' second pass would multiply twice.
@@ -329,9 +329,9 @@ Partial Public Class frmMain
             Dim j As Long
             .GetLock()
             With .ActiveWorksheet
-                If .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Or .UsedRange.Find(If(bPriskaiciavimai_ikiPVM.Tag = 1, "4000-13", "4000-20"), .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False) Is Nothing Then WorkbookView1.ReleaseLock() : Exit Sub
-                ib_All = .UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
-                ik_All = .UsedRange.Find(If(bPriskaiciavimai_ikiPVM.Tag = 1, "4000-13", "4000-20"), .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False).Row
+                ib_All = If(.UsedRange.Find("4000-01", .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False)?.Row, 0)
+                ik_All = If(.UsedRange.Find(If(bPriskaiciavimai_ikiPVM.Tag = 1, "4000-13", "4000-20"), .Cells("cPozymis"), FindLookIn.Values, LookAt.Whole, SearchOrder.ByColumns, SearchDirection.Next, False)?.Row, 0)
+                If ib_All = 0 Or ik_All = 0 Then WorkbookView1.ReleaseLock() : Exit Sub
 
                 If ik_All > ib_All And ib_All > 0 Then 'bendra pradzia
 
